@@ -1,0 +1,6 @@
+''' <summary>
+''' Declares no members, so it holds no state or behaviour.
+''' </summary>
+Public Class ActivityFiltersByAccessor
+
+End Class

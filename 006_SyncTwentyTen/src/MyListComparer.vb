@@ -1,0 +1,30 @@
+Option Explicit On
+
+Imports System.Security.Cryptography
+Imports System.Windows.forms
+Imports Microsoft.Win32
+
+Public Class MyListComparer
+
+    Class ListViewItemComparer
+        Implements IComparer
+
+        Private col As Integer
+        Public Sub New()
+            col = 0
+        End Sub
+        Public Sub New(ByVal column As Integer)
+            col = column
+        End Sub
+        Public Function Compare(ByVal x As Object, ByVal y As Object) As Integer Implements System.Collections.IComparer.Compare
+            Dim intCompare As Integer
+            intCompare = -1
+            Try
+                intCompare = String.Compare(CType(x, ListViewItem).SubItems(col).Text, CType(y, ListViewItem).SubItems(col).Text)
+                Return intCompare
+            Catch ex As Exception
+                Err.Clear()
+            End Try
+        End Function
+    End Class
+End Class

@@ -1,0 +1,56 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents MenuItem4 As System.Windows.Forms.MenuItem
+    Friend WithEvents txtEmailMatchupDatabase As System.Windows.Forms.TextBox
+    Friend WithEvents MenuItem193 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem192 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem194 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem195 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem198 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem197 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem196 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem199 As System.Windows.Forms.MenuItem
+    Friend WithEvents Button59 As System.Windows.Forms.Button
+    Friend WithEvents ColumnHeader24 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents MakeThisMultiUserCategoryToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuItem200 As System.Windows.Forms.MenuItem
+    Friend WithEvents txtContactMyRecordID As System.Windows.Forms.TextBox
+    Friend WithEvents txtSyncLimitedAccessID As System.Windows.Forms.TextBox
+    Public WithEvents btnSelectLimitedAccess As System.Windows.Forms.Button
+    Friend WithEvents txtSyncContactCreateLimitedAccess As System.Windows.Forms.TextBox
+    Friend WithEvents grpSubjectDelimiters As System.Windows.Forms.GroupBox
+    Friend WithEvents grpEmailParsingStrategy As System.Windows.Forms.GroupBox
+    Public WithEvents txtSubjectLineMatch As System.Windows.Forms.TextBox
+    Public WithEvents Label136 As System.Windows.Forms.Label
+    Friend WithEvents ListACTFieldMatch As System.Windows.Forms.ListView
+    Friend WithEvents ColumnHeader25 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader26 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ComboDuplicateAction As System.Windows.Forms.ComboBox
+    Public WithEvents Label137 As System.Windows.Forms.Label
+    Friend WithEvents Button60 As System.Windows.Forms.Button
+    Friend WithEvents mnuEmailParsingStrategy As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents AddEditSearchLabelToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents StringActionToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CapitalizeToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents LowercaseToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents UPPERCASEToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RemoveSpacesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents txtTestEmailText As System.Windows.Forms.TextBox
+    Friend WithEvents ColumnHeader27 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader29 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents AddEditToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SetDefaultToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AddEditToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SetDefaultEndOfLineToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuItem201 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem77 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem76 As System.Windows.Forms.MenuItem
+    Friend WithEvents lblLimitedType As System.Windows.Forms.Label
+    Friend WithEvents lblLimitedName As System.Windows.Forms.Label
+    Friend WithEvents txtLimitedType As System.Windows.Forms.TextBox
+    Friend WithEvents TabPage37 As System.Windows.Forms.TabPage
+End Class

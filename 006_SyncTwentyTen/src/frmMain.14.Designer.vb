@@ -1,0 +1,56 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents chkEmailAttachmentsAtBeginningOfText As System.Windows.Forms.CheckBox
+    Friend WithEvents txtEmailAttachmentsExcludeList As System.Windows.Forms.TextBox
+    Friend WithEvents Label89 As System.Windows.Forms.Label
+    Friend WithEvents chkEmailAttachmentsExcludeList As System.Windows.Forms.CheckBox
+    Friend WithEvents txtContactsDatabaseName As System.Windows.Forms.TextBox
+    Friend WithEvents txtCalendarDatabaseName As System.Windows.Forms.TextBox
+    Friend WithEvents chkEmailBodyTextAddToFrom As System.Windows.Forms.CheckBox
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ExportToCSVToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ImportFromCSVToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ColumnHeader28 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ToolStripMenuItem3 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AddEditToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ClearToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ColumnHeader30 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ToolStripMenuItem4 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CreateNoteInActToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents DoNotCreateNotInActToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuItem203 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem202 As System.Windows.Forms.MenuItem
+    Friend WithEvents TabPage44 As System.Windows.Forms.TabPage
+    Friend WithEvents TabControl9 As System.Windows.Forms.TabControl
+    Friend WithEvents TabPage45 As System.Windows.Forms.TabPage
+    Friend WithEvents lblformOpportunityQuantity As System.Windows.Forms.Label
+    Friend WithEvents txtformOpportunityQuantity As System.Windows.Forms.TextBox
+    Friend WithEvents lblformOpportunityProduct As System.Windows.Forms.Label
+    Friend WithEvents ComboFormOpportunityProduct As System.Windows.Forms.ComboBox
+    Friend WithEvents lblformOpportunityStage As System.Windows.Forms.Label
+    Friend WithEvents ComboFormOpportunityStage As System.Windows.Forms.ComboBox
+    Friend WithEvents lblformOpportunityProcess As System.Windows.Forms.Label
+    Friend WithEvents ComboFormOpportunityProcess As System.Windows.Forms.ComboBox
+    Friend WithEvents lblformOpportunityReason As System.Windows.Forms.Label
+    Friend WithEvents lblformOpportunityName As System.Windows.Forms.Label
+    Friend WithEvents txtformOpportunityName As System.Windows.Forms.TextBox
+    Friend WithEvents ComboFormOpportunityReason As System.Windows.Forms.ComboBox
+    Friend WithEvents Label103 As System.Windows.Forms.Label
+    Friend WithEvents txtformNewContactActivityRegarding As System.Windows.Forms.TextBox
+    Friend WithEvents ComboformNewContactActivity As System.Windows.Forms.ComboBox
+    Friend WithEvents TabPage46 As System.Windows.Forms.TabPage
+    Friend WithEvents lblfrmActivityType As System.Windows.Forms.Label
+    Friend WithEvents chkformscheduleopportunity As System.Windows.Forms.CheckBox
+    Friend WithEvents chkFormScheduleAnActivity As System.Windows.Forms.CheckBox
+    Friend WithEvents lblformAttachActivityType As System.Windows.Forms.Label
+    Friend WithEvents chkformAttachScheduleActivity As System.Windows.Forms.CheckBox
+    Friend WithEvents lblformAttachRegarding As System.Windows.Forms.Label
+    Friend WithEvents txtformAttachRegarding As System.Windows.Forms.TextBox
+    Friend WithEvents ComboformUpdateActivityType As System.Windows.Forms.ComboBox
+    Friend WithEvents MenuItem204 As System.Windows.Forms.MenuItem
+    Friend WithEvents ColumnHeader31 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ListFormUsersRoundRobbin As System.Windows.Forms.ListView
+End Class

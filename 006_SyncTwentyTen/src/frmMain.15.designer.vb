@@ -1,0 +1,57 @@
+Partial Friend Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Label112 As System.Windows.Forms.Label
+    Friend WithEvents Button2 As System.Windows.Forms.Button
+    Friend WithEvents txtQueueFrequency As System.Windows.Forms.TextBox
+    Friend WithEvents chkActivityModEmailNotification As System.Windows.Forms.CheckBox
+    Friend WithEvents Label120 As System.Windows.Forms.Label
+    Friend WithEvents MenuItem208 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem209 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem210 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem211 As System.Windows.Forms.MenuItem
+    Friend WithEvents Button3 As System.Windows.Forms.Button
+    Friend WithEvents chkSyncCalendarDoNOTAddOutlookWithNoRecipients As System.Windows.Forms.CheckBox
+    Friend WithEvents Label133 As System.Windows.Forms.Label
+    Friend WithEvents TabPage50 As System.Windows.Forms.TabPage
+    Friend WithEvents grpEmailAttachmentsStrategy As System.Windows.Forms.GroupBox
+    Friend WithEvents btnSelectEmailAttachmentFolder As System.Windows.Forms.Button
+    Friend WithEvents Label135 As System.Windows.Forms.Label
+    Friend WithEvents txtEmailAttachmentsStrategyFolder As System.Windows.Forms.TextBox
+    Friend WithEvents Label134 As System.Windows.Forms.Label
+    Friend WithEvents comboEmailAttachmentsStrategy As System.Windows.Forms.ComboBox
+    Friend WithEvents Button7 As System.Windows.Forms.Button
+    Friend WithEvents OpenFileDialog4 As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents txtEmailAttachWarning As System.Windows.Forms.TextBox
+    Friend WithEvents txtEmailAttachmentsCloudPath As System.Windows.Forms.TextBox
+    Friend WithEvents chkEmailAttachmentEnableCloud As System.Windows.Forms.CheckBox
+    Friend WithEvents Label139 As System.Windows.Forms.Label
+    Friend WithEvents txtCategoriesAddBySubjectLine As System.Windows.Forms.TextBox
+    Friend WithEvents chkCategoriesAddBySubjectLine As System.Windows.Forms.CheckBox
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents mnuFieldMappingRightClick As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents CreateUserDefinedPropertyToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TabPage51 As System.Windows.Forms.TabPage
+    Friend WithEvents lblFormCategoriesSched As System.Windows.Forms.Label
+    Friend WithEvents lblFormCategoriesContactActions As System.Windows.Forms.Label
+    Friend WithEvents txtCategoriesFormParseScheduledActivity As System.Windows.Forms.TextBox
+    Friend WithEvents lblFormCategoriesSchedActiv As System.Windows.Forms.Label
+    Friend WithEvents txtCategoriesFormParseScheduledOpportunity As System.Windows.Forms.TextBox
+    Friend WithEvents lblFormCategoriesSchedOpp As System.Windows.Forms.Label
+    Friend WithEvents lblFormCategoriesNewContact As System.Windows.Forms.Label
+    Friend WithEvents txtCategoryFormParseContactUpdate As System.Windows.Forms.TextBox
+    Friend WithEvents lblFormCategoriesDup As System.Windows.Forms.Label
+    Friend WithEvents txtCategoryFormParseDoNothing As System.Windows.Forms.TextBox
+    Friend WithEvents lblFormCategoriesContactUpdate As System.Windows.Forms.Label
+    Friend WithEvents txtCategoryFormParseNewContact As System.Windows.Forms.TextBox
+    Friend WithEvents lblFormParseCategory As System.Windows.Forms.Label
+    Friend WithEvents txtCategoriesAddByFormParse As System.Windows.Forms.TextBox
+    Friend WithEvents chkCategoriesAddByFormParse As System.Windows.Forms.CheckBox
+    Friend WithEvents MenuItem182 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem212 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem213 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem214 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem217 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem215 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem216 As System.Windows.Forms.MenuItem
+End Class

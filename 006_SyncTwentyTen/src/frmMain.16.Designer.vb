@@ -1,0 +1,52 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents grpParseScheduleActivityStaticNewContact As System.Windows.Forms.GroupBox
+    Friend WithEvents grpParseOpportunityNewContact As System.Windows.Forms.GroupBox
+    Friend WithEvents Label192 As System.Windows.Forms.Label
+    Friend WithEvents Label148 As System.Windows.Forms.Label
+    Friend WithEvents txtOpportunityField9_New_Value As System.Windows.Forms.TextBox
+    Friend WithEvents txtOpportunityField8_New_Value As System.Windows.Forms.TextBox
+    Friend WithEvents txtOpportunityField7_New_Value As System.Windows.Forms.TextBox
+    Friend WithEvents txtOpportunityField6_New_Value As System.Windows.Forms.TextBox
+    Friend WithEvents ComboOpportunityField9_New As System.Windows.Forms.ComboBox
+    Friend WithEvents ComboOpportunityField8_New As System.Windows.Forms.ComboBox
+    Friend WithEvents ComboOpportunityField7_New As System.Windows.Forms.ComboBox
+    Friend WithEvents ComboOpportunityField6_New As System.Windows.Forms.ComboBox
+    Friend WithEvents txtOpportunityField5_New_Value As System.Windows.Forms.TextBox
+    Friend WithEvents txtOpportunityField4_New_Value As System.Windows.Forms.TextBox
+    Friend WithEvents txtOpportunityField3_New_Value As System.Windows.Forms.TextBox
+    Friend WithEvents txtOpportunityField2_New_Value As System.Windows.Forms.TextBox
+    Friend WithEvents txtOpportunityField1_New_Value As System.Windows.Forms.TextBox
+    Friend WithEvents ComboOpportunityField5_New As System.Windows.Forms.ComboBox
+    Friend WithEvents ComboOpportunityField4_New As System.Windows.Forms.ComboBox
+    Friend WithEvents ComboOpportunityField3_New As System.Windows.Forms.ComboBox
+    Friend WithEvents ComboOpportunityField2_New As System.Windows.Forms.ComboBox
+    Friend WithEvents ComboOpportunityField1_New As System.Windows.Forms.ComboBox
+    Friend WithEvents grpParseActivityUpdate As System.Windows.Forms.GroupBox
+    Friend WithEvents ComboParsePriority_UpdateContact As System.Windows.Forms.ComboBox
+    Friend WithEvents Label162 As System.Windows.Forms.Label
+    Friend WithEvents Label164 As System.Windows.Forms.Label
+    Friend WithEvents chkParseActivityUpdate_Alarm As System.Windows.Forms.CheckBox
+    Friend WithEvents txtParseDetails_UpdateContact As System.Windows.Forms.TextBox
+    Friend WithEvents Label195 As System.Windows.Forms.Label
+    Friend WithEvents grpParseSetEmailCategories As System.Windows.Forms.GroupBox
+    Friend WithEvents ToolStripMenuItem8 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ViewActColumnNameToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ComboParseEmailFieldMatch As System.Windows.Forms.ComboBox
+    Friend WithEvents Label165 As System.Windows.Forms.Label
+    Friend WithEvents txtParseActivityUpdateEndDateHoursAdd As System.Windows.Forms.TextBox
+    Friend WithEvents Label166 As System.Windows.Forms.Label
+    Friend WithEvents txtParseActivityUpdateOffset As System.Windows.Forms.TextBox
+    Friend WithEvents Label159 As System.Windows.Forms.Label
+    Friend WithEvents Label167 As System.Windows.Forms.Label
+    Friend WithEvents ComboFormParseActivityStartDateUpdateOptions As System.Windows.Forms.ComboBox
+    Friend WithEvents Label168 As System.Windows.Forms.Label
+    Friend WithEvents ComboFormParseActivityStartDateNewOptions As System.Windows.Forms.ComboBox
+    Friend WithEvents txtParseActivityNewEndDateHoursAdd As System.Windows.Forms.TextBox
+    Friend WithEvents Label169 As System.Windows.Forms.Label
+    Friend WithEvents txtParseActivityNewOffset As System.Windows.Forms.TextBox
+    Friend WithEvents Label170 As System.Windows.Forms.Label
+    Friend WithEvents txtParseOpportunityNewProbability As System.Windows.Forms.TextBox
+    Friend WithEvents Label175 As System.Windows.Forms.Label
+End Class

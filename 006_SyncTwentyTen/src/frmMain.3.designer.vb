@@ -1,0 +1,57 @@
+Partial Friend Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents chkContactBodyTextAddOwner As System.Windows.Forms.CheckBox
+    Public WithEvents txtContactBodyTextMaxSize As System.Windows.Forms.TextBox
+    Public WithEvents lblMaxHistory As System.Windows.Forms.Label
+    Friend WithEvents Label36 As System.Windows.Forms.Label
+    Friend WithEvents TabPage16 As System.Windows.Forms.TabPage
+    Public WithEvents txtUserCalendarForm As System.Windows.Forms.TextBox
+    Public WithEvents txtUserTasksForm As System.Windows.Forms.TextBox
+    Public WithEvents Label39 As System.Windows.Forms.Label
+    Public WithEvents Label24 As System.Windows.Forms.Label
+    Public WithEvents txtUserContactForm As System.Windows.Forms.TextBox
+    Public WithEvents Label38 As System.Windows.Forms.Label
+    Friend WithEvents txtTagOpportunities As System.Windows.Forms.TextBox
+    Friend WithEvents chkTagOpportunites As System.Windows.Forms.CheckBox
+    Friend WithEvents TabPage9 As System.Windows.Forms.TabPage
+    Friend WithEvents Label25 As System.Windows.Forms.Label
+    Friend WithEvents txtUserNotes As System.Windows.Forms.TextBox
+    Friend WithEvents TabPage17 As System.Windows.Forms.TabPage
+    Friend WithEvents TabControl3 As System.Windows.Forms.TabControl
+    Friend WithEvents TabPage12 As System.Windows.Forms.TabPage
+    Friend WithEvents chkRemoveOutlookWhenDelInACT As System.Windows.Forms.CheckBox
+    Friend WithEvents chkRemoveACTWhenDelInOutlook As System.Windows.Forms.CheckBox
+    Friend WithEvents chkAddNewOutlookToACT As System.Windows.Forms.CheckBox
+    Friend WithEvents CheckBox1 As System.Windows.Forms.CheckBox
+    Friend WithEvents Label26 As System.Windows.Forms.Label
+    Friend WithEvents TabPage14 As System.Windows.Forms.TabPage
+    Friend WithEvents chkActivitiesOutlookRemoveWhenDelInACT As System.Windows.Forms.CheckBox
+    Friend WithEvents chkActivitiesRemoveInACTWhenDelInOutlook As System.Windows.Forms.CheckBox
+    Friend WithEvents chkActivitiesOutlookAddToACT As System.Windows.Forms.CheckBox
+    Friend WithEvents Label27 As System.Windows.Forms.Label
+    Friend WithEvents ComboWhatToPutInCategories As System.Windows.Forms.ComboBox
+    Friend WithEvents MenuItem66 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem67 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem68 As System.Windows.Forms.MenuItem
+    Friend WithEvents ShowFieldMap As System.Windows.Forms.Button
+    Friend WithEvents ChkUpdateACTContactsFromOutlook As System.Windows.Forms.CheckBox
+    Friend WithEvents chkUpdateACTActivitiesFromOutlook As System.Windows.Forms.CheckBox
+    Friend WithEvents Label21 As System.Windows.Forms.Label
+    Friend WithEvents txtSalesOpportunitiesHeader As System.Windows.Forms.TextBox
+    Friend WithEvents TabPage19 As System.Windows.Forms.TabPage
+    Friend WithEvents Label31 As System.Windows.Forms.Label
+    Friend WithEvents chkSyncTasksUpdateFromOutlook As System.Windows.Forms.CheckBox
+    Friend WithEvents chkSyncTasksRemoveOutlookWhenRemInACT As System.Windows.Forms.CheckBox
+    Friend WithEvents chkSyncTasksRemoveFromACTWhenRemInOutlook As System.Windows.Forms.CheckBox
+    Friend WithEvents chkSyncTasksAddNewOutlooktoACT As System.Windows.Forms.CheckBox
+    Friend WithEvents HelpProvider1 As System.Windows.Forms.HelpProvider
+    Friend WithEvents TextEval2 As System.Windows.Forms.TextBox
+    Friend WithEvents frameNoContactsWillBeConverted As System.Windows.Forms.GroupBox
+    Friend WithEvents Label32 As System.Windows.Forms.Label
+    Friend WithEvents Label34 As System.Windows.Forms.Label
+    Friend WithEvents MenuItem50 As System.Windows.Forms.MenuItem
+    Friend WithEvents SaveFileDialog1 As System.Windows.Forms.SaveFileDialog
+    Friend WithEvents Label44 As System.Windows.Forms.Label
+    Friend WithEvents DActivitiesFilterDate As System.Windows.Forms.DateTimePicker
+End Class

@@ -1,0 +1,53 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents chkSkipOption As System.Windows.Forms.CheckBox
+    Friend WithEvents txtRemoveAreaCodeException As System.Windows.Forms.TextBox
+    Friend WithEvents chkRemoveLeadingZeroes As System.Windows.Forms.CheckBox
+    Public WithEvents txtDefaultAreaCode As System.Windows.Forms.TextBox
+    Public WithEvents chkDefaultAreaCode As System.Windows.Forms.CheckBox
+    Public WithEvents txtCountryCode As System.Windows.Forms.TextBox
+    Friend WithEvents txtExtensionPhone As System.Windows.Forms.TextBox
+    Public WithEvents chkUseCompanyName As System.Windows.Forms.CheckBox
+    Public WithEvents chkMergePhoneNumbers As System.Windows.Forms.CheckBox
+    Public WithEvents chkAddCountryCode As System.Windows.Forms.CheckBox
+    Public WithEvents Label2 As System.Windows.Forms.Label
+    Public WithEvents Label56 As System.Windows.Forms.Label
+    Friend WithEvents ComboACTCalendarCategories As System.Windows.Forms.ComboBox
+    Public WithEvents Label57 As System.Windows.Forms.Label
+    Friend WithEvents ComboACTTasksCategories As System.Windows.Forms.ComboBox
+    Public WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents ComboCalendarActionWhenClear As System.Windows.Forms.ComboBox
+    Friend WithEvents lblCalendarCleared As System.Windows.Forms.Label
+    Friend WithEvents txtCalendarClearedTag As System.Windows.Forms.TextBox
+    Friend WithEvents lblTaskCleared As System.Windows.Forms.Label
+    Friend WithEvents txtTasksClearedTag As System.Windows.Forms.TextBox
+    Public WithEvents Label66 As System.Windows.Forms.Label
+    Friend WithEvents ComboTasksTodoWhenCleared As System.Windows.Forms.ComboBox
+    Friend WithEvents txtContactFolderSharedInfo As System.Windows.Forms.TextBox
+    Friend WithEvents txtContactFieldsHeader As System.Windows.Forms.TextBox
+    Friend WithEvents Label64 As System.Windows.Forms.Label
+    Friend WithEvents Label65 As System.Windows.Forms.Label
+    Friend WithEvents txtCreateHistoryEventKeyword As System.Windows.Forms.TextBox
+    Friend WithEvents chkCreateHistoryEvent As System.Windows.Forms.CheckBox
+    Friend WithEvents Label67 As System.Windows.Forms.Label
+    Friend WithEvents Label68 As System.Windows.Forms.Label
+    Friend WithEvents txtCreateNoteEntryKeyword As System.Windows.Forms.TextBox
+    Friend WithEvents chkCreateNoteEntry As System.Windows.Forms.CheckBox
+    Friend WithEvents TabPage25 As System.Windows.Forms.TabPage
+    Friend WithEvents Label55 As System.Windows.Forms.Label
+    Friend WithEvents txtNotesMarker As System.Windows.Forms.TextBox
+    Friend WithEvents chkContactBodyTextEnabled As System.Windows.Forms.CheckBox
+    Friend WithEvents chkContactBodyTextSecondary As System.Windows.Forms.CheckBox
+    Friend WithEvents chkContactBodyTextFieldsList As System.Windows.Forms.CheckBox
+    Friend WithEvents chkContactBodyTextSales As System.Windows.Forms.CheckBox
+    Friend WithEvents chkContactBodyTextHistory As System.Windows.Forms.CheckBox
+    Friend WithEvents chkContactBodyTextNotes As System.Windows.Forms.CheckBox
+    Friend WithEvents TabPage20 As System.Windows.Forms.TabPage
+    Friend WithEvents chkActivitiesBodyTextContactDetails As System.Windows.Forms.CheckBox
+    Friend WithEvents chkActivitiesBodyTextSecondary As System.Windows.Forms.CheckBox
+    Friend WithEvents chkActivitiesBodyTextFieldsList As System.Windows.Forms.CheckBox
+    Friend WithEvents chkActivitiesBodyTextSales As System.Windows.Forms.CheckBox
+    Friend WithEvents chkActivitiesBodyTextHistory As System.Windows.Forms.CheckBox
+    Friend WithEvents chkActivitiesBodyTextNotes As System.Windows.Forms.CheckBox
+End Class

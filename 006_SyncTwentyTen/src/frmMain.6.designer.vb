@@ -1,0 +1,57 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents chkActivitiesBodyTextEnable As System.Windows.Forms.CheckBox
+    Friend WithEvents dActivitiesBodyTextDateFilter As System.Windows.Forms.DateTimePicker
+    Friend WithEvents chkActivitiesBodyTextDateFilter As System.Windows.Forms.CheckBox
+    Public WithEvents txtActivitiesBodyTextMax As System.Windows.Forms.TextBox
+    Public WithEvents Label35 As System.Windows.Forms.Label
+    Friend WithEvents Label41 As System.Windows.Forms.Label
+    Friend WithEvents txtContactsHeader As System.Windows.Forms.TextBox
+    Friend WithEvents MenuItem41 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem47 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem32 As System.Windows.Forms.MenuItem
+    Friend WithEvents chkContactsToFolders As System.Windows.Forms.CheckBox
+    Friend WithEvents MenuItem52 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem55 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem56 As System.Windows.Forms.MenuItem
+    Friend WithEvents chkEnablePhoto As System.Windows.Forms.CheckBox
+    Friend WithEvents MenuItem59 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem60 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem65 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem90 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem92 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem93 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem97 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem98 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem81 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem82 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem99 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem100 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem101 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem102 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem103 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem104 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem105 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem106 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem107 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem112 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem111 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem110 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem114 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem113 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem115 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem117 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem118 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem116 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem119 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem120 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem121 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem122 As System.Windows.Forms.MenuItem
+    Friend WithEvents TabPage21 As System.Windows.Forms.TabPage
+    Friend WithEvents Label42 As System.Windows.Forms.Label
+    Friend WithEvents ComboOtherAddress3 As System.Windows.Forms.ComboBox
+    Friend WithEvents ComboOtherAddress2 As System.Windows.Forms.ComboBox
+    Friend WithEvents ComboOtherAddress1 As System.Windows.Forms.ComboBox
+    Friend WithEvents Label61 As System.Windows.Forms.Label
+End Class

@@ -1,0 +1,54 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ComboHomeAddress3 As System.Windows.Forms.ComboBox
+    Friend WithEvents ComboHomeAddress2 As System.Windows.Forms.ComboBox
+    Friend WithEvents ComboHomeAddress1 As System.Windows.Forms.ComboBox
+    Friend WithEvents Label59 As System.Windows.Forms.Label
+    Friend WithEvents ComboBusinessAddress3 As System.Windows.Forms.ComboBox
+    Friend WithEvents ComboBusinessAddress2 As System.Windows.Forms.ComboBox
+    Friend WithEvents ComboBusinessAddress1 As System.Windows.Forms.ComboBox
+    Friend WithEvents MenuItem124 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem46 As System.Windows.Forms.MenuItem
+    Friend WithEvents txtOutlookOwnerName As System.Windows.Forms.TextBox
+    Friend WithEvents chkContactsAddNewACTToOutlook As System.Windows.Forms.CheckBox
+    Friend WithEvents chkActivitiesAddNewACTToOutlook As System.Windows.Forms.CheckBox
+    Friend WithEvents chkSyncTasksAddNewACTToOutlook As System.Windows.Forms.CheckBox
+    Friend WithEvents txtOtherAddress3Field As System.Windows.Forms.TextBox
+    Friend WithEvents txtOtherAddress2Field As System.Windows.Forms.TextBox
+    Friend WithEvents txtOtherAddress1Field As System.Windows.Forms.TextBox
+    Friend WithEvents txtHomeAddress3Field As System.Windows.Forms.TextBox
+    Friend WithEvents txtHomeAddress2Field As System.Windows.Forms.TextBox
+    Friend WithEvents txtHomeAddress1Field As System.Windows.Forms.TextBox
+    Friend WithEvents txtBusinessAddress3Field As System.Windows.Forms.TextBox
+    Friend WithEvents txtBusinessAddress2Field As System.Windows.Forms.TextBox
+    Friend WithEvents txtBusinessAddress1Field As System.Windows.Forms.TextBox
+    Friend WithEvents mnuCustomUsers As System.Windows.Forms.MenuItem
+    Friend WithEvents TabControl4 As System.Windows.Forms.TabControl
+    Friend WithEvents TabPage22 As System.Windows.Forms.TabPage
+    Friend WithEvents Label50 As System.Windows.Forms.Label
+    Friend WithEvents ComboBusinessAddressState As System.Windows.Forms.ComboBox
+    Friend WithEvents txtBusinessAddressState As System.Windows.Forms.TextBox
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents ComboBusinessAddressCity As System.Windows.Forms.ComboBox
+    Friend WithEvents txtBusinessAddressCity As System.Windows.Forms.TextBox
+    Friend WithEvents TabPage26 As System.Windows.Forms.TabPage
+    Friend WithEvents Label52 As System.Windows.Forms.Label
+    Friend WithEvents ComboHomeAddressPostalCode As System.Windows.Forms.ComboBox
+    Friend WithEvents txtHomeAddressPostalCode As System.Windows.Forms.TextBox
+    Friend WithEvents Label54 As System.Windows.Forms.Label
+    Friend WithEvents ComboHomeAddressState As System.Windows.Forms.ComboBox
+    Friend WithEvents txtHomeAddressState As System.Windows.Forms.TextBox
+    Friend WithEvents Label69 As System.Windows.Forms.Label
+    Friend WithEvents ComboHomeAddressCity As System.Windows.Forms.ComboBox
+    Friend WithEvents txtHomeAddressCity As System.Windows.Forms.TextBox
+    Friend WithEvents Label51 As System.Windows.Forms.Label
+    Friend WithEvents ComboBusinessAddressPostalCode As System.Windows.Forms.ComboBox
+    Friend WithEvents txtBusinessAddressPostalCode As System.Windows.Forms.TextBox
+    Friend WithEvents Label74 As System.Windows.Forms.Label
+    Friend WithEvents ComboOtherPostalCode As System.Windows.Forms.ComboBox
+    Friend WithEvents txtOtherAddressPostalCode As System.Windows.Forms.TextBox
+    Friend WithEvents Label75 As System.Windows.Forms.Label
+    Friend WithEvents ComboOtherState As System.Windows.Forms.ComboBox
+    Friend WithEvents txtOtherAddressState As System.Windows.Forms.TextBox
+End Class

@@ -1,0 +1,60 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents chkIgnoreUpdateDates As System.Windows.Forms.CheckBox
+    Public WithEvents LabelDuplicateFoundActions As System.Windows.Forms.Label
+    Friend WithEvents TabPage10 As System.Windows.Forms.TabPage
+    Friend WithEvents OpenFileDialog1 As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents ACT_Field_Context_Menu As System.Windows.Forms.ContextMenu
+    Friend WithEvents MenuItem19 As System.Windows.Forms.MenuItem
+    Friend WithEvents Outlook_Field_Context_Menu As System.Windows.Forms.ContextMenu
+    Friend WithEvents MenuItem20 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem21 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem22 As System.Windows.Forms.MenuItem
+    Friend WithEvents txtAppointment_StoreID As System.Windows.Forms.TextBox
+    Friend WithEvents txtAppointment_EntryID As System.Windows.Forms.TextBox
+    Public WithEvents txtTask_Folder As System.Windows.Forms.TextBox
+    Friend WithEvents txtTask_Folder_StoreID As System.Windows.Forms.TextBox
+    Friend WithEvents txtTask_Folder_EntryID As System.Windows.Forms.TextBox
+    Public WithEvents lblTodosFolder As System.Windows.Forms.Label
+    Friend WithEvents txtCurrentUserID As System.Windows.Forms.TextBox
+    Public WithEvents txtContactFolder As System.Windows.Forms.TextBox
+    Public WithEvents lblContactFolder As System.Windows.Forms.Label
+    Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
+    Friend WithEvents TabPage4 As System.Windows.Forms.TabPage
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents ComboConversionType As System.Windows.Forms.ComboBox
+    Friend WithEvents frameConvertCalendar As System.Windows.Forms.GroupBox
+    Friend WithEvents Label18 As System.Windows.Forms.Label
+    Public WithEvents chkIncludePrivate As System.Windows.Forms.CheckBox
+    Friend WithEvents TabPage5 As System.Windows.Forms.TabPage
+    Public WithEvents chkAddPhoneNumberToActivity As System.Windows.Forms.CheckBox
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Public WithEvents chkEnablePrivateActivities As System.Windows.Forms.CheckBox
+    Public WithEvents chkAddNameToEvent As System.Windows.Forms.CheckBox
+    Public WithEvents chkConvertAlarms As System.Windows.Forms.CheckBox
+    Friend WithEvents chkTagTodos As System.Windows.Forms.CheckBox
+    Friend WithEvents txtTodoTag As System.Windows.Forms.TextBox
+    Friend WithEvents txtCallsTag As System.Windows.Forms.TextBox
+    Friend WithEvents chkTagCalls As System.Windows.Forms.CheckBox
+    Friend WithEvents txtMeetingTag As System.Windows.Forms.TextBox
+    Public WithEvents chkAddDateToSubject As System.Windows.Forms.CheckBox
+    Friend WithEvents chkTagMeetings As System.Windows.Forms.CheckBox
+    Friend WithEvents MenuItem3 As System.Windows.Forms.MenuItem
+    Public WithEvents lblACTUsername As System.Windows.Forms.Label
+    Friend WithEvents InfoPanel As System.Windows.Forms.StatusBarPanel
+    Friend WithEvents StatusBarPanel2 As System.Windows.Forms.StatusBarPanel
+    Friend WithEvents StatusBarPanel1 As System.Windows.Forms.StatusBarPanel
+    Public WithEvents chkAddCompanyName As System.Windows.Forms.CheckBox
+    Friend WithEvents chkModifyCalendar As System.Windows.Forms.CheckBox
+    Friend WithEvents chkModifyTasks As System.Windows.Forms.CheckBox
+    Friend WithEvents chkMatchACTRecordManagerField As System.Windows.Forms.CheckBox
+    Friend WithEvents chkExcludeMyrecordModifications As System.Windows.Forms.CheckBox
+    Friend WithEvents MenuItem1 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem6 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem7 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem9 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem10 As System.Windows.Forms.MenuItem
+    Friend WithEvents MenuItem11 As System.Windows.Forms.MenuItem
+
+End Class

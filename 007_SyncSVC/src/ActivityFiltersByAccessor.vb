@@ -1,0 +1,3 @@
+Public Class ActivityFiltersByAccessor
+
+End Class
