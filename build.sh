@@ -1,0 +1,15 @@
+#!/bin/bash
+# Builds every part into install/ and runs all the tests under Mono (windows on Xvfb).
+set -e
+cd "$(dirname "$0")"
+dotnet build torvolio.sln -nologo -v q
+export MONO_IOMAP=all
+if [ -z "$DISPLAY" ]; then
+  Xvfb :97 -screen 0 1280x1024x24 >/dev/null 2>&1 &
+  XVFB=$!
+  trap 'kill $XVFB 2>/dev/null' EXIT
+  export DISPLAY=:97
+  sleep 1
+fi
+RUNNER=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
+mono "$RUNNER" tests/*/bin/*.Tests.dll -parallel none -noshadow
