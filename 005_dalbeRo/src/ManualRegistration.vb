@@ -17,7 +17,7 @@ Module ManualRegistration
         ' Slot 1 stores the licence with spaces, dashes and underscores removed, while the link
         ' below carries the number as entered.
         Set_Registration_Data(1, clean_up_license((strLicenseNumber)))
-        strURL_With_Data = Our_Registration_Page + "?serialnumber=" + strSerialNumber + "&product=" + Software_Heading + "&licensenumber=" + strLicenseNumber + "&fullname=" + strUsername + "&company=" + strUsercompany + "&emailaddress=" + strUserEmailLicense + "&license=" + strLicenseNumber + "&productid=" & Product_Identification_Number
+        strURL_With_Data = Melritra_Registration_Page + "?serialnumber=" + strSerialNumber + "&product=" + Software_Heading + "&licensenumber=" + strLicenseNumber + "&fullname=" + strUsername + "&company=" + strUsercompany + "&emailaddress=" + strUserEmailLicense + "&license=" + strLicenseNumber + "&productid=" & Product_Identification_Number
         Display_HTML_Page((strURL_With_Data), True)
         MsgBox("Please follow the directions Emailed to you to activate your product.", MsgBoxStyle.OkOnly, "Manual Registration Message")
 
@@ -33,8 +33,8 @@ Module ManualRegistration
 
         ' A missing purchase page becomes an empty string, so the link ends in "PurchasePage="
         ' with no value.
-        If Our_Purchase_Page Is Nothing Then
-            Our_Purchase_Page = ""
+        If Melritra_Purchase_Page Is Nothing Then
+            Melritra_Purchase_Page = ""
         End If
 
         fred = Get_Registration_Data(500)
@@ -42,10 +42,10 @@ Module ManualRegistration
         fred = Mid(fred, 1, 5) + "-" + Mid(fred, 6, 4) + "-" + Mid(fred, 10, 4) + "-" + Mid(fred, 14, 4)
 
         ' The serial and CPU ID are joined by "+", which a query string may read back as a space.
-        strURL_With_Data = Our_Registration_Page + "?serialnumber=" + fred + "+" + Get_Cpu_ID() _
+        strURL_With_Data = Melritra_Registration_Page + "?serialnumber=" + fred + "+" + Get_Cpu_ID() _
                 + "&product=" + Software_Heading + "&productversion=" + Our_Product_Version_Number _
                 + "&productusers=" + strNumUsers + "&control2=" + Get_User_Name() + "&control3d=" + Get_Cpu_ID() _
-                + "&HName=" + strHostname + "&IPA=" + strIPA + "&PurchasePage=" + Our_Purchase_Page
+                + "&HName=" + strHostname + "&IPA=" + strIPA + "&PurchasePage=" + Melritra_Purchase_Page
 
         Display_HTML_Page((strURL_With_Data), True)
         MsgBox("Please follow the directions Emailed to you to activate your product.", MsgBoxStyle.OkOnly, "License Activation")

@@ -27,7 +27,7 @@ Public Class Melritra54123
         bolSilentMode = False
         varSerial = Get_Registration_Data(500)
         varSerial = Mid$(varSerial, 1, 5) & "-" & Mid$(varSerial, 6, 4) & "-" & Mid$(varSerial, 10, 4) & "-" & Mid$(varSerial, 14, 4)
-        frmHelpBrowser.WebBrowser1.Navigate(New Uri(Our_Registration_Page & "?serialnumber=" & varSerial & "&product=" & Software_Heading))
+        frmHelpBrowser.WebBrowser1.Navigate(New Uri(Melritra_Registration_Page & "?serialnumber=" & varSerial & "&product=" & Software_Heading))
         frmHelpBrowser.ShowDialog()
     End Sub
     Public Sub Web_Email_Registration()
@@ -250,10 +250,10 @@ Public Class Melritra54123
 
     Public Property varRegistrationPage() As String
         Get
-            varRegistrationPage = Our_Registration_Page
+            varRegistrationPage = Melritra_Registration_Page
         End Get
         Set(ByVal Value As String)
-            Our_Registration_Page = Value
+            Melritra_Registration_Page = Value
         End Set
     End Property
     Public Property varProductVersionNumber() As String
@@ -323,10 +323,10 @@ Public Class Melritra54123
     End Property
     Public Property Purchase_Page() As String
         Get
-            Purchase_Page = Our_Purchase_Page
+            Purchase_Page = Melritra_Purchase_Page
         End Get
         Set(ByVal Value As String)
-            Our_Purchase_Page = Value
+            Melritra_Purchase_Page = Value
         End Set
     End Property
     Public Property Create_In_Local_Machine() As Boolean
@@ -379,7 +379,7 @@ Public Class Melritra54123
     End Property
     Public Sub Display_Purchase_Page()
         Dim frmHelpBrowser As New frmHelpBrowser
-        frmHelpBrowser.WebBrowser1.Navigate(New Uri(Our_Purchase_Page))
+        frmHelpBrowser.WebBrowser1.Navigate(New Uri(Melritra_Purchase_Page))
         frmHelpBrowser.ShowDialog()
 
     End Sub

@@ -203,7 +203,7 @@ Friend Class frmLicenseActivation
 			SerialNumber = Mid(SerialNumber, 1, 5) & "-" & Mid(SerialNumber, 6, 4) & "-" & Mid(SerialNumber, 10, 4) & "-" & Mid(SerialNumber, 14, 4)
 			Set_Registration_Data(1, clean_up_license(LicenseNumber))
 			oHelpSite = New frmHelpBrowser
-			oHelpSite.WebBrowser1.Navigate(New Uri(Our_Registration_Page & "?serialnumber=" & SerialNumber & "&product=" & Software_Heading & "&licensenumber=" & LicenseNumber))
+			oHelpSite.WebBrowser1.Navigate(New Uri(Melritra_Registration_Page & "?serialnumber=" & SerialNumber & "&product=" & Software_Heading & "&licensenumber=" & LicenseNumber))
 			oHelpSite.ShowDialog()
 			' Written only after the browser dialog has been closed.
 			Set_Registration_Data(550, 1)

@@ -2,6 +2,7 @@ Imports Melritra2013D
 Friend Class frmLicense
     Inherits System.Windows.Forms.Form
     Dim oCDKey As New CDKey
+    Dim m_sLast_Operation As String
 
     Public Number_Of_Users As Integer
     Public strEncryptionString3Month As String
