@@ -475,7 +475,7 @@ L2:     MsgBox("Error on Timer in torvolio Sync Processing. Error: " & Err.Descr
                 dNextTime = DateAdd(DateInterval.Hour, 4, dDateToUse)
                 menuItem5.Text = "Next Sync at " & dNextTime
             Case 7
-                iHours = Val(RegistryRoutines.Get_Application_Registry_Data(5))
+                iHours = Val(RegistryRoutines.Get_Application_Registry_Data(5)) Mod 24
                 iMinutes = Val(RegistryRoutines.Get_Application_Registry_Data(7))
                 ' Built from today's date, not dDateToUse's, and parsed back to a Date under the
                 ' current culture. Daily at 09:30 with dDateToUse at 14:05 gives tomorrow at

@@ -67,7 +67,7 @@ Public Declare Function SetWindowPos Lib "user32" ( _
     ' Our CRM Application Data Registry Constants
     '------------------------------------------------------------------------------
 
-    Const PersonalCRM1 = "Software\syveVel2014"
+    Const PersonalCRM1 = "Software\123Sync2014"
     Const Our_Home_Directory = "HomeDir"
     Const Our_Backgrnd_Proc_Flg = "Our_Backgrnd_Proc_Flg"
     Const SyncFreaquencyOption = "SyncFrequency"

@@ -1,0 +1,69 @@
+Imports Microsoft.Win32
+
+Public Class EasyStartTests
+    Inherits ProgramTest
+
+    Sub New()
+        SetValue(Registry.LocalMachine, Settings, "HomeDir", Folder)
+        SetValue(Registry.CurrentUser, Settings, "SyncExec", Nothing)
+    End Sub
+
+    <Fact>
+    Public Sub StartsTheSyncProgramOfTheInstalledACTVersion()
+        SetValue(Registry.LocalMachine, "SOFTWARE\ACT\Act7Updater", "LastAppliedUpdateVersion", "21.1.0")
+        Program("torvolio-sync-21.1.exe")
+
+        EasyStartMain.Main()
+
+        Assert.Contains("torvolio-sync-21.1.exe", Started("torvolio-sync-21.1.exe"))
+        Assert.Equal("21.1", GetValue("SyncExec"))
+        Assert.Empty(Messages)
+    End Sub
+
+    <Fact>
+    Public Sub AsksForTheVersionWhenNoneIsKnown()
+        SetValue(Registry.LocalMachine, "SOFTWARE\ACT\Act7Updater", "LastAppliedUpdateVersion", "")
+        Program("torvolio-sync-20.2.exe")
+        Answer = Function(Open) Choose_Version(Open, "20.2")
+
+        EasyStartMain.Main()
+
+        Assert.Contains("torvolio-sync-20.2.exe", Started("torvolio-sync-20.2.exe"))
+        Assert.Equal({"ACT! Version Changed to 20.2"}, Messages)
+    End Sub
+
+    <Fact>
+    Public Sub AsksAgainWhenTheKnownVersionHasNoSyncProgram()
+        SetValue(Registry.CurrentUser, Settings, "SyncExec", "21.1")
+        Program("torvolio-sync-21.2.exe")
+        Answer = Function(Open) Choose_Version(Open, "21.2")
+
+        EasyStartMain.Main()
+
+        Assert.Contains("torvolio-sync-21.2.exe", Started("torvolio-sync-21.2.exe"))
+        Assert.Equal("21.2", GetValue("SyncExec"))
+    End Sub
+
+    ' The installed release maps to the version the sync programs are named for; only a listed major
+    ' is stored, so an unlisted one is detected again on the next start.
+    <Theory>
+    <InlineData("21.2.5", "21.2", "21.2")>
+    <InlineData("16.7.0", "16.1", "16.1")>
+    <InlineData("22.0.1", "22", Nothing)>
+    <InlineData("ACT", "", Nothing)>
+    Public Sub MapsTheInstalledReleaseToTheSyncVersion(Installed As String, Version As String, Stored As String)
+        SetValue(Registry.LocalMachine, "SOFTWARE\ACT\Act7Updater", "LastAppliedUpdateVersion", Installed)
+        Dim Retrieve = GetType(EasyStartMain).GetMethod("Retrieve_ACT_Version_Number", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
+
+        Assert.Equal(Version, Retrieve.Invoke(Nothing, Nothing))
+        Assert.Equal(Stored, GetValue("SyncExec"))
+    End Sub
+
+    Private Shared Function Choose_Version(Open As Windows.Forms.Form, Version As String) As Boolean
+        Dim Dialog = TryCast(Open, frmSelectACTVersion)
+        If Dialog Is Nothing Then Return False
+        Dialog.ComboACTVersionNumber.Text = Version
+        Dialog.Button2.PerformClick()
+        Return True
+    End Function
+End Class
