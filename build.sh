@@ -6,6 +6,8 @@ dotnet build torvolio.sln -nologo -v q
 export MONO_IOMAP=all
 # The ACT! stand-in's installation: records the ACT! version in the registry, as an ACT! install would.
 mono install/ActSetup.exe
+# The installer's step: records the install folder in the registry.
+mono install/Install.exe
 if [ -z "$DISPLAY" ]; then
   Xvfb :97 -screen 0 1280x1024x24 >/dev/null 2>&1 &
   XVFB=$!
