@@ -15,5 +15,5 @@ if [ -z "$DISPLAY" ]; then
   export DISPLAY=:97
   sleep 1
 fi
-RUNNER=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
+RUNNER=$(ls ${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
 mono "$RUNNER" tests/*/bin/*.Tests.dll -parallel none -noshadow
