@@ -4,6 +4,8 @@ set -e
 cd "$(dirname "$0")"
 dotnet build torvolio.sln -nologo -v q
 export MONO_IOMAP=all
+# The parts run `sc` and `services.msc`: the service-control stand-in lies in install/.
+export PATH="$PWD/install:$PATH"
 # The ACT! stand-in's installation: records the ACT! version in the registry, as an ACT! install would.
 mono install/ActSetup.exe
 # The installer's step: records the install folder in the registry.
