@@ -3,7 +3,15 @@ Imports ADODB
 
 Partial Module Database_Access_Routines
 
-    Public Sub PCRM_Status_Handling_Module(ByVal Error_Messages As String, ByVal bolErrorMessage As Boolean, ByVal iPanelToDisplay As Integer)
+    ''' <summary>
+    ''' Releases a COM object (ADO recordset, Redemption item). An object that is not COM holds no
+    ''' COM reference, so there is nothing to release.
+    ''' </summary>
+    Public Sub Release_Com_Object(ByVal objComObject As Object)
+        If System.Runtime.InteropServices.Marshal.IsComObject(objComObject) Then System.Runtime.InteropServices.Marshal.ReleaseComObject(objComObject)
+    End Sub
+
+    Public Sub PCRM_Status_Handling_Module(ByVal Error_Messages As String, ByVal bolErrorMessage As Boolean, Optional ByVal iPanelToDisplay As Integer = 0)
 
         ' Error text goes to both the warnings list and the log file. Status text only replaces
         ' the chosen status bar panel, so iPanelToDisplay must be a valid panel index.

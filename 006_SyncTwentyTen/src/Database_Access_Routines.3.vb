@@ -276,7 +276,7 @@ ErrorHandler:
     ''' For statements that return no rows: the recordset is closed right after Open. The result is
     ''' set to 1 before anything is run.
     ''' </summary>
-    Public Function Act_On_Records_By_Database_Name(ByVal strQuery, ByVal strCalling_Module, ByRef rstRecordset As Recordset, ByVal strTargetDatabase As String) As Short
+    Public Function Act_On_Records_By_Database_Name(ByVal strQuery As Object, ByVal strCalling_Module As Object, ByRef rstRecordset As Recordset, ByVal strTargetDatabase As String) As Short
         Dim strActiveConnectionQuery As String
 
         On Error GoTo ErrorHandler
@@ -311,7 +311,7 @@ ErrorHandler:
     End Function
 
     Public Function Open_Records_By_Database_Name(
-        ByVal strQuery, ByVal adUseClient_Or_Server, ByVal strCalling_Module, ByRef rstRecords As Recordset,
+        ByVal strQuery As Object, ByVal adUseClient_Or_Server As Object, ByVal strCalling_Module As Object, ByRef rstRecords As Recordset,
         ByVal strDatabaseName As String) As Short
         '*************************************************************************************************
         '* Procedure: (Function) Open_Records_By_Database_Name

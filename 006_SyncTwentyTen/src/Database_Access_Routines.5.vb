@@ -26,7 +26,7 @@ Partial Module Database_Access_Routines
 ' just above stays active on both passes.
 Label_Retry:
         'Display current user Master Defaults
-        If DB_Level.iDB_Login_And_Database = True Then LORVITEC_Status_Handling_Module("DEPO 1000", True, 0)
+        If DB_Level.iDB_Login_And_Database = True Then PCRM_Status_Handling_Module("DEPO 1000", True, 0)
         MasterEmailSettings = New Recordset
         ' iUserID is an Integer, so only its digits are placed in the criteria text.
         LocalCriteria = "Select * from EmailSettings where (UserID = " & iUserID & ");"
@@ -37,7 +37,7 @@ Label_Retry:
             Exit Sub
         End If
 
-        If DB_Level.iDB_Login_And_Database = True Then LORVITEC_Status_Handling_Module("DEPO 1002", True, 0)
+        If DB_Level.iDB_Login_And_Database = True Then PCRM_Status_Handling_Module("DEPO 1002", True, 0)
         ' EOF right after opening means the query found no EmailSettings row for this UserID. Only
         ' then is a default row written. An existing row is never overwritten here.
         If MasterEmailSettings.EOF = True Then
@@ -604,7 +604,7 @@ Exit_Procedure:
 ' Any runtime error after On Error lands here, including one in the default insert. The message
 ' goes to the status log rather than a dialog box.
 Error_Handler:
-        LORVITEC_Status_Handling_Module("Error on Display Email Processing Option. Err: " & Err.Description, True, 0)
+        PCRM_Status_Handling_Module("Error on Display Email Processing Option. Err: " & Err.Description, True, 0)
         ' Resume clears the error and leaves through Exit_Procedure, so the recordset is closed on
         ' the error path as well as the normal one.
         Resume Exit_Procedure

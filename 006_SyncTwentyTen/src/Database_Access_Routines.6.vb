@@ -281,7 +281,7 @@ UES_Exit:
 UES_err:
         ' Errors anywhere above, including ones raised from called routines that do not handle
         ' them, are reported here and the routine exits without retrying.
-        LORVITEC_Status_Handling_Module("Error on Update Email Settings. Err: " & Err.Description, True)
+        PCRM_Status_Handling_Module("Error on Update Email Settings. Err: " & Err.Description, True)
         Resume UES_Exit
     End Sub
 

@@ -96,7 +96,7 @@ EndSub:
         Close_Records(tblRecords)
         Exit Sub
 UsersListErr:
-        LORVITEC_Status_Handling_Module("Error on display Round Robin Users. Err: " & Err.Description, True, 0)
+        PCRM_Status_Handling_Module("Error on display Round Robin Users. Err: " & Err.Description, True, 0)
         Resume EndSub
     End Sub
     ''' <summary>
@@ -135,7 +135,7 @@ EndSub:
         Close_Records(tblRecords)
         Exit Sub
 UsersListErr:
-        LORVITEC_Status_Handling_Module("Error on display Round Robin Users. Err: " & Err.Description, True, 0)
+        PCRM_Status_Handling_Module("Error on display Round Robin Users. Err: " & Err.Description, True, 0)
         Resume EndSub
     End Sub
     ''' <summary>
@@ -239,7 +239,7 @@ UsersListErr:
 EndSub:
         Exit Sub
 ParseErr:
-        LORVITEC_Status_Handling_Module("Error on Update Email Parsing Strategy. Err: " & Err.Description, True, 0)
+        PCRM_Status_Handling_Module("Error on Update Email Parsing Strategy. Err: " & Err.Description, True, 0)
         Resume EndSub
     End Sub
     ''' <summary>
@@ -370,7 +370,7 @@ ParseErr:
 EndSafe:
         Exit Sub
 DisErr:
-        LORVITEC_Status_Handling_Module("Error on Display Email Parsing Strategy. Err: " & Err.Description, True, 0)
+        PCRM_Status_Handling_Module("Error on Display Email Parsing Strategy. Err: " & Err.Description, True, 0)
         Resume EndSafe
     End Sub
     ''' <summary>
@@ -411,7 +411,7 @@ DisErr:
 EndSafe:
         Exit Sub
 UAES:
-        LORVITEC_Status_Handling_Module("Error on Update Activities Enabled Settings. Err: " & Err.Description, True, 0)
+        PCRM_Status_Handling_Module("Error on Update Activities Enabled Settings. Err: " & Err.Description, True, 0)
         Resume EndSafe
     End Sub
     ''' <summary>

@@ -64,9 +64,9 @@ Try_Again:
 
 #Region "Opens ADODB Recordset"
 
-    Function Open_Records(ByVal strQuery,
-                          ByVal adUseClient_Or_Server,
-                          ByVal strCalling_Module,
+    Function Open_Records(ByVal strQuery As Object,
+                          ByVal adUseClient_Or_Server As Object,
+                          ByVal strCalling_Module As Object,
                           ByRef rstRecords As Recordset) As Short
     Dim strActiveODBCConnection As String
 
@@ -131,9 +131,9 @@ Err_Open_Records:
     Open_Records = -1
     Resume Exit_Open_Records
 End Function
-    Function Open_Records_By_Table(ByVal strQuery,
-                               ByVal adUseClient_Or_Server,
-                               ByVal strCalling_Module,
+    Function Open_Records_By_Table(ByVal strQuery As Object,
+                               ByVal adUseClient_Or_Server As Object,
+                               ByVal strCalling_Module As Object,
                                ByRef rstRecords As Recordset) As Short
         Dim strActiveODBCConnection As String
 
@@ -229,7 +229,7 @@ Err_Open_Records_By_Table:
         ' either "already there" or "failed".
         If Does_SQL_Table_Exist(strTableName, connection_object1) Then
             connection_object1.Close()
-            System.Runtime.InteropServices.Marshal.ReleaseComObject(connection_object1)
+            Release_Com_Object(connection_object1)
             Exit Function
         End If
 
@@ -394,7 +394,7 @@ Err_Open_Records_By_Table:
                 connection_object1.Execute(strSQL)
 
                 connection_object1.Close()
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(connection_object1)
+                Release_Com_Object(connection_object1)
                 Exit Function
             Case Else
                 MsgBox("Error on creating Index. Incorrect Table Type: " & CStr(iTableType))
@@ -426,7 +426,7 @@ Err_Open_Records_By_Table:
 
         connection_object1.Close()
 
-        System.Runtime.InteropServices.Marshal.ReleaseComObject(connection_object1)
+        Release_Com_Object(connection_object1)
 
 Exit_Create_Index_Tablename:
         Exit Function
@@ -738,7 +738,7 @@ Err_Close_Contact_Index:
 
         ' Frees the ADO object now instead of at finalisation. Other .NET references to this same
         ' recordset must not be used afterwards.
-        System.Runtime.InteropServices.Marshal.ReleaseComObject(rstRecords)
+        Release_Com_Object(rstRecords)
 
         rstRecords = Nothing
 
@@ -749,7 +749,7 @@ Err_Close_Contact_Index:
 #End Region
 
 #Region "Act On Records - Empty Recordset"
-    Function Act_On_Records(strQuery, strCalling_Module, ByRef rstRecordset As Recordset) As Short
+    Function Act_On_Records(strQuery As Object, strCalling_Module As Object, ByRef rstRecordset As Recordset) As Short
 
         Dim strActiveODBCConnection As String
         Dim iRetries As Short

@@ -40,7 +40,6 @@ Module GlobalVariables
     Public strEvalContactEntryID As String
     Public iContactsFailedCreate As Integer
     Public strCommandLineIndexDatabase As String
-    Public MyEncryptor As MyDesEncryptor
 
     Public bolTransferUserProperties As Boolean
     Public frmEvalTest As frmEvalStatusAndOpen
@@ -891,6 +890,7 @@ Module GlobalVariables
     Private strMyEnkKey45 As String = "KEY_PART_2_PLACEHOLDER"
 
     Private strMyEndKey321 As String = "KEY_PART_3_PLACEHOLDER"
+    Public MyEncryptor As New MyDesEncryptor(strMyEndKey321 & strMyEnkKey1 & strMyEnkKey45)
 
     Public bolOnErrorResumeNext As Boolean = True
     ''' <summary>
@@ -1102,5 +1102,47 @@ Module GlobalVariables
         olImportanceLow = 0
         olImportanceNormal = 1
         olImportanceHigh = 2
+    End Enum
+
+    Public Enum Registry_Constants
+        iDebug1_LoginDatabase = 71
+        iDebug2_Contact_From_ACT_To_Outlook = 72
+        iDebug3_Contact_From_Outlook_To_ACT = 73
+        iDebug4_Activity_from_ACT_Outlook = 74
+        iDebug5_Activity_from_OutlookToACT = 75
+        iDebug6_Task_from_ACT_To_Outlook = 76
+        iDebug7_Task_from_Outlook_To_ACT = 77
+    End Enum
+
+    Public Enum Assigned_RegKeys
+        CoordinateListOutlookColumn1Width = 310
+        CoordinateListOutlookColumn2Width = 311
+        CoordinateListOutlookColumn3Width = 312
+        CoordinateListOutlookColumn4Width = 313
+        CoordinateListOutlookTop = 316
+        CoordinateListOutlookHeight = 317
+        CoordinateListOutlookWidth = 318
+    End Enum
+
+    ' Index of ComboDateFilter.
+    Public Enum ActivitiesFilterSetting
+        DoNot_Use_Date_Filter = 0
+    End Enum
+
+    ' Index of ComboUserFileAsChoice.
+    Public Enum FileAsOption
+        LastName_FirstName = 4
+    End Enum
+
+    ' Type codes of Outlook_Fields, as Add_Outlook_Field shows them ("s", "n", "d").
+    Public Enum OutlookFieldTypes
+        StringField = 1
+        NumberField = 3
+        DateField = 5
+    End Enum
+
+    Public Enum eCopyMove
+        Copy
+        Move
     End Enum
 End Module

@@ -124,7 +124,7 @@ Err_Get_Outlook_Running:
             ' with the reason in the status log.
             myOlApp = GetObject(, "Outlook.Application")
             If myOlApp IsNot Nothing Then
-                LORVITEC_Status_Handling_Module("ERROR: Outlook must be closed when synchronizing users with Exchange Server Settings.", True, 0)
+                PCRM_Status_Handling_Module("ERROR: Outlook must be closed when synchronizing users with Exchange Server Settings.", True, 0)
                 Start_RDO_Session = False
                 Exit Function
             End If
@@ -196,7 +196,7 @@ Err_Get_Outlook_Running:
             ' A logon error is only reported here. The result comes from LoggedOn below, so a call
             ' that raises but still leaves a session logged on counts as success.
             If Err.Number <> 0 Then
-                LORVITEC_Status_Handling_Module("Start RDO Session: Failed to logon to Exchange Mailbox: " & _
+                PCRM_Status_Handling_Module("Start RDO Session: Failed to logon to Exchange Mailbox: " & _
                     strExchangeMailbox & ", " & strExchangeServer & ". Error: " & Err.Description, True, 0)
             End If
 
@@ -214,7 +214,7 @@ Err_Get_Outlook_Running:
             ' session alone while Outlook runs.
             RDOSession.MAPIOBJECT = myOlApp.Session.MAPIOBJECT
             If Err.Number <> 0 Then
-                LORVITEC_Status_Handling_Module("Start RDO Session: Error on Mapi Session Assignment. Error: " & Err.Description, True, 0)
+                PCRM_Status_Handling_Module("Start RDO Session: Error on Mapi Session Assignment. Error: " & Err.Description, True, 0)
             End If
             Start_RDO_Session = True
         End If
@@ -238,7 +238,7 @@ Err_Get_Outlook_Running:
 
 
         Catch e As Exception
-            LORVITEC_Status_Handling_Module("Failed to Create RDO Session 552-3. Error: " & Err.Description, True, 0)
+            PCRM_Status_Handling_Module("Failed to Create RDO Session 552-3. Error: " & Err.Description, True, 0)
             Err.Clear()
             Create_RDO_Session = False
             Exit Function
@@ -262,7 +262,7 @@ Create_RDO_Mapi_Utils_End:
 
 Create_RDO_Mapi_Utils_Error:
 
-        LORVITEC_Status_Handling_Module("Failed to Create RDO Mapi Utils. Error: " & Err.Description, True, 0)
+        PCRM_Status_Handling_Module("Failed to Create RDO Mapi Utils. Error: " & Err.Description, True, 0)
         Err.Clear()
         Create_RDO_Mapi_Utils = False
         Resume Create_RDO_Mapi_Utils_End
@@ -285,7 +285,7 @@ Create_RDO_Mapi_Tables_End:
 
 Create_RDO_Mapi_Tables_Error:
 
-        LORVITEC_Status_Handling_Module("Failed to Create RDO Mapi Utils. Error: " & Err.Description, True, 0)
+        PCRM_Status_Handling_Module("Failed to Create RDO Mapi Utils. Error: " & Err.Description, True, 0)
         Err.Clear()
         Create_RDO_Mapi_Tables = False
         Resume Create_RDO_Mapi_Tables_End
@@ -318,7 +318,7 @@ Create_RDO_Mapi_Tables_Error:
 
 
         If Err.Number <> 0 Then
-            LORVITEC_Status_Handling_Module("Error on creating RDO Session. Error: " & Err.Description, True, 0)
+            PCRM_Status_Handling_Module("Error on creating RDO Session. Error: " & Err.Description, True, 0)
             Err.Clear()
             Exit Function
         End If
@@ -338,7 +338,7 @@ Create_RDO_Mapi_Tables_Error:
             ' already open. That case aborts the test instead of syncing against the wrong
             ' mailbox.
             If RDOSession.ProfileName <> strProfileName Then
-                LORVITEC_Status_Handling_Module("Error on logon to profile name: " & strProfileName & ". An existing Outlook profile is open under " & RDOSession.ProfileName & " and it does not match profile: " & strProfileName & ". If you want to run the user with Outlook Profile: " & strProfileName & " you must close Outlook.Synchronization Aborted.", True, 0)
+                PCRM_Status_Handling_Module("Error on logon to profile name: " & strProfileName & ". An existing Outlook profile is open under " & RDOSession.ProfileName & " and it does not match profile: " & strProfileName & ". If you want to run the user with Outlook Profile: " & strProfileName & " you must close Outlook.Synchronization Aborted.", True, 0)
                 Test_Logon_Into_Outlook = False
                 Exit Function
             End If
@@ -1101,7 +1101,7 @@ Remove_Generated_Text_Error:
 Exit_Get_Note_From_Task:
         Exit Function
 Retrieve_Note_From_Body_Text_Error:
-        LORVITEC_Status_Handling_Module("Error on Retrieve Note From Body Text. Err: " & Err.Description, True, 0)
+        PCRM_Status_Handling_Module("Error on Retrieve Note From Body Text. Err: " & Err.Description, True, 0)
         Resume Exit_Get_Note_From_Task
 
     End Function
@@ -1188,14 +1188,14 @@ Open_File_For_Execution_Error:
         rdoRecipientProperties = myContact.UserProperties
 
         If Err.Number <> 0 Then
-            If DB_Level.iDB_Contacts_Outlook_To_ACT = True Then LORVITEC_Status_Handling_Module("GOUF 0000. Error Retrieving User Properties: " &
+            If DB_Level.iDB_Contacts_Outlook_To_ACT = True Then PCRM_Status_Handling_Module("GOUF 0000. Error Retrieving User Properties: " &
                 "Err:" & Err.Description, True, 0)
 
             Err.Clear()
             Return ""
         End If
         If rdoRecipientProperties Is Nothing Then
-            If DB_Level.iDB_Contacts_Outlook_To_ACT = True Then LORVITEC_Status_Handling_Module("GOUF 0001. User Properties is Nothing.", True, 0)
+            If DB_Level.iDB_Contacts_Outlook_To_ACT = True Then PCRM_Status_Handling_Module("GOUF 0001. User Properties is Nothing.", True, 0)
 
             Get_Outlook_User_Field = ""
             Exit Function
@@ -1203,14 +1203,14 @@ Open_File_For_Execution_Error:
 
         rdoProperty = rdoRecipientProperties.Find(strUserFieldName)
         If rdoProperty Is Nothing Then
-            If DB_Level.iDB_Contacts_Outlook_To_ACT = True Then LORVITEC_Status_Handling_Module("GOUF 0002. Did not find user property: " & strUserFieldName, True, 0)
+            If DB_Level.iDB_Contacts_Outlook_To_ACT = True Then PCRM_Status_Handling_Module("GOUF 0002. Did not find user property: " & strUserFieldName, True, 0)
             Return ""
         End If
 
-        If DB_Level.iDB_Contacts_Outlook_To_ACT = True Then LORVITEC_Status_Handling_Module("GOUF 0003", True, 0)
+        If DB_Level.iDB_Contacts_Outlook_To_ACT = True Then PCRM_Status_Handling_Module("GOUF 0003", True, 0)
         objValue = rdoProperty.Value
 
-        If DB_Level.iDB_Contacts_Outlook_To_ACT = True Then LORVITEC_Status_Handling_Module("GOUF 0004: User Field " & strUserFieldName & "=" & objValue.ToString, True, 0)
+        If DB_Level.iDB_Contacts_Outlook_To_ACT = True Then PCRM_Status_Handling_Module("GOUF 0004: User Field " & strUserFieldName & "=" & objValue.ToString, True, 0)
 
 Exit_Complete:
 
@@ -1664,7 +1664,7 @@ Error_Get_Outlook_Standard_Field:
         Try
             ' Releases the COM session now instead of leaving it until garbage collection, so the
             ' next Create_RDO_Session starts without it.
-            Runtime.InteropServices.Marshal.ReleaseComObject(RDOSession)
+            Release_Com_Object(RDOSession)
         Catch e As Exception
             Err.Clear()
         End Try

@@ -23,9 +23,9 @@ Public Class frmACTCleaner
         Dim contact As Act.Framework.Contacts.Contact
         Dim bolChangeMade As Boolean
 
-        ACTLogin = actLOGIN.ACT_Login_With_Username_And_Password(frmMainInterface.txtAdminUsername.Text, frmMainInterface.txtAdminUsername.Text, frmMainInterface.txtAdminPassword.Text, frmMainInterface.txtDatabase.Text, True)
+        ACTLogin = ACT_Login_With_Username_And_Password(frmMainInterface.txtAdminUsername.Text, frmMainInterface.txtAdminUsername.Text, frmMainInterface.txtAdminPassword.Text, frmMainInterface.txtDatabase.Text, True)
         If Not ACTLogin.bolLoginSuccess Then
-            LORVITEC_Status_Handling_Module("Failed to open Database for Administrator: " & frmMainInterface.txtAdminUsername.Text & ".", True, 0)
+            PCRM_Status_Handling_Module("Failed to open Database for Administrator: " & frmMainInterface.txtAdminUsername.Text & ".", True, 0)
             GoTo EndRoutine
         End If
 
@@ -85,7 +85,7 @@ EndRoutine:
         Exit Sub
 
 ProcessingError:
-        LORVITEC_Status_Handling_Module("Error at: " & strSubName & " on Clear BDays/Anniversary Fields. Error: " & Err.Description & ".", True, 0)
+        PCRM_Status_Handling_Module("Error at: " & strSubName & " on Clear BDays/Anniversary Fields. Error: " & Err.Description & ".", True, 0)
         Resume EndRoutine
 
     End Sub
@@ -104,9 +104,9 @@ ProcessingError:
         Dim bolRecurringEvent As Boolean
         Dim RecurPeriod As String
 
-        ACTLogin = actLOGIN.ACT_Login_With_Username_And_Password(frmMainInterface.txtAdminUsername.Text, frmMainInterface.txtAdminUsername.Text, frmMainInterface.txtAdminPassword.Text, frmMainInterface.txtDatabase.Text, True)
+        ACTLogin = ACT_Login_With_Username_And_Password(frmMainInterface.txtAdminUsername.Text, frmMainInterface.txtAdminUsername.Text, frmMainInterface.txtAdminPassword.Text, frmMainInterface.txtDatabase.Text, True)
         If Not ACTLogin.bolLoginSuccess Then
-            LORVITEC_Status_Handling_Module("Failed to open Database for Administrator: " & frmMainInterface.txtAdminUsername.Text & ".", True, 0)
+            PCRM_Status_Handling_Module("Failed to open Database for Administrator: " & frmMainInterface.txtAdminUsername.Text & ".", True, 0)
             GoTo EndRoutine
         End If
 
@@ -158,7 +158,7 @@ EndRoutine:
         Exit Sub
 
 ProcessingError:
-        LORVITEC_Status_Handling_Module("Error at: " & strSubName & " on Clear BDays/Anniversary Fields. Error: " & Err.Description & ".", True, 0)
+        PCRM_Status_Handling_Module("Error at: " & strSubName & " on Clear BDays/Anniversary Fields. Error: " & Err.Description & ".", True, 0)
         Resume EndRoutine
 
     End Sub

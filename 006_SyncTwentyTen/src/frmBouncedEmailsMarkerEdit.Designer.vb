@@ -95,7 +95,7 @@ Partial Class frmBouncedEmailsMarkerEdit
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(510, torvolio)
+        Me.ClientSize = New System.Drawing.Size(510, 123)
         Me.ControlBox = False
         Me.Controls.Add(Me.txtBouncedEmailID)
         Me.Controls.Add(Me.Button2)

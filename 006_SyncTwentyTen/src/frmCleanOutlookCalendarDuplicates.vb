@@ -51,7 +51,7 @@ Public Class frmCleanOutlookCalendarDuplicates
         ToolStripStatusLabel1.Text = "Retrieving Calendar Folder"
 
         If Create_RDO_Mapi_Tables(frmMainInterface.ComboOutlookOrExchange.SelectedIndex, MyMapiTable) = False Then
-            LORVITEC_Status_Handling_Module("Error on creating Mapi Table. ", True, 0)
+            PCRM_Status_Handling_Module("Error on creating Mapi Table. ", True, 0)
             ToolStripStatusLabel1.Text = ""
             Exit Sub
         End If
@@ -138,13 +138,13 @@ Public Class frmCleanOutlookCalendarDuplicates
 
         MyMapiRecordset.Close()
         If Not MyMapiRecordset Is Nothing Then
-            System.Runtime.InteropServices.Marshal.ReleaseComObject(MyMapiRecordset)
+            Release_Com_Object(MyMapiRecordset)
         End If
         ' This is reset so that a later click cannot reuse a closed recordset.
         MyMapiRecordset = Nothing
 
         If Not MyMapiTable Is Nothing Then
-            System.Runtime.InteropServices.Marshal.ReleaseComObject(MyMapiTable)
+            Release_Com_Object(MyMapiTable)
         End If
 
         ToolStripStatusLabel1.Text = "Total Duplicate Activities: " & MaxItems

@@ -15,7 +15,7 @@ Public Class frmClearItemsInFolder
 
         'Check for DB, Exchange & Outlook availability
         If DB_Level.iDB_Login_And_Database Then
-            LORVITEC_Status_Handling_Module("Starting RDO Session. 001", True, 0)
+            PCRM_Status_Handling_Module("Starting RDO Session. 001", True, 0)
         End If
         CFRet = False
         If Start_RDO_Session(frmMainInterface.txtOutlookProfile.Text, frmMainInterface.txtUserProfilePassword.Text, frmMainInterface.txtExchangeMailbox.Text, frmMainInterface.txtExchangeServerName.Text, frmMainInterface.txtExchangePassword.Text, CType(frmMainInterface.ComboOutlookOrExchange.SelectedIndex, Transport_Options)) = 0 Then
@@ -37,7 +37,7 @@ Public Class frmClearItemsInFolder
         Application.DoEvents()
         RDOSourceRoot = RDOSession.PickFolder(, "Select a Folder", Me)
         If Err.Number Then
-            LORVITEC_Status_Handling_Module("Error on Folder Selection . Error: " & Err.Description, True, 0)
+            PCRM_Status_Handling_Module("Error on Folder Selection . Error: " & Err.Description, True, 0)
             Err.Clear()
             RDOSourceRoot = Nothing
         Else

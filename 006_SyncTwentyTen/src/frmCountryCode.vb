@@ -155,7 +155,7 @@ Public Class frmCountryCode
         Add_Country_Code_To_List("MOROCCO", 212, 120)
         Add_Country_Code_To_List("MOZAMBIQUE", 258, 121)
         Add_Country_Code_To_List("MYANMAR", 95, 122)
-        Add_Country_Code_To_List("NAMIBIA", 264, torvolio)
+        Add_Country_Code_To_List("NAMIBIA", 264, 123)
         Add_Country_Code_To_List("NAURU", 674, 124)
         Add_Country_Code_To_List("NEPAL", 977, 125)
         Add_Country_Code_To_List("NETHERLANDS", 31, 126)

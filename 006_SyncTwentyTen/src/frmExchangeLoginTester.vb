@@ -117,7 +117,7 @@ ERROR_HANDLER:
             ' The COM object is released right after Logoff instead of waiting for garbage
             ' collection. Setting the field to Nothing makes the other buttons report that no
             ' session exists.
-            System.Runtime.InteropServices.Marshal.ReleaseComObject(RDOSession)
+            Release_Com_Object(RDOSession)
             RDOSession = Nothing
         End If
     End Sub

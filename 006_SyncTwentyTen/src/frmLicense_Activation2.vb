@@ -5,7 +5,7 @@ Imports Sync_Twenty_Ten.Common_GLobals
 Imports Sync_Twenty_Ten.File_Open_Save
 Imports Act.Shared.Parsing
 
-Friend Class frmLicense_Activation2
+Partial Friend Class frmLicense_Activation2
 	Inherits System.Windows.Forms.Form
 	Dim oCDKey As New CDKey
 	Public Number_Of_Users As Integer

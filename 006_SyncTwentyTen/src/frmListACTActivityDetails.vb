@@ -347,7 +347,7 @@ Public Class frmListACTActivityDetails
 
     Private Sub Button4_Click(sender As Object, e As EventArgs) Handles Button4.Click
         Dim frm As New frmActivityDeleteById
-
+        frmActivityDeleteById.ShowDialog()
 
     End Sub
 

@@ -80,7 +80,7 @@ Public Class frmListOutlookCalendarDetails
         ' below leaves MyMapiRecordset as Nothing.
         If Not MyMapiRecordset Is Nothing Then
             ' Release the Recordset object and set it to nothing.
-            System.Runtime.InteropServices.Marshal.ReleaseComObject(MyMapiRecordset)
+            Release_Com_Object(MyMapiRecordset)
             MyMapiRecordset = Nothing
         End If
 
@@ -90,7 +90,7 @@ Public Class frmListOutlookCalendarDetails
         End If
 
         If Create_RDO_Mapi_Tables(frmMainInterface.ComboOutlookOrExchange.SelectedIndex, MyMapiTable) = False Then
-            Call LORVITEC_Status_Handling_Module("Error on creating Mapi Table. ", True, 0)
+            Call PCRM_Status_Handling_Module("Error on creating Mapi Table. ", True, 0)
             Exit Sub
         End If
 

@@ -521,14 +521,14 @@ TryAgainPoint:
                 ' the schema and stored version stay at 13842.
                 If thisLogin.bolLoginSuccess = False Then Exit Function
 
-                If DB_Level.iDB_Login_And_Database Then LORVITEC_Status_Handling_Module("IDF 1000-b1", True, 0)
+                If DB_Level.iDB_Login_And_Database Then PCRM_Status_Handling_Module("IDF 1000-b1", True, 0)
 
                 ' When the login reports a changed password, the new credentials replace the ones
                 ' on the form, in the globals and in the stored settings. The form is then flagged
                 ' as changed.
                 If thisLogin.bolLoginPasswordChanged = True Then
 
-                    If DB_Level.iDB_Login_And_Database Then LORVITEC_Status_Handling_Module("IDF 1000-c", True, 0)
+                    If DB_Level.iDB_Login_And_Database Then PCRM_Status_Handling_Module("IDF 1000-c", True, 0)
 
                     frmMainInterface.txtAdminUsername.Text = thisLogin.strUsername
                     frmMainInterface.txtAdminPassword.Text = thisLogin.strPassword

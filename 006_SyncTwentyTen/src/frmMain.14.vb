@@ -12,7 +12,6 @@ Imports System.Data.Sql
 Imports Sync_Twenty_Ten.Redemption
 Imports Sync_Twenty_Ten.ContactCode
 Imports Sync_Twenty_Ten.ActivitiesCode
-Imports Act = Interop.ACT
 Imports Redemption
 #End Region
 

@@ -187,7 +187,7 @@ DisplayUserInRecords:
         rstUsers.Find("ID = " & strID)
 
         If DB_Level.iDB_Login_And_Database Then
-            Call LORVITEC_Status_Handling_Module("DISBD 1000", True, 0)
+            Call PCRM_Status_Handling_Module("DISBD 1000", True, 0)
         End If
 
         If rstUsers.EOF = False Then
@@ -233,7 +233,7 @@ DisplayUserInRecords:
             End If
 
             If DB_Level.iDB_Login_And_Database Then
-                Call LORVITEC_Status_Handling_Module("DISBD 1001", True, 0)
+                Call PCRM_Status_Handling_Module("DISBD 1001", True, 0)
             End If
 
             'Outlook Information:
@@ -281,7 +281,7 @@ DisplayUserInRecords:
             On Error GoTo DisplayError
 
             If DB_Level.iDB_Login_And_Database Then
-                Call LORVITEC_Status_Handling_Module("DISBD 1003", True, 0)
+                Call PCRM_Status_Handling_Module("DISBD 1003", True, 0)
             End If
 
 
@@ -313,7 +313,7 @@ DisplayUserInRecords:
             Me.chkGroupPrimaryGroupNameEnable.Checked = rstUsers.Fields("Conversion_Group_Only_Group_To_Categories").Value
             Me.chkGroupAddActivityRelatedContacts.Checked = rstUsers.Fields("Conversion_Group_Add_Any_Calendar_Contacts").Value
             If DB_Level.iDB_Login_And_Database Then
-                Call LORVITEC_Status_Handling_Module("DISBD 1004", True, 0)
+                Call PCRM_Status_Handling_Module("DISBD 1004", True, 0)
             End If
 
             Me.chkConvertSubgroups.Checked = rstUsers.Fields("Conversion_Group_Subgroups").Value
@@ -356,7 +356,7 @@ DisplayUserInRecords:
         Call Display_User_Sync_Settings(strID)
         Call Display_User_Body_Text_Settings(strID)
         If DB_Level.iDB_Login_And_Database Then
-            Call LORVITEC_Status_Handling_Module("DISBD 1005", True, 0)
+            Call PCRM_Status_Handling_Module("DISBD 1005", True, 0)
         End If
 
         Call Display_Email_Processing_Option(strID)

@@ -709,7 +709,7 @@ Partial Class frmMain
         Me.chkClearRecordBeforeUpdate.Name = "chkClearRecordBeforeUpdate"
         Me.chkClearRecordBeforeUpdate.RightToLeft = System.Windows.Forms.RightToLeft.No
         Me.chkClearRecordBeforeUpdate.Size = New System.Drawing.Size(572, 41)
-        Me.chkClearRecordBeforeUpdate.TabIndex = torvolio
+        Me.chkClearRecordBeforeUpdate.TabIndex = 123
         Me.chkClearRecordBeforeUpdate.Text = "Clear contact before Update"
         Me.chkClearRecordBeforeUpdate.UseVisualStyleBackColor = False
         '

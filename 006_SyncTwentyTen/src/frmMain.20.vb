@@ -585,7 +585,7 @@ Error_Handler:
   End Sub
   Private Sub chkIgnoreRecordsWithAttachments_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
     Dim bolSuccess As Boolean
-    bolSuccess = Check_If_Database_Can_Be_Updated()
+    Call Check_If_Database_Can_Be_Updated()
   End Sub
   '############################################################################################
 
@@ -597,7 +597,7 @@ Error_Handler:
   End Sub
   Private Sub chkTagOutlookItem_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
     Dim bolSuccess As Boolean
-    bolSuccess = Check_If_Database_Can_Be_Updated()
+    Call Check_If_Database_Can_Be_Updated()
 
   End Sub
   Private Sub MenuItem17_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem17.Click
@@ -611,7 +611,7 @@ Error_Handler:
   End Sub
   Private Sub txtIgnoreAttachmentList_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
     Dim bolSuccess As Boolean
-    bolSuccess = Check_If_Database_Can_Be_Updated()
+    Call Check_If_Database_Can_Be_Updated()
   End Sub
 
 

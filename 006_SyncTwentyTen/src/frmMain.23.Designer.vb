@@ -918,7 +918,7 @@ Partial Class frmMain
         Me.Label85.Location = New System.Drawing.Point(49, 75)
         Me.Label85.Name = "Label85"
         Me.Label85.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.Label85.Size = New System.Drawing.Size(torvolio, 31)
+        Me.Label85.Size = New System.Drawing.Size(123, 31)
         Me.Label85.TabIndex = 244
         Me.Label85.Text = "Inbox"
         '

@@ -4,7 +4,6 @@ Imports System.Runtime.InteropServices
 Imports System.Threading
 Imports Outlook = Microsoft.Office.Interop.Outlook
 Imports Redemption
-Imports Interop.Redemption
 Imports ACTIVELOGINLib
 Imports ADODB
 Imports SyncMenuHandler

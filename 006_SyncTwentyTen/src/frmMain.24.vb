@@ -102,7 +102,7 @@ Partial Class frmMain
         bolTemporary_License = False
         Me.mnuRegistration.Visible = False
         ' The CPU ID is only saved after the license is accepted.
-        Our_License_Manager.UserRegistry8 = Alsome_Registration.Get_Cpu_ID()
+        Our_License_Manager.UserRegistry8 = Melritra_Registration.Get_Cpu_ID()
         MsgBox("torvolio Sync will now exit. Restart torvolio Sync to verify that the users have been enabled/added.", MsgBoxStyle.OkOnly, "torvolio Sync")
         Set_Registry_Data(500, False)
         ' Slot 501 holds an activity ID. The activity is deleted only when the slot is non-empty,

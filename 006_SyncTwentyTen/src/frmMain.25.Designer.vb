@@ -532,7 +532,7 @@ Partial Class frmMain
         'ColumnHeader10
         '
         Me.ColumnHeader10.Text = "Begin With in Subject"
-        Me.ColumnHeader10.Width = torvolio
+        Me.ColumnHeader10.Width = 123
         '
         'ColumnHeader11
         '
@@ -622,7 +622,7 @@ Partial Class frmMain
         Me.TextBox18.Location = New System.Drawing.Point(44, 323)
         Me.TextBox18.Multiline = True
         Me.TextBox18.Name = "TextBox18"
-        Me.TextBox18.Size = New System.Drawing.Size(torvolio8, 77)
+        Me.TextBox18.Size = New System.Drawing.Size(1238, 77)
         Me.TextBox18.TabIndex = 197
         Me.TextBox18.Text = "Note: The email is automatically attached to the contact. "
         Me.TextBox18.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
@@ -767,7 +767,7 @@ Partial Class frmMain
         'ColumnHeader18
         '
         Me.ColumnHeader18.Text = "Operand"
-        Me.ColumnHeader18.Width = torvolio
+        Me.ColumnHeader18.Width = 123
         '
         'ColumnHeader19
         '
@@ -866,7 +866,7 @@ Partial Class frmMain
         'ColumnHeader15
         '
         Me.ColumnHeader15.Text = "Operand"
-        Me.ColumnHeader15.Width = torvolio
+        Me.ColumnHeader15.Width = 123
         '
         'ColumnHeader16
         '

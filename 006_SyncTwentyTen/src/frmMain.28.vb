@@ -25,7 +25,7 @@ Partial Friend Class frmMain
             Update_All_User_Settings("SelectSentItems")
         End If
         ' An Exchange-server connection needs Outlook closed before its session can pick a folder.
-        If ComboOutlookOrExchange.SelectedIndex = Transport_Options.Exchange_Exchange_Server Then
+        If ComboOutlookOrExchange.SelectedIndex = Transport_Options.Exchange_Native Then
             If Is_Outlook_Running() Then
                 MsgBox("Outlook cannot be open when selecting a folder on an Exchange server Connection. Exit Outlook and try again.")
                 Exit Sub
@@ -182,7 +182,7 @@ PROC_ERR:
 
         If Not Check_If_User_Can_Modify_Settings() Then Exit Sub
 
-        If ComboOutlookOrExchange.SelectedIndex = Transport_Options.Exchange_Exchange_Server Then
+        If ComboOutlookOrExchange.SelectedIndex = Transport_Options.Exchange_Native Then
             If Is_Outlook_Running() Then
                 MsgBox("Outlook cannot be open when selecting a folder on an Exchange server Connection. Exit Outlook and try again.")
                 Exit Sub
@@ -303,7 +303,7 @@ PROC_ERR:
 
         If Not Check_If_User_Can_Modify_Settings() Then Exit Sub
 
-        If ComboOutlookOrExchange.SelectedIndex = Transport_Options.Exchange_Exchange_Server Then
+        If ComboOutlookOrExchange.SelectedIndex = Transport_Options.Exchange_Native Then
             If Is_Outlook_Running() Then
                 MsgBox("Outlook cannot be open when selecting a folder on an Exchange server Connection. Exit Outlook and try again.")
                 Exit Sub

@@ -247,7 +247,7 @@ ExitPath:
 
 ErrorHandler:
         ' Any error ends the whole scan; rows already added before the error remain in the table.
-        Call LORVITEC_Status_Handling_Module("Error on RWAEIED: Error: " & ObjField & " err: " & Err.Description, True, 0)
+        Call PCRM_Status_Handling_Module("Error on RWAEIED: Error: " & ObjField & " err: " & Err.Description, True, 0)
         Resume ExitPath
 
     End Sub
@@ -696,5 +696,16 @@ ErrorHandler:
 
 #End Region
 
-
+    ''' <summary>
+    ''' Adds the address to the open exceptions table unless it is already there.
+    ''' </summary>
+    Private Sub Add_Email_Address_To_Bounced_Exceptions(ByVal strEmailAddress As String, ByRef rstExceptions As ADODB.Recordset)
+        If Not rstExceptions.BOF Then rstExceptions.MoveFirst()
+        rstExceptions.Find("Bounced_Emails_Exceptions = " & Search_String_Quote_Fixer(strEmailAddress), 0, ADODB.SearchDirectionEnum.adSearchForward)
+        If rstExceptions.EOF Then
+            rstExceptions.AddNew()
+            rstExceptions.Fields("Bounced_Emails_Exceptions").Value = strEmailAddress
+            rstExceptions.Update()
+        End If
+    End Sub
 End Class

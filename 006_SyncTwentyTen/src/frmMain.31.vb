@@ -380,4 +380,38 @@ Retrieve_Bounced_Emails_Identifiers_ERRs:
         End With
         objFormSetup.ShowDialog()
     End Sub
+
+    Private Sub Add_ID_To_Bounced_Records_And_Leave_DB_Open(ByVal strBouncedEmailID As String, ByRef rstBouncedEmailIDs As ADODB.Recordset, ByVal bolBeginOfSubject As Boolean)
+        rstBouncedEmailIDs.AddNew()
+        rstBouncedEmailIDs.Fields("Bounced_Emails_IDS").Value = strBouncedEmailID
+        rstBouncedEmailIDs.Fields("bolBeginOfSubject").Value = bolBeginOfSubject
+        rstBouncedEmailIDs.Update()
+    End Sub
+
+    Public Sub Display_Bounced_Emails_Identifiers()
+        Dim StR As New ADODB.Recordset
+        On Error GoTo Retrieve_Bounced_Emails_Identifiers_ERRs
+        ListBouncedEmailsMarkers.Items.Clear()
+        If Open_Records("BouncedEmailsIDs", 3, "Retrieve Bounced Emails Identifiers", StR) = 1 Then
+            Do While StR.EOF = False
+                Dim objItem As System.Windows.Forms.ListViewItem
+                objItem = ListBouncedEmailsMarkers.Items.Add(Check_For_DBNull_String_With_Value(StR.Fields("Bounced_Emails_IDS").Value))
+                objItem.Tag = "-:::-" & StR.Fields("ID").Value & "-:::-"
+                If StR.Fields("bolBeginOfSubject").Value = True Then
+                    objItem.SubItems.Add("Yes")
+                    objItem.SubItems.Add("No")
+                Else
+                    objItem.SubItems.Add("No")
+                    objItem.SubItems.Add("Yes")
+                End If
+                StR.MoveNext()
+            Loop
+        End If
+CloseRecords:
+        Close_Records(StR)
+        Exit Sub
+Retrieve_Bounced_Emails_Identifiers_ERRs:
+        MsgBox("Error at Retrieve_Bounced_Emails_Identifiers. Error: " & Err.Description, MsgBoxStyle.OkOnly, "torvolio Sync")
+        Resume CloseRecords
+    End Sub
 End Class

@@ -379,4 +379,39 @@ Errproc:
         frmCleanupActivitiesTable.ShowDialog()
 
     End Sub
+
+    Public Sub Display_Sent_Items_Exceptions()
+        Call Display_Exclusions("Sent_Items_Exclusions", "SentItem", ListSentItemsExclusions)
+    End Sub
+
+    Public Sub Display_Inbox_Exception()
+        Call Display_Exclusions("Inbox_Exclusions", "Inbox", ListInboxExclusions)
+    End Sub
+
+    ''' <summary>
+    ''' Fills the list from the exclusions table: value, operand and field; the Tag codes the ID
+    ''' (item 1) and the operand index (item 2) that the edit and delete buttons read.
+    ''' </summary>
+    Private Sub Display_Exclusions(ByVal strTableName As String, ByVal strFieldPrefix As String, ByVal ListExclusions As ListView)
+        Dim rs As New ADODB.Recordset
+        Dim Exclusion_Item As ListViewItem
+        Dim strOperands() As String = {">", "<", "<>", "=", "in", "not in"}
+        On Error GoTo Errproc
+        ListExclusions.Items.Clear()
+        If Open_Records(strTableName, 3, "Display " & strTableName, rs) = 1 Then
+            Do While rs.EOF = False
+                Exclusion_Item = ListExclusions.Items.Add(Check_For_DBNull_String_With_Value(rs.Fields(strFieldPrefix & "Value").Value))
+                Exclusion_Item.SubItems.Add(strOperands(rs.Fields(strFieldPrefix & "Operand").Value))
+                Exclusion_Item.SubItems.Add(Check_For_DBNull_String_With_Value(rs.Fields(strFieldPrefix & "Field").Value))
+                Exclusion_Item.Tag = "-:::-" & rs.Fields("ID").Value & "-:::-" & rs.Fields(strFieldPrefix & "Operand").Value
+                rs.MoveNext()
+            Loop
+        End If
+Cleanup:
+        Call Close_Records(rs)
+        Exit Sub
+Errproc:
+        MsgBox("Error: " & Err.Description & ". on " & strTableName & " display.", , "torvolio Sync")
+        Resume Cleanup
+    End Sub
 End Class

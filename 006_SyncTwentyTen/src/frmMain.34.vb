@@ -67,7 +67,7 @@ Partial Friend Class frmMain
         Update_All_User_Settings("TestSelectDefaultFolders")
 
         If DB_Level.iDB_Login_And_Database = True Then
-            LORVITEC_Status_Handling_Module("Starting RDO Session. 001", True, 0)
+            PCRM_Status_Handling_Module("Starting RDO Session. 001", True, 0)
         End If
 
         StatusBar1.Panels(0).Text = "Starting Exchange/Outlook Session"
@@ -98,7 +98,7 @@ Partial Friend Class frmMain
         ' shows how far the handler got.
         strError = "CTINBX 002"
         If DB_Level.iDB_Login_And_Database = True Then
-            LORVITEC_Status_Handling_Module("Selecting Contacts Default Folder. 002", True, 0)
+            PCRM_Status_Handling_Module("Selecting Contacts Default Folder. 002", True, 0)
         End If
         StatusBar1.Panels(0).Text = "Selecting Contacts Folder"
 
@@ -583,7 +583,7 @@ PROC_ERR:
             Exit Sub
         End If
 
-        LORVITEC_Status_Handling_Module("Refreshing Activities Table.", True, 0)
+        PCRM_Status_Handling_Module("Refreshing Activities Table.", True, 0)
 
         Refresh_Activities()
 
@@ -608,7 +608,7 @@ PROC_ERR:
         Logout_From_ACTFM()
 
         If DB_Level.iDB_Login_And_Database = True Then
-            LORVITEC_Status_Handling_Module("IDF 1000-a", True, 0)
+            PCRM_Status_Handling_Module("IDF 1000-a", True, 0)
         End If
 
         recMainLogin = ACT_Login_With_Username_And_Password(ACT_Admin_Username, _
@@ -620,7 +620,7 @@ PROC_ERR:
 
         If recMainLogin.bolLoginSuccess = False Then Exit Sub
         If DB_Level.iDB_Login_And_Database = True Then
-            LORVITEC_Status_Handling_Module("IDF 1000-b1", True, 0)
+            PCRM_Status_Handling_Module("IDF 1000-b1", True, 0)
         End If
 
         ' Keeps the three copies of the admin credentials in step: the main form's text boxes, the
@@ -628,7 +628,7 @@ PROC_ERR:
         ' marks them as changed.
         If recMainLogin.bolLoginPasswordChanged = True Then
             If DB_Level.iDB_Login_And_Database = True Then
-                LORVITEC_Status_Handling_Module("IDF 1000-c", True, 0)
+                PCRM_Status_Handling_Module("IDF 1000-c", True, 0)
             End If
 
             frmMainInterface.txtAdminUsername.Text = recMainLogin.strUsername
@@ -654,7 +654,7 @@ PROC_ERR:
         Logout_From_ACTFM()
 
         If DB_Level.iDB_Login_And_Database = True Then
-            LORVITEC_Status_Handling_Module("IDF 1000-a", True, 0)
+            PCRM_Status_Handling_Module("IDF 1000-a", True, 0)
         End If
 
 
@@ -665,13 +665,13 @@ PROC_ERR:
 
         If recMainLogin.bolLoginSuccess = False Then Exit Sub
         If DB_Level.iDB_Login_And_Database = True Then
-            LORVITEC_Status_Handling_Module("IDF 1000-b1", True, 0)
+            PCRM_Status_Handling_Module("IDF 1000-b1", True, 0)
         End If
 
         ' The same credential copy as in Refresh_Activities; both places must stay alike.
         If recMainLogin.bolLoginPasswordChanged = True Then
             If DB_Level.iDB_Login_And_Database = True Then
-                LORVITEC_Status_Handling_Module("IDF 1000-c", True, 0)
+                PCRM_Status_Handling_Module("IDF 1000-c", True, 0)
             End If
 
             frmMainInterface.txtAdminUsername.Text = recMainLogin.strUsername

@@ -4,7 +4,6 @@ Imports System.Diagnostics
 Imports System.DirectoryServices
 Imports System.Web
 Imports System.Data.Odbc
-Imports Interop.ACTIVEXPRTLib
 Imports Outlook = Microsoft.Office.Interop.Outlook
 Imports Redemption
 Imports System.Data.OleDb

@@ -545,7 +545,7 @@ Partial Class frmMain
         '
         Me.txtFormContactFieldID.Location = New System.Drawing.Point(699, 72)
         Me.txtFormContactFieldID.Name = "txtFormContactFieldID"
-        Me.txtFormContactFieldID.Size = New System.Drawing.Size(torvolio, 38)
+        Me.txtFormContactFieldID.Size = New System.Drawing.Size(123, 38)
         Me.txtFormContactFieldID.TabIndex = 324
         Me.txtFormContactFieldID.Visible = False
         '

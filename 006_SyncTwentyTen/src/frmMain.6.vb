@@ -55,7 +55,7 @@ Partial Friend Class frmMain
 
         'Create the log filename
 
-        If Right(Working_Directory, 1) <> "\" Then
+        If Microsoft.VisualBasic.Right(Working_Directory, 1) <> "\" Then
             Log_Filename = Working_Directory & "\pcrmlog\" & Today.Year & "-" & Today.Month & "-" & Today.Day & "-log.txt"
         Else
             Log_Filename = Working_Directory & "pcrmlog\" & Today.Year & "-" & Today.Month & "-" & Today.Day & "-log.txt"
@@ -150,8 +150,7 @@ Partial Friend Class frmMain
 
         'Bug Fix M1-81:
 
-        rstContactSyncDB = CType(System.Activator.CreateInstance(System.Type.GetTypeFromCLSID(
-                            New Guid("00000535-0000-0010-8000-00AA006D2EA4"))), ADODB.Recordset)
+        rstContactSyncDB = New ADODB.Recordset
 
         If Err.Number <> 0 Then
             MsgBox("An error has been encountered with Microsoft's Database Interface!." & vbNewLine & vbNewLine & _
@@ -174,29 +173,25 @@ Partial Friend Class frmMain
 
         ' The same class has just been created once, so a failure in these later creations goes to
         ' the general handler.
-        rstActivitiesSyncDB = CType(System.Activator.CreateInstance(System.Type.GetTypeFromCLSID(
-                                    New Guid("00000535-0000-0010-8000-00AA006D2EA4"))), ADODB.Recordset)
+        rstActivitiesSyncDB = New ADODB.Recordset
 
         sTest = "frmMain 10005-13"
 
-        rstTasksSyncDB = CType(System.Activator.CreateInstance(System.Type.GetTypeFromCLSID(
-                                     New Guid("00000535-0000-0010-8000-00AA006D2EA4"))), ADODB.Recordset)
+        rstTasksSyncDB = New ADODB.Recordset
 
         sTest = "frmMain 10005-14"
 
-        rstOpportunitiesSyncDB = CType(System.Activator.CreateInstance(System.Type.GetTypeFromCLSID(
-                                    New Guid("00000535-0000-0010-8000-00AA006D2EA4"))), ADODB.Recordset)
+        rstOpportunitiesSyncDB = New ADODB.Recordset
 
         sTest = "frmMain 10005-17"
 
         If DB_Level.iDB_Login_And_Database Then PCRM_Status_Handling_Module("Form Load 5-4", True)
 
-        rstUsers = CType(System.Activator.CreateInstance(System.Type.GetTypeFromCLSID(
-                                    New Guid("00000535-0000-0010-8000-00AA006D2EA4"))), ADODB.Recordset)
+        rstUsers = New ADODB.Recordset
 
         sTest = "frmMain 10004-3"
 
-        Our_License_Manager = New Alsome54123
+        Our_License_Manager = New Melritra54123
 
         Set_Registration_And_Encryption_Variables()
 
@@ -215,11 +210,11 @@ Partial Friend Class frmMain
         If DB_Level.iDB_Login_And_Database Then PCRM_Status_Handling_Module("Home_Directory: " & Home_Directory & " and Working Directory: " & Working_Directory, True)
 
         ' Both directories must end in "\" because file names are appended to them directly below.
-        If Right(Home_Directory, 1) <> "\" Then
+        If Microsoft.VisualBasic.Right(Home_Directory, 1) <> "\" Then
             Home_Directory = Home_Directory & "\"
         End If
 
-        If Right(Working_Directory, 1) <> "\" Then
+        If Microsoft.VisualBasic.Right(Working_Directory, 1) <> "\" Then
             Working_Directory = Working_Directory & "\"
         End If
 
@@ -441,15 +436,15 @@ Partial Friend Class frmMain
                 ' value it already had.
                 Select Case Our_License_Manager.Is_License_Valid()
 
-                    Case Alsome54123.licStatus.licExpired
+                    Case Melritra54123.licStatus.licExpired
 
                         bolValidLicense = False
 
-                    Case Alsome54123.licStatus.licEval
+                    Case Melritra54123.licStatus.licEval
 
                         bolValidLicense = True
 
-                    Case Alsome54123.licStatus.licRegistered
+                    Case Melritra54123.licStatus.licRegistered
 
                         bolValidLicense = True
 
@@ -466,7 +461,7 @@ Partial Friend Class frmMain
 
                 Dim varRecordNow As Date
 
-                If Our_License_Manager.Is_Dated_License_Valid = Alsome54123.licStatus.licExpired Then
+                If Our_License_Manager.Is_Dated_License_Valid = Melritra54123.licStatus.licExpired Then
 
                     bolTemporary_License = False
                     bolValidLicense = False

@@ -34,7 +34,7 @@ Partial Friend Class frmMain
 
         strTest = "DBG:20000: Open_New_ACT_Database. Filename= " & strNewACTDatabase
         If DB_Level.iDB_Login_And_Database = True Then
-            LORVITEC_Status_Handling_Module("DBG:20000: Open_New_ACT_Database. Filename= " & strNewACTDatabase, True, 0)
+            PCRM_Status_Handling_Module("DBG:20000: Open_New_ACT_Database. Filename= " & strNewACTDatabase, True, 0)
         End If
 
         Dim strAlertActPassword As String = ""
@@ -42,19 +42,19 @@ Partial Friend Class frmMain
 
         strTest = "DBG:20000-a: Open_New_ACT_Database. Filename= " & strNewACTDatabase
         If DB_Level.iDB_Login_And_Database = True Then
-            LORVITEC_Status_Handling_Module("DBG:20000-a: Open_New_ACT_Database. Filename= " & strNewACTDatabase, True, 0)
+            PCRM_Status_Handling_Module("DBG:20000-a: Open_New_ACT_Database. Filename= " & strNewACTDatabase, True, 0)
         End If
 
         rstDatabaseSettings = New ADODB.Recordset
 
         strTest = "DBG:20000-b: Open_New_ACT_Database. Filename= " & strNewACTDatabase
         If DB_Level.iDB_Login_And_Database = True Then
-            LORVITEC_Status_Handling_Module("DBG:20000-b: Open_New_ACT_Database. Filename= " & strNewACTDatabase, True, 0)
+            PCRM_Status_Handling_Module("DBG:20000-b: Open_New_ACT_Database. Filename= " & strNewACTDatabase, True, 0)
         End If
 
         strTest = "DBG:20001: Open_New_ACT_Database. Filename= " & strNewACTDatabase
         If DB_Level.iDB_Login_And_Database = True Then
-            LORVITEC_Status_Handling_Module("DBG:20001: Open_New_ACT_Database. Filename= " & strNewACTDatabase, True, 0)
+            PCRM_Status_Handling_Module("DBG:20001: Open_New_ACT_Database. Filename= " & strNewACTDatabase, True, 0)
         End If
 
         'Now login to the Act Database
@@ -66,7 +66,7 @@ Partial Friend Class frmMain
 
         strTest = "DBG:20002: Open_New_ACT_Database: Username: " & strActUsername
         If DB_Level.iDB_Login_And_Database = True Then
-            LORVITEC_Status_Handling_Module("DBG:20002: Open_New_ACT_Database: Username: " & strActUsername, True, 0)
+            PCRM_Status_Handling_Module("DBG:20002: Open_New_ACT_Database: Username: " & strActUsername, True, 0)
         End If
 
         Do
@@ -80,7 +80,7 @@ Partial Friend Class frmMain
                 ' bolLoginSuccess alone decides the branch.
                 If Err.Number = 53 Then
                     If DB_Level.iDB_Login_And_Database = True Then
-                        LORVITEC_Status_Handling_Module("Error on ONADLASAD: " & Err.Number & ", " & Err.Description, True, 0)
+                        PCRM_Status_Handling_Module("Error on ONADLASAD: " & Err.Number & ", " & Err.Description, True, 0)
                     End If
                     Dim frmTempChangeVersion As New frmChangeACTVersion
                     frmTempChangeVersion.TxtMessage.Text = "The Act! version and build number being used by torvolio Sync is incorrect. Please select the correct Act! Build number." & vbCrLf & "You can find the correct build number in the Help->About Act! screen in Act!"
@@ -105,7 +105,7 @@ Partial Friend Class frmMain
 
                 strTest = "Open_New_ACT_Database 3"
                 If DB_Level.iDB_Login_And_Database = True Then
-                    LORVITEC_Status_Handling_Module("Open_New_ACT_Database 3", True, 0)
+                    PCRM_Status_Handling_Module("Open_New_ACT_Database 3", True, 0)
                 End If
 
                 'ACTFM automatically opens the new database; no need to open it.
@@ -115,12 +115,12 @@ Partial Friend Class frmMain
 
                 strTest = "Open_New_ACT_Database 7"
                 If DB_Level.iDB_Login_And_Database = True Then
-                    LORVITEC_Status_Handling_Module("Open_New_ACT_Database 7", True, 0)
+                    PCRM_Status_Handling_Module("Open_New_ACT_Database 7", True, 0)
                 End If
                 Open_Records("Database_Setting", ADODB.CursorLocationEnum.adUseServer, "Browse File OK: 2", rstDatabaseSettings)
                 strTest = "Open_New_ACT_Database 8"
                 If DB_Level.iDB_Login_And_Database = True Then
-                    LORVITEC_Status_Handling_Module("Open_New_ACT_Database 8", True, 0)
+                    PCRM_Status_Handling_Module("Open_New_ACT_Database 8", True, 0)
                 End If
                 ' Database_Setting is used as a single row: it is created when the table is empty,
                 ' otherwise the current row is overwritten.
@@ -156,7 +156,7 @@ Partial Friend Class frmMain
 
                 strTest = "Open_New_ACT_Database 12"
                 If DB_Level.iDB_Login_And_Database = True Then
-                    LORVITEC_Status_Handling_Module("Open_New_ACT_Database 12", True, 0)
+                    PCRM_Status_Handling_Module("Open_New_ACT_Database 12", True, 0)
                 End If
                 ' Everything tied to the previous database is deleted here, after the new database
                 ' is saved and before users are re-added. The bulk user import has no duplicate
@@ -179,17 +179,17 @@ Partial Friend Class frmMain
 
                 strTest = "Open_New_ACT_Database 13"
                 If DB_Level.iDB_Login_And_Database = True Then
-                    LORVITEC_Status_Handling_Module("Open_New_ACT_Database 13", True, 0)
+                    PCRM_Status_Handling_Module("Open_New_ACT_Database 13", True, 0)
                 End If
                 strTest = "Open_New_ACT_Database 14"
                 actLOGIN.Delete_All_Records_In_Recordset("Field_Match")
                 If DB_Level.iDB_Login_And_Database = True Then
-                    LORVITEC_Status_Handling_Module("Open_New_ACT_Database 14", True, 0)
+                    PCRM_Status_Handling_Module("Open_New_ACT_Database 14", True, 0)
                 End If
                 strTest = "Open_New_ACT_Database 15"
                 Add_ACT_Users_To_User_Database(bolSetSyncOption)
                 If DB_Level.iDB_Login_And_Database = True Then
-                    LORVITEC_Status_Handling_Module("Open_New_ACT_Database 15", True, 0)
+                    PCRM_Status_Handling_Module("Open_New_ACT_Database 15", True, 0)
                 End If
 
                 Retrieve_Exclusions_And_Enter_Into_Existing_Database()
@@ -201,7 +201,7 @@ Partial Friend Class frmMain
                 actLOGIN.Initialize_Database_Fields()
 
                 If DB_Level.iDB_Login_And_Database = True Then
-                    LORVITEC_Status_Handling_Module("Open_New_ACT_Database 17", True, 0)
+                    PCRM_Status_Handling_Module("Open_New_ACT_Database 17", True, 0)
                 End If
                 actLOGIN.Initialize_History_Filter_Fields()
                 actLOGIN.Display_History_Filters()
@@ -237,7 +237,7 @@ Partial Friend Class frmMain
 
         strTest = "Open_New_ACT_Database 19"
         If DB_Level.iDB_Login_And_Database = True Then
-            LORVITEC_Status_Handling_Module("Open_New_ACT_Database 19", True, 0)
+            PCRM_Status_Handling_Module("Open_New_ACT_Database 19", True, 0)
         End If
 
 ExitHandler:
@@ -250,7 +250,7 @@ ExitHandler:
         Exit Function
 
 ErrorHandler:
-        LORVITEC_Status_Handling_Module("Error " & Err.Number & ", " & strTest & " on Open New ACT Database Login And set all fields. Error: " & Err.Description, True, 0)
+        PCRM_Status_Handling_Module("Error " & Err.Number & ", " & strTest & " on Open New ACT Database Login And set all fields. Error: " & Err.Description, True, 0)
         Resume ExitHandler
 
     End Function

@@ -1,4 +1,3 @@
-Imports Interop.ACTIVEXLib
 Imports System.Management
 Imports Microsoft.Win32
 Imports ACTDBLib

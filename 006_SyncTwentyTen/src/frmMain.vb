@@ -14,6 +14,10 @@ Partial Friend Class frmMain
     Public bolUserSettingSyncChanged As Boolean = False
 	Public bolUserSettingBodyTextChanged As Boolean = False
     Public bolRestart As Boolean = False
+    Private bolAccessingDatabaseSettings As Boolean = False
+    Private bolAccessingUsersDatabase As Boolean = False
+    Private bolQueryChanged As Boolean = False
+    Private Current_List_Categories As ListViewItem
 
 #Region "Windows Form Designer generated code "
 	Public Sub New()

@@ -611,7 +611,7 @@ Partial Public Class frmOutlookClean
 
         ' Column 0 text is always empty, so the plain ascending sort compares only blank strings;
         ' this comparer orders rows by column 1, the username.
-        Me.ListUsers.ListViewItemSorter = New ListViewItemComparer(1)
+        Me.ListUsers.ListViewItemSorter = New MyListComparer.ListViewItemComparer(1)
         Me.ListUsers.Sort()
 
 L0:

@@ -93,14 +93,14 @@ ExitForLoopHere:
         End If
         ' Frees the ADO COM object now instead of waiting for garbage collection. Only the
         ' recordset currently held in the shared field is released.
-        If Not rstContactSyncDB Is Nothing Then System.Runtime.InteropServices.Marshal.ReleaseComObject(rstContactSyncDB)
+        If Not rstContactSyncDB Is Nothing Then Release_Com_Object(rstContactSyncDB)
         rstContactSyncDB = Nothing
 CleanAll_Exit:
         Exit Sub
 ' On any error the remaining users, the done message and the recordset release are all skipped;
 ' only the log entry is written.
 CleanAll_Err_Handler:
-        Call LORVITEC_Status_Handling_Module("Error at " & strCurrentEntryID & " on Clean All Contact Items. Error: " & Err.Description, True, 0)
+        Call PCRM_Status_Handling_Module("Error at " & strCurrentEntryID & " on Clean All Contact Items. Error: " & Err.Description, True, 0)
         Resume CleanAll_Exit
     End Sub
 
@@ -181,14 +181,14 @@ ExitForLoopHere:
         Else
             MsgBox("The calendar folders for the selected users are not setup. Please setup the folders on the main screen and then run the clean.")
         End If
-        If Not rstActivitiesSyncDB Is Nothing Then System.Runtime.InteropServices.Marshal.ReleaseComObject(rstActivitiesSyncDB)
+        If Not rstActivitiesSyncDB Is Nothing Then Release_Com_Object(rstActivitiesSyncDB)
         rstActivitiesSyncDB = Nothing
 
 btnCalendarClean_Exit:
         Exit Sub
 btnCalendarClean_Err_Handler:
 
-        Call LORVITEC_Status_Handling_Module("Error at " & strCurrentEntryID & " on Clean All Calendar Items. Error: " & Err.Description, True, 0)
+        Call PCRM_Status_Handling_Module("Error at " & strCurrentEntryID & " on Clean All Calendar Items. Error: " & Err.Description, True, 0)
         Resume btnCalendarClean_Exit
     End Sub
 
@@ -268,13 +268,13 @@ ExitForLoopHere:
         Else
             MsgBox("No Tasks were cleaned. Setup the tasks folder for the user you are trying to clean.")
         End If
-        If Not rstTasksSyncDB Is Nothing Then System.Runtime.InteropServices.Marshal.ReleaseComObject(rstTasksSyncDB)
+        If Not rstTasksSyncDB Is Nothing Then Release_Com_Object(rstTasksSyncDB)
         rstTasksSyncDB = Nothing
 btnTasksClean_Exit:
         Exit Sub
 btnTasksClean_Err_Handler:
 
-        Call LORVITEC_Status_Handling_Module("Error at " & strCurrentEntryID & " on Clean All Tasks Items. Error: " & Err.Description, True, 0)
+        Call PCRM_Status_Handling_Module("Error at " & strCurrentEntryID & " on Clean All Tasks Items. Error: " & Err.Description, True, 0)
         Resume btnTasksClean_Exit
     End Sub
 
@@ -330,7 +330,7 @@ btnCompanies_Journal_Clean_Exit:
         Exit Sub
 btnCompanies_Journal_Clean_Err_Handler:
 
-        Call LORVITEC_Status_Handling_Module("Error at " & strCurrentEntryID & " on Clean All Companies and Journal Items. Error: " & Err.Description, True, 0)
+        Call PCRM_Status_Handling_Module("Error at " & strCurrentEntryID & " on Clean All Companies and Journal Items. Error: " & Err.Description, True, 0)
         Resume btnCompanies_Journal_Clean_Exit
     End Sub
 
@@ -396,13 +396,13 @@ btnCompanies_Journal_Clean_Err_Handler:
         frmStatusFormDisplay.Close()
         ToolStripStatusLabel1.Text = ""
         ToolStripStatusLabel2.Text = ""
-        If Not rstContactSyncDB Is Nothing Then System.Runtime.InteropServices.Marshal.ReleaseComObject(rstContactSyncDB)
+        If Not rstContactSyncDB Is Nothing Then Release_Com_Object(rstContactSyncDB)
         rstContactSyncDB = Nothing
 btnContactsClearBillingAndIndexes_Exit:
         Exit Sub
 btnContactsClearBillingAndIndexes_Err_Handler:
 
-        Call LORVITEC_Status_Handling_Module("Error at " & strCurrentEntryID & " on Clean All Billing and Index. Error: " & Err.Description, True, 0)
+        Call PCRM_Status_Handling_Module("Error at " & strCurrentEntryID & " on Clean All Billing and Index. Error: " & Err.Description, True, 0)
         Resume btnContactsClearBillingAndIndexes_Exit
     End Sub
 

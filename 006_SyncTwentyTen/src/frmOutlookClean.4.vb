@@ -161,7 +161,7 @@ ERROR_HANDLER:
         ' rstActivitiesSyncDB is not declared in this method and is replaced for every user. This
         ' release only reaches the last user's recordset, and it is skipped when the error handler
         ' runs.
-        If rstActivitiesSyncDB IsNot Nothing Then Marshal.ReleaseComObject(rstActivitiesSyncDB)
+        If rstActivitiesSyncDB IsNot Nothing Then Release_Com_Object(rstActivitiesSyncDB)
         rstActivitiesSyncDB = Nothing
 CLEANYA:
         Exit Sub
@@ -308,7 +308,7 @@ ERROR_HANDLER:
         ToolStripStatusLabel2.Text = ""
         ' rstTasksSyncDB is shared in the same way. Only the last user's recordset is released,
         ' and only on the normal path.
-        If rstTasksSyncDB IsNot Nothing Then Marshal.ReleaseComObject(rstTasksSyncDB)
+        If rstTasksSyncDB IsNot Nothing Then Release_Com_Object(rstTasksSyncDB)
         rstTasksSyncDB = Nothing
 CLEANYA:
         Exit Sub

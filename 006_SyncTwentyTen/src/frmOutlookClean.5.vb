@@ -37,9 +37,9 @@ Partial Public Class frmOutlookClean
             strErrorletter = "10001"
             ' Each checked item's Tag is the key into User_Database_Settings, and every profile
             ' and folder value for the user comes from that entry.
-            If Not Start_RDO_Session(User_Database_Settings.Item(objItem.Tag).strProfileName, User_Database_Settings.Item(objItem.Tag).strProfilePassword, User_Database_Settings.Item(objItem.Tag).strExchangeUserName, _
-            User_Database_Settings.Item(objItem.Tag).strExchangeServerName, User_Database_Settings.Item(objItem.Tag).strExchangePassword, _
-            User_Database_Settings.Item(objItem.Tag).iOutlookOrExchange) Then
+            If Not Start_RDO_Session(User_Database_Settings(objItem.Tag).strProfileName, User_Database_Settings(objItem.Tag).strProfilePassword, User_Database_Settings(objItem.Tag).strExchangeUserName, _
+            User_Database_Settings(objItem.Tag).strExchangeServerName, User_Database_Settings(objItem.Tag).strExchangePassword, _
+            User_Database_Settings(objItem.Tag).iOutlookOrExchange) Then
                 ' A failed session ends the whole run, so any remaining checked users are not
                 ' processed.
                 MsgBox("Failed to start Mapi Interface. Error has been logged into the processing log. Exiting.")
@@ -56,14 +56,14 @@ Partial Public Class frmOutlookClean
             ' The View Status button is visible only while a run is in progress; it is hidden
             ' again once all users are done.
             btnViewStatus.Show()
-            frmStatusFormDisplay.StatusBar1.Panels(0).Text = "Cleaning User: " & User_Database_Settings.Item(objItem.Tag).strACTUsername
+            frmStatusFormDisplay.StatusBar1.Panels(0).Text = "Cleaning User: " & User_Database_Settings(objItem.Tag).strACTUsername
             ToolStripStatusLabel1.Text = "Removing Subject Line Modifications."
             ToolStripStatusLabel1.Text = "Removing Subject Line Modifications."
             frmStatusFormDisplay.StatusBar1.Panels(1).Text = "Removing Subject Line Modifications."
 
 
             ' Start by removing the task subject line modifications.
-            Call Remove_Subject_Line_Modifications(User_Database_Settings.Item(objItem.Tag).strTasksFolderEntryID, User_Database_Settings.Item(objItem.Tag).strTasksFolderStoreID, ToolStripStatusLabel1.Text)
+            Call Remove_Subject_Line_Modifications(User_Database_Settings(objItem.Tag).strTasksFolderEntryID, User_Database_Settings(objItem.Tag).strTasksFolderStoreID, ToolStripStatusLabel1.Text)
 
 
         Next
@@ -85,7 +85,7 @@ CleanUp:
 ErrorHandler:
         ' Errors are written to the status log with the stage code, and then the routine exits
         ' through CleanUp.
-        Call LORVITEC_Status_Handling_Module("Error at " & strErrorletter & " on clear Removing Subject Line Modifications for Tasks. Error: " & Err.Description, True, Nothing)
+        Call PCRM_Status_Handling_Module("Error at " & strErrorletter & " on clear Removing Subject Line Modifications for Tasks. Error: " & Err.Description, True, Nothing)
         Resume CleanUp
 
     End Sub
@@ -122,9 +122,9 @@ ErrorHandler:
         Dim strErrorletter As String
         For Each objItem In ListUsers.CheckedItems
             strErrorletter = "10001"
-            If Not Start_RDO_Session(User_Database_Settings.Item(objItem.Tag).strProfileName, User_Database_Settings.Item(objItem.Tag).strProfilePassword, User_Database_Settings.Item(objItem.Tag).strExchangeUserName, _
-            User_Database_Settings.Item(objItem.Tag).strExchangeServerName, User_Database_Settings.Item(objItem.Tag).strExchangePassword, _
-            User_Database_Settings.Item(objItem.Tag).iOutlookOrExchange) Then
+            If Not Start_RDO_Session(User_Database_Settings(objItem.Tag).strProfileName, User_Database_Settings(objItem.Tag).strProfilePassword, User_Database_Settings(objItem.Tag).strExchangeUserName, _
+            User_Database_Settings(objItem.Tag).strExchangeServerName, User_Database_Settings(objItem.Tag).strExchangePassword, _
+            User_Database_Settings(objItem.Tag).iOutlookOrExchange) Then
                 MsgBox("Failed to start Mapi Interface. Error has been logged into the processing log. Exiting.")
                 Exit Sub
             End If
@@ -135,13 +135,13 @@ ErrorHandler:
             frmStatusFormDisplay = New frmStatusForm
             frmStatusFormDisplay.Show()
             btnViewStatus.Show()
-            frmStatusFormDisplay.StatusBar1.Panels(0).Text = "Removing Task Duplicates for User: " & User_Database_Settings.Item(objItem.Tag).strACTUsername
+            frmStatusFormDisplay.StatusBar1.Panels(0).Text = "Removing Task Duplicates for User: " & User_Database_Settings(objItem.Tag).strACTUsername
             ToolStripStatusLabel1.Text = "Removing Task Duplicates."
             ToolStripStatusLabel1.Text = "Removing Task Duplicates."
             frmStatusFormDisplay.StatusBar1.Panels(1).Text = "Removing Task Duplicates."
 
             ' delete the duplicate tasks from outlook.
-            Remove_Duplicate_Tasks_From_Outlook_Folder(User_Database_Settings.Item(objItem.Tag).strTasksFolderEntryID, User_Database_Settings.Item(objItem.Tag).strTasksFolderStoreID)
+            Remove_Duplicate_Tasks_From_Outlook_Folder(User_Database_Settings(objItem.Tag).strTasksFolderEntryID, User_Database_Settings(objItem.Tag).strTasksFolderStoreID)
 
 
         Next
@@ -159,7 +159,7 @@ CleanUp:
         Exit Sub
 
 ErrorHandler:
-        Call LORVITEC_Status_Handling_Module("Error at " & strErrorletter & " on clear btnTaskRemoveDuplicates. Error: " & Err.Description, True, Nothing)
+        Call PCRM_Status_Handling_Module("Error at " & strErrorletter & " on clear btnTaskRemoveDuplicates. Error: " & Err.Description, True, Nothing)
         Resume CleanUp
         
     End Sub
@@ -185,9 +185,9 @@ ErrorHandler:
         Dim strErrorletter As String
         For Each objItem In ListUsers.CheckedItems
             strErrorletter = "10001"
-            If Not Start_RDO_Session(User_Database_Settings.Item(objItem.Tag).strProfileName, User_Database_Settings.Item(objItem.Tag).strProfilePassword, User_Database_Settings.Item(objItem.Tag).strExchangeUserName, _
-            User_Database_Settings.Item(objItem.Tag).strExchangeServerName, User_Database_Settings.Item(objItem.Tag).strExchangePassword, _
-            User_Database_Settings.Item(objItem.Tag).iOutlookOrExchange) Then
+            If Not Start_RDO_Session(User_Database_Settings(objItem.Tag).strProfileName, User_Database_Settings(objItem.Tag).strProfilePassword, User_Database_Settings(objItem.Tag).strExchangeUserName, _
+            User_Database_Settings(objItem.Tag).strExchangeServerName, User_Database_Settings(objItem.Tag).strExchangePassword, _
+            User_Database_Settings(objItem.Tag).iOutlookOrExchange) Then
                 MsgBox("Failed to start Mapi Interface. Error has been logged into the processing log. Exiting.")
                 Exit Sub
             End If
@@ -198,13 +198,13 @@ ErrorHandler:
             frmStatusFormDisplay = New frmStatusForm
             frmStatusFormDisplay.Show()
             btnViewStatus.Show()
-            frmStatusFormDisplay.StatusBar1.Panels(0).Text = "Removing Task Duplicates for User: " & User_Database_Settings.Item(objItem.Tag).strACTUsername
+            frmStatusFormDisplay.StatusBar1.Panels(0).Text = "Removing Task Duplicates for User: " & User_Database_Settings(objItem.Tag).strACTUsername
             ToolStripStatusLabel1.Text = "Removing Task Duplicates."
             ToolStripStatusLabel1.Text = "Removing Task Duplicates."
             frmStatusFormDisplay.StatusBar1.Panels(1).Text = "Removing Subject Line Modifications."
 
             ' delete the completed tasks from outlook.
-            Remove_Completed_Tasks_From_Outlook_Folder(User_Database_Settings.Item(objItem.Tag).strTasksFolderEntryID, User_Database_Settings.Item(objItem.Tag).strTasksFolderStoreID)
+            Remove_Completed_Tasks_From_Outlook_Folder(User_Database_Settings(objItem.Tag).strTasksFolderEntryID, User_Database_Settings(objItem.Tag).strTasksFolderStoreID)
 
 
         Next
@@ -222,7 +222,7 @@ CleanUp:
         Exit Sub
 
 ErrorHandler:
-        Call LORVITEC_Status_Handling_Module("Error at " & strErrorletter & " on clear btnTaskRemoveDuplicates. Error: " & Err.Description, True, Nothing)
+        Call PCRM_Status_Handling_Module("Error at " & strErrorletter & " on clear btnTaskRemoveDuplicates. Error: " & Err.Description, True, Nothing)
         Resume CleanUp
     End Sub
 
@@ -330,9 +330,9 @@ ErrorHandler:
         Dim strErrorletter As String
         For Each objItem In ListUsers.CheckedItems
             strErrorletter = "10001"
-            If Not Start_RDO_Session(User_Database_Settings.Item(objItem.Tag).strProfileName, User_Database_Settings.Item(objItem.Tag).strProfilePassword, User_Database_Settings.Item(objItem.Tag).strExchangeUserName, _
-            User_Database_Settings.Item(objItem.Tag).strExchangeServerName, User_Database_Settings.Item(objItem.Tag).strExchangePassword, _
-            User_Database_Settings.Item(objItem.Tag).iOutlookOrExchange) Then
+            If Not Start_RDO_Session(User_Database_Settings(objItem.Tag).strProfileName, User_Database_Settings(objItem.Tag).strProfilePassword, User_Database_Settings(objItem.Tag).strExchangeUserName, _
+            User_Database_Settings(objItem.Tag).strExchangeServerName, User_Database_Settings(objItem.Tag).strExchangePassword, _
+            User_Database_Settings(objItem.Tag).iOutlookOrExchange) Then
                 MsgBox("Failed to start Mapi Interface. Error has been logged into the processing log. Exiting.")
                 Exit Sub
             End If
@@ -343,14 +343,14 @@ ErrorHandler:
             frmStatusFormDisplay = New frmStatusForm
             frmStatusFormDisplay.Show()
             btnViewStatus.Show()
-            frmStatusFormDisplay.StatusBar1.Panels(0).Text = "Cleaning User: " & User_Database_Settings.Item(objItem.Tag).strACTUsername
+            frmStatusFormDisplay.StatusBar1.Panels(0).Text = "Cleaning User: " & User_Database_Settings(objItem.Tag).strACTUsername
             ToolStripStatusLabel1.Text = "Removing Subject Line Modifications."
             ToolStripStatusLabel1.Text = "Removing Subject Line Modifications."
             frmStatusFormDisplay.StatusBar1.Panels(1).Text = "Removing Subject Line Modifications."
 
 
             ' Start by removing the calendar subject line modifications.
-            Call Remove_Subject_Line_Modifications(User_Database_Settings.Item(objItem.Tag).strMeetingsCallsFolderEntryID, User_Database_Settings.Item(objItem.Tag).strMeetingsCallsFolderStoreID, ToolStripStatusLabel1.Text)
+            Call Remove_Subject_Line_Modifications(User_Database_Settings(objItem.Tag).strMeetingsCallsFolderEntryID, User_Database_Settings(objItem.Tag).strMeetingsCallsFolderStoreID, ToolStripStatusLabel1.Text)
 
 
         Next
@@ -368,7 +368,7 @@ CleanUp:
         Exit Sub
 
 ErrorHandler:
-        Call LORVITEC_Status_Handling_Module("Error at " & strErrorletter & " on clear Removing Subject Line Modifications for Tasks. Error: " & Err.Description, True, Nothing)
+        Call PCRM_Status_Handling_Module("Error at " & strErrorletter & " on clear Removing Subject Line Modifications for Tasks. Error: " & Err.Description, True, Nothing)
         Resume CleanUp
     End Sub
 
@@ -393,9 +393,9 @@ ErrorHandler:
         Dim strErrorletter As String
         For Each objItem In ListUsers.CheckedItems
             strErrorletter = "10001"
-            If Not Start_RDO_Session(User_Database_Settings.Item(objItem.Tag).strProfileName, User_Database_Settings.Item(objItem.Tag).strProfilePassword, User_Database_Settings.Item(objItem.Tag).strExchangeUserName, _
-            User_Database_Settings.Item(objItem.Tag).strExchangeServerName, User_Database_Settings.Item(objItem.Tag).strExchangePassword, _
-            User_Database_Settings.Item(objItem.Tag).iOutlookOrExchange) Then
+            If Not Start_RDO_Session(User_Database_Settings(objItem.Tag).strProfileName, User_Database_Settings(objItem.Tag).strProfilePassword, User_Database_Settings(objItem.Tag).strExchangeUserName, _
+            User_Database_Settings(objItem.Tag).strExchangeServerName, User_Database_Settings(objItem.Tag).strExchangePassword, _
+            User_Database_Settings(objItem.Tag).iOutlookOrExchange) Then
                 MsgBox("Failed to start Mapi Interface. Error has been logged into the processing log. Exiting.")
                 Exit Sub
             End If
@@ -406,13 +406,13 @@ ErrorHandler:
             frmStatusFormDisplay = New frmStatusForm
             frmStatusFormDisplay.Show()
             btnViewStatus.Show()
-            frmStatusFormDisplay.StatusBar1.Panels(0).Text = "Removing Calendar Duplicates for User: " & User_Database_Settings.Item(objItem.Tag).strACTUsername
+            frmStatusFormDisplay.StatusBar1.Panels(0).Text = "Removing Calendar Duplicates for User: " & User_Database_Settings(objItem.Tag).strACTUsername
             ToolStripStatusLabel1.Text = "Removing Calendar Duplicates."
             ToolStripStatusLabel1.Text = "Removing Calendar Duplicates."
             frmStatusFormDisplay.StatusBar1.Panels(1).Text = "Removing Calendar Duplicates."
 
             ' delete the duplicate calendar items from outlook.
-            Remove_Duplicate_Calendar_Items_From_Outlook_Folder(User_Database_Settings.Item(objItem.Tag).strMeetingsCallsFolderEntryID, User_Database_Settings.Item(objItem.Tag).strMeetingsCallsFolderStoreID)
+            Remove_Duplicate_Calendar_Items_From_Outlook_Folder(User_Database_Settings(objItem.Tag).strMeetingsCallsFolderEntryID, User_Database_Settings(objItem.Tag).strMeetingsCallsFolderStoreID)
 
 
         Next
@@ -430,7 +430,7 @@ CleanUp:
         Exit Sub
 
 ErrorHandler:
-        Call LORVITEC_Status_Handling_Module("Error at " & strErrorletter & " on clear btnCalendarRemoveDuplicates. Error: " & Err.Description, True, Nothing)
+        Call PCRM_Status_Handling_Module("Error at " & strErrorletter & " on clear btnCalendarRemoveDuplicates. Error: " & Err.Description, True, Nothing)
         Resume CleanUp
     End Sub
 
@@ -465,9 +465,9 @@ ErrorHandler:
         Dim strErrorletter As String
         For Each objItem In ListUsers.CheckedItems
             strErrorletter = "10001"
-            If Not Start_RDO_Session(User_Database_Settings.Item(objItem.Tag).strProfileName, User_Database_Settings.Item(objItem.Tag).strProfilePassword, User_Database_Settings.Item(objItem.Tag).strExchangeUserName, _
-            User_Database_Settings.Item(objItem.Tag).strExchangeServerName, User_Database_Settings.Item(objItem.Tag).strExchangePassword, _
-            User_Database_Settings.Item(objItem.Tag).iOutlookOrExchange) Then
+            If Not Start_RDO_Session(User_Database_Settings(objItem.Tag).strProfileName, User_Database_Settings(objItem.Tag).strProfilePassword, User_Database_Settings(objItem.Tag).strExchangeUserName, _
+            User_Database_Settings(objItem.Tag).strExchangeServerName, User_Database_Settings(objItem.Tag).strExchangePassword, _
+            User_Database_Settings(objItem.Tag).iOutlookOrExchange) Then
                 MsgBox("Failed to start Mapi Interface. Error has been logged into the processing log. Exiting.")
                 Exit Sub
             End If
@@ -478,12 +478,12 @@ ErrorHandler:
             frmStatusFormDisplay = New frmStatusForm
             frmStatusFormDisplay.Show()
             btnViewStatus.Show()
-            frmStatusFormDisplay.StatusBar1.Panels(0).Text = "Changing User: " & User_Database_Settings.Item(objItem.Tag).strACTUsername
+            frmStatusFormDisplay.StatusBar1.Panels(0).Text = "Changing User: " & User_Database_Settings(objItem.Tag).strACTUsername
             ToolStripStatusLabel1.Text = "Changing Billing on Calendar."
             ' Only users with a calendar index database set get their calendar cleaned. Other
             ' checked users still have a session started and a status window shown, but nothing is
             ' changed for them.
-            If Len(User_Database_Settings.Item(objItem.Tag).strCalendar_Index_Database) > 0 Then
+            If Len(User_Database_Settings(objItem.Tag).strCalendar_Index_Database) > 0 Then
 
                 ToolStripStatusLabel1.Text = "Billing Calendar Cleaning."
 
@@ -491,7 +491,7 @@ ErrorHandler:
                 frmStatusFormDisplay.StatusBar1.Panels(1).Text = "Billing Calendar Cleaning."
 
                 ' Start by removing the calendar Billing Information.
-                Call Clean_BillingInformation_From_Outlook_Folder(User_Database_Settings.Item(objItem.Tag).strMeetingsCallsFolderEntryID, User_Database_Settings.Item(objItem.Tag).strMeetingsCallsFolderStoreID, ToolStripStatusLabel1.Text)
+                Call Clean_BillingInformation_From_Outlook_Folder(User_Database_Settings(objItem.Tag).strMeetingsCallsFolderEntryID, User_Database_Settings(objItem.Tag).strMeetingsCallsFolderStoreID, ToolStripStatusLabel1.Text)
 
             End If
 
@@ -511,7 +511,7 @@ CleanUp:
         Exit Sub
 
 ErrorHandler:
-        Call LORVITEC_Status_Handling_Module("Error at " & strErrorletter & " on Clean Billing for All Calendar Items. Error: " & Err.Description, True, Nothing)
+        Call PCRM_Status_Handling_Module("Error at " & strErrorletter & " on Clean Billing for All Calendar Items. Error: " & Err.Description, True, Nothing)
         Resume CleanUp
     End Sub
 

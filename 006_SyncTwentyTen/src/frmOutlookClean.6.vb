@@ -81,7 +81,7 @@ ExitProc:
 ErrorHandler:
         ' Any runtime error abandons the remaining users. Only the message is logged, along with
         ' the last test point reached.
-        LORVITEC_Status_Handling_Module("Error at " & sTestPoint & " on Clean All Tasks Items. Error: " & Err.Description, True)
+        PCRM_Status_Handling_Module("Error at " & sTestPoint & " on Clean All Tasks Items. Error: " & Err.Description, True)
         Resume ExitProc
     End Sub
 
@@ -148,7 +148,7 @@ ExitProc:
         Exit Sub
 
 ErrorHandler:
-        LORVITEC_Status_Handling_Module("Error at " & sTestPoint & " on Clean All Billing and Index. Error: " & Err.Description, True)
+        PCRM_Status_Handling_Module("Error at " & sTestPoint & " on Clean All Billing and Index. Error: " & Err.Description, True)
         Resume ExitProc
     End Sub
 
@@ -210,7 +210,7 @@ ExitProc:
         Exit Sub
 
 ErrorHandler:
-        LORVITEC_Status_Handling_Module("Error at " & sTestPoint & " on clear Removing Contact Generated Text. Error: " & Err.Description, True)
+        PCRM_Status_Handling_Module("Error at " & sTestPoint & " on clear Removing Contact Generated Text. Error: " & Err.Description, True)
         Resume ExitProc
     End Sub
 
@@ -270,7 +270,7 @@ ExitProc:
         Exit Sub
 
 ErrorHandler:
-        LORVITEC_Status_Handling_Module("Error at " & sTestPoint & " on clear Removing Calendar Generated Text. Error: " & Err.Description, True)
+        PCRM_Status_Handling_Module("Error at " & sTestPoint & " on clear Removing Calendar Generated Text. Error: " & Err.Description, True)
         Resume ExitProc
     End Sub
 
@@ -327,7 +327,7 @@ ExitProc:
         Exit Sub
 
 ErrorHandler:
-        LORVITEC_Status_Handling_Module("Error at " & sTestPoint & " on clear Removing Tasks Generated Text. Error: " & Err.Description, True)
+        PCRM_Status_Handling_Module("Error at " & sTestPoint & " on clear Removing Tasks Generated Text. Error: " & Err.Description, True)
         Resume ExitProc
     End Sub
 
@@ -390,13 +390,13 @@ ErrorHandler:
         ' ReleaseComObject drops the wrapper's reference to the ADO recordset now rather than at
         ' garbage collection. Setting the field to Nothing afterwards stops a later call from
         ' using the released wrapper.
-        If rstTasksSyncDB IsNot Nothing Then Runtime.InteropServices.Marshal.ReleaseComObject(rstTasksSyncDB)
+        If rstTasksSyncDB IsNot Nothing Then Release_Com_Object(rstTasksSyncDB)
         rstTasksSyncDB = Nothing
 ExitProc:
         Exit Sub
 
 ErrorHandler:
-        LORVITEC_Status_Handling_Module("Error at " & sTestPoint & " on Clean All Tasks Items. Error: " & Err.Description, True)
+        PCRM_Status_Handling_Module("Error at " & sTestPoint & " on Clean All Tasks Items. Error: " & Err.Description, True)
         Resume ExitProc
     End Sub
 

@@ -70,7 +70,7 @@ Partial Public Class frmOutlookClean
             ToolStripStatusLabel2.Text = ""
 
             If Not rstActivitiesSyncDB Is Nothing Then
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(rstActivitiesSyncDB)
+                Release_Com_Object(rstActivitiesSyncDB)
             End If
 
             rstActivitiesSyncDB = Nothing
@@ -142,7 +142,7 @@ Err_Execute:
             ToolStripStatusLabel2.Text = ""
 
             If Not rstContactSyncDB Is Nothing Then
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(rstContactSyncDB)
+                Release_Com_Object(rstContactSyncDB)
             End If
 
             rstContactSyncDB = Nothing
@@ -237,7 +237,7 @@ Err_Execute:
             ToolStripStatusLabel2.Text = ""
 
             If Not rstContacts Is Nothing Then
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(rstContacts)
+                Release_Com_Object(rstContacts)
             End If
 
             rstContacts = Nothing
@@ -323,7 +323,7 @@ Err_Execute:
             ToolStripStatusLabel2.Text = ""
 
             If Not rstContacts Is Nothing Then
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(rstContacts)
+                Release_Com_Object(rstContacts)
             End If
 
             rstContacts = Nothing

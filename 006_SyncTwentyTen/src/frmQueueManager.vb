@@ -138,7 +138,7 @@ Public Class frmQueueManager
 
         ' When the table cannot be opened nothing is written and the unsaved-changes flag stays
         ' set.
-        If Open_Records("Users", adOpenDynamic, "Save Queue", SourceRecords) <> 1 Then
+        If Open_Records("Users", ADODB.CursorTypeEnum.adOpenDynamic, "Save Queue", SourceRecords) <> 1 Then
             Exit Sub
         End If
 
@@ -183,7 +183,7 @@ Public Class frmQueueManager
         Dim SQL As String = "Select ID, UserName, iQueueOrder, iFreqProcess, iFreqCount, dFreqLastDate, Conversion_Type, iLastSyncTotalMinutes" & _
                             " from Users Where ((Enabled) = true) ORDER BY iQueueOrder ASC;"
 
-        Open_Records(SQL, adOpenStatic, "Manage Queue", ProcessRecordset)
+        Open_Records(SQL, ADODB.CursorTypeEnum.adOpenStatic, "Manage Queue", ProcessRecordset)
 
         If ProcessRecordset.RecordCount = 0 Then
             MsgBox("There are no enabled users to manage in the queue.")

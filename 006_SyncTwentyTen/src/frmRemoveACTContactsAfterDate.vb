@@ -8,7 +8,7 @@ Public Class frmRemoveACTContactsAfterDate
     End Sub
 
     Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
-        Dim MyLogin As ACTLoginStruct = ACT_Login_With_Username_And_Password(frmMainInterface.txtAdminUsername.Text, _
+        Dim MyLogin As Login_Record = ACT_Login_With_Username_And_Password(frmMainInterface.txtAdminUsername.Text, _
                                                                              frmMainInterface.txtAdminUsername.Text, _
                                                                              frmMainInterface.txtAdminPassword.Text, _
                                                                              frmMainInterface.txtDatabase.Text, _
@@ -105,7 +105,7 @@ skipme:
     End Sub
 
     Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Button3.Click
-        Dim MyLogin As ACTLoginStruct = ACT_Login_With_Username_And_Password(frmMainInterface.txtAdminUsername.Text, _
+        Dim MyLogin As Login_Record = ACT_Login_With_Username_And_Password(frmMainInterface.txtAdminUsername.Text, _
                                                                              frmMainInterface.txtAdminUsername.Text, _
                                                                              frmMainInterface.txtAdminPassword.Text, _
                                                                              frmMainInterface.txtDatabase.Text, _
@@ -173,7 +173,7 @@ skipme:
             MsgBox("This tool is only valid on the licensed product.", MsgBoxStyle.OkOnly, "torvolio Sync")
             Exit Sub
         End If
-        Dim MyLogin As ACTLoginStruct = ACT_Login_With_Username_And_Password(frmMainInterface.txtAdminUsername.Text, _
+        Dim MyLogin As Login_Record = ACT_Login_With_Username_And_Password(frmMainInterface.txtAdminUsername.Text, _
                                                                              frmMainInterface.txtAdminUsername.Text, _
                                                                              frmMainInterface.txtAdminPassword.Text, _
                                                                              frmMainInterface.txtDatabase.Text, _

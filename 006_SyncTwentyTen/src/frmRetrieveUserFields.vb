@@ -149,7 +149,7 @@ Friend Class frmRetrieveUserFields
                 ' Tag layout is "-:::-" EntryID "-:::-" StoreID "-:::-". ListContacts_ItemClick
                 ' reads part 1 as EntryID and part 2 as StoreID, so this order must not change.
                 Current_Contact_Item.Tag = ("-:::-" & oContactItem.EntryID & "-:::-" & StoreID & "-:::-")
-                If DB_Level.iDB_Login_And_Database = True Then LORVITEC_Status_Handling_Module("frmRetrieveUserFields. Tag: " & Current_Contact_Item.Tag, True, 0)
+                If DB_Level.iDB_Login_And_Database = True Then PCRM_Status_Handling_Module("frmRetrieveUserFields. Tag: " & Current_Contact_Item.Tag, True, 0)
             End If
             ' Lets the Stop click and the status text be processed between items.
             System.Windows.Forms.Application.DoEvents()
@@ -191,7 +191,7 @@ Form_Load_Error:
             Exit Sub
         End If
 
-        If DB_Level.iDB_Login_And_Database = True Then LORVITEC_Status_Handling_Module("frmRetrieveContacts 1-1: Contact Selected: EntryID= " & EntryID & ", StoreID=" & StoreID, True, 0)
+        If DB_Level.iDB_Login_And_Database = True Then PCRM_Status_Handling_Module("frmRetrieveContacts 1-1: Contact Selected: EntryID= " & EntryID & ", StoreID=" & StoreID, True, 0)
 
         Dim Current_Contact As Redemption.RDOContactItem = CType(RDOSession.GetMessageFromID(EntryID, StoreID), Redemption.RDOContactItem)
 
@@ -206,11 +206,11 @@ Form_Load_Error:
         If DB_Level.iDB_Login_And_Database = True Then
             Dim UserProp As Redemption.RDOUserProperty
             For Each UserProp In oUserProperties
-                LORVITEC_Status_Handling_Module("frmRetrieveContacts 4: User Property " & UserProp.Name, True, 0)
+                PCRM_Status_Handling_Module("frmRetrieveContacts 4: User Property " & UserProp.Name, True, 0)
             Next
         End If
 
-        If DB_Level.iDB_Login_And_Database = True Then LORVITEC_Status_Handling_Module("frmRetrieveContacts 1: Contact Selected Tag: " & ListNewContacts.SelectedItems(0).Tag, True, 0)
+        If DB_Level.iDB_Login_And_Database = True Then PCRM_Status_Handling_Module("frmRetrieveContacts 1: Contact Selected Tag: " & ListNewContacts.SelectedItems(0).Tag, True, 0)
 
         StatusBar1.Panels(0).Text = "There are " & oUserProperties.Count & " outlook user defined properties for Contact: " & Current_Contact.FullName & " # User Properties: " & ListNewContacts.SelectedItems(0).SubItems(1).Text & " " & ListNewContacts.SelectedItems(0).Text
 

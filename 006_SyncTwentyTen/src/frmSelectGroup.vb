@@ -102,7 +102,7 @@ LocalExit:
 LocalULtimo:
 
         ' Reports the error and leaves the dialog open with whatever nodes were added.
-        LORVITEC_Status_Handling_Module("Error on selection of groups 1657. Error: " & Err.Description, True, 0)
+        PCRM_Status_Handling_Module("Error on selection of groups 1657. Error: " & Err.Description, True, 0)
         Resume LocalExit
 
     End Sub

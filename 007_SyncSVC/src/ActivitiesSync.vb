@@ -534,6 +534,7 @@ Public Sub Check_Which_ACT_Calendar_Items_Have_Been_Removed(iUserIndex As Intege
 
 
     Dim iTotal_DB_Contacts_Before_Scan As Integer
+    Dim rstCalendarDB As New ADODB.Recordset
 
 
     On Error GoTo Check_Which_ACT_Calendar_Items_Have_Been_Removed_Error

@@ -34,20 +34,20 @@ Partial Module Database_Access_Routines
         ' logged before Err.Clear wipes it.
         If bolOnErrorResumeNext Then On Error Resume Next
         'Must get folder whether new or loading existing database
-        If DB_Level.iDB_Contacts_ACT_To_Outlook Then LORVITEC_Status_Handling_Module("Mount Outlook Contact Folder: EntryID: " + User_Database_Settings(iUserIndex).strContactFolderEntryID)
+        If DB_Level.iDB_Contacts_ACT_To_Outlook Then PCRM_Status_Handling_Module("Mount Outlook Contact Folder: EntryID: " + User_Database_Settings(iUserIndex).strContactFolderEntryID)
         RDOContactFolder = RDOSession.GetFolderFromID(User_Database_Settings(iUserIndex).strContactFolderEntryID, User_Database_Settings(iUserIndex).strContactFolderStoreID)
 
         If RDOContactFolder Is Nothing Then
-            LORVITEC_Status_Handling_Module("Error on GetFolderID in Mount Outlook Contact Folder for User: " & User_Database_Settings(iUserIndex).strACTUsername & ", EntryID: " & User_Database_Settings(iUserIndex).strContactFolderEntryID & ", StoreID: " + User_Database_Settings(iUserIndex).strContactFolderStoreID + "Err: " + Err.Description)
+            PCRM_Status_Handling_Module("Error on GetFolderID in Mount Outlook Contact Folder for User: " & User_Database_Settings(iUserIndex).strACTUsername & ", EntryID: " & User_Database_Settings(iUserIndex).strContactFolderEntryID & ", StoreID: " + User_Database_Settings(iUserIndex).strContactFolderStoreID + "Err: " + Err.Description)
             Err.Clear()
 
             If User_Database_Settings(iUserIndex).bolAutoDiscoverEnabledForDefaults = True Then
-                LORVITEC_Status_Handling_Module("Autodiscover Enabled for User: " & User_Database_Settings(iUserIndex).strACTUsername & "Attempting default Contact Folder")
+                PCRM_Status_Handling_Module("Autodiscover Enabled for User: " & User_Database_Settings(iUserIndex).strACTUsername & "Attempting default Contact Folder")
                 RDOContactFolder = RDOSession.GetDefaultFolder(Redemption.rdoDefaultFolders.olFolderContacts)
 
                 If RDOContactFolder Is Nothing Then
                     'Still could not open folder
-                    LORVITEC_Status_Handling_Module("Error on GetDefaultFolder for Contacts in Mount Outlook Contact Folder for User: " & User_Database_Settings(iUserIndex).strACTUsername & "Err: " + Err.Description)
+                    PCRM_Status_Handling_Module("Error on GetDefaultFolder for Contacts in Mount Outlook Contact Folder for User: " & User_Database_Settings(iUserIndex).strACTUsername & "Err: " + Err.Description)
                     Mount_Outlook_Contact_Folder = False
                     Exit Function
                 End If
@@ -63,7 +63,7 @@ Partial Module Database_Access_Routines
         ' The value read here is logged as the folder's item count. A non-numeric result leaves
         ' bolEmptyContactFolder False rather than True.
         Dim lCount As Object = RDOContactFolder(906100739L)
-        If DB_Level.iDB_Contacts_ACT_To_Outlook Then LORVITEC_Status_Handling_Module("Mount Outlook Contact Folder: Item Count in folder: " & lCount)
+        If DB_Level.iDB_Contacts_ACT_To_Outlook Then PCRM_Status_Handling_Module("Mount Outlook Contact Folder: Item Count in folder: " & lCount)
         strFunctionTag = "MOC1003"
         If IsNumeric(lCount) Then
             If lCount = 0 Then
@@ -82,7 +82,7 @@ contact_folder_display_exit:
         Exit Function
 
 contact_folder_error_handler:
-        LORVITEC_Status_Handling_Module("Error at" & strFunctionTag & " on Contact Folder for User: " & User_Database_Settings(iUserIndex).strACTUsername & "Err: " + Err.Description & "EntryID = " + User_Database_Settings(iUserIndex).strContactFolderEntryID + ", StoreID = " + User_Database_Settings(iUserIndex).strContactFolderStoreID)
+        PCRM_Status_Handling_Module("Error at" & strFunctionTag & " on Contact Folder for User: " & User_Database_Settings(iUserIndex).strACTUsername & "Err: " + Err.Description & "EntryID = " + User_Database_Settings(iUserIndex).strContactFolderEntryID + ", StoreID = " + User_Database_Settings(iUserIndex).strContactFolderStoreID)
         Mount_Outlook_Contact_Folder = False
         Resume contact_folder_display_exit
 
@@ -121,17 +121,18 @@ contact_folder_error_handler:
 
         RDOAppointmentsFolder = RDOSession.GetFolderFromID(strEntryID, strStoreID)
         If RDOAppointmentsFolder Is Nothing Then
-            LORVITEC_Status_Handling_Module("Failed Mounting Calendar Folder for  User: " & User_Database_Settings(iUserIndex).strACTUsername & ", EntryID: " & strEntryID & ", StoreID: " & strStoreID & "Error: " & Err.Description)
+            PCRM_Status_Handling_Module("Failed Mounting Calendar Folder for  User: " & User_Database_Settings(iUserIndex).strACTUsername & ", EntryID: " & strEntryID & ", StoreID: " & strStoreID & "Error: " & Err.Description)
             If User_Database_Settings(iUserIndex).bolAutoDiscoverEnabledForDefaults = True Then
-                LORVITEC_Status_Handling_Module("Autodiscover Enabled for User: " & User_Database_Settings(iUserIndex).strACTUsername & "Attempting default Calendar Folder")
+                PCRM_Status_Handling_Module("Autodiscover Enabled for User: " & User_Database_Settings(iUserIndex).strACTUsername & "Attempting default Calendar Folder")
                 RDOAppointmentsFolder = RDOSession.GetDefaultFolder(Redemption.rdoDefaultFolders.olFolderCalendar)
                 If RDOAppointmentsFolder Is Nothing Then
                     'Still could not open folder
-                    LORVITEC_Status_Handling_Module("Error on GetDefaultFolder for Calendar in Mount Outlook Calenda Folder for User: " & User_Database_Settings(iUserIndex).strACTUsername & "Err: " + Err.Description)
+                    PCRM_Status_Handling_Module("Error on GetDefaultFolder for Calendar in Mount Outlook Calenda Folder for User: " & User_Database_Settings(iUserIndex).strACTUsername & "Err: " + Err.Description)
                     Err.Clear()
                     Mount_Outlook_Calendar_Folder = False
                     Exit Function
                 End If
+                Mount_Outlook_Calendar_Folder = True
             Else
                 Err.Clear()
                 Mount_Outlook_Calendar_Folder = False
@@ -175,13 +176,13 @@ calendar_folder_error_handler:
         ' and returns True.
         RDOTaskFolder = RDOSession.GetFolderFromID(strEntryID, strStoreID)
         If RDOTaskFolder Is Nothing Then
-            LORVITEC_Status_Handling_Module("Failed Mounting Task Folder for : " & User_Database_Settings(iUserIndex).strACTUsername & ", EntryID: " & strEntryID & ", StoreID: " & strStoreID & ", Error: " & Err.Description)
+            PCRM_Status_Handling_Module("Failed Mounting Task Folder for : " & User_Database_Settings(iUserIndex).strACTUsername & ", EntryID: " & strEntryID & ", StoreID: " & strStoreID & ", Error: " & Err.Description)
             If User_Database_Settings(iUserIndex).bolAutoDiscoverEnabledForDefaults = True Then
-                LORVITEC_Status_Handling_Module("Autodiscover Enabled for User: " & User_Database_Settings(iUserIndex).strACTUsername & "Attempting default Tasks Folder")
+                PCRM_Status_Handling_Module("Autodiscover Enabled for User: " & User_Database_Settings(iUserIndex).strACTUsername & "Attempting default Tasks Folder")
                 RDOTaskFolder = RDOSession.GetDefaultFolder(Redemption.rdoDefaultFolders.olFolderTasks)
                 If RDOTaskFolder Is Nothing Then
                     'Still could not open folder
-                    LORVITEC_Status_Handling_Module("Error on GetDefaultFolder for Tasks in Mount Outlook Tasks Folder for User: " & User_Database_Settings(iUserIndex).strACTUsername & "Err: " + Err.Description)
+                    PCRM_Status_Handling_Module("Error on GetDefaultFolder for Tasks in Mount Outlook Tasks Folder for User: " & User_Database_Settings(iUserIndex).strACTUsername & "Err: " + Err.Description)
                     Mount_Outlook_Task_Folder = False
                     Exit Function
                 End If
@@ -497,7 +498,7 @@ EndSub:
         Exit Sub
 ' Any failure stops processing for this user instead of leaving the index half updated.
 error_handler:
-        LORVITEC_Status_Handling_Module("Error" & strFunctionTag & " update Sync Data. Error: " + Err.Description + vbNewLine + "ACT_Item_Update_Date: " & ACTModificationDate & vbNewLine + "ACT_Contact_ID: " & ACT_Contact_ID + vbNewLine + "ACT_Contact_ID Fixed: " & ACT_Contact_ID + vbNewLine + "Outlook Entry ID: " + strOutlookEntryID + vbNewLine + "Outlook Update Date: " + CStr(DateOutlookModTime) + vbNewLine + "ACT_Contact_Name: " + Check_For_Null_String(ACT_Contact_Name))
+        PCRM_Status_Handling_Module("Error" & strFunctionTag & " update Sync Data. Error: " + Err.Description + vbNewLine + "ACT_Item_Update_Date: " & ACTModificationDate & vbNewLine + "ACT_Contact_ID: " & ACT_Contact_ID + vbNewLine + "ACT_Contact_ID Fixed: " & ACT_Contact_ID + vbNewLine + "Outlook Entry ID: " + strOutlookEntryID + vbNewLine + "Outlook Update Date: " + CStr(DateOutlookModTime) + vbNewLine + "ACT_Contact_Name: " + Check_For_Null_String(ACT_Contact_Name))
         Err.Clear()
 
         Set_Stop_Processing_This_User(True)

@@ -48,7 +48,7 @@ Partial Module Database_Access_Routines
 ' flag set below stops further work for this user.
 ERROR_ROUTINE:
 
-        LORVITEC_Status_Handling_Module("Error at: " & strErrorLocation & " Does Task Exist. Error: " & Err.Description)
+        PCRM_Status_Handling_Module("Error at: " & strErrorLocation & " Does Task Exist. Error: " & Err.Description)
         Set_Stop_Processing_This_User(True)
         Exit Function
 
@@ -93,7 +93,7 @@ ERROR_ROUTINE:
 
 ERROR_ROUTINE:
 
-        LORVITEC_Status_Handling_Module("Error at: " & strErrorLocation & " Does Contact Exist in Index. Error: " & Err.Description)
+        PCRM_Status_Handling_Module("Error at: " & strErrorLocation & " Does Contact Exist in Index. Error: " & Err.Description)
         Set_Stop_Processing_This_User(True)
         Exit Function
 
@@ -126,7 +126,7 @@ ERROR_ROUTINE:
 
 ERROR_ROUTINE:
 
-        LORVITEC_Status_Handling_Module("Error on Does_Task_Exist_By_EntryID. Error: " & Err.Description)
+        PCRM_Status_Handling_Module("Error on Does_Task_Exist_By_EntryID. Error: " & Err.Description)
         Set_Stop_Processing_This_User(True)
         Exit Function
 
@@ -157,7 +157,7 @@ ERROR_ROUTINE:
 
 ERROR_ROUTINE:
 
-        LORVITEC_Status_Handling_Module("Error on Does_Task_Exist_By_EntryID. Error: " & Err.Description)
+        PCRM_Status_Handling_Module("Error on Does_Task_Exist_By_EntryID. Error: " & Err.Description)
         Set_Stop_Processing_This_User(True)
         Exit Function
 
@@ -202,7 +202,7 @@ ERROR_ROUTINE:
 
 ERROR_ROUTINE:
 
-        LORVITEC_Status_Handling_Module("Error on Does_Calendar_Exist_By_EntryID_And_BillingInformation. Error: " & Err.Description)
+        PCRM_Status_Handling_Module("Error on Does_Calendar_Exist_By_EntryID_And_BillingInformation. Error: " & Err.Description)
         Set_Stop_Processing_This_User(True)
         Exit Function
 
@@ -252,7 +252,7 @@ ERROR_ROUTINE:
 
 ERROR_ROUTINE:
 
-        LORVITEC_Status_Handling_Module("Error at: " & strErrorLocation & " Is_Modification_Date_Is_More_Recent_For_Act_Calendar_Item. Error: " & Err.Description)
+        PCRM_Status_Handling_Module("Error at: " & strErrorLocation & " Is_Modification_Date_Is_More_Recent_For_Act_Calendar_Item. Error: " & Err.Description)
         Set_Stop_Processing_This_User(True)
         Exit Function
 
@@ -299,7 +299,7 @@ ERROR_ROUTINE:
 
 ERROR_ROUTINE:
 
-        LORVITEC_Status_Handling_Module("Error at: " & strErrorLocation & " Is_Modification_Date_Is_More_Recent_For_Act_Todo_Item. Error: " & Err.Description)
+        PCRM_Status_Handling_Module("Error at: " & strErrorLocation & " Is_Modification_Date_Is_More_Recent_For_Act_Todo_Item. Error: " & Err.Description)
         Set_Stop_Processing_This_User(True)
         Exit Function
 
@@ -334,7 +334,7 @@ ERROR_ROUTINE:
         ' still written below.
         If Len(strOutlookEntryID) = 0 Then
 
-            LORVITEC_Status_Handling_Module("Non-Fatal Error: Error on Update Activities Sync Data. Outlook Entry ID is empty. Source: " & iWhere)
+            PCRM_Status_Handling_Module("Non-Fatal Error: Error on Update Activities Sync Data. Outlook Entry ID is empty. Source: " & iWhere)
 
         End If
 
@@ -406,7 +406,7 @@ ERROR_ROUTINE:
 
 ERROR_ROUTINE:
 
-        LORVITEC_Status_Handling_Module("Error at " & strErrorLocation & " on Update Sync Activities Data. Error: " & Err.Description)
+        PCRM_Status_Handling_Module("Error at " & strErrorLocation & " on Update Sync Activities Data. Error: " & Err.Description)
         Set_Stop_Processing_This_User(True)
         Exit Sub
 
@@ -443,7 +443,7 @@ ERROR_ROUTINE:
 ' Unlike the other routines, this error path only logs and does not stop processing for the user.
 ERROR_ROUTINE:
 
-        LORVITEC_Status_Handling_Module("Error at " & strErrorLocation & " on Update Activities Outlook Modification Data. Error: " & Err.Description)
+        PCRM_Status_Handling_Module("Error at " & strErrorLocation & " on Update Activities Outlook Modification Data. Error: " & Err.Description)
         Exit Sub
 
     End Sub
@@ -526,7 +526,7 @@ ERROR_ROUTINE:
 
 ERROR_ROUTINE:
 
-        LORVITEC_Status_Handling_Module("Error update Sync Activities Data. Error: " & Err.Description)
+        PCRM_Status_Handling_Module("Error update Sync Activities Data. Error: " & Err.Description)
 
         Set_Stop_Processing_This_User(True)
 
@@ -607,7 +607,7 @@ ERROR_ROUTINE:
 
 ERROR_ROUTINE:
 
-        LORVITEC_Status_Handling_Module("Error update Sync Activities Data with Recordset. Error: " & Err.Description)
+        PCRM_Status_Handling_Module("Error update Sync Activities Data with Recordset. Error: " & Err.Description)
 
         Set_Stop_Processing_This_User(True)
 
@@ -648,7 +648,7 @@ ERROR_ROUTINE:
 
 ERROR_ROUTINE:
 
-        LORVITEC_Status_Handling_Module("Error update Update_Calendar_Sync_Counter_Using_Only_ACTID. Error: " & Err.Description)
+        PCRM_Status_Handling_Module("Error update Update_Calendar_Sync_Counter_Using_Only_ACTID. Error: " & Err.Description)
 
         Set_Stop_Processing_This_User(True)
 
@@ -687,7 +687,7 @@ ERROR_ROUTINE:
 
 ERROR_ROUTINE:
 
-        LORVITEC_Status_Handling_Module("Error update Sync Activities Data. Error: " & Err.Description)
+        PCRM_Status_Handling_Module("Error update Sync Activities Data. Error: " & Err.Description)
 
         Set_Stop_Processing_This_User(True)
 
@@ -721,7 +721,7 @@ ERROR_ROUTINE:
 
 ERROR_ROUTINE:
 
-        LORVITEC_Status_Handling_Module("Error on Update_Calendar_ACT_Modification_Time. Error: " & Err.Description)
+        PCRM_Status_Handling_Module("Error on Update_Calendar_ACT_Modification_Time. Error: " & Err.Description)
 
         Set_Stop_Processing_This_User(True)
 
@@ -753,7 +753,7 @@ ERROR_ROUTINE:
         ' of being logged as non-fatal.
         If strOutlookEntryID.Length = 0 Then
 
-            LORVITEC_Status_Handling_Module("Non-Fatal Error: Error on Update Tasks Sync Data. Outlook Entry ID is empty. Source: " & iWhereFrom)
+            PCRM_Status_Handling_Module("Non-Fatal Error: Error on Update Tasks Sync Data. Outlook Entry ID is empty. Source: " & iWhereFrom)
 
         End If
 
@@ -819,7 +819,7 @@ ERROR_ROUTINE:
 ERROR_ROUTINE:
 
         ' The message carries the input values so a failed row can be traced from the log alone.
-        LORVITEC_Status_Handling_Module("Error at: " & strErrorLocation & ", update Sync Tasks Data. Error: " & Err.Description & _
+        PCRM_Status_Handling_Module("Error at: " & strErrorLocation & ", update Sync Tasks Data. Error: " & Err.Description & _
                                     "ACTModificationDate: " & ACTModificationDate & ", strOutlookEntryID: " & strOutlookEntryID & _
                                     ", DateoutlookModTime: " & DateOutlookModTime & ", strRegarding: " & strRegarding & _
                                     ", strContactName: " & strContactName & ", iSyncData: " & iSyncData)
@@ -881,7 +881,7 @@ ERROR_ROUTINE:
 
 ERROR_ROUTINE:
 
-        LORVITEC_Status_Handling_Module("Error update Sync Tasks Counter. Error: " & Err.Description)
+        PCRM_Status_Handling_Module("Error update Sync Tasks Counter. Error: " & Err.Description)
 
         Set_Stop_Processing_This_User(True)
 
@@ -917,7 +917,7 @@ ERROR_ROUTINE:
 
 ERROR_ROUTINE:
 
-        LORVITEC_Status_Handling_Module("Error update Sync Tasks Counter. Error: " & Err.Description)
+        PCRM_Status_Handling_Module("Error update Sync Tasks Counter. Error: " & Err.Description)
 
         Set_Stop_Processing_This_User(True)
 

@@ -172,7 +172,7 @@ ExitHere:
         Return True
 
 ErrHandler:
-        LORVITEC_Status_Handling_Module("Error at: " & ACT_Field_Name & " on check if address is the same. Err: " & Err.Description)
+        PCRM_Status_Handling_Module("Error at: " & ACT_Field_Name & " on check if address is the same. Err: " & Err.Description)
         Resume ExitHere
 
     End Function
@@ -602,7 +602,7 @@ ExitHere:
         Return bolChecked
 
 ErrHandler:
-        LORVITEC_Status_Handling_Module("Error Checked_Calendar_Item_For_ACT_Consistency. Error: " & Err.Description)
+        PCRM_Status_Handling_Module("Error Checked_Calendar_Item_For_ACT_Consistency. Error: " & Err.Description)
         Resume ExitHere
 
     End Function
@@ -640,7 +640,7 @@ ExitHere:
         Exit Sub
 
 ErrHandler:
-        LORVITEC_Status_Handling_Module("Set_Calendar_Item_For_ACT_Consistency. Error: " & Err.Description)
+        PCRM_Status_Handling_Module("Set_Calendar_Item_For_ACT_Consistency. Error: " & Err.Description)
         Resume ExitHere
 
     End Sub
@@ -678,7 +678,7 @@ ExitHere:
         Return bolChecked
 
 ErrHandler:
-        LORVITEC_Status_Handling_Module("Error Checked_Contact_Item_For_ACT_Consistency. Error: " & Err.Description)
+        PCRM_Status_Handling_Module("Error Checked_Contact_Item_For_ACT_Consistency. Error: " & Err.Description)
         Resume ExitHere
 
     End Function
@@ -709,7 +709,7 @@ ExitHere:
         Exit Sub
 
 ErrHandler:
-        LORVITEC_Status_Handling_Module("Set_Contact_Item_For_ACT_Consistency. Error: " & Err.Description)
+        PCRM_Status_Handling_Module("Set_Contact_Item_For_ACT_Consistency. Error: " & Err.Description)
         Resume ExitHere
 
     End Sub
@@ -747,7 +747,7 @@ ExitHere:
         Return bolChecked
 
 ErrHandler:
-        LORVITEC_Status_Handling_Module("Error Checked_Task_Item_For_ACT_Consistency. Error: " & Err.Description)
+        PCRM_Status_Handling_Module("Error Checked_Task_Item_For_ACT_Consistency. Error: " & Err.Description)
         Resume ExitHere
 
     End Function
@@ -778,7 +778,7 @@ ExitHere:
         Exit Sub
 
 ErrHandler:
-        LORVITEC_Status_Handling_Module("Set_Task_Item_For_ACT_Consistency. Error: " & Err.Description)
+        PCRM_Status_Handling_Module("Set_Task_Item_For_ACT_Consistency. Error: " & Err.Description)
         Resume ExitHere
 
     End Sub
@@ -821,7 +821,7 @@ ExitHere:
         Exit Sub
 
 ErrHandler:
-        LORVITEC_Status_Handling_Module("Error on reset sync counter for Recordset. Err: " & Err.Description)
+        PCRM_Status_Handling_Module("Error on reset sync counter for Recordset. Err: " & Err.Description)
         Resume ExitHere
 
     End Sub

@@ -48,7 +48,7 @@ Open_Records_Resume:
 
 Open_Records_Error:
 
-        LORVITEC_Status_Handling_Module("Error at " & Line_Number & " Err Number: " & Err.Number & ", " & Err.Description & " Query: " & strQuery & " Module: " & strCalling_Module)
+        PCRM_Status_Handling_Module("Error at " & Line_Number & " Err Number: " & Err.Number & ", " & Err.Description & " Query: " & strQuery & " Module: " & strCalling_Module)
         Open_Records = -1
         Resume Open_Records_Resume
 
@@ -128,7 +128,7 @@ Remove_All_Indexes_Resume:
 
 Remove_All_Indexes_Error:
 
-        LORVITEC_Status_Handling_Module("Error at Remove ALl Indexes " & Line_Number & " Err Number: " & Err.Number & ", " & Err.Description)
+        PCRM_Status_Handling_Module("Error at Remove ALl Indexes " & Line_Number & " Err Number: " & Err.Number & ", " & Err.Description)
         Resume Remove_All_Indexes_Resume
 
     End Function
@@ -161,7 +161,7 @@ Open_Contact_Index_Resume:
 
 Open_Contact_Index_Error:
 
-        LORVITEC_Status_Handling_Module("Error: " & Line_Number & ", " & Err.Description & " on Open Contact Index.")
+        PCRM_Status_Handling_Module("Error: " & Line_Number & ", " & Err.Description & " on Open Contact Index.")
         bolReturnCode = False
         Resume Open_Contact_Index_Resume
 
@@ -184,7 +184,7 @@ Close_Contact_Index_Resume:
 
 Close_Contact_Index_Error:
 
-        LORVITEC_Status_Handling_Module("Error: " & Line_Number & ", " & Err.Description & " on Close Contact Index.")
+        PCRM_Status_Handling_Module("Error: " & Line_Number & ", " & Err.Description & " on Close Contact Index.")
         Close_Contact_Index = 0
         Resume Close_Contact_Index_Resume
 
@@ -268,7 +268,7 @@ Get_Outlook_Record_Resume:
 
 Get_Outlook_Record_Error:
 
-        LORVITEC_Status_Handling_Module("Error at: " & Line_Number & " Get Outlook Record. Error: " & Err.Description)
+        PCRM_Status_Handling_Module("Error at: " & Line_Number & " Get Outlook Record. Error: " & Err.Description)
         Err.Clear()
         ' Any error here stops processing for this user, and the caller gets back whatever fields
         ' were filled before the failure.
@@ -308,7 +308,7 @@ Get_ACT_Contact_ID_From_EntryID_Resume:
 
 Get_ACT_Contact_ID_From_EntryID_Error:
 
-        LORVITEC_Status_Handling_Module("Error Get_ACT_Contact_ID_From_EntryID. Error: " & Err.Description)
+        PCRM_Status_Handling_Module("Error Get_ACT_Contact_ID_From_EntryID. Error: " & Err.Description)
         Err.Clear()
         Set_Stop_Processing_This_User(True)
         GoTo Get_ACT_Contact_ID_From_EntryID_Resume
@@ -397,7 +397,7 @@ Get_ACT_Calendar_ID_From_EntryID_Resume:
 
 Get_ACT_Calendar_ID_From_EntryID_Error:
 
-        LORVITEC_Status_Handling_Module("Error Get_ACT_Calendar_ID_From_EntryID. Error: " & Err.Description)
+        PCRM_Status_Handling_Module("Error Get_ACT_Calendar_ID_From_EntryID. Error: " & Err.Description)
         Err.Clear()
         Set_Stop_Processing_This_User(True)
         GoTo Get_ACT_Calendar_ID_From_EntryID_Resume
@@ -429,7 +429,7 @@ Get_ACT_Tasks_ID_From_EntryID_Resume:
 
 Get_ACT_Tasks_ID_From_EntryID_Error:
 
-        LORVITEC_Status_Handling_Module("Error Get_ACT_Tasks_ID_From_EntryID. Error: " & Err.Description)
+        PCRM_Status_Handling_Module("Error Get_ACT_Tasks_ID_From_EntryID. Error: " & Err.Description)
         Err.Clear()
         Set_Stop_Processing_This_User(True)
         GoTo Get_ACT_Tasks_ID_From_EntryID_Resume
@@ -463,7 +463,7 @@ Open_Activity_Synchronization_Database_Resume:
 
 Open_Activity_Synchronization_Database_Error:
 
-        LORVITEC_Status_Handling_Module("Error: " & Line_Number & ", " & Err.Description & " on Open Activity Index.")
+        PCRM_Status_Handling_Module("Error: " & Line_Number & ", " & Err.Description & " on Open Activity Index.")
         Resume Open_Activity_Synchronization_Database_Resume
 
     End Function
@@ -501,7 +501,7 @@ Open_Tasks_Synchronization_Database_Resume:
 
 Open_Tasks_Synchronization_Database_Error:
 
-        LORVITEC_Status_Handling_Module("Error: " & Line_Number & ", " & Err.Description & " on Open Tasks Index.")
+        PCRM_Status_Handling_Module("Error: " & Line_Number & ", " & Err.Description & " on Open Tasks Index.")
         Resume Open_Tasks_Synchronization_Database_Resume
 
     End Function
@@ -525,7 +525,7 @@ Open_Tasks_Synchronization_Database_Error:
         End With
 
         ' ***** Release the object
-        Marshal.ReleaseComObject(rstRecords)
+        Release_Com_Object(rstRecords)
         ' rstRecords is ByRef, so the caller's own variable becomes Nothing. Later "Is Nothing"
         ' checks on the module recordsets depend on this.
         rstRecords = Nothing
@@ -572,7 +572,7 @@ Act_On_Records_Resume:
 
 Act_On_Records_Error:
 
-        LORVITEC_Status_Handling_Module("Error: " & Err.Number & ", " & Err.Description & " Query: " & strQuery & " Module: " & strCalling_Module)
+        PCRM_Status_Handling_Module("Error: " & Err.Number & ", " & Err.Description & " Query: " & strQuery & " Module: " & strCalling_Module)
         Err.Clear()
         GoTo Act_On_Records_Resume
 
@@ -616,7 +616,7 @@ Act_On_Records_Without_Recordset_Resume:
 
 Act_On_Records_Without_Recordset_Error:
 
-        LORVITEC_Status_Handling_Module("Error at Act_On_Records_Without_Recordset. Error: " & Err.Number & ", " & Err.Description & " Query: " & strQuery & " Module: " & strCalling_Module)
+        PCRM_Status_Handling_Module("Error at Act_On_Records_Without_Recordset. Error: " & Err.Number & ", " & Err.Description & " Query: " & strQuery & " Module: " & strCalling_Module)
         Err.Clear()
         GoTo Act_On_Records_Without_Recordset_Resume
 
@@ -645,7 +645,7 @@ Delete_Record_From_Activities_Database_Using_ACTID_Resume:
 
 Delete_Record_From_Activities_Database_Using_ACTID_Error:
 
-        LORVITEC_Status_Handling_Module("Error on Delete Record From Activities Database Using ACTID. Error: " & Err.Description)
+        PCRM_Status_Handling_Module("Error on Delete Record From Activities Database Using ACTID. Error: " & Err.Description)
         Err.Clear()
         GoTo Delete_Record_From_Activities_Database_Using_ACTID_Resume
 
@@ -674,7 +674,7 @@ Delete_Record_From_Tasks_Database_Using_ACTID_Resume:
         Exit Sub
 
 Delete_Record_From_Tasks_Database_Using_ACTID_Error:
-        LORVITEC_Status_Handling_Module("Error on Delete Record From Tasks Database Using ACTID. Error: " & Err.Description)
+        PCRM_Status_Handling_Module("Error on Delete Record From Tasks Database Using ACTID. Error: " & Err.Description)
         Err.Clear()
         GoTo Delete_Record_From_Tasks_Database_Using_ACTID_Resume
 
@@ -702,13 +702,13 @@ Delete_Record_From_Contacts_Database_Using_OutlookID_Resume:
 
 Delete_Record_From_Contacts_Database_Using_OutlookID_Error:
 
-        LORVITEC_Status_Handling_Module("Error on Delete Record From Contacts Database. Error: " & Err.Description)
+        PCRM_Status_Handling_Module("Error on Delete Record From Contacts Database. Error: " & Err.Description)
         Err.Clear()
         GoTo Delete_Record_From_Contacts_Database_Using_OutlookID_Resume
 
     End Sub
 
-    Public Sub LORVITEC_Status_Handling_Module(Error_Messages As String)
+    Public Sub PCRM_Status_Handling_Module(Error_Messages As String)
         Dim objListItem As System.Windows.Forms.ListViewItem
 
         ' ****** Just write to the project window
@@ -729,7 +729,7 @@ Delete_Record_From_Contacts_Database_Using_OutlookID_Error:
 
     End Sub
 
-    Public Sub LORVITEC_Status_Handling_Module_NO_CRLF(Error_Messages As String)
+    Public Sub PCRM_Status_Handling_Module_NO_CRLF(Error_Messages As String)
         Dim objListItem As System.Windows.Forms.ListViewItem
 
         ' ****** Just write to the project window

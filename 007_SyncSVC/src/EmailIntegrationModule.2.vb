@@ -26,7 +26,7 @@ Partial Module EmailIntegrationModule
         strReturnStatus = ""
 
         'Status Handling Code
-        If Current_Database_Settings.bolDebugUsernameEmail Then LORVITEC_Status_Handling_Module("Check_Email_Integration_For_User. 01")
+        If Current_Database_Settings.bolDebugUsernameEmail Then PCRM_Status_Handling_Module("Check_Email_Integration_For_User. 01")
 
         ' Only strategy 1 needs local folders. Every other strategy goes straight to mounting the
         ' Outlook folders.
@@ -101,7 +101,7 @@ Partial Module EmailIntegrationModule
         End If
 
         'Status Handling Code
-        If Current_Database_Settings.bolDebugUsernameEmail Then LORVITEC_Status_Handling_Module("Check_Email_Integration_For_User. 02")
+        If Current_Database_Settings.bolDebugUsernameEmail Then PCRM_Status_Handling_Module("Check_Email_Integration_For_User. 02")
 
         'Mount user inbox folder
         'inbox settings are disabled unless we can successfully mount the folder.
@@ -109,45 +109,45 @@ Partial Module EmailIntegrationModule
             Try
 
                 'Status Handling Code
-                If Current_Database_Settings.bolDebugUsernameEmail Then LORVITEC_Status_Handling_Module("Check_Email_Integration_For_User. 03")
+                If Current_Database_Settings.bolDebugUsernameEmail Then PCRM_Status_Handling_Module("Check_Email_Integration_For_User. 03")
 
                 RDOInboxFolder = RDOSession.GetFolderFromID(User_Database_Settings(iUserIndex).EmailIntegration.strEmailInboxEntryID, User_Database_Settings(iUserIndex).EmailIntegration.strEmailInboxStoreID)
 
                 'Status Handling Code
-                If Current_Database_Settings.bolDebugUsernameEmail Then LORVITEC_Status_Handling_Module("Check_Email_Integration_For_User. 04")
+                If Current_Database_Settings.bolDebugUsernameEmail Then PCRM_Status_Handling_Module("Check_Email_Integration_For_User. 04")
 
                 User_Database_Settings(iUserIndex).EmailIntegration.bolInboxIntegrationEnabled = True
 
             Catch
-                LORVITEC_Status_Handling_Module("Error: Email Integration: Failed to mount Inbox Folder., EntryID: " & User_Database_Settings(iUserIndex).EmailIntegration.strEmailInboxEntryID & ", StoreID: " & User_Database_Settings(iUserIndex).EmailIntegration.strEmailInboxStoreID & ", Error: " & Err.Description)
+                PCRM_Status_Handling_Module("Error: Email Integration: Failed to mount Inbox Folder., EntryID: " & User_Database_Settings(iUserIndex).EmailIntegration.strEmailInboxEntryID & ", StoreID: " & User_Database_Settings(iUserIndex).EmailIntegration.strEmailInboxStoreID & ", Error: " & Err.Description)
 
                 ' The default inbox is tried only after the configured folder fails, and only when
                 ' auto discovery is enabled for this user.
                 If User_Database_Settings(iUserIndex).bolAutoDiscoverEnabledForDefaults Then
                     'Try the default Inbox
-                    LORVITEC_Status_Handling_Module("Email Integration. Default Autodiscovery Enabled. Mounting default inbox.")
+                    PCRM_Status_Handling_Module("Email Integration. Default Autodiscovery Enabled. Mounting default inbox.")
 
                     Try
 
                         'Status Handling Code
-                        If Current_Database_Settings.bolDebugUsernameEmail Then LORVITEC_Status_Handling_Module("Check_Email_Integration_For_User. 05")
+                        If Current_Database_Settings.bolDebugUsernameEmail Then PCRM_Status_Handling_Module("Check_Email_Integration_For_User. 05")
 
                         RDOInboxFolder = RDOSession.GetDefaultFolder(rdoDefaultFolders.olFolderInbox)
 
                         'Status Handling Code
-                        If Current_Database_Settings.bolDebugUsernameEmail Then LORVITEC_Status_Handling_Module("Check_Email_Integration_For_User. 06")
+                        If Current_Database_Settings.bolDebugUsernameEmail Then PCRM_Status_Handling_Module("Check_Email_Integration_For_User. 06")
 
                         User_Database_Settings(iUserIndex).EmailIntegration.bolInboxIntegrationEnabled = True
                     Catch
                         'Status Handling Code
-                        If Current_Database_Settings.bolDebugUsernameEmail Then LORVITEC_Status_Handling_Module("Check_Email_Integration_For_User. 07")
+                        If Current_Database_Settings.bolDebugUsernameEmail Then PCRM_Status_Handling_Module("Check_Email_Integration_For_User. 07")
 
-                        LORVITEC_Status_Handling_Module("Failed retrieving Inbox Folder. Error: " & Err.Description)
+                        PCRM_Status_Handling_Module("Failed retrieving Inbox Folder. Error: " & Err.Description)
                         User_Database_Settings(iUserIndex).EmailIntegration.bolInboxIntegrationEnabled = False
                     End Try
                 Else
                     'Status Handling Code
-                    If Current_Database_Settings.bolDebugUsernameEmail Then LORVITEC_Status_Handling_Module("Check_Email_Integration_For_User. 08")
+                    If Current_Database_Settings.bolDebugUsernameEmail Then PCRM_Status_Handling_Module("Check_Email_Integration_For_User. 08")
 
                     User_Database_Settings(iUserIndex).EmailIntegration.bolInboxIntegrationEnabled = False
                 End If
@@ -156,7 +156,7 @@ Partial Module EmailIntegrationModule
         End If
 
         'Status Handling Code
-        If Current_Database_Settings.bolDebugUsernameEmail Then LORVITEC_Status_Handling_Module("Check_Email_Integration_For_User. 09")
+        If Current_Database_Settings.bolDebugUsernameEmail Then PCRM_Status_Handling_Module("Check_Email_Integration_For_User. 09")
 
         'Mount user sent items folder
         'sent settings are disabled unless we can successfully mount the folder.
@@ -164,43 +164,43 @@ Partial Module EmailIntegrationModule
             Try
 
                 'Status Handling Code
-                If Current_Database_Settings.bolDebugUsernameEmail Then LORVITEC_Status_Handling_Module("Check_Email_Integration_For_User. 10")
+                If Current_Database_Settings.bolDebugUsernameEmail Then PCRM_Status_Handling_Module("Check_Email_Integration_For_User. 10")
 
                 RDOSentItemsFolder = RDOSession.GetFolderFromID(User_Database_Settings(iUserIndex).EmailIntegration.strEmailSentItemsEntryID, User_Database_Settings(iUserIndex).EmailIntegration.strEmailSentItemsStoreID)
 
                 'Status Handling Code
-                If Current_Database_Settings.bolDebugUsernameEmail Then LORVITEC_Status_Handling_Module("Check_Email_Integration_For_User. 11")
+                If Current_Database_Settings.bolDebugUsernameEmail Then PCRM_Status_Handling_Module("Check_Email_Integration_For_User. 11")
 
                 User_Database_Settings(iUserIndex).EmailIntegration.bolSentItemsIntegrationEnabled = True
 
             Catch
-                LORVITEC_Status_Handling_Module("Error: Email Integration: Failed to mount Sent Items Folder. EntryID: " & User_Database_Settings(iUserIndex).EmailIntegration.strEmailSentItemsEntryID & ", StoreID: " & User_Database_Settings(iUserIndex).EmailIntegration.strEmailSentItemsStoreID & ", Error: " & Err.Description)
+                PCRM_Status_Handling_Module("Error: Email Integration: Failed to mount Sent Items Folder. EntryID: " & User_Database_Settings(iUserIndex).EmailIntegration.strEmailSentItemsEntryID & ", StoreID: " & User_Database_Settings(iUserIndex).EmailIntegration.strEmailSentItemsStoreID & ", Error: " & Err.Description)
 
                 If User_Database_Settings(iUserIndex).bolAutoDiscoverEnabledForDefaults Then
                     'Try the default Sent Items folder
-                    LORVITEC_Status_Handling_Module("Email Integration. Default Autodiscovery Enabled. Mounting default Sent Items.")
+                    PCRM_Status_Handling_Module("Email Integration. Default Autodiscovery Enabled. Mounting default Sent Items.")
 
                     Try
 
                         'Status Handling Code
-                        If Current_Database_Settings.bolDebugUsernameEmail Then LORVITEC_Status_Handling_Module("Check_Email_Integration_For_User. 12")
+                        If Current_Database_Settings.bolDebugUsernameEmail Then PCRM_Status_Handling_Module("Check_Email_Integration_For_User. 12")
 
                         RDOSentItemsFolder = RDOSession.GetDefaultFolder(rdoDefaultFolders.olFolderSentMail)
 
                         'Status Handling Code
-                        If Current_Database_Settings.bolDebugUsernameEmail Then LORVITEC_Status_Handling_Module("Check_Email_Integration_For_User. 13")
+                        If Current_Database_Settings.bolDebugUsernameEmail Then PCRM_Status_Handling_Module("Check_Email_Integration_For_User. 13")
 
                         User_Database_Settings(iUserIndex).EmailIntegration.bolSentItemsIntegrationEnabled = True
                     Catch
                         'Status Handling Code
-                        If Current_Database_Settings.bolDebugUsernameEmail Then LORVITEC_Status_Handling_Module("Check_Email_Integration_For_User. 14")
+                        If Current_Database_Settings.bolDebugUsernameEmail Then PCRM_Status_Handling_Module("Check_Email_Integration_For_User. 14")
 
-                        LORVITEC_Status_Handling_Module("Failed retrieving Sent Items Folder. Error: " & Err.Description)
+                        PCRM_Status_Handling_Module("Failed retrieving Sent Items Folder. Error: " & Err.Description)
                         User_Database_Settings(iUserIndex).EmailIntegration.bolSentItemsIntegrationEnabled = False
                     End Try
                 Else
                     'Status Handling Code
-                    If Current_Database_Settings.bolDebugUsernameEmail Then LORVITEC_Status_Handling_Module("Check_Email_Integration_For_User. 15")
+                    If Current_Database_Settings.bolDebugUsernameEmail Then PCRM_Status_Handling_Module("Check_Email_Integration_For_User. 15")
 
                     User_Database_Settings(iUserIndex).EmailIntegration.bolSentItemsIntegrationEnabled = False
                 End If
@@ -208,7 +208,7 @@ Partial Module EmailIntegrationModule
         End If
 
         'Status Handling Code
-        If Current_Database_Settings.bolDebugUsernameEmail Then LORVITEC_Status_Handling_Module("Check_Email_Integration_For_User. 16")
+        If Current_Database_Settings.bolDebugUsernameEmail Then PCRM_Status_Handling_Module("Check_Email_Integration_For_User. 16")
 
         ' Integration aborts only when both sides failed. One mounted folder is enough to
         ' continue.
@@ -218,54 +218,54 @@ Partial Module EmailIntegrationModule
         End If
 
         'Status Handling Code
-        If Current_Database_Settings.bolDebugUsernameEmail Then LORVITEC_Status_Handling_Module("Check_Email_Integration_For_User. 17")
+        If Current_Database_Settings.bolDebugUsernameEmail Then PCRM_Status_Handling_Module("Check_Email_Integration_For_User. 17")
 
         'Test Destination Folders
         If User_Database_Settings(iUserIndex).EmailIntegration.iInboxActionsAfterIntegration = 2 Then
             Try
 
                 'Status Handling Code
-                If Current_Database_Settings.bolDebugUsernameEmail Then LORVITEC_Status_Handling_Module("Check_Email_Integration_For_User. 18")
+                If Current_Database_Settings.bolDebugUsernameEmail Then PCRM_Status_Handling_Module("Check_Email_Integration_For_User. 18")
 
                 RDODestinationInboxFolder = RDOSession.GetFolderFromID(User_Database_Settings(iUserIndex).EmailIntegration.strInboxDestinationFolderEntryID, User_Database_Settings(iUserIndex).EmailIntegration.strInboxDestinationFolderStoreID)
 
                 'Status Handling Code
-                If Current_Database_Settings.bolDebugUsernameEmail Then LORVITEC_Status_Handling_Module("Check_Email_Integration_For_User. 19")
+                If Current_Database_Settings.bolDebugUsernameEmail Then PCRM_Status_Handling_Module("Check_Email_Integration_For_User. 19")
 
             Catch
                 'Status Handling Code
-                If Current_Database_Settings.bolDebugUsernameEmail Then LORVITEC_Status_Handling_Module("Check_Email_Integration_For_User. 20")
+                If Current_Database_Settings.bolDebugUsernameEmail Then PCRM_Status_Handling_Module("Check_Email_Integration_For_User. 20")
 
-                LORVITEC_Status_Handling_Module("Email Integration: Failed to mount Inbox DESTINATION Folder. Inbox integration disabled. Error: " & Err.Description)
+                PCRM_Status_Handling_Module("Email Integration: Failed to mount Inbox DESTINATION Folder. Inbox integration disabled. Error: " & Err.Description)
                 User_Database_Settings(iUserIndex).EmailIntegration.bolInboxIntegrationEnabled = False
             End Try
         End If
 
         'Status Handling Code
-        If Current_Database_Settings.bolDebugUsernameEmail Then LORVITEC_Status_Handling_Module("Check_Email_Integration_For_User. 21")
+        If Current_Database_Settings.bolDebugUsernameEmail Then PCRM_Status_Handling_Module("Check_Email_Integration_For_User. 21")
 
         ' A failure here disables sent items integration only. The inbox side is unaffected.
         If User_Database_Settings(iUserIndex).EmailIntegration.iSentItemsActionsAfterIntegration = 2 Then
             Try
                 'Status Handling Code
-                If Current_Database_Settings.bolDebugUsernameEmail Then LORVITEC_Status_Handling_Module("Check_Email_Integration_For_User. 22")
+                If Current_Database_Settings.bolDebugUsernameEmail Then PCRM_Status_Handling_Module("Check_Email_Integration_For_User. 22")
 
                 RDODestinationSentItemsFolder = RDOSession.GetFolderFromID(User_Database_Settings(iUserIndex).EmailIntegration.strSentItemsDestinationFolderEntryID, User_Database_Settings(iUserIndex).EmailIntegration.strSentItemsDestinationFolderStoreID)
 
                 'Status Handling Code
-                If Current_Database_Settings.bolDebugUsernameEmail Then LORVITEC_Status_Handling_Module("Check_Email_Integration_For_User. 23")
+                If Current_Database_Settings.bolDebugUsernameEmail Then PCRM_Status_Handling_Module("Check_Email_Integration_For_User. 23")
 
             Catch
                 'Status Handling Code
-                If Current_Database_Settings.bolDebugUsernameEmail Then LORVITEC_Status_Handling_Module("Check_Email_Integration_For_User. 24")
+                If Current_Database_Settings.bolDebugUsernameEmail Then PCRM_Status_Handling_Module("Check_Email_Integration_For_User. 24")
 
-                LORVITEC_Status_Handling_Module("Email Integration: Failed to mount Sent Items Destination Folder. Sent integration disabled.")
+                PCRM_Status_Handling_Module("Email Integration: Failed to mount Sent Items Destination Folder. Sent integration disabled.")
                 User_Database_Settings(iUserIndex).EmailIntegration.bolSentItemsIntegrationEnabled = False
             End Try
         End If
 
         'Status Handling Code
-        If Current_Database_Settings.bolDebugUsernameEmail Then LORVITEC_Status_Handling_Module("Check_Email_Integration_For_User. 25")
+        If Current_Database_Settings.bolDebugUsernameEmail Then PCRM_Status_Handling_Module("Check_Email_Integration_For_User. 25")
 
         ' Checked again because the destination tests above can disable a side that mounted
         ' successfully.
@@ -275,7 +275,7 @@ Partial Module EmailIntegrationModule
         End If
 
         'Status Handling Code
-        If Current_Database_Settings.bolDebugUsernameEmail Then LORVITEC_Status_Handling_Module("Check_Email_Integration_For_User. 26")
+        If Current_Database_Settings.bolDebugUsernameEmail Then PCRM_Status_Handling_Module("Check_Email_Integration_For_User. 26")
 
         'Check the Email Exclude Integration settings
         If User_Database_Settings(iUserIndex).EmailIntegration.bolEmailExcludeIntegration Then
@@ -290,7 +290,7 @@ Partial Module EmailIntegrationModule
         End If
 
         'Status Handling Code
-        If Current_Database_Settings.bolDebugUsernameEmail Then LORVITEC_Status_Handling_Module("Check_Email_Integration_For_User. 27")
+        If Current_Database_Settings.bolDebugUsernameEmail Then PCRM_Status_Handling_Module("Check_Email_Integration_For_User. 27")
 
         'No errors
         strReturnStatus = ""
@@ -327,13 +327,13 @@ Exit_Check_Email_Integration_For_User:
         User_Database_Settings(iUserIndex).Statistics.iNumberOfInboxBouncedEmails = 0
 
         'Status Handling Code
-        If Current_Database_Settings.bolDebugUsernameEmail Then LORVITEC_Status_Handling_Module("Integrate_Inbox. 01")
+        If Current_Database_Settings.bolDebugUsernameEmail Then PCRM_Status_Handling_Module("Integrate_Inbox. 01")
 
         'Integrate the starting inbox folder
         Integrate_Inbox_Folder(RDOFolder, iUserIndex)
 
         'Status Handling Code
-        If Current_Database_Settings.bolDebugUsernameEmail Then LORVITEC_Status_Handling_Module("Integrate_Inbox. 02")
+        If Current_Database_Settings.bolDebugUsernameEmail Then PCRM_Status_Handling_Module("Integrate_Inbox. 02")
 
         'Check to see if there are any subfolders to process
         If Not User_Database_Settings(iUserIndex).EmailIntegration.bolSubfoldersIntegrationEnabled Then Exit Sub
@@ -343,7 +343,7 @@ Exit_Check_Email_Integration_For_User:
         iNumberOfSubFolders = RDOFolder.Folders.Count
 
         'Status Handling Code
-        If Current_Database_Settings.bolDebugUsernameEmail Then LORVITEC_Status_Handling_Module("Integrate_Inbox. 03")
+        If Current_Database_Settings.bolDebugUsernameEmail Then PCRM_Status_Handling_Module("Integrate_Inbox. 03")
 
         ' The RDO Folders collection is 1-based, so indexing runs from 1 to Count. A folder with
         ' no subfolders skips the loop.
@@ -351,18 +351,18 @@ Exit_Check_Email_Integration_For_User:
             Try
 
                 'Status Handling Code
-                If Current_Database_Settings.bolDebugUsernameEmail Then LORVITEC_Status_Handling_Module("Integrate_Inbox. 04")
+                If Current_Database_Settings.bolDebugUsernameEmail Then PCRM_Status_Handling_Module("Integrate_Inbox. 04")
 
                 RDOSubFolder = RDOFolder.Folders.Item(iLoopPosition)
 
                 'Status Handling Code
-                If Current_Database_Settings.bolDebugUsernameEmail Then LORVITEC_Status_Handling_Module("Integrate_Inbox. 05")
+                If Current_Database_Settings.bolDebugUsernameEmail Then PCRM_Status_Handling_Module("Integrate_Inbox. 05")
 
                 'Recursive call
                 Integrate_Inbox(iUserIndex, RDOSubFolder)
 
                 'Status Handling Code
-                If Current_Database_Settings.bolDebugUsernameEmail Then LORVITEC_Status_Handling_Module("Integrate_Inbox. 06")
+                If Current_Database_Settings.bolDebugUsernameEmail Then PCRM_Status_Handling_Module("Integrate_Inbox. 06")
 
             Catch
                 ' A failure anywhere in one subfolder's tree is swallowed, so its remaining
@@ -372,7 +372,7 @@ Exit_Check_Email_Integration_For_User:
         Next
 
         'Status Handling Code
-        If Current_Database_Settings.bolDebugUsernameEmail Then LORVITEC_Status_Handling_Module("Integrate_Inbox. 07")
+        If Current_Database_Settings.bolDebugUsernameEmail Then PCRM_Status_Handling_Module("Integrate_Inbox. 07")
 
     End Sub
 

@@ -230,7 +230,7 @@ Partial Module EmailIntegrationModule
                         End If
                     End If
                     If RDO_Inbox_Email IsNot Nothing Then
-                        Runtime.InteropServices.Marshal.ReleaseComObject(RDO_Inbox_Email)
+                        Release_Com_Object(RDO_Inbox_Email)
                     End If
                     ' Cleared so the shared cleanup does not release this object a second
                     ' time.
@@ -290,7 +290,7 @@ Partial Module EmailIntegrationModule
                             PCRM_Status_Handling_Module("Integrate Inbox Folder. 5e")
                         End If
                         If RDO_Inbox_Email IsNot Nothing Then
-                            Runtime.InteropServices.Marshal.ReleaseComObject(RDO_Inbox_Email)
+                            Release_Com_Object(RDO_Inbox_Email)
                         End If
                         ' Cleared so the shared cleanup does not release this object a second
                         ' time.
@@ -341,7 +341,7 @@ Partial Module EmailIntegrationModule
                             End If
                         End If
                         If RDO_Inbox_Email IsNot Nothing Then
-                            Runtime.InteropServices.Marshal.ReleaseComObject(RDO_Inbox_Email)
+                            Release_Com_Object(RDO_Inbox_Email)
                         End If
                         If Current_Database_Settings.bolDebugUsernameEmail Then
                             PCRM_Status_Handling_Module("Integrate Inbox Folder. 6f")
@@ -992,7 +992,7 @@ SKIP_EMAIL_ADDRESS:
                         End If
 
                         If RDO_Inbox_Email IsNot Nothing Then
-                            Runtime.InteropServices.Marshal.ReleaseComObject(RDO_Inbox_Email)
+                            Release_Com_Object(RDO_Inbox_Email)
                         End If
                         ' Clearing the variable after the release keeps the shared cleanup at
                         ' Clean_RDO_and_Skip_Email from releasing the same object a second
@@ -1294,7 +1294,7 @@ SKIP_EMAIL_ADDRESS:
                             End If
                         End If
                         If RDO_Inbox_Email IsNot Nothing Then
-                            Runtime.InteropServices.Marshal.ReleaseComObject(RDO_Inbox_Email)
+                            Release_Com_Object(RDO_Inbox_Email)
                         End If
                         RDO_Inbox_Email = Nothing
 
@@ -1399,7 +1399,7 @@ SKIP_EMAIL_ADDRESS:
 
                         On Error Resume Next
                         If RDO_Inbox_Email IsNot Nothing Then
-                            Runtime.InteropServices.Marshal.ReleaseComObject(RDO_Inbox_Email)
+                            Release_Com_Object(RDO_Inbox_Email)
                         End If
                         If Err.Number <> 0 Then
                             Err.Clear()
@@ -2260,7 +2260,7 @@ Clean_RDO_and_Skip_Email:
             End If
             On Error Resume Next
             If RDO_Inbox_Email IsNot Nothing Then
-                Runtime.InteropServices.Marshal.ReleaseComObject(RDO_Inbox_Email)
+                Release_Com_Object(RDO_Inbox_Email)
             End If
             If Err.Number <> 0 Then
                 Err.Clear()

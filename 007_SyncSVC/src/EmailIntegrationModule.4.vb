@@ -220,7 +220,7 @@ Partial Module EmailIntegrationModule
 					End If
 
 					If RDOMail IsNot Nothing Then
-						Marshal.ReleaseComObject(RDOMail)
+						Release_Com_Object(RDOMail)
 					End If
 					' Setting the variable to Nothing stops the common exit at SkipEmail from
 					' releasing the same COM object a second time.
@@ -278,7 +278,7 @@ Partial Module EmailIntegrationModule
 						' added to avoid memory leak 2022-03-11
 						If Current_Database_Settings.bolDebugUsernameEmail Then PCRM_Status_Handling_Module("Integrate Inbox Folder. 5e")
 						If RDOMail IsNot Nothing Then
-							Marshal.ReleaseComObject(RDOMail)
+							Release_Com_Object(RDOMail)
 						End If
 						RDOMail = Nothing
 						PCRM_Status_Handling_Module("Email Excluded due to privacy setting. Skipping parsing.")
@@ -321,7 +321,7 @@ Partial Module EmailIntegrationModule
 							End If
 						End If
 						If RDOMail IsNot Nothing Then
-							Marshal.ReleaseComObject(RDOMail)
+							Release_Com_Object(RDOMail)
 						End If
 
 						If Current_Database_Settings.bolDebugUsernameEmail Then PCRM_Status_Handling_Module("Integrate Inbox Folder. 6f")
@@ -865,7 +865,7 @@ SearchinNext:
 					End If		'	If User_Database_Settings(iUserIndex).EmailIntegration.bolUnmatchedCategoriesEnabled Then
 
 					If RDOMail IsNot Nothing Then
-						Marshal.ReleaseComObject(RDOMail)
+						Release_Com_Object(RDOMail)
 					End If
 					RDOMail = Nothing
 
@@ -1208,7 +1208,7 @@ SearchinNext:
 								End If
 							End If
 							If RDOMail IsNot Nothing Then
-								Marshal.ReleaseComObject(RDOMail)
+								Release_Com_Object(RDOMail)
 							End If
 							RDOMail = Nothing
 							GoTo SearchingNext
@@ -1288,7 +1288,7 @@ SearchinNext:
 							' added to avoid memory leak 2022-03-11
 							On Error Resume Next
 							If RDOMail IsNot Nothing Then
-								Marshal.ReleaseComObject(RDOMail)
+								Release_Com_Object(RDOMail)
 							End If
 							If Err.Number <> 0 Then
 								Err.Clear()
@@ -1782,7 +1782,7 @@ SkipEmail:
 			On Error Resume Next
 
 			If RDOMail IsNot Nothing Then
-				Marshal.ReleaseComObject(RDOMail)
+				Release_Com_Object(RDOMail)
 			End If
 			If Err.Number <> 0 Then
 				Err.Clear()

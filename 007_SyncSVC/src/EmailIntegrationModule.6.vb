@@ -1,16 +1,16 @@
-Imports ACT = Act.Framework
+Imports Act.Framework
 Imports ADODB
 
 Partial Module EmailIntegrationModule
-    Public Function Add_Contact_To_ACT_Using_Fields_Parsed(ByVal iUserIndex As Integer) As ACT.Contacts.Contact
+    Public Function Add_Contact_To_ACT_Using_Fields_Parsed(ByVal iUserIndex As Integer) As Act.Framework.Contacts.Contact
 
         ' Any error jumps to Out and the function returns Nothing, so callers must treat Nothing
         ' as not added. An error before Update leaves the new contact unsaved.
         On Error GoTo Out
-        Dim ACT_Contact As ACT.Contacts.Contact = ACTFM.Contacts.CreateContact
+        Dim ACT_Contact As Act.Framework.Contacts.Contact = ACTFM.Contacts.CreateContact
         Dim ctr As Integer, strFirstName As String = "", strMiddleName As String = "", strLastName As String = "", strAppendName As String = ""
         Dim bolAddContact As Boolean = False
-        Dim actRecordManagerAssignOwnership As ACT.Users.User = Nothing
+        Dim actRecordManagerAssignOwnership As Act.Framework.Users.User = Nothing
 
         If bolParseTestEmail Then
             PCRM_Status_Handling_Module("Adding Parsed Contact to the Database. Duplicate not found.")
@@ -107,7 +107,7 @@ Out:
     ''' Unlike the add path, every non-note field, name parts included, is written through
     ''' Set_ACT_Field_With_Parsed_Data, and FullName is not rebuilt. A Nothing list does nothing.
     ''' </summary>
-    Public Sub Update_Contact_To_ACT_Using_Fields_Parsed(ByVal iUserIndex As Integer, ByRef ACT_Contact_List As ACT.Contacts.ContactList)
+    Public Sub Update_Contact_To_ACT_Using_Fields_Parsed(ByVal iUserIndex As Integer, ByRef ACT_Contact_List As Act.Framework.Contacts.ContactList)
 
         Dim lngCounter As Integer
 
@@ -116,7 +116,7 @@ Out:
         End If
 
         For lngCounter = 0 To CInt(ACT_Contact_List.Count - 1)
-            Dim Act_Contact As ACT.Contacts.Contact
+            Dim Act_Contact As Act.Framework.Contacts.Contact
             Dim ErrorCheck As Exception
             Dim ctr As Integer
             Try
@@ -152,8 +152,8 @@ Out:
     Private Sub Search_And_Retrieve_ACT_Contacts_By_Email_Address(ByVal iUserIndex As Integer, ByVal strEmailAddressToSearchFor As String, ByRef ACT_Contact_Array() As Guid)
 
         Dim ctr As Integer
-        Dim c_Lookup As ACT.Lookups.ContactLookup
-        Dim c_ContactRecords As ACT.Contacts.ContactList = Nothing
+        Dim c_Lookup As Act.Framework.Lookups.ContactLookup
+        Dim c_ContactRecords As Act.Framework.Contacts.ContactList = Nothing
         Dim lngCountCounter = 0
         Dim bolContinueSearching As Boolean = True
 
@@ -197,7 +197,7 @@ Out:
             ' it found no contacts.
             If (ctr = 1) Then
                 If c_ContactRecords.Count = 0 Then
-                    Lookup_Email_General_Criteria = New ACT.Lookups.Criteria() {New ACT.Lookups.Criteria(CType(0, ACT.Lookups.LogicalOperator), 0, 0, LookupEmailCriteriaSecondaryContact, CType(3, ACT.Lookups.OperatorEnum), strEmailAddressToSearchFor)}
+                    Lookup_Email_General_Criteria = New Act.Framework.Lookups.Criteria() {New Act.Framework.Lookups.Criteria(CType(0, Act.Framework.Lookups.LogicalOperator), 0, 0, LookupEmailCriteriaSecondaryContact, CType(3, Act.Framework.Lookups.OperatorEnum), strEmailAddressToSearchFor)}
                     On Error Resume Next
                     If User_Database_Settings(iUserIndex).EmailIntegration.iIntegreateUserOption = 1 Then
                         c_Lookup = ACTFM.Lookups.LookupContactsReplace(Lookup_Email_General_Criteria, True, False)
@@ -228,7 +228,7 @@ Out:
             If c_ContactRecords.Count > 0 Then
                 lngCountCounter = 0
                 While lngCountCounter < c_ContactRecords.Count
-                    Dim aContact As ACT.Contacts.Contact = Nothing
+                    Dim aContact As Act.Framework.Contacts.Contact = Nothing
                     On Error Resume Next
                     ' An unreadable list item goes to NextContact, which still advances the
                     ' counter so the While loop ends.
@@ -369,12 +369,12 @@ Out:
     ''' whole address. A field holding several addresses does not match. Empty or unreadable fields
     ''' are skipped.
     ''' </summary>
-    Private Function Double_Check_If_The_Email_Address_Matches(ByRef aActContact As ACT.Contacts.Contact, ByVal strEmailAddress As String, ByVal iUserIndex As Integer, ByVal iTotalEmailDescriptors As Integer) As Boolean
+    Private Function Double_Check_If_The_Email_Address_Matches(ByRef aActContact As Act.Framework.Contacts.Contact, ByVal strEmailAddress As String, ByVal iUserIndex As Integer, ByVal iTotalEmailDescriptors As Integer) As Boolean
         'Sometimes, ACT SQL lookup will convert characters and make matches appear that are not present in the 
         'email address, so we must double-check the address match. Yes, this is an ACT bug.
         Double_Check_If_The_Email_Address_Matches = False
         Dim ctr As Integer
-        Dim field_Descriptor As ACT.Contacts.ContactFieldDescriptor
+        Dim field_Descriptor As Act.Framework.Contacts.ContactFieldDescriptor
 
         For ctr = 0 To iTotalEmailDescriptors - 1
             Dim strFieldContent As String

@@ -285,7 +285,7 @@ Trap_Error:  'There was an error opening the database, so reset the option.
 
                 ' RDOMailItem is ByRef, so releasing and clearing it here also leaves the caller's
                 ' variable set to Nothing. Only the duplicate path does this.
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(RDOMailItem)
+                Release_Com_Object(RDOMailItem)
                 RDOMailItem = Nothing
 
                 Integrate_This_Email_Into_ACT = Sync_SVC.GlobalVariables.Email_Action_Taken.Integrated

@@ -778,7 +778,7 @@ Move_On_After_Sent_Items_Subject_Line_Parse:
                         ' RDOEmailItem. Setting it to Nothing also means that if the fetch on the
                         ' next pass fails under Resume Next, the IsNothing test catches it instead
                         ' of reusing the released object.
-                        System.Runtime.InteropServices.Marshal.ReleaseComObject(RDOEmailItem)
+                        Release_Com_Object(RDOEmailItem)
 
                         'Release the Redemption object RDOEmailItem here…
                         RDOEmailItem = Nothing

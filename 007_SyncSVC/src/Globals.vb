@@ -191,9 +191,9 @@ Module Set_Licensing_Parameters
         '       this is where the trial and registration data from the user stores on the emote PC
 
         ' This are for the encyption module.
-        Our_License_Manager.varEncryptionKeyword = "ENCRYPTION_KEYWORD_PLACEHOLDER"
-        Our_License_Manager.varEncryptionWordString1 = "ENCRYPTION_WORD_STRING_1_PLACEHOLDER"
-        Our_License_Manager.varEncryptionWordString2 = "ENCRYPTION_WORD_STRING_2_PLACEHOLDER"
+        Our_License_Manager.varEncryptionKeyword = "YOUR_ENCRYPTION_KEYWORD"
+        Our_License_Manager.varEncryptionWordString1 = "YOUR_ENCRYPTION_WORD_STRING_1"
+        Our_License_Manager.varEncryptionWordString2 = "YOUR_ENCRYPTION_WORD_STRING_2"
 
         '     This is the branch of THIS software. Change the torvolio to the service you are deploying for
         Software_Heading = "torvolio Sync 2014"

@@ -1,4 +1,4 @@
-Imports Alsome54123
+Imports Melritra54123
 Imports System.IO
 Imports System.Runtime.InteropServices
 Imports System.Diagnostics
@@ -17,7 +17,7 @@ Module MySubMain
         Dim strPhotoSetting As String
         Dim strVersion As String
 
-        Our_License_Manager = New Alsome54123.Alsome54123
+        Our_License_Manager = New Melritra54123
 
         Set_Registration_And_Encryption_Variables(1)
 
@@ -36,7 +36,7 @@ Module MySubMain
             End If
             Log_Filename = Working_Directory & "pcrmlog.txt"
 
-            Call LORVITEC_Status_Handling_Module("Failed to retrieve working Directory. Run torvolio Sync Setup.")
+            Call PCRM_Status_Handling_Module("Failed to retrieve working Directory. Run torvolio Sync Setup.")
             bolFailedInitialSetup = True
 
         Else
@@ -60,7 +60,7 @@ Module MySubMain
             If Len(Get_Application_Registry_Data(2)) > 0 Then
                 MainSyncDBPath = Get_Application_Registry_Data(2)
             Else
-                MainSyncDBPath = Working_Directory & "syvevelU1Index.accdb"
+                MainSyncDBPath = Working_Directory & "123syncU1Index.accdb"
             End If
 
             Dim strMainMainDataProvider As String
@@ -83,7 +83,7 @@ Module MySubMain
             Err.Clear()
             rstContactSyncDB = New ADODB.Recordset
             If Err.Number <> 0 Then
-                Call LORVITEC_Status_Handling_Module("An error has been encountered with Microsoft's Database Interface!." & vbCrLf & vbCrLf & "This error occurs for 2 reasons:" & vbCrLf & _
+                Call PCRM_Status_Handling_Module("An error has been encountered with Microsoft's Database Interface!." & vbCrLf & vbCrLf & "This error occurs for 2 reasons:" & vbCrLf & _
                             "   1. You do not have the Access 2010 Runtime installed." & vbCrLf & _
                             "      Solution: Download the software from vendor.example that includes the Access 2010 Runtime and install it." & vbCrLf & vbCrLf & _
                             "   2. The Microsoft Data Management Libraries have not been registered. " & vbCrLf & _
@@ -105,7 +105,7 @@ Module MySubMain
             rstUsers = New ADODB.Recordset
 
             If My.Computer.FileSystem.FileExists(MainSyncDBPath) = False Then
-                Call LORVITEC_Status_Handling_Module("Sync Database " & MainSyncDBPath & " has not been setup. Aborting.")
+                Call PCRM_Status_Handling_Module("Sync Database " & MainSyncDBPath & " has not been setup. Aborting.")
                 bolFailedInitialSetup = True
                 Exit Sub
             End If
@@ -115,7 +115,7 @@ Module MySubMain
             Set_Registration_And_Encryption_Variables(2)
 
             If Our_License_Manager.Check_If_Software_Already_Installed = False Then
-                Call LORVITEC_Status_Handling_Module("Sync Database has not been setup. Aborting.")
+                Call PCRM_Status_Handling_Module("Sync Database has not been setup. Aborting.")
                 bolFailedInitialSetup = True
                 Exit Sub
             End If
@@ -140,44 +140,43 @@ Module MySubMain
                     iMaxNumberOfUsers = 1000
                     bolValidLicense = False
                     bolFailedInitialSetup = True
-                    Call LORVITEC_Status_Handling_Module("Server Initial Setup Failed. Number of allowed users = 0.")
+                    Call PCRM_Status_Handling_Module("Server Initial Setup Failed. Number of allowed users = 0.")
                 Case 495
-                    If Our_License_Manager.Is_License_Valid = Alsome54123.licStatus.licExpired Then
-                        Call LORVITEC_Status_Handling_Module(vbCrLf & "**************  YOUR LICENSE HAS EXPIRED. **************" & vbCrLf)
-                        Call LORVITEC_Status_Handling_Module(vbCrLf & "**************  YOUR LICENSE HAS EXPIRED. **************" & vbCrLf)
-                        Call LORVITEC_Status_Handling_Module(vbCrLf & "**************  YOUR LICENSE HAS EXPIRED. **************" & vbCrLf)
-                        ' Only the expired-licence exits set the stop flag, which RunSyncEnabled
-                        ' checks before Run_Synchronization. The other failure exits here only set
-                        ' bolFailedInitialSetup.
+                    If Our_License_Manager.Is_License_Valid = Melritra54123.licStatus.licExpired Then
+                        Call PCRM_Status_Handling_Module(vbCrLf & "**************  YOUR LICENSE HAS EXPIRED. **************" & vbCrLf)
+                        Call PCRM_Status_Handling_Module(vbCrLf & "**************  YOUR LICENSE HAS EXPIRED. **************" & vbCrLf)
+                        Call PCRM_Status_Handling_Module(vbCrLf & "**************  YOUR LICENSE HAS EXPIRED. **************" & vbCrLf)
+                        ' The expired-licence exits set the stop flag; the other failure exits set
+                        ' bolFailedInitialSetup. RunSyncEnabled checks both before Run_Synchronization.
                         Call Set_Stop_Processing_Users(True)
                         Exit Sub
                     Else
                         bolValidLicense = True
                         iMaxNumberOfUsers = 1000
-                        Call LORVITEC_Status_Handling_Module(vbCrLf & "************** YOUR LICENSE WILL EXPIRE IN " & Our_License_Manager.Days_Until_Dead & " DAYS **************" & vbCrLf)
-                        Call LORVITEC_Status_Handling_Module(vbCrLf & "************** YOUR LICENSE WILL EXPIRE IN " & Our_License_Manager.Days_Until_Dead & " DAYS **************" & vbCrLf)
-                        Call LORVITEC_Status_Handling_Module(vbCrLf & "************** YOUR LICENSE WILL EXPIRE IN " & Our_License_Manager.Days_Until_Dead & " DAYS **************" & vbCrLf)
+                        Call PCRM_Status_Handling_Module(vbCrLf & "************** YOUR LICENSE WILL EXPIRE IN " & Our_License_Manager.Days_Until_Dead & " DAYS **************" & vbCrLf)
+                        Call PCRM_Status_Handling_Module(vbCrLf & "************** YOUR LICENSE WILL EXPIRE IN " & Our_License_Manager.Days_Until_Dead & " DAYS **************" & vbCrLf)
+                        Call PCRM_Status_Handling_Module(vbCrLf & "************** YOUR LICENSE WILL EXPIRE IN " & Our_License_Manager.Days_Until_Dead & " DAYS **************" & vbCrLf)
                     End If
                 Case Else
                     iMaxNumberOfUsers = iNbOfUsers2Encrypt
                     Dim sDateOfLicense As Date
                     Dim strDateOfLicense As String
-                    If Our_License_Manager.Is_Dated_License_Valid = Alsome54123.licStatus.licExpired Then
+                    If Our_License_Manager.Is_Dated_License_Valid = Melritra54123.licStatus.licExpired Then
                         bolValidLicense = False
                         strDateOfLicense = Our_License_Manager.varVersionCheck35
                         ' IsDate is tested first so that DateValue never sees a string it cannot
                         ' convert. Otherwise the message falls back to one without a date.
                         If IsDate(strDateOfLicense) Then
                             sDateOfLicense = DateValue(Our_License_Manager.varVersionCheck35)
-                            Call LORVITEC_Status_Handling_Module(vbCrLf & "**************  YOUR LICENSE HAS EXPIRED. **************" & vbCrLf)
-                            Call LORVITEC_Status_Handling_Module(vbCrLf & "**************  YOUR LICENSE HAS EXPIRED. **************" & vbCrLf)
-                            Call LORVITEC_Status_Handling_Module(vbCrLf & "**************  YOUR LICENSE HAS EXPIRED. **************" & vbCrLf)
-                            Call LORVITEC_Status_Handling_Module("Your License Expired on " & Format(sDateOfLicense, "D") & ". You need to renew you license with vendor.example")
+                            Call PCRM_Status_Handling_Module(vbCrLf & "**************  YOUR LICENSE HAS EXPIRED. **************" & vbCrLf)
+                            Call PCRM_Status_Handling_Module(vbCrLf & "**************  YOUR LICENSE HAS EXPIRED. **************" & vbCrLf)
+                            Call PCRM_Status_Handling_Module(vbCrLf & "**************  YOUR LICENSE HAS EXPIRED. **************" & vbCrLf)
+                            Call PCRM_Status_Handling_Module("Your License Expired on " & Format(sDateOfLicense, "D") & ". You need to renew you license with vendor.example")
                         Else
-                            Call LORVITEC_Status_Handling_Module(vbCrLf & "**************  YOUR LICENSE HAS EXPIRED. **************" & vbCrLf)
-                            Call LORVITEC_Status_Handling_Module(vbCrLf & "**************  YOUR LICENSE HAS EXPIRED. **************" & vbCrLf)
-                            Call LORVITEC_Status_Handling_Module(vbCrLf & "**************  YOUR LICENSE HAS EXPIRED. **************" & vbCrLf)
-                            Call LORVITEC_Status_Handling_Module("Your License Expired. You need to renew your license with vendor.example")
+                            Call PCRM_Status_Handling_Module(vbCrLf & "**************  YOUR LICENSE HAS EXPIRED. **************" & vbCrLf)
+                            Call PCRM_Status_Handling_Module(vbCrLf & "**************  YOUR LICENSE HAS EXPIRED. **************" & vbCrLf)
+                            Call PCRM_Status_Handling_Module(vbCrLf & "**************  YOUR LICENSE HAS EXPIRED. **************" & vbCrLf)
+                            Call PCRM_Status_Handling_Module("Your License Expired. You need to renew your license with vendor.example")
                         End If
                         ' As with the other expiry branch, raising the stop flag is what keeps
                         ' Run_Synchronization from running for this start.
@@ -185,14 +184,14 @@ Module MySubMain
                         Exit Sub
                     Else
                         Dim strExecute As String
-                        strExecute = Get_Cpu_ID()
+                        strExecute = Set_Licensing_Parameters.Get_Cpu_ID()
                         ' An empty CPU id skips the comparison. A mismatch with UserRegistry8 is
                         ' only reported, and the licence still counts as valid.
                         If Len(strExecute) > 0 Then
                             If Our_License_Manager.UserRegistry8 <> strExecute Then
                                 Dim strMsg As String
                                 strMsg = "****** Executing at: " & Our_License_Manager.UserRegistry8 & ", " & strExecute
-                                Call LORVITEC_Status_Handling_Module(vbCrLf & strMsg & vbCrLf)
+                                Call PCRM_Status_Handling_Module(vbCrLf & strMsg & vbCrLf)
                             End If
                         End If
                     End If
@@ -370,11 +369,11 @@ Module MySubMain
             End If
 
 Exit_Sub:
-            Call LORVITEC_Status_Handling_Module("Done Startup.")
+            Call PCRM_Status_Handling_Module("Done Startup.")
             Exit Sub
 
 Err_Hanlder:
-            Call LORVITEC_Status_Handling_Module("Error on new. err: " & Err.Description)
+            Call PCRM_Status_Handling_Module("Error on new. err: " & Err.Description)
             Resume Exit_Sub
 
         End If
@@ -390,7 +389,7 @@ Err_Hanlder:
 
         If RDOMapiUtils IsNot Nothing Then
             Try
-                Marshal.ReleaseComObject(RDOMapiUtils)
+                Release_Com_Object(RDOMapiUtils)
                 RDOMapiUtils = Nothing
             Catch ex As Exception
                 Call Err.Clear()
@@ -402,7 +401,7 @@ Err_Hanlder:
 
     ''' <summary>
     ''' Returns True only after Run_Synchronization has run. It returns False when there is no
-    ''' working directory or when setup raised the stop flag.
+    ''' working directory, when setup failed or when setup raised the stop flag.
     ''' </summary>
     Public Function RunSyncEnabled() As Boolean
 
@@ -416,7 +415,7 @@ Err_Hanlder:
             End If
             Log_Filename = Working_Directory & "pcrmlog.txt"
 
-            Call LORVITEC_Status_Handling_Module("Failed to retrieve working Directory. Run torvolio Sync Setup.")
+            Call PCRM_Status_Handling_Module("Failed to retrieve working Directory. Run torvolio Sync Setup.")
             bolFailedInitialSetup = True
 
         Else
@@ -434,15 +433,15 @@ Err_Hanlder:
 
             Call Setup_All_Parameters()
 
-            If Stop_Processing_Users() Then Exit Function
+            If Stop_Processing_Users() Or bolFailedInitialSetup Then Exit Function
 
             Call Run_Synchronization()
 
             RunSyncEnabled = True
 
-            Call LORVITEC_Status_Handling_Module("-----------------------------------------------------------------------")
-            Call LORVITEC_Status_Handling_Module("--- SYNCHRONIZATION COMPLETED --- ")
-            Call LORVITEC_Status_Handling_Module("-----------------------------------------------------------------------")
+            Call PCRM_Status_Handling_Module("-----------------------------------------------------------------------")
+            Call PCRM_Status_Handling_Module("--- SYNCHRONIZATION COMPLETED --- ")
+            Call PCRM_Status_Handling_Module("-----------------------------------------------------------------------")
 
             On Error GoTo Err_Handler
             Exit Function
@@ -467,12 +466,12 @@ Err_Handler:
         ' End terminates the process at once, so a second instance does no work beyond this
         ' message.
         If Is_Background_Running() Then
-            Call LORVITEC_Status_Handling_Module("Warning: An existing torvolio Process of " & This_Process_Name() & " is already executing. Exiting...")
+            Call PCRM_Status_Handling_Module("Warning: An existing torvolio Process of " & This_Process_Name() & " is already executing. Exiting...")
             End
         Else
             Dim strVersion As String
             strVersion = FileVersionInfo.GetVersionInfo(System.Reflection.Assembly.GetExecutingAssembly().Location).FileVersion
-            Call LORVITEC_Status_Handling_Module("torvolio Sync Main Module Loaded !!!!! VERSION " & strVersion & ", Working Directory:" & Working_Directory)
+            Call PCRM_Status_Handling_Module("torvolio Sync Main Module Loaded !!!!! VERSION " & strVersion & ", Working Directory:" & Working_Directory)
         End If
 
         Dim bolbypass As Boolean
@@ -511,7 +510,7 @@ Err_Handler:
                             If IsNumeric(My.Application.CommandLineArgs.Item(x + 1)) Then
                                 iNbUsers = My.Application.CommandLineArgs.Item(x + 1)
                             Else
-                                Call LORVITEC_Status_Handling_Module("Error on processing command line. Non numeric item after -U command.")
+                                Call PCRM_Status_Handling_Module("Error on processing command line. Non numeric item after -U command.")
                                 End
                             End If
                             If iNbUsers > 0 Then
@@ -524,7 +523,7 @@ Err_Handler:
                                     On Error Resume Next
                                     Command_Line_Users_To_Sync(y) = My.Application.CommandLineArgs.Item(x + 2 + y)
                                     If Err.Number <> 0 Then
-                                        Call LORVITEC_Status_Handling_Module("Error on processing command line. Error on the comand array. Number of users does not match user ids.")
+                                        Call PCRM_Status_Handling_Module("Error on processing command line. Error on the comand array. Number of users does not match user ids.")
                                         End
                                     End If
                                 Next
@@ -534,7 +533,7 @@ Err_Handler:
                                 End_Sync()
                                 GoTo End_of_Sub
                             Else
-                                Call LORVITEC_Status_Handling_Module("Error on processing command line. Number of users after -U command is zero.")
+                                Call PCRM_Status_Handling_Module("Error on processing command line. Number of users after -U command is zero.")
                                 End
                             End If
                         End If
@@ -544,7 +543,7 @@ Err_Handler:
                             If IsNumeric(My.Application.CommandLineArgs.Item(x + 1)) Then
                                 iNbUsers = My.Application.CommandLineArgs.Item(x + 1)
                             Else
-                                Call LORVITEC_Status_Handling_Module("Error on processing command line. Non numeric item after -N command.")
+                                Call PCRM_Status_Handling_Module("Error on processing command line. Non numeric item after -N command.")
                                 End
                             End If
                             If iNbUsers > 0 Then
@@ -554,7 +553,7 @@ Err_Handler:
                                     On Error Resume Next
                                     Command_Line_Users_To_Sync(y) = My.Application.CommandLineArgs.Item(x + 2 + y)
                                     If Err.Number <> 0 Then
-                                        Call LORVITEC_Status_Handling_Module("Error on processing command line. Error on the comand array. Number of users does not match user names.")
+                                        Call PCRM_Status_Handling_Module("Error on processing command line. Error on the comand array. Number of users does not match user names.")
                                         End
                                     End If
                                 Next
@@ -564,7 +563,7 @@ Err_Handler:
                                 End_Sync()
                                 GoTo End_of_Sub
                             Else
-                                Call LORVITEC_Status_Handling_Module("Error on processing command line. Number of users after -N command is zero.")
+                                Call PCRM_Status_Handling_Module("Error on processing command line. Number of users after -N command is zero.")
                                 End
                             End If
                         End If
@@ -603,7 +602,7 @@ Err_Handler:
 
 
 End_of_Sub:
-        Call LORVITEC_Status_Handling_Module("Cleaning up RDO")
+        Call PCRM_Status_Handling_Module("Cleaning up RDO")
 
         ' The cleanup program receives this process's name and is started before this process
         ' kills itself.
@@ -612,7 +611,7 @@ End_of_Sub:
             Dim CurrProc As System.Diagnostics.Process
             CurrProc = System.Diagnostics.Process.GetCurrentProcess()
             strProcessName = CurrProc.ProcessName
-            Call LORVITEC_Status_Handling_Module("Executing background cleanup on process: " & strProcessName)
+            Call PCRM_Status_Handling_Module("Executing background cleanup on process: " & strProcessName)
             Process.Start(Home_Directory & "syveVelCleanup.exe", strProcessName)
         End If
 
@@ -622,7 +621,7 @@ End_of_Sub:
         Call Close_Records(rstDatabaseSettings)
 
         On Error GoTo Err_Handler
-        Call LORVITEC_Status_Handling_Module("Done Synchronizing. End.")
+        Call PCRM_Status_Handling_Module("Done Synchronizing. End.")
 
         Dim ThisProc As System.Diagnostics.Process
         ThisProc = System.Diagnostics.Process.GetCurrentProcess()

@@ -184,7 +184,7 @@ Exit_Function:
 
         ' Every exit, early or not, passes through here, so the COM reference is released on all
         ' paths.
-        If Not oOutlookItem Is Nothing Then Runtime.InteropServices.Marshal.ReleaseComObject(oOutlookItem)
+        If Not oOutlookItem Is Nothing Then Release_Com_Object(oOutlookItem)
         oOutlookItem = Nothing
 
         Return Matched_Activity_structure
@@ -284,7 +284,7 @@ TRY_NEXT_ACTIVITY:
         End If
 
 Exit_Function:
-        If Not oOutlookItem Is Nothing Then Runtime.InteropServices.Marshal.ReleaseComObject(oOutlookItem)
+        If Not oOutlookItem Is Nothing Then Release_Com_Object(oOutlookItem)
         oOutlookItem = Nothing
         Exit Function
 Error_Handler:

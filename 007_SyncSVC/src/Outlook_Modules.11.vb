@@ -341,7 +341,7 @@ CLOSING_ROUTINE:
         If rCalendarOutlookObject Is Nothing Then
         Else
             ' Release the Redemption COM object on every path that reaches this label.
-            Marshal.ReleaseComObject(rCalendarOutlookObject)
+            Release_Com_Object(rCalendarOutlookObject)
         End If
         rCalendarOutlookObject = Nothing
         Exit Sub

@@ -599,7 +599,7 @@ Add_Outlook_Task_To_ACT_Database_Error:
 Clean_Up_And_Exit_Sub:
 
         ' Only paths that reach this label release the COM object.
-        If Not oOutlookAppointment Is Nothing Then Marshal.ReleaseComObject(oOutlookAppointment)
+        If Not oOutlookAppointment Is Nothing Then Release_Com_Object(oOutlookAppointment)
         oOutlookAppointment = Nothing
         Exit Sub
 

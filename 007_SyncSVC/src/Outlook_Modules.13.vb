@@ -266,7 +266,7 @@ Partial Module Outlook_Modules
                 'GET THE CLEARED CLEANED NOTE BODY TEXT (NOT MIME ENCODED)
                 Dim UCBT As Clean_Body_Text
 
-                UCBT = Get_Clean_Text_From_Body(strExceptionBody)
+                UCBT = Get_Clean_Text_From_Body(strExceptionBody, False)
 
 
                 'CHECK TO SEE IF THE START TIMES ARE DIFFERENT

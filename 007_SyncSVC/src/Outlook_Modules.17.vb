@@ -48,7 +48,7 @@ Partial Module Outlook_Modules
                 '   Go and grab it
                 ContactItem2 = RDOSession.GetMessageFromID(strID, strStoreID)
                 If Not ContactItem2 Is Nothing Then
-                    ReleaseComObject(ContactItem2)
+                    Release_Com_Object(ContactItem2)
                 End If
                 If DB_Level.iDB_Contacts_ACT_To_Outlook Then Call PCRM_Status_Handling_Module("Save Contact Information. Second Save: 5")
 
@@ -94,7 +94,7 @@ Partial Module Outlook_Modules
             Dim strID As String = TaskItem.EntryID
             Dim ContactItem2 As RDOTaskItem = RDOSession.GetMessageFromID(strID, strStoreID)
             If Not ContactItem2 Is Nothing Then
-                ReleaseComObject(ContactItem2)
+                Release_Com_Object(ContactItem2)
             End If
 
         Catch ex As Exception
@@ -292,7 +292,7 @@ Partial Module Outlook_Modules
             If Not AppointmentItem2 Is Nothing Then
                 ' The object is released before the return, so the caller must receive the copy
                 ' reopened by EntryID below rather than this reference.
-                ReleaseComObject(AppointmentItem2)
+                Release_Com_Object(AppointmentItem2)
             End If
             AppointmentItem2 = Nothing
 
@@ -416,7 +416,7 @@ Partial Module Outlook_Modules
             ' Because I didn't set "wait for contact to save" as this is a different process that needs to kick in quicker.
 
             If Not TaskItem2 Is Nothing Then
-                ReleaseComObject(TaskItem2)
+                Release_Com_Object(TaskItem2)
             End If
             TaskItem2 = Nothing
 
@@ -437,7 +437,7 @@ Partial Module Outlook_Modules
             End Try
 
             If Not TaskItem2 Is Nothing Then
-                ReleaseComObject(TaskItem2)
+                Release_Com_Object(TaskItem2)
             End If
             TaskItem2 = Nothing
 

@@ -32,7 +32,7 @@ Partial Module Outlook_Modules
 					On Error Resume Next
 					User_Database_Settings(iUserIndex).EmailIntegration.Parsing_Fields(iCount).fdACTFieldDescriptor = ACTFM.Contacts.GetFieldDescriptor(User_Database_Settings(iUserIndex).EmailIntegration.Parsing_Fields(iCount).strACTFieldID)
 					If Err.Number <> 0 Then
-						LORVITEC_Status_Handling_Module("Error on Act! Field Descriptor " & Check_For_DBNull_String_With_Value(.Fields("strACTFieldID").Value) & ": Copy Parsing Fields. Err: " & Err.Description)
+						PCRM_Status_Handling_Module("Error on Act! Field Descriptor " & Check_For_DBNull_String_With_Value(.Fields("strACTFieldID").Value) & ": Copy Parsing Fields. Err: " & Err.Description)
 						Err.Clear()
 						' One unresolved Act! field drops the whole email rule list. The jump to
 						' the exit also skips the search-field check and the opportunity rules.
@@ -78,7 +78,7 @@ Partial Module Outlook_Modules
 		End If
 
 		If bolSearchFieldFound = False Then
-			LORVITEC_Status_Handling_Module("No search field found on Email Parsing for user: " & User_Database_Settings(iUserIndex).strACTUsername & ". " &
+			PCRM_Status_Handling_Module("No search field found on Email Parsing for user: " & User_Database_Settings(iUserIndex).strACTUsername & ". " &
 										"Email parsing will be disabled.")
 			' Setting Parsing_Fields to Nothing is how email parsing is turned off for this user.
 			User_Database_Settings(iUserIndex).EmailIntegration.Parsing_Fields = Nothing

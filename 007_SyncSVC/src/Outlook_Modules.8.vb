@@ -214,7 +214,7 @@ Partial Module Outlook_Modules
                     ' the status log.
                     If Len(User_Database_Settings(iUserIndex).EmailIntegration.strCategoriesEmailAddressMatch) = 0 Then
                         User_Database_Settings(iUserIndex).EmailIntegration.bolCategoriesEmailAddressMatch = False 'DISABLE EMAIL OPTION IF THE FIELD IT MUST TAG IS EMPTY
-                        LORVITEC_Status_Handling_Module("Categories Email Match has been Disabled due to empty subject line match Cat Field")
+                        PCRM_Status_Handling_Module("Categories Email Match has been Disabled due to empty subject line match Cat Field")
                     End If
                 End If
                 User_Database_Settings(iUserIndex).EmailIntegration.bolCategoriesSubjectLineMatch = .Fields("bolCategoriesAddBySubjectLine").Value
@@ -223,7 +223,7 @@ Partial Module Outlook_Modules
                     ' Same rule as above, applied to subject-line category tagging.
                     If Len(User_Database_Settings(iUserIndex).EmailIntegration.strCategoriesSubjectLineMatch) = 0 Then
                         User_Database_Settings(iUserIndex).EmailIntegration.bolCategoriesSubjectLineMatch = False 'DISABLE THIS MAY BE REDUNDANT FROM ABOVE CODE
-                        LORVITEC_Status_Handling_Module("Categories Subject Line Match Disabled due to empty subject line match Cat Field")
+                        PCRM_Status_Handling_Module("Categories Subject Line Match Disabled due to empty subject line match Cat Field")
                     End If
                 End If
 
@@ -233,7 +233,7 @@ Partial Module Outlook_Modules
                     ' Same rule again, applied to category tagging of unmatched e-mails.
                     If Len(User_Database_Settings(iUserIndex).EmailIntegration.strUnmatchedCategory) = 0 Then
                         User_Database_Settings(iUserIndex).EmailIntegration.bolUnmatchedCategoriesEnabled = False 'DISABLE
-                        LORVITEC_Status_Handling_Module("Categories tagging for Unmatched Emails disabled due to lack of category data in the field.")
+                        PCRM_Status_Handling_Module("Categories tagging for Unmatched Emails disabled due to lack of category data in the field.")
                     End If
                 End If
 
@@ -279,7 +279,7 @@ exit_Copy_Email_Integration_options:
 err_Copy_Email_Integration_Options:
         ' The error is logged with its description and not raised again, so the caller carries on
         ' with whatever was copied before the failure.
-        LORVITEC_Status_Handling_Module("Error on COpy Email Integration Options To User Record. Err: " & Err.Description)
+        PCRM_Status_Handling_Module("Error on COpy Email Integration Options To User Record. Err: " & Err.Description)
         Resume exit_Copy_Email_Integration_options
     End Sub
 End Module

@@ -76,7 +76,7 @@ Partial Module Outlook_Modules
         If User_Database_Settings(iUserIndex).iFilteringType = ContactFilterType.Calendar_Mashup Then
             ' With no assessor list, both calendar and to-do sync are turned off for this user.
             If User_Database_Settings(iUserIndex).Calendar_Mashup_AssessorID_List Is Nothing Then
-                LORVITEC_Status_Handling_Module("User " & User_Database_Settings(iUserIndex).strACTUsername & " has no enabled users for the calendar mashup. Sync will not be processed for the user")
+                PCRM_Status_Handling_Module("User " & User_Database_Settings(iUserIndex).strACTUsername & " has no enabled users for the calendar mashup. Sync will not be processed for the user")
                 User_Database_Settings(iUserIndex).bolCalendarActivitiesEnabled = False
                 User_Database_Settings(iUserIndex).bolTodosActivitiesEnabled = False
                 Exit Sub
@@ -105,6 +105,7 @@ Partial Module Outlook_Modules
         If iActivityCount = 0 Then
             User_Database_Settings(iUserIndex).bolCalendarActivitiesEnabled = False
         Else
+            User_Database_Settings(iUserIndex).bolCalendarActivitiesEnabled = True
             ' ReDim without Preserve makes a new array. The criteria already built keep their own
             ' lists, so each filter holds a separate set of type IDs.
             ReDim iActivityList(iActivityCount - 1)
@@ -124,6 +125,7 @@ Partial Module Outlook_Modules
         If iActivityCount = 0 Then
             User_Database_Settings(iUserIndex).bolTodosActivitiesEnabled = False
         Else
+            User_Database_Settings(iUserIndex).bolTodosActivitiesEnabled = True
             ReDim iActivityList(iActivityCount - 1)
             iFilterIndex = 0
             ' The same rule holds here with the task entries and the task count.
@@ -143,7 +145,7 @@ L1:
 ' Any failure while building the filters turns off calendar and to-do sync for this user only. The
 ' other users keep syncing.
 trap:
-        LORVITEC_Status_Handling_Module("Error on Copy Activity Integration Options To User Record. User: " & User_Database_Settings(iUserIndex).strACTUsername & " Err: " & Err.Description)
+        PCRM_Status_Handling_Module("Error on Copy Activity Integration Options To User Record. User: " & User_Database_Settings(iUserIndex).strACTUsername & " Err: " & Err.Description)
         User_Database_Settings(iUserIndex).bolCalendarActivitiesEnabled = False
         User_Database_Settings(iUserIndex).bolTodosActivitiesEnabled = False
         Resume L1
@@ -232,7 +234,7 @@ trap:
         strStage = "AAUTM 002"
 
         If actContactActivity Is Nothing Then
-            LORVITEC_Status_Handling_Module("Warning on AAUITO: Act appoingment retrieval failed. ID: " & strACT_Appointment_ID)
+            PCRM_Status_Handling_Module("Warning on AAUITO: Act appoingment retrieval failed. ID: " & strACT_Appointment_ID)
             Exit Sub
         End If
         ' From here on, errors skip the failing statement instead of ending the routine.
@@ -300,11 +302,11 @@ trap:
 L0:
         ' This releases the Redemption COM reference now instead of waiting for garbage
         ' collection.
-        If rdoAppointmentItem Is Nothing = False Then Call System.Runtime.InteropServices.Marshal.ReleaseComObject(rdoAppointmentItem)
+        If rdoAppointmentItem Is Nothing = False Then Call Release_Com_Object(rdoAppointmentItem)
         rdoAppointmentItem = Nothing
         Exit Sub
 
-        LORVITEC_Status_Handling_Module("Error: at " & strStage & " on Add ACT! User ID to Meeting. Error: " & Err.Description)
+        PCRM_Status_Handling_Module("Error: at " & strStage & " on Add ACT! User ID to Meeting. Error: " & Err.Description)
         Resume L0
     End Sub
 
@@ -362,7 +364,7 @@ L0:
         ' The loop walks backward and removes only the first entry matching this user, then exits.
         For iCount = iContactCount To 0 Step -1
 
-            If DB_Level.iDB_Activities_Outlook_To_ACT Then LORVITEC_Status_Handling_Module("POCLTAA 013: Checking which ACT! Contacts have been removed from Outlook Activity")
+            If DB_Level.iDB_Activities_Outlook_To_ACT Then PCRM_Status_Handling_Module("POCLTAA 013: Checking which ACT! Contacts have been removed from Outlook Activity")
 
             On Error Resume Next
             gContactKey = ACT_Meeting.ActivityContacts(iCount).Key
@@ -376,7 +378,7 @@ L0:
                 End If
             End If
         Next
-        If DB_Level.iDB_Activities_Outlook_To_ACT Then LORVITEC_Status_Handling_Module("POCLTAA 018:")
+        If DB_Level.iDB_Activities_Outlook_To_ACT Then PCRM_Status_Handling_Module("POCLTAA 018:")
 
 L1:
         Exit Sub
@@ -409,7 +411,7 @@ L0:
         ' The dates are read after Save, so the caller gets the times of the saved item.
         dOutlookCreateDate = rdoAppointmentItem.CreationTime
         dOutlookModDate = rdoAppointmentItem.LastModificationTime
-        If rdoAppointmentItem Is Nothing = False Then Call System.Runtime.InteropServices.Marshal.ReleaseComObject(rdoAppointmentItem)
+        If rdoAppointmentItem Is Nothing = False Then Call Release_Com_Object(rdoAppointmentItem)
         rdoAppointmentItem = Nothing
         Exit Function
 
@@ -505,7 +507,7 @@ L0:
                                 bolMatchedDate = Is_Date_Inside_1_Minute_Range(Get_Outlook_Date_Field("Start", rdoAppointmentItem), actContactActivity.StartTime)
                             End If
                             If bolMatchedDate Then
-                                LORVITEC_Status_Handling_Module("Activity: " & strSubjectCompare & " with Start Date: " & actActivities(iCounter).StartTime & " matches an existing activity. Adding Username.")
+                                PCRM_Status_Handling_Module("Activity: " & strSubjectCompare & " with Start Date: " & actActivities(iCounter).StartTime & " matches an existing activity. Adding Username.")
 
                                 Search_and_Match_Outlook_Meeting_To_ACT.strMatchedACTID = actContactActivity.ActivityId.ToString
                                 Search_and_Match_Outlook_Meeting_To_ACT.bolRecurring = False
@@ -554,7 +556,7 @@ SkipActivity:
 
 
 L1:
-        If rdoAppointmentItem Is Nothing = False Then Call System.Runtime.InteropServices.Marshal.ReleaseComObject(rdoAppointmentItem)
+        If rdoAppointmentItem Is Nothing = False Then Call Release_Com_Object(rdoAppointmentItem)
         rdoAppointmentItem = Nothing
         Exit Function
 

@@ -36,7 +36,7 @@ Partial Module Outlook_Modules
         End If
 
         If gOutlookApplication Is Nothing Then
-            LORVITEC_Status_Handling_Module("Failed Startup of Outlook Application. Exiting..." & vbCrLf & "Error: " & Err.Description)
+            PCRM_Status_Handling_Module("Failed Startup of Outlook Application. Exiting..." & vbCrLf & "Error: " & Err.Description)
             Start_Outlook = False
             Exit Function
         Else
@@ -44,7 +44,7 @@ Partial Module Outlook_Modules
             If gOutlookNamespace Is Nothing Then
                 Err.Clear()
                 Resume Next
-                LORVITEC_Status_Handling_Module("Failed to Obtain Outlook Namespace. Exiting...")
+                PCRM_Status_Handling_Module("Failed to Obtain Outlook Namespace. Exiting...")
                 Start_Outlook = False
                 Exit Function
             End If
@@ -71,9 +71,9 @@ Partial Module Outlook_Modules
         bolOutlookRunning = False
 
         If iTransport = Transport_Options.Outlook Then
-            LORVITEC_Status_Handling_Module("Starting Outlook Session for Profile: " & strProfileName)
+            PCRM_Status_Handling_Module("Starting Outlook Session for Profile: " & strProfileName)
         Else
-            LORVITEC_Status_Handling_Module("Starting Exchange Session for Mailbox: " & strExchangeMailbox & ", on Server: " & strExchangeServer)
+            PCRM_Status_Handling_Module("Starting Exchange Session for Mailbox: " & strExchangeMailbox & ", on Server: " & strExchangeServer)
         End If
 
         ' Errors are suppressed for the whole function. Failures are found through Err.Number and
@@ -86,7 +86,7 @@ Partial Module Outlook_Modules
         Dim outlook_session As Object
 
         If Current_Database_Settings.bolDebugUsernameEmail Then
-            LORVITEC_Status_Handling_Module("Start RDO Session: 001")
+            PCRM_Status_Handling_Module("Start RDO Session: 001")
         End If
 
         ' iError_At is a breadcrumb that shows up only in the "Error E3" message. Several logon
@@ -97,15 +97,15 @@ Partial Module Outlook_Modules
         If RDOSession Is Nothing Then
             iError_At = "SRDOS 0001"
             If Current_Database_Settings.bolDebugUsernameEmail Then
-                LORVITEC_Status_Handling_Module("Start RDO Session: 002")
+                PCRM_Status_Handling_Module("Start RDO Session: 002")
             End If
             bolCreateRDOSession = Create_RDO_Session(iTransport)
             If Current_Database_Settings.bolDebugUsernameEmail Then
-                LORVITEC_Status_Handling_Module("Start RDO Session: 002a")
+                PCRM_Status_Handling_Module("Start RDO Session: 002a")
             End If
         Else
             If Current_Database_Settings.bolDebugUsernameEmail Then
-                LORVITEC_Status_Handling_Module("Start RDO Session: 003")
+                PCRM_Status_Handling_Module("Start RDO Session: 003")
             End If
             iError_At = "SRDOS 0002"
             ' For transport values above zero, the existing session is logged off before it is
@@ -113,7 +113,7 @@ Partial Module Outlook_Modules
             ' and it is never logged off. Either way a new session is created.
             If iTransport > 0 Then
                 If Current_Database_Settings.bolDebugUsernameEmail Then
-                    LORVITEC_Status_Handling_Module("Start RDO Session: 003-10")
+                    PCRM_Status_Handling_Module("Start RDO Session: 003-10")
                 End If
                 If RDOSession IsNot Nothing Then
                     If RDOSession.LoggedOn Then
@@ -121,45 +121,45 @@ Partial Module Outlook_Modules
                     End If
                 End If
                 If Current_Database_Settings.bolDebugUsernameEmail Then
-                    LORVITEC_Status_Handling_Module("Start RDO Session: 003-11")
+                    PCRM_Status_Handling_Module("Start RDO Session: 003-11")
                 End If
-                System.Runtime.InteropServices.Marshal.ReleaseComObject(RDOSession)
+                Release_Com_Object(RDOSession)
                 If Current_Database_Settings.bolDebugUsernameEmail Then
-                    LORVITEC_Status_Handling_Module("Start RDO Session: 003-12")
+                    PCRM_Status_Handling_Module("Start RDO Session: 003-12")
                 End If
                 RDOSession = Nothing
                 If Current_Database_Settings.bolDebugUsernameEmail Then
-                    LORVITEC_Status_Handling_Module("Start RDO Session: 005")
+                    PCRM_Status_Handling_Module("Start RDO Session: 005")
                 End If
                 bolCreateRDOSession = Create_RDO_Session(iTransport)
                 If Current_Database_Settings.bolDebugUsernameEmail Then
-                    LORVITEC_Status_Handling_Module("Start RDO Session: 006")
+                    PCRM_Status_Handling_Module("Start RDO Session: 006")
                 End If
             Else
                 iError_At = "SRDOS 0003"
                 If Current_Database_Settings.bolDebugUsernameEmail Then
-                    LORVITEC_Status_Handling_Module("Start RDO Session: 003-13")
+                    PCRM_Status_Handling_Module("Start RDO Session: 003-13")
                 End If
                 If Not bolLeaveOutlookOpen Then
-                    System.Runtime.InteropServices.Marshal.ReleaseComObject(RDOSession)
+                    Release_Com_Object(RDOSession)
                 End If
                 If Current_Database_Settings.bolDebugUsernameEmail Then
-                    LORVITEC_Status_Handling_Module("Start RDO Session: 003-14")
+                    PCRM_Status_Handling_Module("Start RDO Session: 003-14")
                 End If
                 RDOSession = Nothing
                 If Current_Database_Settings.bolDebugUsernameEmail Then
-                    LORVITEC_Status_Handling_Module("Start RDO Session: 003-15")
+                    PCRM_Status_Handling_Module("Start RDO Session: 003-15")
                 End If
                 bolCreateRDOSession = Create_RDO_Session(iTransport)
                 If Current_Database_Settings.bolDebugUsernameEmail Then
-                    LORVITEC_Status_Handling_Module("Start RDO Session: 003-16")
+                    PCRM_Status_Handling_Module("Start RDO Session: 003-16")
                 End If
             End If
 
         End If
 
         If Current_Database_Settings.bolDebugUsernameEmail Then
-            LORVITEC_Status_Handling_Module("Start RDO Session: 004")
+            PCRM_Status_Handling_Module("Start RDO Session: 004")
         End If
         iError_At = "SRDOS 0004"
         ' Every path above replaces RDOSession, so stopping here leaves it Nothing when creation
@@ -170,7 +170,7 @@ Partial Module Outlook_Modules
         End If
 
         If Current_Database_Settings.bolDebugUsernameEmail Then
-            LORVITEC_Status_Handling_Module("Start RDO Session: 007")
+            PCRM_Status_Handling_Module("Start RDO Session: 007")
         End If
         iError_At = "SRDOS 0005"
         ' For the Outlook transport, a running Outlook is not an error. It switches the session to
@@ -190,20 +190,20 @@ Partial Module Outlook_Modules
         Else
             iError_At = "SRDOS 0010"
             If Current_Database_Settings.bolDebugUsernameEmail Then
-                LORVITEC_Status_Handling_Module("Start RDO Session: 009")
+                PCRM_Status_Handling_Module("Start RDO Session: 009")
             End If
             ' Exchange transports log on through their own session, and this function refuses to
             ' start while any Outlook instance exists.
             outlook_session = GetObject(, "Outlook.Application")
             If outlook_session IsNot Nothing Then
-                LORVITEC_Status_Handling_Module("ERROR: Outlook must be closed when synchronizing users with Exchange Server Settings.")
+                PCRM_Status_Handling_Module("ERROR: Outlook must be closed when synchronizing users with Exchange Server Settings.")
                 Start_RDO_Session = False
                 Exit Function
             End If
         End If
 
         If Current_Database_Settings.bolDebugUsernameEmail Then
-            LORVITEC_Status_Handling_Module("Start RDO Session: 008")
+            PCRM_Status_Handling_Module("Start RDO Session: 008")
         End If
         iError_At = "SRDOS 0011"
 
@@ -214,7 +214,7 @@ Partial Module Outlook_Modules
                 iError_At = "SRDOS 0012"
 
                 If Current_Database_Settings.bolDebugUsernameEmail Then
-                    LORVITEC_Status_Handling_Module("Start RDO Session: 0011")
+                    PCRM_Status_Handling_Module("Start RDO Session: 0011")
                 End If
 
                 If iTransport = Transport_Options.Outlook Then
@@ -235,7 +235,7 @@ Partial Module Outlook_Modules
                         Err.Clear()
                         bolCreateRDOSession = Create_RDO_Session(iTransport)
                         If Not bolCreateRDOSession Then
-                            LORVITEC_Status_Handling_Module("Error at 2 on creating RDO Session. Error: " & Err.Description)
+                            PCRM_Status_Handling_Module("Error at 2 on creating RDO Session. Error: " & Err.Description)
                             Start_RDO_Session = False
                             Exit Function
                         End If
@@ -282,13 +282,13 @@ Partial Module Outlook_Modules
 
                 Case Sync_SVC.Transport_Options.Office_365_With_Outlook
                     If Current_Database_Settings.bolDebugUsernameEmail Then
-                        LORVITEC_Status_Handling_Module("Start RDO Session: 0012")
+                        PCRM_Status_Handling_Module("Start RDO Session: 0012")
                     End If
                     iError_At = "SRDOS 0017-3"
                     RDOSession.LogonHostedExchangeMailbox(strExchangeMailbox, strExchangeServer, strExchangePassword)
 
                     If Current_Database_Settings.bolDebugUsernameEmail Then
-                        LORVITEC_Status_Handling_Module("Start RDO Session: 0013")
+                        PCRM_Status_Handling_Module("Start RDO Session: 0013")
                     End If
 
                 Case Sync_SVC.Transport_Options.Exchange_Native
@@ -296,29 +296,29 @@ Partial Module Outlook_Modules
                     iError_At = "SRDOS 0017-2"
 
                     If Current_Database_Settings.bolDebugUsernameEmail Then
-                        LORVITEC_Status_Handling_Module("Start RDO Session: 0014")
+                        PCRM_Status_Handling_Module("Start RDO Session: 0014")
                     End If
 
                     RDOSession.LogonExchangeMailbox(strExchangeMailbox, strExchangeServer)
 
                     If Current_Database_Settings.bolDebugUsernameEmail Then
-                        LORVITEC_Status_Handling_Module("Start RDO Session: 0015")
+                        PCRM_Status_Handling_Module("Start RDO Session: 0015")
                     End If
 
                 Case Sync_SVC.Transport_Options.Exchange_Hosted
                     iError_At = "SRDOS 0017-3"
                     If Current_Database_Settings.bolDebugUsernameEmail Then
-                        LORVITEC_Status_Handling_Module("Start RDO Session: 0016")
+                        PCRM_Status_Handling_Module("Start RDO Session: 0016")
                     End If
                     RDOSession.LogonHostedExchangeMailbox(strExchangeMailbox, strExchangeServer, strExchangePassword)
 
                     If Current_Database_Settings.bolDebugUsernameEmail Then
-                        LORVITEC_Status_Handling_Module("Start RDO Session: 0017")
+                        PCRM_Status_Handling_Module("Start RDO Session: 0017")
                     End If
 
                 Case Else
                     iError_At = "SRDOS 0017-5"
-                    LORVITEC_Status_Handling_Module("Error on Start_RDO_Session. Incorrect Exchange option: " & iTransport)
+                    PCRM_Status_Handling_Module("Error on Start_RDO_Session. Incorrect Exchange option: " & iTransport)
                     Start_RDO_Session = False
                     Exit Function
             End Select
@@ -335,23 +335,23 @@ Partial Module Outlook_Modules
                     Case Sync_SVC.Transport_Options.Outlook
                         iError_At = "SRDOS 0017-1"
                         If Current_Database_Settings.bolDebugUsernameEmail Then
-                            LORVITEC_Status_Handling_Module("Start RDO Session: 0018")
+                            PCRM_Status_Handling_Module("Start RDO Session: 0018")
                         End If
                         RDOSession.Logon(strProfileName, strProfilePassword, False, False)
                         If Current_Database_Settings.bolDebugUsernameEmail Then
-                            LORVITEC_Status_Handling_Module("Start RDO Session: 0019")
+                            PCRM_Status_Handling_Module("Start RDO Session: 0019")
                         End If
 
                     Case Sync_SVC.Transport_Options.Office_365_With_Outlook
                         iError_At = "SRDOS 0017-3"
                         If Current_Database_Settings.bolDebugUsernameEmail Then
-                            LORVITEC_Status_Handling_Module("Start RDO Session: 0020")
+                            PCRM_Status_Handling_Module("Start RDO Session: 0020")
                         End If
 
                         RDOSession.LogonHostedExchangeMailbox(strExchangeMailbox, strExchangeServer, strExchangePassword)
 
                         If Current_Database_Settings.bolDebugUsernameEmail Then
-                            LORVITEC_Status_Handling_Module("Start RDO Session: 0021")
+                            PCRM_Status_Handling_Module("Start RDO Session: 0021")
                         End If
 
                     Case Sync_SVC.Transport_Options.Exchange_Native
@@ -368,22 +368,22 @@ Partial Module Outlook_Modules
             ' because an error may be cleared while the session still ends up logged on, or the
             ' reverse.
             If Err.Number Then
-                LORVITEC_Status_Handling_Module("Error E3: at: " & iError_At & " on Start RDO Session: Error: " & Err.Description)
+                PCRM_Status_Handling_Module("Error E3: at: " & iError_At & " on Start RDO Session: Error: " & Err.Description)
                 Err.Clear()
             End If
 
             iError_At = "SRDOS 0018"
 
             If Current_Database_Settings.bolDebugUsernameEmail Then
-                LORVITEC_Status_Handling_Module("Start RDO Session: 0022")
+                PCRM_Status_Handling_Module("Start RDO Session: 0022")
             End If
 
             If RDOSession.LoggedOn Then
                 Start_RDO_Session = True
-                LORVITEC_Status_Handling_Module("Succeeded Login to Exchange.")
+                PCRM_Status_Handling_Module("Succeeded Login to Exchange.")
             Else
                 Start_RDO_Session = False
-                LORVITEC_Status_Handling_Module("Failed Login to Exchange")
+                PCRM_Status_Handling_Module("Failed Login to Exchange")
             End If
 
             iError_At = "SRDOS 0019"
@@ -392,14 +392,14 @@ Partial Module Outlook_Modules
 
             iError_At = "SRDOS 0020"
 
-            If Current_Database_Settings.bolDebugUsernameEmail Then LORVITEC_Status_Handling_Module("Start RDO Session: Connected with the Outlook Transport.")
+            If Current_Database_Settings.bolDebugUsernameEmail Then PCRM_Status_Handling_Module("Start RDO Session: Connected with the Outlook Transport.")
             ' When Outlook is already running, the RDO session takes over Outlook's own MAPI
             ' session instead of logging on, so strProfileName and the passwords are not used on
             ' this path.
             RDOSession.MAPIOBJECT = outlook_session.Session.MAPIOBJECT
 
             If Current_Database_Settings.bolDebugUsernameEmail Then
-                LORVITEC_Status_Handling_Module("Start RDO Session: 0023")
+                PCRM_Status_Handling_Module("Start RDO Session: 0023")
             End If
 
             Start_RDO_Session = True
@@ -424,7 +424,7 @@ Exit_Routine:
 
 Error_Routine:
 
-        LORVITEC_Status_Handling_Module("Failed to Create RDO Session on Background Process. Error: " & Err.Description)
+        PCRM_Status_Handling_Module("Failed to Create RDO Session on Background Process. Error: " & Err.Description)
         Err.Clear()
         Create_RDO_Session = False
         Resume Exit_Routine
@@ -445,7 +445,7 @@ Exit_Routine:
 
 Error_Routine:
 
-        LORVITEC_Status_Handling_Module("Failed to Create RDO Mapi Utils on Background Process. Error: " & Err.Description)
+        PCRM_Status_Handling_Module("Failed to Create RDO Mapi Utils on Background Process. Error: " & Err.Description)
         Err.Clear()
         Create_RDO_Mapi_Utils = False
         Resume Exit_Routine
@@ -465,7 +465,7 @@ Exit_Routine:
 
 Error_Routine:
 
-        LORVITEC_Status_Handling_Module("Failed to Create RDO Mapi Tables on Background Process. Error: " & Err.Description)
+        PCRM_Status_Handling_Module("Failed to Create RDO Mapi Tables on Background Process. Error: " & Err.Description)
         Err.Clear()
         Create_RDO_Mapi_Tables = False
         Resume Exit_Routine
@@ -535,7 +535,7 @@ Exit_Function:
 ' On this path the return value is never assigned, so the caller gets Nothing rather than "".
 ErrorRoutine:
 
-        LORVITEC_Status_Handling_Module("GIFCS: Error: " & Err.Description)
+        PCRM_Status_Handling_Module("GIFCS: Error: " & Err.Description)
         Resume Exit_Function
 
     End Function
@@ -657,7 +657,7 @@ ExitGoTo:
         Exit Sub
 
 ErrorGoTo:
-        LORVITEC_Status_Handling_Module("COF: Error " & strFieldname & " " & Err.Description)
+        PCRM_Status_Handling_Module("COF: Error " & strFieldname & " " & Err.Description)
         Resume ExitGoTo
 
     End Sub

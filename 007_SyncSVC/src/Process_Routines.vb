@@ -1409,7 +1409,7 @@ OutlookExchangeSyncOptions:
                     strErrorString = "PCUON-1004"
                     PCRM_Status_Handling_Module("Releasing RDO Session.")
                     If bolLeaveOutlookOpen = False Then
-                        Runtime.InteropServices.Marshal.ReleaseComObject(RDOSession)
+                        Release_Com_Object(RDOSession)
                     End If
 
                     strErrorString = "PCUON-1005"

@@ -18,15 +18,18 @@ Public Class frmMain
     Public Function RunSyncEnabledFromMain() As Boolean
         Dim bolRes As Boolean
 
+        ' Both stop flags are cleared first, because a Stop click left over from an earlier run
+        ' would otherwise end this one at once.
+        Call Set_Stop_Processing_Users(False)
+        Call Set_Stop_Processing_This_User(False)
+
         ' ***************************************************************
         ' Set up all system parameters
         ' ***************************************************************
         Call Setup_All_Parameters()
 
-        ' Both stop flags are cleared first, because a Stop click left over from an earlier run
-        ' would otherwise end this one at once.
-        Call Set_Stop_Processing_Users(False)
-        Call Set_Stop_Processing_This_User(False)
+        ' As in RunSyncEnabled, a failed setup or an expired licence (the stop flag) ends here.
+        If Stop_Processing_Users() Or bolFailedInitialSetup Then Return False
 
 
         ' ********************************************************

@@ -1,0 +1,236 @@
+Imports Microsoft.Win32
+Imports Sync_SVC
+
+''' <summary>
+''' The sync engine started as the user starts it: torvolio-sync-svc-21.1.exe under Mono, on a work
+''' folder of its own (XDG_CONFIG_HOME is %APPDATA% under Mono) that holds the sync database made
+''' from the install folder's template, the ACT! sample database and the Outlook store. The
+''' licence trial is the one 006's first start makes.
+''' </summary>
+Public Class EngineTests
+    Implements IDisposable
+
+    Private ReadOnly strInstall As String = Path.GetFullPath(Path.Combine(Path.GetDirectoryName(GetType(EngineTests).Assembly.Location), "..", "..", "..", "install"))
+    Private ReadOnly strConfig As String = Path.Combine(Path.GetTempPath(), "SyncSVC.Tests." & Guid.NewGuid().ToString("N"))
+    Private ReadOnly strWork As String
+    Private ReadOnly oSettings As RegistryKey = Registry.CurrentUser.CreateSubKey("Software\123Sync2014")
+    Private ReadOnly objFolderDetection As Object = oSettings.GetValue("Folder_Reset_Detection")
+
+    Public Sub New()
+        strWork = Path.Combine(strConfig, "torvolio-Sync-2014")
+        Directory.CreateDirectory(strWork)
+        Ensure_Trial()
+        ' Folder detection (setting 350, written by the main window) off: an Outlook folder left
+        ' empty would force every run to a full update.
+        oSettings.SetValue("Folder_Reset_Detection", "False")
+        Prepare_Work_Folder()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If objFolderDetection Is Nothing Then oSettings.DeleteValue("Folder_Reset_Detection") Else oSettings.SetValue("Folder_Reset_Detection", objFolderDetection)
+        oSettings.Flush()
+        If Environ("KEEP_SYNCSVC") = "" Then Directory.Delete(strConfig, True)
+    End Sub
+
+    ''' <summary>As 006's first start: the hidden licence keys and a trial for 495 users.</summary>
+    Private Sub Ensure_Trial()
+        Our_License_Manager = New Melritra54123
+        Set_Registration_And_Encryption_Variables(1)
+        If Not Our_License_Manager.Check_If_Software_Already_Installed Then
+            Our_License_Manager.Create_Hidden_Key()
+            Our_License_Manager.UserRegistry5 = CStr(495)
+            Our_License_Manager.varVersionCheck35 = CStr(DateAdd(DateInterval.Day, 7, Now))
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The sync database from the template, set up as the main window leaves it: the ACT! sample
+    ''' database, two enabled users (Alex Admin, Chris Sales) and one disabled (Sam Support), each
+    ''' with its index tables, calls and meetings to the calendar and to-dos to tasks.
+    ''' </summary>
+    Private Sub Prepare_Work_Folder()
+        For Each strFile As String In {"Sample.pad", "Sample.xml"}
+            File.Copy(Path.Combine(strInstall, "ActSample", strFile), Path.Combine(strWork, strFile))
+        Next
+        File.Copy(Path.Combine(strInstall, "123syncU1Index.accdb"), Path.Combine(strWork, "123syncU1Index.accdb"))
+
+        Dim oConnection As New ADODB.Connection
+        oConnection.Open("Provider=Microsoft.ACE.OLEDB.15.0;Data Source=" & Path.Combine(strWork, "123syncU1Index.accdb"))
+        oConnection.Execute("UPDATE Database_Setting SET [Database] = '" & Path.Combine(strWork, "Sample.pad") & "', Username = 'Alex Admin', [Password] = '" & MyEncryptor.EncryptData("admin") & "'")
+        Dim astrUsers(,) As String = {{"1", "Alex Admin", "admin", "1", "1"}, {"2", "Chris Sales", "chris", "2", "1"}, {"3", "Sam Support", "", "3", "0"}}
+        For iUser As Integer = 0 To 2
+            Dim strID As String = astrUsers(iUser, 0)
+            Dim strPassword As String = If(astrUsers(iUser, 2) = "", "", MyEncryptor.EncryptData(astrUsers(iUser, 2)))
+            oConnection.Execute("INSERT INTO Users (ID, UserName, UserNameLogin, [Password], ACT_Item_ID, strUserMyRecordID, Enabled, Conversion_Type, Outlook_OR_Exchange, Enable_Office365_Auto_Discover, " &
+                                "Contact_Folder_EntryID, Calendar_Folder_EntryID, Todo_Folder_EntryID, User_Contacts_Database, User_Activities_Database, User_Tasks_Database, iQueueOrder, iFreqCount) VALUES (" &
+                                strID & ", '" & astrUsers(iUser, 1) & "', '" & astrUsers(iUser, 1) & "', '" & strPassword & "', '11111111-0000-0000-0000-00000000000" & strID & "', '22222222-0000-0000-0000-00000000000" & strID & "', " &
+                                astrUsers(iUser, 4) & ", 0, 0, 0, '" & Outlook_Folder_ID("Contacts") & "', '" & Outlook_Folder_ID("Calendar") & "', '" & Outlook_Folder_ID("Tasks") & "', 'SyncContacts_User" & strID & "', 'User" & strID & "_Activities', 'User" & strID & "_Tasks', " & strID & ", 0)")
+            oConnection.Execute("INSERT INTO User_Sync_Settings (User_IndexID, SyncContacts, SyncAddNewOutlookContactsToAct, SynUpdateACTContactsFromOutlook, SyncContactsUpdateOutlookFromACT, SyncRemoveActContactWhenRemovedInOutlook, SyncRemoveOutlookContactWhenRemovedInACT, SyncAddNewACTContactToOutlook, " &
+                                "SyncAddNewOutlookActivitiesToACT, SyncCalendar, SynUpdateACTActivitiesFromOutlook, SyncCalendarUpdateOutlookFromACT, SyncRemoveACTActivitiesWhenDelInOutlook, SyncRemoveOutlookActivitiesWhenDeletedInACT, SyncAddNewACTActivityToOutlook, " &
+                                "SyncTasks, SyncTasksUpdateACTFromOutlook, SyncTasksUpdateOutlookFromACT, SyncTasksRemoveInACTWhenRemInOutlook, SyncTasksRemoveInOutlookWhenRemInACT, SyncTasksAddNewACTTaskToOutlook, SyncTasksAddFromOutlook, " &
+                                "ContactsSyncCounter, CalendarSyncCounter, TasksSyncCounter, Intelligent_Updater_Contact_Last_Update, Intelligent_Updater_Calendar_Last_Update) VALUES (" &
+                                strID & ", 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 0, 0, 0, #1/1/1753#, #1/1/1753#)")
+            oConnection.Execute("INSERT INTO User_Body_Text_Settings (User_IndexID, bolActivitiesBodyTextEnable) VALUES (" & strID & ", 1)")
+            oConnection.Execute("INSERT INTO EmailSettings (UserID, bolEmailIntegrationEnabled) VALUES (" & strID & ", 0)")
+            For Each astrType As String() In {New String() {"1", "Call", "0"}, New String() {"2", "Meeting", "0"}, New String() {"3", "To-do", "1"}}
+                oConnection.Execute("INSERT INTO ActivitiesEnabled (Contact_Index_ID, ActivityIDEnabled, ActivityName, CalOrTask) VALUES (" & strID & ", " & astrType(0) & ", '" & astrType(1) & "', " & astrType(2) & ")")
+            Next
+            Create_Index_Table(oConnection, "SyncContacts_User" & strID, "")
+            Create_Index_Table(oConnection, "User" & strID & "_Activities", "Regarding VARCHAR(255), IsRecurrence BIT, RecurClearedItems INTEGER, RecurDeletedItems INTEGER, User_Record_ID INTEGER, ")
+            Create_Index_Table(oConnection, "User" & strID & "_Tasks", "Regarding VARCHAR(255), IsTodo BIT, IsRecurrence BIT, RecurClearedItems INTEGER, RecurDeletedItems INTEGER, User_Record_ID INTEGER, ")
+        Next
+        For Each astrField As String() In {New String() {"First Name", "FIRSTNAME", "FirstName"}, New String() {"Last Name", "LASTNAME", "LastName"},
+                                           New String() {"Company", "COMPANYNAME", "CompanyName"}, New String() {"E-mail", "BUSINESS_EMAIL", "Email1Address"}}
+            oConnection.Execute("INSERT INTO Field_Match (ACT_Field_Name, ACT_Field_Number, ACT_Field_Type, Outlook_Field_Name, Outlook_User_Defined_Field) VALUES ('" & astrField(0) & "', '" & astrField(1) & "', 1, '" & astrField(2) & "', 0)")
+        Next
+        oConnection.Close()
+        For Each strTable As String In {"Database_Setting", "Users", "User_Sync_Settings", "User_Body_Text_Settings", "EmailSettings"}
+            Fill_Empty_Fields(strTable)
+        Next
+    End Sub
+
+    ''' <summary>The main window saves every setting of its rows: empty text, 0 and 1/1/1753 for the unset ones.</summary>
+    Private Sub Fill_Empty_Fields(ByVal strTable As String)
+        Dim rstTable As New ADODB.Recordset
+        rstTable.Open(strTable, "Provider=Microsoft.ACE.OLEDB.15.0;Data Source=" & Path.Combine(strWork, "123syncU1Index.accdb"), ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockOptimistic)
+        Do While Not rstTable.EOF
+            For Each oField As ADODB.Field In rstTable.Fields
+                If IsDBNull(oField.Value) Then
+                    Select Case oField.Type
+                        Case ADODB.DataTypeEnum.adVarWChar, ADODB.DataTypeEnum.adLongVarWChar : oField.Value = ""
+                        Case CType(7, ADODB.DataTypeEnum) : oField.Value = #1/1/1753#
+                        Case Else : oField.Value = 0
+                    End Select
+                End If
+            Next
+            rstTable.Update()
+            rstTable.MoveNext()
+        Loop
+        rstTable.Close()
+    End Sub
+
+    ''' <summary>The EntryID of a folder of the sample Outlook store, as the main window's folder pick stores it.</summary>
+    Private Function Outlook_Folder_ID(ByVal strFolder As String) As String
+        Return XDocument.Load(Path.Combine(strInstall, "OutlookSample", strFolder, "folder.xml")).Root.@EntryID
+    End Function
+
+    ''' <summary>An index table as 006 creates it for a user's contacts, calendar or tasks.</summary>
+    Private Sub Create_Index_Table(ByVal oConnection As ADODB.Connection, ByVal strTable As String, ByVal strExtraColumns As String)
+        oConnection.Execute("CREATE TABLE " & strTable & " (ACT_Item_ID CHARACTER(36), ACT_Contact_ID CHARACTER(36), ACT_Item_Update_Date DATETIME, ACT_Item_Create_Date DATETIME, Outlook_Item_Create_Date DATETIME, " &
+                            "Outlook_EntryID VARCHAR(255), Outlook_Update_Date DATETIME, Name VARCHAR(255), SyncCounter INTEGER, InSyncScope BIT, CheckSum INTEGER, CheckedWithACT INTEGER, " & strExtraColumns & "Change_Check VARCHAR(140))")
+        oConnection.Execute("CREATE INDEX idxACT_Item_ID ON " & strTable & " (ACT_Item_ID)")
+    End Sub
+
+    ''' <summary>Starts the engine with these arguments and returns its log.</summary>
+    Private Function Run_Engine(ByVal strArguments As String) As String
+        ' Mono keeps registry changes in memory until the key is flushed; the engine reads the files.
+        For Each strKey As String In {"Software\123Sync2014", "Software\Microsoft\Active Setup\Installed Components\{MSFT09ASD20KLJ-DSAFLOEI9309-EIJ90948IJIODL}"}
+            Registry.CurrentUser.OpenSubKey(strKey).Flush()
+        Next
+        Dim oStart As New ProcessStartInfo("mono", """" & Path.Combine(strInstall, "torvolio-sync-svc-21.1.exe") & """ " & strArguments)
+        oStart.UseShellExecute = False
+        oStart.WorkingDirectory = strInstall
+        oStart.EnvironmentVariables("XDG_CONFIG_HOME") = strConfig
+        oStart.EnvironmentVariables("MONO_IOMAP") = "all"
+        oStart.EnvironmentVariables("TORVOLIO_OUTLOOK_STORE") = Path.Combine(strWork, "OutlookStore")
+        If Directory.Exists(Path.Combine(strWork, "pcrmlog")) Then Directory.Delete(Path.Combine(strWork, "pcrmlog"), True)
+        ' The clean-up (syveVelCleanup.exe) that an earlier run starts ends every engine of this name
+        ' 25 seconds later: wait for it.
+        Do While Process.GetProcesses().Any(Function(p) Is_Fresh_Cleanup(p.Id))
+            Threading.Thread.Sleep(1000)
+        Loop
+        Using oEngine As Process = Process.Start(oStart)
+            Assert.True(oEngine.WaitForExit(300000), "The engine did not end.")
+        End Using
+        Return String.Join(vbLf, Directory.GetFiles(Path.Combine(strWork, "pcrmlog")).Select(Function(f) File.ReadAllText(f)))
+    End Function
+
+    Private Function Is_Fresh_Cleanup(ByVal iProcess As Integer) As Boolean
+        Try
+            Return File.ReadAllText("/proc/" & iProcess & "/cmdline").Contains("syveVelCleanup.exe") AndAlso Process.GetProcessById(iProcess).StartTime > Now.AddSeconds(-27)
+        Catch ex As Exception
+            Return False
+        End Try
+    End Function
+
+    <Fact>
+    Public Sub Start_Without_Arguments_Processes_Each_Enabled_User()
+        Set_Registry_Data(500, False)
+        Dim strLog As String = Run_Engine("")
+
+        Assert.Contains("YOUR LICENSE WILL EXPIRE IN", strLog)
+        Assert.Contains("License will expire on", File.ReadAllText(Path.Combine(strWork, "Sample.xml")))
+        Assert.Contains("PROCESSING USER: ALEX ADMIN", strLog)
+        Assert.Contains("PROCESSING USER: CHRIS SALES", strLog)
+        Assert.DoesNotContain("PROCESSING USER: SAM SUPPORT", strLog)
+        Assert.Contains("--- SYNCHRONIZATION COMPLETED --- ", strLog)
+    End Sub
+
+    ''' <summary>The Outlook store the engine works on, opened here as the engine opens it.</summary>
+    Private Function Outlook_Folder(ByVal iFolder As Redemption.rdoDefaultFolders) As Redemption.RDOFolder
+        Environment.SetEnvironmentVariable("TORVOLIO_OUTLOOK_STORE", Path.Combine(strWork, "OutlookStore"))
+        Dim oSession As New Redemption.RDOSession
+        oSession.Logon()
+        Return oSession.GetDefaultFolder(iFolder)
+    End Function
+
+    ''' <summary>The ACT! sample database the engine works on, logged on as Alex Admin.</summary>
+    Private Function ACT_Database() As Act.Framework.ActFramework
+        Dim oACT As New Act.Framework.ActFramework
+        oACT.LogOn(Path.Combine(strWork, "Sample.pad"), "Alex Admin", "admin")
+        Return oACT
+    End Function
+
+    <Fact>
+    Public Sub ACT_Contacts_Go_To_Outlook_And_A_Second_Run_Changes_Nothing()
+        Run_Engine("-N 1 ""Alex Admin""")
+        Dim oContacts As Redemption.RDOFolder = Outlook_Folder(Redemption.rdoDefaultFolders.olFolderContacts)
+        Dim colItems As List(Of Object) = oContacts.Items.Cast(Of Object).ToList()
+        Dim oMaria As Object = colItems.Single(Function(o) o.LastName = "Lopez")
+        Assert.Equal(12, colItems.Count)
+        Assert.Equal("Maria", oMaria.FirstName)
+        Assert.Equal(CStr(ACT_Database().Contacts.GetContacts(Nothing).Cast(Of Act.Framework.Contacts.Contact).Single(Function(c) c.LastName = "Lopez").ID.ToString), oMaria.BillingInformation)
+
+        Dim strSecondRun As String = Run_Engine("-N 1 ""Alex Admin""")
+        Assert.Contains("Outlook added: 0, Outlook updated: 0, Outlook removed: 0", strSecondRun)
+        Assert.Equal(12, Outlook_Folder(Redemption.rdoDefaultFolders.olFolderContacts).Items.Count)
+    End Sub
+
+    <Fact>
+    Public Sub Contact_Added_In_Outlook_Goes_To_ACT_And_One_Deleted_In_ACT_Leaves_Outlook()
+        Run_Engine("-N 1 ""Alex Admin""")
+        Dim oNew As Object = Outlook_Folder(Redemption.rdoDefaultFolders.olFolderContacts).Items.Add()
+        oNew.FirstName = "Nora"
+        oNew.LastName = "Quinn"
+        oNew.Save()
+        Dim oACT As Act.Framework.ActFramework = ACT_Database()
+        oACT.Contacts.DeleteContact(oACT.Contacts.GetContacts(Nothing).Cast(Of Act.Framework.Contacts.Contact).Single(Function(c) c.LastName = "Baker"))
+
+        Run_Engine("-N 1 ""Alex Admin""")
+
+        Assert.Contains(ACT_Database().Contacts.GetContacts(Nothing).Cast(Of Act.Framework.Contacts.Contact), Function(c) c.FirstName = "Nora" And c.LastName = "Quinn")
+        Assert.DoesNotContain(Outlook_Folder(Redemption.rdoDefaultFolders.olFolderContacts).Items.Cast(Of Object), Function(o) o.LastName = "Baker")
+    End Sub
+
+    <Fact>
+    Public Sub Expired_Licence_Stops_The_Sync()
+        Dim oHidden As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Microsoft\Active Setup\Installed Components\{MSFT09ASD20KLJ-DSAFLOEI9309-EIJ90948IJIODL}", True)
+        Dim dicSaved As Dictionary(Of String, Object) = oHidden.GetValueNames().ToDictionary(Function(n) n, Function(n) oHidden.GetValue(n))
+        Try
+            ' The trial's expiry date moved to yesterday, as when its days have run out.
+            Set_Registration_Data(2, DateAdd(DateInterval.Day, -1, Today))
+            oHidden.Flush()
+            Dim strLog As String = Run_Engine("")
+
+            Assert.Contains("YOUR LICENSE HAS EXPIRED", strLog)
+            Assert.DoesNotContain("PROCESSING USER", strLog)
+            Assert.DoesNotContain("--- SYNCHRONIZATION COMPLETED --- ", strLog)
+        Finally
+            For Each oValue As KeyValuePair(Of String, Object) In dicSaved
+                oHidden.SetValue(oValue.Key, oValue.Value)
+            Next
+            oHidden.Flush()
+        End Try
+    End Sub
+
+End Class
