@@ -253,7 +253,7 @@ ErrSub:
         ' Slot 0 is joined directly to the exe name, so it must end with a separator.
         If My.Computer.FileSystem.FileExists(path & "torvolio.Sync.Service.exe") Then
 
-            ServicePath = "create torvolio.Sync.SVC binPath= " & Chr(34) & path & "torvolio.Sync.Service.exe" & Chr(34)
+            ServicePath = "create torvolio.Sync.SVC." & Get_Application_Registry_Data(116) & " binPath= " & Chr(34) & path & "torvolio.Sync.Service.exe" & Chr(34)
             ' Process.Start does not wait for sc, so the messages below appear whether or not the
             ' service was created.
             Process.Start("sc", ServicePath)
@@ -265,7 +265,7 @@ ErrSub:
 
         End If
 
-        MsgBox("You must now set the username and password for the Windows Service: torvolio.Sync.SVC." & vbCrLf _
+        MsgBox("You must now set the username and password for the Windows Service: torvolio.Sync.SVC." & Get_Application_Registry_Data(116) & "." & vbCrLf _
                & "User the current torvolio Sync login username and password.")
 
         Process.Start("services.msc", "")
@@ -274,7 +274,7 @@ ErrSub:
 
     Private Sub Unregister123SyncServiceToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles Unregister123SyncServiceToolStripMenuItem.Click
 
-        Dim ServiceDelete = "delete torvolio.Sync.SVC"
+        Dim ServiceDelete = "delete torvolio.Sync.SVC." & Get_Application_Registry_Data(116)
 
         Try
 

@@ -309,7 +309,7 @@ Public NotInheritable Class frmBackgroundManager
             ' Process.Start returns once sc is launched. The message appears before the service
             ' has changed state, and the Catch covers only a failure to launch sc, not sc's own
             ' result.
-            System.Diagnostics.Process.Start("sc", "start torvolio.Sync.SVC")
+            System.Diagnostics.Process.Start("sc", "start torvolio.Sync.SVC." & Background_Match_To_ACT.strACTVersion)
             MsgBox("Sync Service Started.")
         Catch ex As Exception
             MsgBox("Error on start Sync Service. Error: " & Err.Description)
@@ -326,7 +326,7 @@ Public NotInheritable Class frmBackgroundManager
     Private Sub Stop_Sync_Service() Handles menuItem12.Click
         Try
             ' As with starting, the message only confirms that sc was launched.
-            System.Diagnostics.Process.Start("sc", "stop torvolio.Sync.SVC")
+            System.Diagnostics.Process.Start("sc", "stop torvolio.Sync.SVC." & Background_Match_To_ACT.strACTVersion)
             MsgBox("Sync Service Stopped.")
         Catch ex As Exception
             MsgBox("Error on Stop Sync Service. Error: " & Err.Description)

@@ -1,8 +1,8 @@
 ' Stand-in for Windows' sc.exe, not Windows' own code: sc create|delete|start|stop|query <name>, and
 ' sc query alone for all installed services (what the services.msc script shows). Create takes
 ' the options binPath= <exe> start= auto|demand obj= <account>. A service is started as
-' mono-service -d:<its folder> -l:<lock file> <exe>, and stopped by the TERM signal, on which
-' mono-service calls the service's OnStop.
+' mono-service does it, mono-service.exe -d:<its folder> -l:<lock file> <exe>, and stopped by the
+' TERM signal, on which mono-service calls the service's OnStop.
 Imports Microsoft.Win32
 
 Module ScCommand
@@ -54,9 +54,23 @@ Module ScCommand
             Case "start"
                 If Running_Process_Id(Name) > 0 Then Return Failed("StartService", 1056, "An instance of the service is already running.")
                 Dim ImagePath As String = Service.GetValue("ImagePath", "")
-                Dim Host As New ProcessStartInfo("mono-service", "-d:""" & Path.GetDirectoryName(ImagePath) & """ -l:""" & Lock_File(Name) & """ """ & ImagePath & """")
+                ' The parts find a running service by its exe's name, and Mono names a process after
+                ' the binary that runs it, so the service runs under a copy of the runtime with that name.
+                ' Mono starts a program with the runtime that runs its caller, so what the service
+                ' starts (the sync engine, the clean-up) runs under that copy too.
+                Dim NamedRuntime As String = Path.Combine(Path.GetTempPath(), Name.ToLower(), Path.GetFileNameWithoutExtension(ImagePath))
+                If Not File.Exists(NamedRuntime) Then
+                    Directory.CreateDirectory(Path.GetDirectoryName(NamedRuntime))
+                    File.Copy("/proc/self/exe", NamedRuntime)
+                End If
+                Dim Host As New ProcessStartInfo(NamedRuntime, """" & Path.Combine(Runtime.InteropServices.RuntimeEnvironment.GetRuntimeDirectory(), "mono-service.exe") & """ -d:""" & Path.GetDirectoryName(ImagePath) & """ -l:""" & Lock_File(Name) & """ """ & ImagePath & """")
+                ' As the mono-service script does, the service runs on in the background, its
+                ' input and output apart from this command's.
                 Host.UseShellExecute = False
-                Process.Start(Host).WaitForExit()
+                Host.RedirectStandardInput = True
+                Host.RedirectStandardOutput = True
+                Host.RedirectStandardError = True
+                Process.Start(Host)
                 Wait_For_State(Name, True)
                 Show_State(Name)
             Case "stop"

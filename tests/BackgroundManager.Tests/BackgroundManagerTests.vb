@@ -167,8 +167,8 @@ Public Class BackgroundManagerTests
         Manager.menuItem13.PerformClick()
         Manager.menuItem12.PerformClick()
 
-        Assert.Contains("sc stop torvolio.Sync.SVC", Started("stop"))
-        Assert.Contains("sc start torvolio.Sync.SVC", Started("start"))
+        Assert.Contains("sc stop torvolio.Sync.SVC.21.1", Started("stop"))
+        Assert.Contains("sc start torvolio.Sync.SVC.21.1", Started("start"))
         Assert.Equal({"Sync Service Started.", "Sync Service Stopped."}, Messages)
     End Sub
 

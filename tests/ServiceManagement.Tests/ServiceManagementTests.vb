@@ -171,13 +171,14 @@ Public Class ServiceManagementTests
         File.WriteAllText(Folder & "torvolio.Sync.Service.exe", "")
         Program("sc")
         Program("services.msc")
+        Set_Registry_Data(116, "21.1")
 
         Window.Register123SyncServiceToolStripMenuItem.PerformClick()
-        Assert.Contains("sc create torvolio.Sync.SVC binPath= " & Folder & "torvolio.Sync.Service.exe", Started("services.msc"))
-        Assert.Contains("torvolio.Sync.SVC.", Messages(1))
+        Assert.Contains("sc create torvolio.Sync.SVC.21.1 binPath= " & Folder & "torvolio.Sync.Service.exe", Started("services.msc"))
+        Assert.Contains("torvolio.Sync.SVC.21.1.", Messages(1))
 
         Window.Unregister123SyncServiceToolStripMenuItem.PerformClick()
-        Assert.Contains("sc delete torvolio.Sync.SVC", Started("delete"))
+        Assert.Contains("sc delete torvolio.Sync.SVC.21.1", Started("delete"))
         Assert.Equal("torvolio Sync Service Uninstalled.", Messages(2))
     End Sub
 End Class
