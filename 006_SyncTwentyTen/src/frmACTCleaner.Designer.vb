@@ -26,6 +26,8 @@ Partial Class frmACTCleaner
         Me.TabPage1 = New System.Windows.Forms.TabPage()
         Me.TextBox1 = New System.Windows.Forms.TextBox()
         Me.ClearBDaysAndAnniversaries = New System.Windows.Forms.Button()
+        Me.TabPage2 = New System.Windows.Forms.TabPage()
+        Me.DeleteClearedRecurring = New System.Windows.Forms.Button()
         Me.StatusStrip1 = New System.Windows.Forms.StatusStrip()
         Me.ToolStripStatusLabel1 = New System.Windows.Forms.ToolStripStatusLabel()
         Me.TabControl1.SuspendLayout()
@@ -36,6 +38,7 @@ Partial Class frmACTCleaner
         'TabControl1
         '
         Me.TabControl1.Controls.Add(Me.TabPage1)
+        Me.TabControl1.Controls.Add(Me.TabPage2)
         Me.TabControl1.Location = New System.Drawing.Point(4, 6)
         Me.TabControl1.Name = "TabControl1"
         Me.TabControl1.SelectedIndex = 0
@@ -73,6 +76,26 @@ Partial Class frmACTCleaner
         Me.ClearBDaysAndAnniversaries.TabIndex = 0
         Me.ClearBDaysAndAnniversaries.Text = "Clear 1/1/4500 from Act! Date Fields"
         Me.ClearBDaysAndAnniversaries.UseVisualStyleBackColor = True
+        '
+        'TabPage2
+        '
+        Me.TabPage2.Controls.Add(Me.DeleteClearedRecurring)
+        Me.TabPage2.Location = New System.Drawing.Point(4, 22)
+        Me.TabPage2.Name = "TabPage2"
+        Me.TabPage2.Padding = New System.Windows.Forms.Padding(3)
+        Me.TabPage2.Size = New System.Drawing.Size(459, 146)
+        Me.TabPage2.TabIndex = 1
+        Me.TabPage2.Text = "Cleared Recurring Activities"
+        Me.TabPage2.UseVisualStyleBackColor = True
+        '
+        'DeleteClearedRecurring
+        '
+        Me.DeleteClearedRecurring.Location = New System.Drawing.Point(200, 69)
+        Me.DeleteClearedRecurring.Name = "DeleteClearedRecurring"
+        Me.DeleteClearedRecurring.Size = New System.Drawing.Size(247, 32)
+        Me.DeleteClearedRecurring.TabIndex = 0
+        Me.DeleteClearedRecurring.Text = "Delete Cleared Recurring Activities"
+        Me.DeleteClearedRecurring.UseVisualStyleBackColor = True
         '
         'StatusStrip1
         '
@@ -113,6 +136,8 @@ Partial Class frmACTCleaner
     Friend WithEvents TabPage1 As System.Windows.Forms.TabPage
     Friend WithEvents TextBox1 As System.Windows.Forms.TextBox
     Friend WithEvents ClearBDaysAndAnniversaries As System.Windows.Forms.Button
+    Friend WithEvents TabPage2 As System.Windows.Forms.TabPage
+    Friend WithEvents DeleteClearedRecurring As System.Windows.Forms.Button
     Friend WithEvents StatusStrip1 As System.Windows.Forms.StatusStrip
     Friend WithEvents ToolStripStatusLabel1 As System.Windows.Forms.ToolStripStatusLabel
 End Class

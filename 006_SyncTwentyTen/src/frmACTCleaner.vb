@@ -94,7 +94,7 @@ ProcessingError:
     ''' Deletes activities that are both cleared and recurring, taken from the task list between
     ''' d_ACT_BeginDate and d_ACT_EndDate.
     ''' </summary>
-    Private Sub Button1_Click_1(sender As Object, e As EventArgs)
+    Private Sub Button1_Click_1(sender As Object, e As EventArgs) Handles DeleteClearedRecurring.Click
         Dim ACTLogin As Login_Record
         Dim strSubName As String = "AC9912"
         Dim Activities As ActivityList

@@ -197,18 +197,13 @@ Error_Handler:
                     ' Each item has its own Try, so a failing item is skipped silently and the
                     ' loop continues. Failures are neither reported nor counted.
                     Try
-                        Dim olItem As Object = objToFolder.Items.Add(olContactItem)
-                        olItem = objFromFolder.Items.Item(lngCounter)
-                        olItem.Save()
+                        objFromFolder.Items.Item(lngCounter).CopyTo(objToFolder)
                     Catch ex As Exception
                         Err.Clear()
                     End Try
                 Case 1
                     Try
-                        Dim rdoAppt As Redemption.RDOAppointmentItem
-                        rdoAppt = objToFolder.Items.Add(olAppointmentItem)
-                        rdoAppt = objFromFolder.Items.Item(lngCounter)
-                        rdoAppt.Save()
+                        objFromFolder.Items.Item(lngCounter).CopyTo(objToFolder)
                     Catch ex As Exception
                         Err.Clear()
                     End Try

@@ -483,7 +483,7 @@ Public Class frmIntegrateInbox
 
         gTempActLookupCriteria = Create_ACT_Lookup_Criteria(strEmailAddress, iTotalNumberOfContactMatches, gACTLookupColumn1, gACTLookupColumn2, gACTLookupColumn3, gACTLookupColumn4, gACTLookupColumn5)
 
-        If UBound(gTempActLookupCriteria) = 0 Then Exit Function
+        If gTempActLookupCriteria Is Nothing Then Exit Function
 
         On Error Resume Next
 

@@ -328,14 +328,14 @@ Block_Err:
         For iCurrentItem = 1 To iNumberOfItems
 
             ListEntry = ListCalendar.Items.Add(Check_For_Null_String(MyCalendarFolder.Items.Item(iCurrentItem).Subject))
-            ListEntry = ListCalendar.Items.Add(Check_For_Null_String(MyCalendarFolder.Items(iCurrentItem).Start))
-            ListEntry = ListCalendar.Items.Add(Check_For_Null_String(MyCalendarFolder.Items(iCurrentItem).End))
-            ListEntry = ListCalendar.Items.Add(Check_For_Null_String(MyCalendarFolder.Items(iCurrentItem).BillingInformation))
-            ListEntry = ListCalendar.Items.Add(Check_For_Null_String(MyCalendarFolder.Items(iCurrentItem).CreationTime))
-            ListEntry = ListCalendar.Items.Add(Check_For_Null_String(MyCalendarFolder.Items(iCurrentItem).LastModificationTime))
-            ListEntry = ListCalendar.Items.Add(Check_For_Null_String(MyCalendarFolder.Items(iCurrentItem).EntryID))
-            ListEntry = ListCalendar.Items.Add(Check_For_Null_String(MyCalendarFolder.Items(iCurrentItem).SentOnBehalfOfEmailAddress))
-            ListEntry = ListCalendar.Items.Add(Check_For_Null_String(MyCalendarFolder.Items(iCurrentItem).SentOnBehalfOfName))
+            ListEntry.SubItems.Add(Check_For_Null_String(MyCalendarFolder.Items(iCurrentItem).Start))
+            ListEntry.SubItems.Add(Check_For_Null_String(MyCalendarFolder.Items(iCurrentItem).End))
+            ListEntry.SubItems.Add(Check_For_Null_String(MyCalendarFolder.Items(iCurrentItem).BillingInformation))
+            ListEntry.SubItems.Add(Check_For_Null_String(MyCalendarFolder.Items(iCurrentItem).CreationTime))
+            ListEntry.SubItems.Add(Check_For_Null_String(MyCalendarFolder.Items(iCurrentItem).LastModificationTime))
+            ListEntry.SubItems.Add(Check_For_Null_String(MyCalendarFolder.Items(iCurrentItem).EntryID))
+            ListEntry.SubItems.Add(Check_For_Null_String(MyCalendarFolder.Items(iCurrentItem).SentOnBehalfOfEmailAddress))
+            ListEntry.SubItems.Add(Check_For_Null_String(MyCalendarFolder.Items(iCurrentItem).SentOnBehalfOfName))
             If ListEntry.Text = sSubject And MyCalendarFolder.Items(iCurrentItem).Start = sTempStartDate And MyCalendarFolder.Items(iCurrentItem).End = sTempEndDate Then
                 ListEntry.Font = New Font(Me.Font, FontStyle.Bold)
             End If

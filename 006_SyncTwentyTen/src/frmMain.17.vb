@@ -34,7 +34,7 @@ Partial Friend Class frmMain
         End If
     End Sub
 
-    Private Sub txtUserNotes_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtUserNotes_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtUserNotes.TextChanged
         ' While bolFirstTimeUp is True, edits never mark settings as changed. Otherwise the flag
         ' takes the result of the rights check, so a user without rights leaves it False.
         If bolFirstTimeUp = False Then bolUserSettingsChanged = Check_If_User_Can_Modify_Settings()
@@ -109,7 +109,7 @@ ErrorHandler:
         MsgBox("You have to select a folder using the pick folder tool.", MsgBoxStyle.OkOnly, "torvolio Sync")
     End Sub
 
-    Private Sub txtContactFolder_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub txtContactFolder_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtContactFolder.KeyDown
         MsgBox("You have to select a folder using the pick folder tool.", MsgBoxStyle.OkOnly, "torvolio Sync")
     End Sub
 

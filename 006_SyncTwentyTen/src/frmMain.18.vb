@@ -459,7 +459,7 @@ Set_Tasks_Folder_Settings_For_User_Error:
         If bolUserSettingsChanged Then d_Intelligent_Calendar_Update_Date.Value = d_ACT_BeginDate
     End Sub
 
-    Private Sub SelectGroup_Click(sender As Object, e As EventArgs)
+    Private Sub SelectGroup_Click(sender As Object, e As EventArgs) Handles Button29.Click
         If Not Check_If_User_Can_Modify_Settings() Then Exit Sub
         Dim frmShowGroup As New frmSelectGroup
         ' Show is not modal and returns at once. The flags below therefore reflect changes made

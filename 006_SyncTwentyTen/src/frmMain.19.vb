@@ -87,7 +87,7 @@ Partial Friend Class frmMain
         If bolUserSettingsChanged Then d_Intelligent_Calendar_Update_Date.Value = d_ACT_BeginDate
     End Sub
 
-    Private Sub chkConvertSubgroups_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub chkConvertSubgroups_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkConvertSubgroups.CheckedChanged
         If Not bolFirstTimeUp Then
             bolUserSettingsChanged = Check_If_User_Can_Modify_Settings()
         End If
@@ -112,7 +112,7 @@ Partial Friend Class frmMain
     End Sub
 
 
-    Private Sub txtGroupID_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtGroupID_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtGroupID.TextChanged
         If Not bolFirstTimeUp Then
             bolUserSettingsChanged = Check_If_User_Can_Modify_Settings()
         End If

@@ -260,7 +260,7 @@ Add_Mapping_Error:
         Check_If_Database_Can_Be_Updated()
     End Sub
 #Region "Extra Cost Add-Ons"
-    Private Sub MenuItem56_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MenuItem56_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem56.Click
         Display_HTML_Page(Reseller_Pages.strReseller_Purchase_Page_3_Users, True)
     End Sub
 
@@ -304,7 +304,7 @@ Add_Mapping_Error:
     End Sub
 #End Region
 #Region "Companies Tab"
-    Private Sub chkCompaniesConvertEnabled_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub chkCompaniesConvertEnabled_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles chkCompaniesConvertEnabled.CheckedChanged
         Check_If_Database_Can_Be_Updated()
     End Sub
     Private Sub ComboCompaniesFilter_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs)

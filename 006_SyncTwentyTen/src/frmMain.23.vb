@@ -641,5 +641,9 @@ ErrorTrap:
 
     End Sub
 
-
+    Private Sub chkDisableContactBodyText_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkDisableContactDetails.CheckedChanged, chkDisableCustomFieldsList.CheckedChanged, chkDisableNotesHistoryList.CheckedChanged, chkDisableSalesOppList.CheckedChanged, chkDisableSecondaryContactsList.CheckedChanged
+        ' Contact body text only, so only the contact update date is reset.
+        If bolFirstTimeUp = False Then bolUserSettingBodyTextChanged = Check_If_User_Can_Modify_Settings()
+        If bolUserSettingBodyTextChanged = True Then d_Intelligent_Contact_Update_Date.Value = d_ACT_BeginDate
+    End Sub
 End Class

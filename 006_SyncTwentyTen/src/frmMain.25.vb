@@ -338,11 +338,10 @@ ErrorFound:
     End Sub
 
     ''' <summary>
-    ''' This has no Handles clause, so it runs only if it is wired up elsewhere. Enabling the
-    ''' primary group name clears add-activity-related-contacts, the reverse of the rule in
-    ''' chkGroupAddActivityRelatedContacts_CheckedChanged.
+    ''' Enabling the primary group name clears add-activity-related-contacts, the reverse of the
+    ''' rule in chkGroupAddActivityRelatedContacts_CheckedChanged.
     ''' </summary>
-    Private Sub CheckBox6_CheckedChanged_1(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CheckBox6_CheckedChanged_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkGroupPrimaryGroupNameEnable.CheckedChanged
         If bolFirstTimeUp = True Then Exit Sub
         bolUserSettingsChanged = Check_If_User_Can_Modify_Settings()
         If bolUserSettingsChanged = True Then
@@ -585,10 +584,9 @@ ErrorFound:
     End Sub
 
     ''' <summary>
-    ''' This has no Handles clause, so it runs only if it is wired up elsewhere. During first load
-    ''' the flag keeps its previous value, and the dates may still be reset.
+    ''' During first load the flag keeps its previous value, and the dates may still be reset.
     ''' </summary>
-    Private Sub chkGroupAddActivityRelatedContacts_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub chkGroupAddActivityRelatedContacts_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkGroupAddActivityRelatedContacts.CheckedChanged
         If bolFirstTimeUp = False Then bolUserSettingsChanged = Check_If_User_Can_Modify_Settings()
         If bolUserSettingsChanged = True Then
             ' Both update dates go back to d_ACT_BeginDate whenever this change is approved,
@@ -596,7 +594,7 @@ ErrorFound:
             d_Intelligent_Calendar_Update_Date.Value = d_ACT_BeginDate
             d_Intelligent_Contact_Update_Date.Value = d_ACT_BeginDate
             ' Add-activity-related-contacts and primary-group-name exclude each other. Unchecking
-            ' the partner box raises that box's own CheckedChanged if it is wired.
+            ' the partner box raises that box's own CheckedChanged.
             If chkGroupAddActivityRelatedContacts.Checked = True Then
                 chkGroupPrimaryGroupNameEnable.Checked = False
             End If

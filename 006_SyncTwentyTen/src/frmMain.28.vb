@@ -558,5 +558,9 @@ PROC_ERR:
 
 #End Region
 
-
+    Private Sub chkIntegratedEmailsTag_Changed(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkIntegratedEmailsTagEnabled.CheckedChanged, txtIntegratedEmailsTag.TextChanged, txtInboxActionsSetFieldValue.TextChanged
+        If Not GlobalVariables.bolFirstTimeUp Then
+            bolUserSettingsChanged = Check_If_User_Can_Modify_Settings()
+        End If
+    End Sub
 End Class

@@ -708,4 +708,44 @@ ErrorHandler:
             rstExceptions.Update()
         End If
     End Sub
+
+    Private Sub Button33_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button33.Click
+        ' Removes the selected markers by the ID coded in each row's Tag, then reloads the list.
+        On Error GoTo Errproc
+        If ListBouncedEmailsMarkers.SelectedItems.Count = 0 Then
+            MsgBox("You must first select markers to delete.", , "torvolio Sync")
+            Exit Sub
+        End If
+        If MsgBox("Do you want to delete the selected Bounced Email Markers?", MsgBoxStyle.YesNo, "torvolio Sync") = MsgBoxResult.No Then Exit Sub
+
+        Dim frs_Bounced_Markers As New ADODB.Recordset
+        If Open_Records("BouncedEmailsIDs", 3, "Bounced Markers Deletion", frs_Bounced_Markers) <> 1 Then
+            MsgBox("Failed to open bounced emails database.", , "torvolio Sync")
+            Call Close_Records(frs_Bounced_Markers)
+            Exit Sub
+        End If
+        Dim item_Marker As ListViewItem
+        For Each item_Marker In ListBouncedEmailsMarkers.SelectedItems
+            If frs_Bounced_Markers.BOF = False Then frs_Bounced_Markers.MoveFirst()
+            frs_Bounced_Markers.Find("ID = " & Get_Item_From_Coded_String(CStr(item_Marker.Tag), 1), 0, ADODB.SearchDirectionEnum.adSearchForward)
+            If frs_Bounced_Markers.EOF = False Then frs_Bounced_Markers.Delete()
+        Next
+Cleanup:
+        Call Close_Records(frs_Bounced_Markers)
+        Display_Bounced_Emails_Identifiers()
+        Exit Sub
+Errproc:
+        MsgBox("Error: " & Err.Description & ". on Bounced Email Markers Delete.", , "torvolio Sync")
+        Resume Cleanup
+    End Sub
+
+    Private Sub btnResetExclusions_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnResetExclusions.Click
+        ' As Button5 does for the markers: the exclusions go back to the Act! users' e-mail addresses.
+        Dim StR As New ADODB.Recordset
+        Dim sysBoxReply As MsgBoxResult = MsgBox("Your bounced emails exclusions will be reset to their original settings. Do you want to continue?", MsgBoxStyle.YesNoCancel, "torvolio Sync")
+        If sysBoxReply = MsgBoxResult.Cancel Or sysBoxReply = MsgBoxResult.No Then Exit Sub
+        Act_On_Records("Delete * from BouncedEmailsExceptions", "reset bounce exclusions", StR)
+        Retrieve_Exclusions_And_Enter_Into_Existing_Database()
+        Retrieve_Bounced_Emails_Exclusions()
+    End Sub
 End Class

@@ -506,4 +506,15 @@ ExitThisFunction:
         End If
     End Sub
 
+    Private Sub Button30_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button30.Click
+        Dim frm As New frmIntegrateInbox
+        frm.Display_Inbox_Email_On_Screen()
+        frm.ShowDialog()
+    End Sub
+
+    Private Sub Button31_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button31.Click
+        Dim frm As New frmIntegrateInbox
+        frm.Display_Send_ItemsOn_Screen()
+        frm.ShowDialog()
+    End Sub
 End Class

@@ -498,7 +498,7 @@ Partial Friend Class frmMain
         End If
     End Sub
 
-    Private Sub ListFormContactFieldListMatch_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs)
+    Private Sub ListFormContactFieldListMatch_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles ListFormContactFieldListMatch.ColumnClick
         ListFormContactFieldListMatch.Sorting = SortOrder.Ascending
         ListFormContactFieldListMatch.Sort()
         ListFormContactFieldListMatch.ListViewItemSorter = New MyListComparer.ListViewItemComparer(e.Column)
@@ -508,7 +508,7 @@ Partial Friend Class frmMain
 
     End Sub
 
-    Private Sub ComboFormPostActField_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ComboFormPostActField_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboFormPostActField.SelectedIndexChanged
         If bolFirstTimeUp = False Then
             bolUserSettingsChanged = Check_If_User_Can_Modify_Settings()
         End If
@@ -534,7 +534,7 @@ Partial Friend Class frmMain
         End If
     End Sub
 
-    Private Sub ComboFormParsePostActionOwnership_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ComboFormParsePostActionOwnership_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboFormParsePostActionOwnership.SelectedIndexChanged
         If bolFirstTimeUp = False Then
             bolUserSettingsChanged = Check_If_User_Can_Modify_Settings()
         End If

@@ -20,7 +20,7 @@ Partial Friend Class frmMain
     Private Sub ListFormUsersRoundRobbin_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ListFormUsersRoundRobbin.SelectedIndexChanged
     End Sub
 
-    Private Sub ChangeOrderNumberToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ChangeOrderNumberToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ChangeOrderNumberToolStripMenuItem.Click
         Dim strNum As String
         Dim lngCount As Integer
         If ListFormUsersRoundRobbin.SelectedItems.Count > 0 Then
@@ -34,7 +34,7 @@ Partial Friend Class frmMain
             End If
         End If
     End Sub
-    Private Sub SetAsLastToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub SetAsLastToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles SetAsLastToolStripMenuItem.Click
         Dim objEnum As IEnumerator
         Dim objItem As ListViewItem
         'First lets wipe out the last processed column on all items so just one is showing the last processed User ID
@@ -49,13 +49,13 @@ Partial Friend Class frmMain
         End If
     End Sub
 
-    Private Sub AddToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub AddToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles AddToolStripMenuItem.Click
         Dim objForm As New frmFormParseOwnershipFieldsToCompare
         objForm.bolAdd = True
         objForm.btnAddOrSave.Text = "Add"
         objForm.ShowDialog()
     End Sub
-    Private Sub EditToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub EditToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles EditToolStripMenuItem.Click
         If ListFormContactFieldListMatch.SelectedItems.Count = 0 Then Exit Sub
         Dim objForm As New frmFormParseOwnershipFieldsToCompare
         objForm.bolAdd = False
@@ -69,7 +69,7 @@ Partial Friend Class frmMain
         objForm.ComboFormUser.Text = ListFormContactFieldListMatch.SelectedItems(0).SubItems(4).Text
         objForm.ShowDialog()
     End Sub
-    Private Sub DeleteToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub DeleteToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles DeleteToolStripMenuItem.Click
         If ListFormContactFieldListMatch.SelectedItems.Count > 0 Then
             ' Only the first selected item is removed.
             ListFormContactFieldListMatch.Items.Remove(ListFormContactFieldListMatch.SelectedItems(0))
@@ -193,7 +193,7 @@ Error_Handler:
         Resume CleanUp
     End Sub
 
-    Private Sub ExportToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ExportToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ExportToolStripMenuItem.Click
         Dim dlgSave As New SaveFileDialog
         Dim strMessage As String
         Dim objItem As ListViewItem
@@ -218,7 +218,7 @@ Error_Handler:
             MsgBox("Export Done")
         End If
     End Sub
-    Private Sub ImportToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub ImportToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ImportToolStripMenuItem.Click
         'Prompt the user
         Dim dlgOpen As New OpenFileDialog
         Dim objResult As MsgBoxResult
@@ -259,7 +259,7 @@ Error_Handler:
         End If
     End Sub
 
-    Private Sub MenuItem205_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) 'Rebuild Round Robin List
+    Private Sub MenuItem205_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) 'Rebuild Round Robin List Handles MenuItem205.Click
         Dim objItem As ListViewItem
         Dim objItem2 As ListViewItem
         Dim lngValue As Integer
@@ -295,7 +295,7 @@ Skip_Line:
         Next
     End Sub
 
-    Private Sub chkAttachEmailToCompany_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub chkAttachEmailToCompany_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles chkAttachEmailToCompany.CheckedChanged
         If Not bolFirstTimeUp Then
             ' The flag takes the result of Check_If_User_Can_Modify_Settings rather than a plain
             ' True.
@@ -303,7 +303,7 @@ Skip_Line:
         End If
     End Sub
 
-    Private Sub MenuItem207_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub MenuItem207_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MenuItem207.Click
         Dim strData As Object
         If bolFirstTimeUp Then Exit Sub
         ' The check mark is flipped and the new state is written to registry item 67. Nothing is
@@ -319,49 +319,49 @@ Skip_Line:
         End If
     End Sub
 
-    Private Sub chkSetEmailCategoryField_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub chkSetEmailCategoryField_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles chkSetEmailCategoryField.CheckedChanged
         If Not bolFirstTimeUp Then
             bolUserSettingsChanged = Check_If_User_Can_Modify_Settings
         End If
     End Sub
 
-    Private Sub txtEmailCategory_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub txtEmailCategory_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtEmailCategory.TextChanged
         If Not bolFirstTimeUp Then
             bolUserSettingsChanged = Check_If_User_Can_Modify_Settings
         End If
     End Sub
 
-    Private Sub chkUnmatchedEmailTagCategory_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub chkUnmatchedEmailTagCategory_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles chkUnmatchedEmailTagCategory.CheckedChanged
         If Not bolFirstTimeUp Then
             bolUserSettingsChanged = Check_If_User_Can_Modify_Settings
         End If
     End Sub
 
-    Private Sub txtUnmatchedEmailCategory_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub txtUnmatchedEmailCategory_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtUnmatchedEmailCategory.TextChanged
         If Not bolFirstTimeUp Then
             bolUserSettingsChanged = Check_If_User_Can_Modify_Settings
         End If
     End Sub
 
-    Private Sub chkExcludedCategoriesEnabled_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub chkExcludedCategoriesEnabled_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles chkExcludedCategoriesEnabled.CheckedChanged
         If Not bolFirstTimeUp Then
             bolUserSettingsChanged = Check_If_User_Can_Modify_Settings
         End If
     End Sub
 
-    Private Sub txtExcludeUserPrivacyCategory_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub txtExcludeUserPrivacyCategory_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtExcludeUserPrivacyCategory.TextChanged
         If Not bolFirstTimeUp Then
             bolUserSettingsChanged = Check_If_User_Can_Modify_Settings
         End If
     End Sub
 
-    Private Sub txtExcludeUserKeywordCategory_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub txtExcludeUserKeywordCategory_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtExcludeUserKeywordCategory.TextChanged
         If Not bolFirstTimeUp Then
             bolUserSettingsChanged = Check_If_User_Can_Modify_Settings
         End If
     End Sub
 
-    Private Sub txtExcludeUserExclusionCategory_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub txtExcludeUserExclusionCategory_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtExcludeUserExclusionCategory.TextChanged
         If Not bolFirstTimeUp Then
             bolUserSettingsChanged = Check_If_User_Can_Modify_Settings
         End If
@@ -373,7 +373,7 @@ Skip_Line:
         End If
     End Sub
 
-    Private Sub txtExcludeGeneralExclusion_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub txtExcludeGeneralExclusion_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtExcludeGeneralExclusion.TextChanged
         If Not bolFirstTimeUp Then
             bolUserSettingsChanged = Check_If_User_Can_Modify_Settings
         End If
@@ -452,7 +452,7 @@ Error_Handler:
         MenuItem211.Text = "Current Frequency Counter: " & CStr(Val(Get_Application_Registry_Data(66)))
     End Sub
 
-    Private Sub MenuItem206_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub MenuItem206_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MenuItem206.Click
         MenuItem211.Text = "Current Frequency Counter: " & CStr(Val(Get_Application_Registry_Data(66)))
         MenuItem209.Text = Get_Application_Registry_Data(68)
     End Sub
@@ -505,4 +505,39 @@ Error_Handler:
         End If
     End Sub
 
+    Private Sub MenuItem108_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem108.Click
+        MenuItem108.Checked = Not MenuItem108.Checked
+        Set_Registry_Data(62, MenuItem108.Checked)
+    End Sub
+
+    Private Sub MenuItem125_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem125.Click
+        MenuItem125.Checked = Not MenuItem125.Checked
+        Set_Registry_Data(360, MenuItem125.Checked)
+    End Sub
+
+    Private Sub MenuItem146_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem146.Click
+        MenuItem146.Checked = Not MenuItem146.Checked
+        Set_Registry_Data(350, MenuItem146.Checked)
+    End Sub
+
+    Private Sub MenuItem148_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem148.Click
+        Dim strPercentage As String
+        strPercentage = InputBox("Enter the Folder Reset Detection Percentage:")
+        If Not IsNumeric(strPercentage) Then
+            MsgBox("You muse enter an integer.")
+            Exit Sub
+        End If
+        Set_Registry_Data(351, strPercentage)
+        MenuItem148.Text = "Detection Percentage Marker: " & strPercentage & "%"
+    End Sub
+
+    Private Sub MenuItem51_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem51.Click
+        Dim frmChangeVersion As New frmChangeACTVersion
+        frmChangeVersion.ShowDialog()
+    End Sub
+
+    Private Sub MenuRemNotesFromACT_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuRemNotesFromACT.Click
+        Dim frm As New frmRemoveHistoryAndNotes
+        frm.ShowDialog()
+    End Sub
 End Class

@@ -482,7 +482,7 @@ errorHandler:
     ''' Registry item 202 records whether the tray process is installed. MenuItem26's check mark
     ''' mirrors it, so the two must be changed together.
     ''' </summary>
-    Private Sub MenuItem218_Click(sender As Object, e As EventArgs)
+    Private Sub MenuItem218_Click(sender As Object, e As EventArgs) Handles MenuItem218.Click
         Create_Background_Icon()
         MenuItem26.Checked = True
         Set_Registry_Data(202, True)
@@ -492,7 +492,7 @@ errorHandler:
     ''' <summary>
     ''' This undoes the install handler above and clears both registry item 202 and the check mark.
     ''' </summary>
-    Private Sub MenuItem219_Click(sender As Object, e As EventArgs)
+    Private Sub MenuItem219_Click(sender As Object, e As EventArgs) Handles MenuItem219.Click
         Uninstall_Background_Icon()
         MenuItem26.Checked = False
         Set_Registry_Data(202, False)
@@ -591,7 +591,7 @@ errorHandler:
 
     End Sub
 
-    Private Sub txtEmailCategoriesExcludeValue_TextChanged(sender As Object, e As EventArgs)
+    Private Sub txtEmailCategoriesExcludeValue_TextChanged(sender As Object, e As EventArgs) Handles txtEmailCategoriesExcludeValue.TextChanged
 
         If bolFirstTimeUp Then Exit Sub
         bolUserSettingsChanged = Check_If_User_Can_Modify_Settings()

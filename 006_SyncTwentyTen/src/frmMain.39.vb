@@ -12,22 +12,22 @@ Imports System.Windows.Forms
 Partial Friend Class frmMain
     Inherits System.Windows.Forms.Form
 
-    Private Sub chkEmailCategoriesExcludeFromIntegration_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub chkEmailCategoriesExcludeFromIntegration_CheckedChanged(sender As Object, e As EventArgs) Handles chkEmailCategoriesExcludeFromIntegration.CheckedChanged
         ' While bolFirstTimeUp is set, the controls are being filled at start-up, so these events
         ' do not count as user edits. The flag takes whatever the permission check returns, so a
         ' refused check leaves the settings unflagged.
         If Not bolFirstTimeUp Then bolUserSettingsChanged = Check_If_User_Can_Modify_Settings()
     End Sub
 
-    Private Sub ComboSubjectMatchStrategy_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub ComboSubjectMatchStrategy_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboSubjectMatchStrategy.SelectedIndexChanged
         If Not bolFirstTimeUp Then bolUserSettingsChanged = Check_If_User_Can_Modify_Settings()
     End Sub
 
-    Private Sub chkMatchByFirstAndLastNames_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub chkMatchByFirstAndLastNames_CheckedChanged(sender As Object, e As EventArgs) Handles chkMatchByFirstAndLastNames.CheckedChanged
         If Not bolFirstTimeUp Then bolUserSettingsChanged = Check_If_User_Can_Modify_Settings()
     End Sub
 
-    Private Sub mnuProcessingLogMaxDays_Click(sender As Object, e As EventArgs)
+    Private Sub mnuProcessingLogMaxDays_Click(sender As Object, e As EventArgs) Handles mnuProcessingLogMaxDays.Click
         ' Cancel or an empty reply fails IsNumeric, so the stored value and the menu text stay
         ' unchanged and no message is shown.
         Dim strMaxLogDays As String = InputBox("Enter the Maximum number of days to keep the processing log (7 is minimum): ", "Enter Maximum number of days to keep processing log (7 is minimum).")
@@ -50,7 +50,7 @@ Partial Friend Class frmMain
         End If
     End Sub
 
-    Private Sub MenuItem37_Click_1(sender As Object, e As EventArgs)
+    Private Sub MenuItem37_Click_1(sender As Object, e As EventArgs) Handles MenuItem37.Click
         ' The check state is flipped here in code, and the new state is the value written under
         ' 511.
         If MenuItem37.Checked = True Then
@@ -90,7 +90,7 @@ Partial Friend Class frmMain
         If Not bolFirstTimeUp Then bolUserSettingsChanged = Check_If_User_Can_Modify_Settings()
     End Sub
 
-    Private Sub MenuItem39_Click_1(sender As Object, e As EventArgs)
+    Private Sub MenuItem39_Click_1(sender As Object, e As EventArgs) Handles MenuItem39.Click
         If MenuItem39.Checked = True Then
             MenuItem39.Checked = False
         Else
@@ -100,7 +100,7 @@ Partial Friend Class frmMain
         Set_Registry_Data(512, MenuItem39.Checked)
     End Sub
 
-    Private Sub MenuItem43_Click_1(sender As Object, e As EventArgs)
+    Private Sub MenuItem43_Click_1(sender As Object, e As EventArgs) Handles MenuItem43.Click
         If MenuItem43.Checked = True Then
             MenuItem43.Checked = False
         Else
@@ -112,11 +112,11 @@ Partial Friend Class frmMain
         If Not bolFirstTimeUp Then Set_Registry_Data(513, MenuItem43.Checked)
     End Sub
 
-    Private Sub chkOnlyMatchIfNamesAndEmailAddressMatch_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub chkOnlyMatchIfNamesAndEmailAddressMatch_CheckedChanged(sender As Object, e As EventArgs) Handles chkOnlyMatchIfNamesAndEmailAddressMatch.CheckedChanged
         If Not bolFirstTimeUp Then bolUserSettingsChanged = Check_If_User_Can_Modify_Settings()
     End Sub
 
-    Private Sub MenuItem221_Click(sender As Object, e As EventArgs)
+    Private Sub MenuItem221_Click(sender As Object, e As EventArgs) Handles MenuItem221.Click
         If MenuItem221.Checked = True Then
             MenuItem221.Checked = False
         Else
@@ -126,7 +126,7 @@ Partial Friend Class frmMain
         Set_Registry_Data(520, MenuItem221.Checked)
     End Sub
 
-    Private Sub MenuItem222_Click(sender As Object, e As EventArgs)
+    Private Sub MenuItem222_Click(sender As Object, e As EventArgs) Handles MenuItem222.Click
         ' The prompt offers 5 as its default, which already meets the rule below.
         Dim strLoginTImeout As String = InputBox("Enter the number of minutes before Act! Login Timesout (Larger than 3 minutes): ", "Enter Act! Timeout Value", "5")
 
@@ -149,7 +149,7 @@ Partial Friend Class frmMain
     ' Menu Item to Open up a Database with a different Admin Username and Password.  This
     ' is needed if the Administrator Username and Password has changed in ACT!
     '***************************************************************************************
-    Private Sub MenuItem224_Click(sender As Object, e As EventArgs)
+    Private Sub MenuItem224_Click(sender As Object, e As EventArgs) Handles MenuItem224.Click
 
         ' The current Act! session is closed before logging in again with the stored administrator
         ' credentials and the database named on the form.
@@ -250,7 +250,7 @@ Partial Friend Class frmMain
         Close_Records(History)
     End Sub
 
-    Private Sub ComboDefaultInboxActivity_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub ComboDefaultInboxActivity_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboDefaultInboxActivity.SelectedIndexChanged
         If Not bolFirstTimeUp Then bolUserSettingsChanged = Check_If_User_Can_Modify_Settings()
 
         Dim History_Types As New ADODB.Recordset
@@ -281,7 +281,7 @@ Partial Friend Class frmMain
         ComboInboxHistoryType.SelectedIndex = 0
     End Sub
 
-    Private Sub ComboDefaultSentItemsActivity_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub ComboDefaultSentItemsActivity_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboDefaultSentItemsActivity.SelectedIndexChanged
         Dim History_Types As New ADODB.Recordset
 
         If ComboDefaultSentItemsActivity.Text = "Other" Then
@@ -309,19 +309,19 @@ Partial Friend Class frmMain
         If Not bolFirstTimeUp Then bolUserSettingsChanged = Check_If_User_Can_Modify_Settings()
     End Sub
 
-    Private Sub ComboInboxHistoryType_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub ComboInboxHistoryType_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboInboxHistoryType.SelectedIndexChanged
         If Not bolFirstTimeUp Then bolUserSettingsChanged = Check_If_User_Can_Modify_Settings()
     End Sub
 
-    Private Sub ComboSentItemsHistoryType_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub ComboSentItemsHistoryType_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboSentItemsHistoryType.SelectedIndexChanged
         If Not bolFirstTimeUp Then bolUserSettingsChanged = Check_If_User_Can_Modify_Settings()
     End Sub
 
-    Private Sub chkScanEmailCategoryFieldForHistory_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub chkScanEmailCategoryFieldForHistory_CheckedChanged(sender As Object, e As EventArgs) Handles chkScanEmailCategoryFieldForHistory.CheckedChanged
         If Not bolFirstTimeUp Then bolUserSettingsChanged = Check_If_User_Can_Modify_Settings()
     End Sub
 
-    Private Sub chkDoNotIntegrateIfCategoriesIsEmpty_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub chkDoNotIntegrateIfCategoriesIsEmpty_CheckedChanged(sender As Object, e As EventArgs) Handles chkDoNotIntegrateIfCategoriesIsEmpty.CheckedChanged
         If Not bolFirstTimeUp Then bolUserSettingsChanged = Check_If_User_Can_Modify_Settings()
     End Sub
 
@@ -329,7 +329,7 @@ Partial Friend Class frmMain
     ' Open up a form which will change the MS Access version in order
     ' to avoid import date corruption.
     '******************************************************************
-    Private Sub MenuItem225_Click(sender As Object, e As EventArgs)
+    Private Sub MenuItem225_Click(sender As Object, e As EventArgs) Handles MenuItem225.Click
         ' The dialog is modal, so the main form waits until it closes.
         Dim frmSetInternationalDate As New frmChangeAccessVersion()
         frmSetInternationalDate.ShowDialog()
@@ -347,7 +347,7 @@ Partial Friend Class frmMain
 
     End Sub
 
-    Private Sub ToolStripMenuItem7_Click(sender As Object, e As EventArgs)
+    Private Sub ToolStripMenuItem7_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItem7.Click
         ' Nothing has been picked until a row in the opportunity list is selected.
         If Current_Email_Parsing_Field Is Nothing Then
             MsgBox("You must first select a field.")
@@ -359,7 +359,7 @@ Partial Friend Class frmMain
         End If
     End Sub
 
-    Private Sub ListOpportunityFields_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub ListOpportunityFields_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ListOpportunityFields.SelectedIndexChanged
         ' With nothing selected, the previously chosen field stays current, so the context menu
         ' still acts on the last row picked.
         If ListOpportunityFields.SelectedItems.Count > 0 Then
@@ -370,11 +370,11 @@ Partial Friend Class frmMain
     '***********************************************************************************************
     ' New Contact / Lead during matching process.
     '***********************************************************************************************
-    Private Sub txtParseDetails_NewContact_TextChanged(sender As Object, e As EventArgs)
+    Private Sub txtParseDetails_NewContact_TextChanged(sender As Object, e As EventArgs) Handles txtParseDetails_NewContact.TextChanged
         If Not bolFirstTimeUp Then bolUserSettingsChanged = Check_If_User_Can_Modify_Settings()
     End Sub
 
-    Private Sub ComboParsePriority_NewContact_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub ComboParsePriority_NewContact_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboParsePriority_NewContact.SelectedIndexChanged
         If Not bolFirstTimeUp Then bolUserSettingsChanged = Check_If_User_Can_Modify_Settings()
     End Sub
 

@@ -1,7 +1,7 @@
 Public Class frmPreConvertScreen
 
     ''' <summary>
-    ''' Runs the sync engine for the listed users, by their IDs (item 1 of each coded Tag), waits
+    ''' Runs the sync engine for the listed users, by their ACT! user IDs (item 2 of each coded Tag, as the engine matches them), waits
     ''' for it and shows what it wrote to the processing log during the run.
     ''' </summary>
     Private Sub btnSynchronize_Click(sender As Object, e As EventArgs) Handles btnSynchronize.Click
@@ -11,7 +11,7 @@ Public Class frmPreConvertScreen
 
         strArguments = "-U " & ListUsers.Items.Count
         For Each objUser In ListUsers.Items
-            strArguments = strArguments & " " & Get_Item_From_Coded_String(CStr(objUser.Tag), 1)
+            strArguments = strArguments & " " & Get_Item_From_Coded_String(CStr(objUser.Tag), 2)
         Next
         If My.Computer.FileSystem.FileExists(Log_Filename) Then lngLogStart = FileLen(Log_Filename)
         btnSynchronize.Enabled = False

@@ -55,6 +55,7 @@ Partial Class frmValidateUser
         Me.btnOK.Name = "btnOK"
         Me.btnOK.Size = New System.Drawing.Size(88, 26)
         Me.btnOK.Text = "OK"
+        Me.AcceptButton = Me.btnOK
         Me.ClientSize = New System.Drawing.Size(400, 230)
         Me.Controls.Add(Me.lblMessage)
         Me.Controls.Add(Me.Label1)

@@ -14,6 +14,7 @@ Partial Class frmWelcomeScreen
         Me.btnContinue.Name = "btnContinue"
         Me.btnContinue.Size = New System.Drawing.Size(88, 26)
         Me.btnContinue.Text = "Continue"
+        Me.AcceptButton = Me.btnContinue
         Me.ClientSize = New System.Drawing.Size(420, 140)
         Me.Controls.Add(Me.txtExpirationMessage)
         Me.Controls.Add(Me.btnContinue)

@@ -251,8 +251,9 @@ Namespace ADODB
             If mOriginal IsNot Nothing Then Update()
             Dim newRow As New Row
             ReDim newRow.Values(mFields.Count - 1)
+            Dim defaults As Dictionary(Of String, Object) = Column_Defaults()
             For i As Integer = 0 To mFields.Count - 1
-                newRow.Values(i) = DBNull.Value
+                newRow.Values(i) = If(defaults.ContainsKey(mFields(i).Name), defaults(mFields(i).Name), DBNull.Value)
             Next
             mRows.Add(newRow)
             mCount += 1
@@ -260,6 +261,25 @@ Namespace ADODB
             mOriginal = CType(newRow.Values.Clone(), Object())
             mAdding = True
         End Sub
+
+        ' A new row shows the table's default values, as Jet's does: a Yes/No field is No, never Null.
+        Private Function Column_Defaults() As Dictionary(Of String, Object)
+            Dim defaults As New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase)
+            Using cmd As SqliteCommand = JetSql.Command(mConnection, "PRAGMA table_info(" & JetSql.Quote(mTable) & ")")
+                Using reader As SqliteDataReader = cmd.ExecuteReader()
+                    While reader.Read()
+                        If reader.IsDBNull(4) Then Continue While
+                        Using cmdDefault As SqliteCommand = JetSql.Command(mConnection, "SELECT " & reader.GetString(4))
+                            Using readerDefault As SqliteDataReader = cmdDefault.ExecuteReader()
+                                readerDefault.Read()
+                                defaults(reader.GetString(1)) = JetSql.Read_Value(readerDefault, 0, reader.GetString(2))
+                            End Using
+                        End Using
+                    End While
+                End Using
+            End Using
+            Return defaults
+        End Function
 
         Public Sub Update(Optional Fields As Object = Nothing, Optional Values As Object = Nothing)
             If Fields IsNot Nothing AndAlso Not TypeOf Fields Is Reflection.Missing Then mFields(Fields).Value = Values

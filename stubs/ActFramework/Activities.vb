@@ -497,10 +497,11 @@ Namespace Act.Framework.Activities
             End Get
         End Property
 
-        ' Set on the occurrences of a recurring activity, empty on a single one.
+        ' Set on the occurrences that a recurring activity generates after its first, empty on the
+        ' series' first occurrence and on a single activity.
         Public ReadOnly Property RecurSourceActivityId() As Guid
             Get
-                Return If(IsRecurringEvent, ID, Guid.Empty)
+                Return If(IsRecurringEvent AndAlso Not IsFirstOccurrence, ID, Guid.Empty)
             End Get
         End Property
 
@@ -938,12 +939,12 @@ Namespace Act.Framework.Activities
         End Function
 
         ' Every occurrence from dFrom to dTo, once for each scheduled-for user, that fits the filters.
-        Public Function GetActivityList(ByVal Sorts As IEnumerable, ByVal Filters As IEnumerable, ByVal dFrom As Date, ByVal dTo As Date) As ActivityList
+        Public Function GetActivityList(ByVal Sorts As Object, ByVal Filters As IEnumerable, ByVal dFrom As Date, ByVal dTo As Date) As ActivityList
             Return Instances(Sorts, Filters, dFrom, dTo, FirstInstanceRestriction.NoRestriction, Nothing)
         End Function
 
         ' Cleared and uncleared alike; filter on ActivityField.Cleared to tell them apart.
-        Public Function GetTaskListItems(ByVal Sorts As IEnumerable, ByVal Filters As IEnumerable, ByVal dFrom As Date, ByVal dTo As Date, ByVal eRestriction As FirstInstanceRestriction, Optional ByVal bolOption As Boolean = False) As ActivityList
+        Public Function GetTaskListItems(ByVal Sorts As Object, ByVal Filters As IEnumerable, ByVal dFrom As Date, ByVal dTo As Date, ByVal eRestriction As FirstInstanceRestriction, Optional ByVal bolOption As Boolean = False) As ActivityList
             Return Instances(Sorts, Filters, dFrom, dTo, eRestriction, Nothing)
         End Function
 
@@ -951,7 +952,7 @@ Namespace Act.Framework.Activities
             Return Instances(Nothing, Nothing, Date.MinValue, Date.MaxValue, eRestriction, ExternalIds)
         End Function
 
-        Friend Function Instances(ByVal Sorts As IEnumerable, ByVal Filters As IEnumerable, ByVal dFrom As Date, ByVal dTo As Date, ByVal eRestriction As FirstInstanceRestriction, ByVal ExternalIds As String()) As ActivityList
+        Friend Function Instances(ByVal Sorts As Object, ByVal Filters As IEnumerable, ByVal dFrom As Date, ByVal dTo As Date, ByVal eRestriction As FirstInstanceRestriction, ByVal ExternalIds As String()) As ActivityList
             Dim lst As New ActivityList
             Dim db As ActDatabase = Fm.Database()
             ' Other filters are SQL on the Activity table; a column given by number is that ActivityField.
@@ -984,7 +985,7 @@ Namespace Act.Framework.Activities
                 Next
             Next
             If Sorts IsNot Nothing Then
-                For Each s As ActivitySortCriteria In Sorts.Cast(Of Object).Reverse()
+                For Each s As ActivitySortCriteria In ActDatabase.AsList(Sorts).Cast(Of Object).Reverse()
                     If s Is Nothing Then Continue For
                     ' Dates and numbers sort as such, the rest as text.
                     Dim Key As Func(Of Activity, Object) = Function(a)

@@ -89,7 +89,7 @@ Namespace Act.Framework
 
         ' Rows of a table that fit the filter clauses (SQL text as IFilterCriteria.GetClause gives it)
         ' and the sort, in that order.
-        Friend Function SelectRows(ByVal strTable As String, ByVal Filters As IEnumerable, ByVal Sorts As IEnumerable) As DataRow()
+        Friend Function SelectRows(ByVal strTable As String, ByVal Filters As IEnumerable, ByVal Sorts As Object) As DataRow()
             Dim lstClauses As New List(Of String)
             If Filters IsNot Nothing Then
                 For Each f As IFilterCriteria In Filters
@@ -99,10 +99,16 @@ Namespace Act.Framework
             Return Table(strTable).Select(String.Join(" AND ", lstClauses), SortText(Sorts))
         End Function
 
-        Friend Shared Function SortText(ByVal Sorts As IEnumerable) As String
+        ' A sort or a contact given alone stands for a list of one.
+        Friend Shared Function AsList(ByVal o As Object) As IEnumerable
+            If o Is Nothing OrElse TypeOf o Is IEnumerable Then Return CType(o, IEnumerable)
+            Return {o}
+        End Function
+
+        Friend Shared Function SortText(ByVal Sorts As Object) As String
             Dim lst As New List(Of String)
             If Sorts IsNot Nothing Then
-                For Each s As Act.Shared.Collections.SortCriteria In Sorts
+                For Each s As Act.Shared.Collections.SortCriteria In AsList(Sorts)
                     If s IsNot Nothing AndAlso s.Field IsNot Nothing Then lst.Add(s.ColumnName & If(s.SortDirection = ComponentModel.ListSortDirection.Descending, " DESC", " ASC"))
                 Next
             End If

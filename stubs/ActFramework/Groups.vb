@@ -93,7 +93,7 @@ Namespace Act.Framework.Groups
             Return New GroupFieldDescriptor(r)
         End Function
 
-        Public Function GetGroups(ByVal Sorts As IEnumerable) As GroupList
+        Public Function GetGroups(ByVal Sorts As Object) As GroupList
             Return New GroupList(Fm, Fm.Database().SelectRows("Group", Nothing, Sorts))
         End Function
 

@@ -211,7 +211,7 @@ Namespace Act.Framework.Histories
             Return New HistoryFieldDescriptor(r)
         End Function
 
-        Public Function CreateHistory(ByVal oContacts As IEnumerable, ByVal oActivityId As Object, ByVal oType As HistoryType, ByVal bolPrivate As Boolean, ByVal dStart As Date, ByVal dEnd As Date, ByVal strRegarding As String, ByVal strDetails As String, ByVal oAttachment As Attachment, Optional ByVal gCreatorID As Guid = Nothing, Optional ByVal gManagerID As Guid = Nothing) As History
+        Public Function CreateHistory(ByVal oContacts As Object, ByVal oActivityId As Object, ByVal oType As HistoryType, ByVal bolPrivate As Boolean, ByVal dStart As Date, ByVal dEnd As Date, ByVal strRegarding As String, ByVal strDetails As String, ByVal oAttachment As Attachment, Optional ByVal gCreatorID As Guid = Nothing, Optional ByVal gManagerID As Guid = Nothing) As History
             Dim r As DataRow = MutableEntity.NewRow(Fm, "History")
             r("HISTORYTYPEID") = oType.HistoryTypeId
             r("ACTIVITYID") = ActDatabase.ToDbValue(oActivityId)
@@ -227,7 +227,7 @@ Namespace Act.Framework.Histories
                 r("ATTACHMENTNAME") = oAttachment.DisplayName
             End If
             Dim h As New History(Fm, r)
-            If oContacts IsNot Nothing Then Fm.Database().SetLinks("HistoryContact", "HISTORYID", h.ID, "CONTACTID", oContacts.Cast(Of Contact).Select(Function(c) c.ID))
+            If oContacts IsNot Nothing Then Fm.Database().SetLinks("HistoryContact", "HISTORYID", h.ID, "CONTACTID", ActDatabase.AsList(oContacts).Cast(Of Contact).Select(Function(c) c.ID))
             h.Update()
             Return h
         End Function
