@@ -415,7 +415,9 @@ Create_From_Group_Error:
             End If
 
             strLocation = "CADC-004"
-            Copy_ACT_Contact_To_Outlook_Contact(ACTContact, OutlookContact)
+            ' -C: only the body text of the linked Outlook contacts is written.
+            If bolUpdateOnlyContactBodyText = False Or OutlookRecord.New_Record Or Len(OutlookRecord.EntryID) = 0 Then Copy_ACT_Contact_To_Outlook_Contact(ACTContact, OutlookContact)
+            If User_Database_Settings(iUserIndex).Body_Text_Settings.bolContactBodyTextEnabled Then OutlookContact.Body = Create_Contact_Body_Text(iUserIndex, ACTContact)
             OutlookContact.BillingInformation = ACTContact.ID.ToString
             If Save_Contact_Information(OutlookContact, User_Database_Settings(iUserIndex).strContactFolderStoreID) = False Then Continue For
 
@@ -454,6 +456,38 @@ Convert_ALL_Database_Contacts_Error:
         Next
         If Len(Check_For_Null_String(OutlookContact.FileAs)) = 0 Then OutlookContact.FileAs = ACTContact.FullName
     End Sub
+    ''' <summary>
+    ''' The Outlook body for an ACT! contact: the user's fields layout (see Construct_Build_Structure)
+    ''' with each field's value put in; a segment whose field is empty is left out, and "$(CR)$"
+    ''' starts a new line.
+    ''' </summary>
+    Private Function Create_Contact_Body_Text(ByVal iUserIndex As Integer, ByRef ACTContact As Contact) As String
+        Dim strBody As String = ""
+        Dim iField As Integer
+        Dim strValue As String
+
+        With User_Database_Settings(iUserIndex).Body_Text_Settings
+            If .bolContactBodyTextFieldsList And Not .Contact_Fields_Array Is Nothing Then
+                strBody = Check_For_Null_String(.strContactUserFieldsConstruct)
+                For iField = 0 To .Total_Fields_In_Contact_Array - 1
+                    strValue = ""
+                    Try
+                        strValue = Check_For_Null_String_Using_ToString(ACTFM.Contacts.GetContactFieldDescriptor(.Contact_Fields_Array(iField).strACTVariable).GetValue(ACTContact))
+                    Catch ex As Exception
+                        Err.Clear()
+                    End Try
+                    If Len(strValue) = 0 Then
+                        strBody = Replace(strBody, .Contact_Fields_Array(iField).strACTFullVariableString, "")
+                    Else
+                        strBody = Replace(strBody, .Contact_Fields_Array(iField).strACTFullVariableString, Mid(Replace(.Contact_Fields_Array(iField).strACTFullVariableString, .Contact_Fields_Array(iField).strACTVariableString, strValue), 2).TrimEnd(">"c))
+                    End If
+                Next
+                strBody = Replace(strBody, "$(CR)$", vbCrLf)
+            End If
+            If .iContactBodyTextMax > 0 Then strBody = Left(strBody, .iContactBodyTextMax)
+        End With
+        Return strBody
+    End Function
 #End Region
 
 #Region "ACT! activities to Outlook"
@@ -856,7 +890,7 @@ Create_ACT_Calendar_Conversion_Array_Error:
             If Index.TryGetValue(strEntryID, Row) = False Then
                 ' An item that carries an ACT! ID came from ACT!; it is not created a second time.
                 If bolAdd And Len(Retrieve_Safe_Billing_Information(OutlookItem)) = 0 Then
-                    Add_Item_To_Be_Syncrhonized(iAddAction, "", strItemName & " Added in Outlook", Check_For_Null_String(OutlookItem.Subject), strEntryID, "")
+                    Add_Item_To_Be_Syncrhonized(iAddAction, "", strItemName & " Added in Outlook", Check_For_Null_String(If(TypeOf OutlookItem Is RDOContactItem, OutlookItem.FileAs, OutlookItem.Subject)), strEntryID, "")
                 End If
             ElseIf bolUpdate And Current_Database_Settings.bolIgnoreUpdateDates = False Then
                 If IsDate(Row(3)) AndAlso Get_Outlook_Date_Field("LastModificationTime", OutlookItem) > DateAdd(DateInterval.Second, 1, CDate(Row(3))) Then

@@ -2119,7 +2119,7 @@ Phooey:
                             End Select
 
                             oNewActivity.StartTime = dateStartDate
-                            dateFinishDate = DateAdd(DateInterval.Hour, GlobalVariables.User_Database_Settings(iUserIndex).EmailIntegration.iFormUpdateContactActivityStartDateOption, dateStartDate)
+                            dateFinishDate = DateAdd(DateInterval.Hour, GlobalVariables.User_Database_Settings(iUserIndex).EmailIntegration.iFormUpdateContactActivityEndDateOffset, dateStartDate)
 
                             oNewActivity.EndTime = dateFinishDate
 

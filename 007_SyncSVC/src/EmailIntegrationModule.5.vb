@@ -412,6 +412,7 @@ L1:
 
         ' now perform the comparison operations
         For i = 0 To UBound(User_Database_Settings(iUserIndex).EmailIntegration.Owner_Assignments)
+            vOperant2 = Nothing
             ' Val reads only the leading number and ignores the rest, so "1,000" gives 1 and
             ' "12abc" gives 12.
             If IsNumeric(vField) Then
@@ -460,7 +461,8 @@ L1:
                     If Len(vField) = 0 Then bolMeetsOp1Condition = True
             End Select
             If vOperant2 Is Nothing Then
-                ' Do Nothing
+                ' A rule without a second value has only its first condition.
+                bolMeetsOp2Condition = True
             Else
                 Select Case User_Database_Settings(iUserIndex).EmailIntegration.Owner_Assignments(i).strOperand2
                     Case ">"

@@ -179,10 +179,10 @@ Partial Module Outlook_Modules
                 'END PCR 318
                 User_Database_Settings(iUserIndex).EmailIntegration.bolFormContactUpdateActivity = .Fields("bolFormUpdateActivity").Value
                 User_Database_Settings(iUserIndex).EmailIntegration.strFormContactUpdateActivityType = Check_For_DBNull_String_With_Value(.Fields("strFormUpdateActivityType").Value)
-                User_Database_Settings(iUserIndex).EmailIntegration.iFormNewContactActivityStartDateOption = Check_For_DBNull_Number(.Fields("iParseActivityUpdateContactStartDate"))
+                User_Database_Settings(iUserIndex).EmailIntegration.iFormUpdateContactActivityStartDateOption = Check_For_DBNull_Number(.Fields("iParseActivityUpdateContactStartDate"))
                 ' Same option-to-offset mapping as the new-contact block above, stored in the
                 ' update-contact offset member.
-                Select Case User_Database_Settings(iUserIndex).EmailIntegration.iFormNewContactActivityStartDateOption
+                Select Case User_Database_Settings(iUserIndex).EmailIntegration.iFormUpdateContactActivityStartDateOption
                     Case 0
                         User_Database_Settings(iUserIndex).EmailIntegration.oFormUpdateContactActivityStartDateOffset = ""
                     Case 1
@@ -194,7 +194,7 @@ Partial Module Outlook_Modules
                     Case 4
                         User_Database_Settings(iUserIndex).EmailIntegration.oFormUpdateContactActivityStartDateOffset = Check_For_DBNull_String_No_Value(.Fields("strPaseActivityUpdateContactStartDateOffset"))
                 End Select
-                User_Database_Settings(iUserIndex).EmailIntegration.iFormNewContactActivityEndDateOffset = Check_For_DBNull_Number(.Fields("iParseActivityUpdateContactEndDateOffset"))
+                User_Database_Settings(iUserIndex).EmailIntegration.iFormUpdateContactActivityEndDateOffset = Check_For_DBNull_Number(.Fields("iParseActivityUpdateContactEndDateOffset"))
                 User_Database_Settings(iUserIndex).EmailIntegration.strFormContactUpdateActivityRegarding = Check_For_DBNull_String_With_Value(.Fields("strFormUpdateActivityRegarding").Value)
                 User_Database_Settings(iUserIndex).EmailIntegration.strFormContactUpdateScheduleActivityDetails = Check_For_DBNull_String_With_Value(.Fields("strParseActivityDetails_Update").Value)
                 User_Database_Settings(iUserIndex).EmailIntegration.iFormContactUpdateScheduleActivityPriority = Check_For_DBNull_Number(.Fields("iParseActivityPriority_Update"))

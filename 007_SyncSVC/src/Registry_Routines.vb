@@ -297,6 +297,8 @@ End Function
             ' The registry kind follows the runtime type of the data. An Integer such as 5 is
             ' stored as a DWORD, while a Boolean such as True is stored as the text "True".
             UserKey.SetValue(strRegSubKey, varRegData)
+            ' Written through at once: the engine ends by killing its own process.
+            UserKey.Flush()
 
         Catch ex As Exception
             PCRM_Status_Handling_Module("Error on Create_Key_Value: " & ex.Message & " on register: " & strRegSubKey)

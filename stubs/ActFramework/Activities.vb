@@ -375,7 +375,8 @@ Namespace Act.Framework.Activities
 
         Public Property ExternalId() As String
             Get
-                Return CStr(Item("EXTERNALID"))
+                ' An activity that came from nowhere else has an empty external id.
+                Return If(CStr(Item("EXTERNALID")), "")
             End Get
             Set(ByVal value As String)
                 SetItem("EXTERNALID", value)

@@ -29,7 +29,7 @@ Public Class EngineTests
     Public Sub Dispose() Implements IDisposable.Dispose
         If objFolderDetection Is Nothing Then oSettings.DeleteValue("Folder_Reset_Detection") Else oSettings.SetValue("Folder_Reset_Detection", objFolderDetection)
         oSettings.Flush()
-        If Environ("KEEP_SYNCSVC") = "" Then Directory.Delete(strConfig, True)
+        Directory.Delete(strConfig, True)
     End Sub
 
     ''' <summary>As 006's first start: the hidden licence keys and a trial for 495 users.</summary>
@@ -136,7 +136,8 @@ Public Class EngineTests
         If Directory.Exists(Path.Combine(strWork, "pcrmlog")) Then Directory.Delete(Path.Combine(strWork, "pcrmlog"), True)
         ' The clean-up (syveVelCleanup.exe) that an earlier run starts ends every engine of this name
         ' 25 seconds later: wait for it.
-        Do While Process.GetProcesses().Any(Function(p) Is_Fresh_Cleanup(p.Id))
+        Dim dGiveUp As Date = Now.AddMinutes(2)
+        Do While Process.GetProcesses().Any(Function(p) Is_Fresh_Cleanup(p.Id)) And Now < dGiveUp
             Threading.Thread.Sleep(1000)
         Loop
         Using oEngine As Process = Process.Start(oStart)
@@ -193,6 +194,7 @@ Public Class EngineTests
 
         Dim strSecondRun As String = Run_Engine("-N 1 ""Alex Admin""")
         Assert.Contains("Outlook added: 0, Outlook updated: 0, Outlook removed: 0", strSecondRun)
+        Assert.Contains("Outlook calendar added: 0, updated: 0", strSecondRun)
         Assert.Equal(12, Outlook_Folder(Redemption.rdoDefaultFolders.olFolderContacts).Items.Count)
     End Sub
 
