@@ -138,6 +138,8 @@ Module Melritra_Registration
         Try
             regKey = LocMachine.CreateSubKey(strRegKeyPath)
             regKey.SetValue(strRegSubKey, varRegData)
+            ' Written through at once: the sync engine ends by killing its own process.
+            regKey.Flush()
         Catch Excpt As Exception
             MsgBox("Error on Create_Key_Value: " & Excpt.Message)
         End Try

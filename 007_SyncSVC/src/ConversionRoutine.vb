@@ -187,8 +187,7 @@ Process_Contact_Error:
         Dim ACTGroups As Act.Framework.Groups.GroupList = ACTFM.Groups.GetGroupsByID(Nothing, aGroup)
         If ACTGroups.Count > 0 Then
             Dim aContact() As Guid = {oContact.ID}
-            Dim ACTGroup As Object = ACTGroups(0)
-            ACTGroup.AddContacts(ACTFM.Contacts.GetContactsByID(Nothing, aContact))
+            ACTGroups(0).AddContacts(ACTFM.Contacts.GetContactsByID(Nothing, aContact))
         End If
         Exit Sub
 
