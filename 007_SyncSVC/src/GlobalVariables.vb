@@ -773,17 +773,17 @@ Module GlobalVariables
     Public LookupLastNameCriteria As CriteriaColumn = Nothing
 
     'Creates a class for encrypting keys....
-    Private strMyEnkKey45 As String = "KEY_PART_2_PLACEHOLDER"
+    Private strMyEnkKey45 As String = "<KEY_PART_3>"
     ''' <summary>
     ''' Module fields are initialized in the order they are written, so the three key parts must
     ''' stay above MyEncryptor. If they were moved below it, they would still be Nothing when the
     ''' key is built, and the key would differ.
     ''' </summary>
-    Private strMyEnkKey1 As String = "KEY_PART_1_PLACEHOLDER"
-    Private strMyEndKey321 As String = "KEY_PART_3_PLACEHOLDER"
+    Private strMyEnkKey1 As String = "<KEY_PART_2>"
+    Private strMyEndKey321 As String = "<KEY_PART_1>"
     ''' <summary>
-    ''' The key is joined as part 3, then 1, then 2, the same parts as the main window (006) uses, so the
-    ''' engine reads the passwords that 006 stores. Changing any part or the join order gives a different key, and anything encrypted with
+    ''' The key is joined as the same three parts, in the same order, as the key the main window (006)
+    ''' builds at load (frmMain.6.vb), so the engine reads the passwords that 006 stores. Changing any part or the join order gives a different key, and anything encrypted with
     ''' the old key will not decrypt with the new one.
     ''' </summary>
     Public MyEncryptor As New MyDesEncryptor(strMyEndKey321 & strMyEnkKey1 & strMyEnkKey45)

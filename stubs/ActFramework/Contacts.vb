@@ -8,12 +8,34 @@ Imports Act.Framework.Users
 Namespace Act.Framework.MutableEntities
     Public MustInherit Class MutableEntity
         Friend Fm As ActFramework
-        Friend Row As DataRow
+        Private m_Row As DataRow
+        ' The values the record was read with: once its row is deleted, by this object or another,
+        ' it keeps them, as a fetched record does.
+        Private m_Values() As Object
+        Private m_Gone As Boolean
 
         Friend Sub New(ByVal oFramework As ActFramework, ByVal r As DataRow)
             Fm = oFramework
-            Row = r
+            m_Row = r
+            If r.RowState <> DataRowState.Detached AndAlso r.RowState <> DataRowState.Deleted Then m_Values = r.ItemArray
         End Sub
+
+        Friend ReadOnly Property Row() As DataRow
+            Get
+                If Not m_Gone AndAlso m_Values IsNot Nothing AndAlso (m_Row.RowState = DataRowState.Detached OrElse m_Row.RowState = DataRowState.Deleted) Then
+                    Dim Copy As DataRow = m_Row.Table.NewRow()
+                    Copy.ItemArray = m_Values
+                    m_Row = Copy
+                    m_Gone = True
+                End If
+                Return m_Row
+            End Get
+        End Property
+
+        Private Function Gone() As Boolean
+            Dim r As DataRow = Row
+            Return m_Gone
+        End Function
 
         Friend Function Item(ByVal strColumn As String) As Object
             Return ActDatabase.Value(Row(strColumn))
@@ -31,6 +53,7 @@ Namespace Act.Framework.MutableEntities
 
         ' Writes the entity to the database (a new one is added) and saves the file.
         Public Overridable Sub Update()
+            If Gone() Then Throw New InvalidOperationException("The record has been deleted.")
             If Row.Table.Columns.Contains("EDITDATE") Then Row("EDITDATE") = Now
             If Row.RowState = DataRowState.Detached Then Row.Table.Rows.Add(Row)
             Fm.Database().Save()
@@ -51,7 +74,9 @@ Namespace Act.Framework.MutableEntities
             Return r
         End Function
 
+        ' A record already deleted stays deleted.
         Friend Sub Delete()
+            If Gone() Then Return
             Row.Delete()
             Fm.Database().Save()
         End Sub

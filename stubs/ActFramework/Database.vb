@@ -40,7 +40,7 @@ Namespace Act.Framework
             Disk.AcceptChanges()
             For Each t As DataTable In Data.Tables
                 For Each r As DataRow In t.Select("", "", DataViewRowState.Unchanged)
-                    If Disk.Tables(t.TableName).Rows.Find(t.PrimaryKey.Select(Function(c) r(c)).ToArray()) Is Nothing Then r.Delete()
+                    If Disk.Tables(t.TableName).Rows.Find(t.PrimaryKey.Select(Function(c) r(c)).ToArray()) Is Nothing Then t.Rows.Remove(r)
                 Next
             Next
             Data.Merge(Disk, True)

@@ -675,12 +675,17 @@ Namespace Redemption
             End Get
         End Property
 
+        ' Set by Delete: a deleted item can't be saved.
+        Friend Deleted As Boolean
+
         Public Overridable Sub Save()
+            If Deleted Then Throw New COMException("The item has been deleted.")
             LocalStore.SaveItem(Me)
         End Sub
 
         Public Overridable Sub Delete(Optional ByVal DeleteFlags As Object = Nothing)
             LocalStore.DeleteItem(Me)
+            Deleted = True
         End Sub
 
         Public Function Move(ByVal DestFolder As RDOFolder) As RDOMail
@@ -881,6 +886,7 @@ Namespace Redemption
         ''' <summary>An occurrence saves as an exception of its series; a series saves itself.</summary>
         Public Overrides Sub Save()
             If Master Is Nothing Then MyBase.Save() : Return
+            If Deleted Then Throw New COMException("The item has been deleted.")
             Master.Pattern.SetException(OriginalDate, False, Me)
             Master.Save()
         End Sub
@@ -889,6 +895,7 @@ Namespace Redemption
             If Master Is Nothing Then MyBase.Delete() : Return
             Master.Pattern.SetException(OriginalDate, True, Me)
             Master.Save()
+            Deleted = True
         End Sub
 
         Private Sub IDelete(Optional ByVal DeleteFlags As Object = Nothing) Implements IRDOAppointmentItem.Delete
