@@ -476,9 +476,8 @@ ExitThisFunction:
                 Exit Sub
             End Try
 
-            ' Rows are written only when the sender's Name matches one of these list names. Any
-            ' other sender leaves the file created but empty.
-            Select Case sender.name
+            ' Rows are written from the list that the menu was opened on.
+            Select Case mnuEmailParsingStrategy.SourceControl.Name
                 Case "ListACTFieldMatch"
                     For Each item In ListACTFieldMatch.Items
                         ' Each field is wrapped in "-:::-" markers. item.Text and SubItems(0).Text

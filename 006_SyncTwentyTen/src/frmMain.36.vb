@@ -56,7 +56,7 @@ Partial Friend Class frmMain
                     ' whose key matches no item are skipped.
                     SourceString = Get_Item_From_Coded_String(FileLine, 2)
 
-                    Select Case sender.name
+                    Select Case mnuEmailParsingStrategy.SourceControl.Name
                         Case "ListACTFieldMatch"
                             For Each tempitem In ListACTFieldMatch.Items
 

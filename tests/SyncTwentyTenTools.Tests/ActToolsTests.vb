@@ -20,7 +20,7 @@ Public Class ActToolsTests
         Assert.False(IsDate(Act_Database().Contacts.GetContactFieldDescriptor("TBL_CONTACT.BIRTHDATE").GetValue(oContact)))
     End Sub
 
-    <Fact(Skip:="The ACT! stand-in's activity list fails (RowNotInTable) on the activity after one that was deleted.")>
+    <Fact>
     Public Sub ActCleaner_Deletes_The_Cleared_Recurring_Activities_Only()
         Dim oAct = Act_Database()
         Dim oStandUp = oAct.Activities.GetTaskListItems(Nothing, Nothing, d_ACT_BeginDate, d_ACT_EndDate, Act.Framework.Activities.FirstInstanceRestriction.FirstOnly, False).Cast(Of Act.Framework.Activities.Activity).First(Function(a) a.Regarding = "Weekly team stand-up")
@@ -141,7 +141,7 @@ End Class
 Public Class ActActivityToolsTests
     Inherits ToolsWorld
 
-    <Fact(Skip:="The ACT! stand-in's Activity.ExternalId is Nothing, not empty, when unset.")>
+    <Fact>
     Public Sub List_Activities_Shows_The_Users_Activities()
         Click(frmMainInterface.MenuItem58)
         Dim frmTool = Opened(Of frmListACTActivityDetails)()
@@ -207,6 +207,27 @@ Public Class ActActivityToolsTests
         Dim oContact As Contact = Act_Database().Contacts.GetContacts(Nothing)(5)
         Assert.True(oContact.LastModified > dBefore)
         Assert.Equal("Shah Consulting", oContact.Company)
+    End Sub
+
+    <Fact>
+    Public Sub Stop_Alarms_Clears_The_Alarms_Of_The_Users_Activities_Only()
+        Dim oAct = Act_Database()
+        For Each oActivity In oAct.Activities.GetActivityList(Nothing, Nothing, #12/1/2026#, #12/31/2026#).Cast(Of Act.Framework.Activities.Activity).Where(Function(a) a.Regarding = "Weekly team stand-up" OrElse a.Regarding = "Meeting with John Baker")
+            oActivity.IsAlarmed = True
+            oActivity.Update()
+        Next
+        Run(Sub() Click(frmMainInterface.MenuItem184))
+        Assert.Equal({"All alarms cleared for user: Alex Admin"}, colMessages)
+        Dim colAlarmed = Act_Database().Activities.GetActivityList(Nothing, Nothing, #12/1/2026#, #12/31/2026#).Cast(Of Act.Framework.Activities.Activity).Where(Function(a) a.IsAlarmed).Select(Function(a) a.Regarding).Distinct()
+        Assert.Equal({"Meeting with John Baker"}, colAlarmed)
+    End Sub
+
+    <Fact>
+    Public Sub Test_Activity_Creation_Creates_A_Call_With_The_Users_Own_Contact()
+        Run(Sub() Click(frmMainInterface.MenuItem227))
+        Assert.StartsWith("Found Activity by External ID: ", Assert.Single(colMessages))
+        Dim oTest = Act_Database().Activities.GetActivityList(Nothing, Nothing, Today, Today.AddDays(1)).Cast(Of Act.Framework.Activities.Activity).First(Function(a) a.Regarding = "1111 Test for ID 1111")
+        Assert.Equal("22222222-0000-0000-0000-000000000001", oTest.ActivityContacts.Cast(Of Contact).Single().ID.ToString())
     End Sub
 
     <Fact>

@@ -1,3 +1,5 @@
+Imports System.Reflection
+
 ''' <summary>The e-mail tools, each opened as the main window opens it.</summary>
 Public Class EmailToolsTests
     Inherits ToolsWorld
@@ -74,6 +76,34 @@ Public Class EmailToolsTests
         Run(Sub() Click(frmTool.Button1))
         Assert.Empty(colMessages)
         Assert.Contains("Company = Lopez Logistics" & vbCrLf, frmTool.txtParseResult.Text)
+    End Sub
+
+    <Fact>
+    Public Sub Parsing_Strategy_Exports_The_Fields_Of_The_List_And_Imports_Them_Back()
+        Dim oField As ListViewItem = frmMainInterface.ListACTFieldMatch.Items.Add("Company")
+        oField.Tag = "TBL_CONTACT.COMPANYNAME"
+        For Each strValue As String In {"Company:", "EOL", "Remove Spaces", "[DNIT]", "No"}
+            oField.SubItems.Add(strValue)
+        Next
+        Dim strFile As String = Path.Combine(strWork, "strategy.txt")
+        ' The file dialog, answered as a user types the file name and presses its button.
+        Dim oDialog As Action(Of Form) = Sub(frmDialog As Form)
+                                             frmDialog.Controls.OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = strFile
+                                             frmDialog.Controls.OfType(Of Button).First(Function(b) b.Text = "Save" OrElse b.Text = "Open").PerformClick()
+                                         End Sub
+        ' The menu opened by a right click on the list.
+        Dim oMessage As Message = Message.Create(frmMainInterface.ListACTFieldMatch.Handle, &H7B, frmMainInterface.ListACTFieldMatch.Handle, IntPtr.Zero)
+        GetType(Control).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frmMainInterface.ListACTFieldMatch, {oMessage})
+        Run(Sub() Click(frmMainInterface.ExportToCSVToolStripMenuItem), oDialog)
+        Assert.Contains("-:::-Company-:::-TBL_CONTACT.COMPANYNAME-:::-Company-:::-Company:-:::-EOL-:::-Remove Spaces-:::-[DNIT]-:::-No-:::-", File.ReadAllText(strFile))
+
+        oField.SubItems(1).Text = "Firm:"
+        oField.SubItems(5).Text = "Yes"
+        Run(Sub() Click(frmMainInterface.ImportFromCSVToolStripMenuItem), oDialog)
+        frmMainInterface.mnuEmailParsingStrategy.Close()
+        Assert.Equal({"Export Done", "Import Done"}, colMessages)
+        Assert.Equal("Company:", oField.SubItems(1).Text)
+        Assert.Equal("No", oField.SubItems(5).Text)
     End Sub
 
     <Fact>
