@@ -125,6 +125,7 @@ Public Class frmCopyUserSettings
             objRecordSet.Fields("Tasks_Form").Value = objUserSourceRecordSet.Fields("Tasks_Form").Value
             objRecordSet.Fields("FileAsUserOption").value = objUserSourceRecordSet.Fields("FileAsUserOption").value
             objRecordSet.Fields("FileAsBuildOption").value = objUserSourceRecordSet.Fields("FileAsBuildOption").value
+            objRecordSet.Update()
 
                 ' Each helper reopens the source by ID itself, so it depends only on txtACTUserID
                 ' and the Tag, not on the recordsets held here. Most helpers catch their own

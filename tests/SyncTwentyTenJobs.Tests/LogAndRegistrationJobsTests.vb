@@ -1,0 +1,62 @@
+''' <summary>The processing and e-mail logs, and the Registration and Help menus.</summary>
+Public Class LogAndRegistrationJobsTests
+    Inherits JobsWorld
+
+    ' There is no web browser or text viewer here: the page or file that opens is the one the link to it names.
+    Private Const strNoBrowser As String = "Your Windows security settings disabled our software from opening the link to the online page requested."
+
+    <Fact>
+    Public Sub Open_Log_Opens_The_Processing_Log_And_Clear_Log_Removes_It()
+        Run(Sub() Click(frmMainInterface.MenuItem67))
+        Assert.Equal("There is no log file " & Log_Filename & ". You must run torvolio Sync first to create the log.", colMessages.Last())
+        File.WriteAllText(Log_Filename, "Done Synchronizing. End.")
+        Run(Sub() Click(frmMainInterface.MenuItem67))
+        Assert.StartsWith(strNoBrowser, colMessages.Last())
+        Assert.Equal(Log_Filename, Clipboard.GetText())
+        Run(Sub() Click(frmMainInterface.MenuItem68))
+        Assert.Equal("Processing Log Cleared.", colMessages.Last())
+        Assert.False(File.Exists(Log_Filename))
+    End Sub
+
+    <Fact>
+    Public Sub Email_Log_Puts_The_Log_In_A_Draft_To_Support()
+        File.WriteAllText(Log_Filename, "Done Synchronizing. End.")
+        Run(Sub() Click(frmMainInterface.MenuItem52))
+        Assert.Empty(colMessages.Where(Function(m) Not m.StartsWith("Error on Retrieve history id")))
+        ' The new mail is shown for the user to send.
+        Dim frmMail As Form = Application.OpenForms.Cast(Of Form).Single(Function(f) f.Text = "Log File for User: Alex Admin")
+        Assert.Contains("To: support@vendor.example", frmMail.Controls(0).Text)
+        frmMail.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Purchase_Opens_The_Purchase_Page()
+        Run(Sub() Click(frmMainInterface.mnuPurchase))
+        Assert.Equal({strNoBrowser}, colMessages.Select(Function(m) m.Substring(0, strNoBrowser.Length)))
+        Assert.Equal("http://www.softvendor.example/purchase.htm", Clipboard.GetText())
+    End Sub
+
+    <Fact>
+    Public Sub Request_Licence_Activation_Sends_The_Registration()
+        Run(Sub() Click(frmMainInterface.MenuLActivation1))
+        Assert.Equal("Please follow the directions Emailed to you to activate your product.", colMessages.Last())
+    End Sub
+
+    <Fact>
+    Public Sub A_Wrong_Unlock_Code_Is_Refused_And_No_Key_Is_Made()
+        Dim strUnlock As String = Get_Registration_Data(501)
+        Run(Sub() Click(frmMainInterface.MenuUnlock1), Sub(frmCode As frmLicense)
+                                                                frmCode.txtLicense.Text = "ABCDE-FGHI-JKLM-NOPQ"
+                                                                frmCode.txtUnlockCode.Text = "12345-6789-0123-4567"
+                                                                Click(frmCode.SaveData)
+                                                            End Sub)
+        Assert.Equal({"Invalid Keycode. Please try again."}, colMessages)
+        Assert.True(bolTemporary_License)
+        Assert.Equal(strUnlock, Get_Registration_Data(501))
+    End Sub
+
+    <Fact>
+    Public Sub About_Shows_The_Program()
+        Run(Sub() Click(frmMainInterface.mnuAboutACT2OPro), Sub(frmAboutBox As frmAbout) Assert.NotEqual("", frmAboutBox.lblVersion.Text))
+    End Sub
+End Class
