@@ -517,6 +517,15 @@ Convert_ALL_Database_Contacts_Error:
             End If
             If ACTActivity Is Nothing Then Continue For
             User_Database_Settings(iUserIndex).Statistics.iTotalActivitiesAnalyzed += 1
+            ' A cleared activity is removed from Outlook when the cleared action is 0 (see the
+            ' removal checks); it is not written there.
+            If ACTActivity.IsCleared And Not Group_Activities(iCounter).bolIsRecur Then
+                If Check_If_This_Activity_Goes_To_Tasks_Folder(iUserIndex, ACTActivity.TypeId) Then
+                    If Current_Database_Settings.iTaskClearedAction = 0 Then Continue For
+                ElseIf Current_Database_Settings.iCalendarClearedAction = 0 Then
+                    Continue For
+                End If
+            End If
 
             If Check_If_This_Activity_Goes_To_Tasks_Folder(iUserIndex, ACTActivity.TypeId) Then
                 If User_Database_Settings(iUserIndex).bolTodosActivitiesEnabled Then Convert_ACT_Activity_To_Outlook_Task(iUserIndex, ACTActivity, Group_Activities(iCounter).ActivityID.ToString)
@@ -557,7 +566,15 @@ Convert_ALL_Activities_Error:
         OutlookAppointment.Subject = Create_Subject_Line_From_ACT_Activity(ACTActivity, iUserIndex)
         OutlookAppointment.Body = Create_Activity_Body_Text(iUserIndex, ACTActivity)
         OutlookAppointment.BillingInformation = strActivityID
+        If Is_This_Activity_Recurring(ACTActivity) Then Set_Outlook_Recurrence_From_ACT(OutlookAppointment, ACTActivity)
         If Save_Appointment_Information(OutlookAppointment, User_Database_Settings(iUserIndex).strMeetingsCallsFolderStoreID) = False Then Exit Sub
+        If Is_This_Activity_Recurring(ACTActivity) Then
+            ' Occurrences deleted in ACT!, and cleared ones when the cleared action is 0, are
+            ' removed from the Outlook series.
+            For Each dOccurrence As Date In ACTActivity.DeletedDates.Concat(If(Current_Database_Settings.iCalendarClearedAction = 0, ACTActivity.ClearedDates, New List(Of Date)))
+                Set_Recurring_Exception_From_ACT_To_RDO(iUserIndex, ACTActivity, OutlookAppointment, False, dOccurrence)
+            Next
+        End If
 
         If bolNew Then
             User_Database_Settings(iUserIndex).Statistics.iOutlookCalendarAdded += 1
@@ -570,6 +587,38 @@ Convert_ALL_Activities_Error:
 Convert_Appointment_Error:
         PCRM_Status_Handling_Module("Error on Convert ACT! Activity To Outlook Appointment: " & strActivityID & ". Error: " & Err.Description)
         Err.Clear()
+    End Sub
+
+    ''' <summary>
+    ''' The Outlook recurrence pattern of an ACT! series (RecurSpec): daily, weekly on the start
+    ''' day, monthly or yearly on the start date, every Frequency periods, up to its end date.
+    ''' </summary>
+    Private Sub Set_Outlook_Recurrence_From_ACT(ByRef OutlookAppointment As RDOAppointmentItem, ByRef ACTActivity As Activity)
+        Dim OutlookRecurrencePattern As RDORecurrencePattern = OutlookAppointment.GetRecurrencePattern()
+        Dim RecurSpec As ActivityRecurSpec = ACTActivity.RecurSpec
+
+        With OutlookRecurrencePattern
+            Select Case RecurSpec.Period
+                Case ActivityRecurPeriod.Daily
+                    .RecurrenceType = 0
+                Case ActivityRecurPeriod.Weekly
+                    .RecurrenceType = 1
+                    .DayOfWeekMask = 1 << ACTActivity.StartTime.DayOfWeek
+                Case ActivityRecurPeriod.Monthly
+                    .RecurrenceType = 2
+                    .DayOfMonth = ACTActivity.StartTime.Day
+                Case ActivityRecurPeriod.Yearly
+                    .RecurrenceType = 5
+                    .DayOfMonth = ACTActivity.StartTime.Day
+                    .MonthOfYear = ACTActivity.StartTime.Month
+            End Select
+            .Interval = Math.Max(RecurSpec.Frequency, 1)
+            .PatternStartDate = Date_Remove_Time_From_Date(ACTActivity.StartTime)
+            .StartTime = ACTActivity.StartTime
+            .EndTime = ACTActivity.EndTime
+            .NoEndDate = RecurSpec.IsEndless Or RecurSpec.EndDate = Date.MaxValue
+            If Not .NoEndDate Then .PatternEndDate = RecurSpec.EndDate
+        End With
     End Sub
 
     Private Sub Convert_ACT_Activity_To_Outlook_Task(ByVal iUserIndex As Integer, ByRef ACTActivity As Activity, ByVal strActivityID As String)
@@ -779,7 +828,7 @@ Create_ACT_Calendar_Conversion_Array_Error:
         If User_Database_Settings(iUserIndex).Sync_Settings.bolSyncCalendarRemoveACTWhenRemovedInOutlook = False Then Exit Sub
         If Current_Database_Settings.bolIgnoreUpdateDates Then Exit Sub
         User_Database_Settings(iUserIndex).Statistics.dSyncCalendarCheckOutlookDeletedBegin = Now()
-        Queue_Rows_Gone_From_Outlook(User_Database_Settings(iUserIndex).strCalendar_Index_Database, User_Database_Settings(iUserIndex).strMeetingsCallsFolderStoreID, ItemsToAddOrDelete.ACTMeeting_Delete, "Meeting Deleted in Outlook", "I")
+        Queue_Rows_Gone_From_Outlook(User_Database_Settings(iUserIndex).strCalendar_Index_Database, User_Database_Settings(iUserIndex).strMeetingsCallsFolderStoreID, ItemsToAddOrDelete.ACTMeeting_Delete, "Meeting Deleted in Outlook", Nothing)
         User_Database_Settings(iUserIndex).Statistics.dSyncCalendarCheckOutlookDeletedEnd = Now()
     End Sub
 
@@ -793,29 +842,35 @@ Create_ACT_Calendar_Conversion_Array_Error:
     End Sub
 
     ''' <summary>
-    ''' Queues the action for each index row whose Outlook item no longer exists.
+    ''' Queues the action for each index row whose Outlook item no longer exists; with no
+    ''' OtherParameters, "R" for a recurring series and "I" for a single item.
     ''' </summary>
     Private Sub Queue_Rows_Gone_From_Outlook(ByVal strIndexTable As String, ByVal strStoreID As String, ByVal iAction As ItemsToAddOrDelete, ByVal strReason As String, ByVal OtherParameters As Object)
         For Each Row As String() In Read_Index_Rows(strIndexTable)
             If Len(Row(1)) > 0 AndAlso Does_Outlook_Item_Exist(Row(1), strStoreID) = False Then
-                Add_Item_To_Be_Syncrhonized(iAction, Row(0), strReason, Row(2), Row(1), OtherParameters)
+                Add_Item_To_Be_Syncrhonized(iAction, Row(0), strReason, Row(2), Row(1), If(OtherParameters Is Nothing, Row(4), OtherParameters))
             End If
         Next
     End Sub
 
     ''' <summary>
-    ''' Task index rows whose ACT! to-do no longer exists: the Outlook task is queued for removal.
+    ''' Task index rows whose ACT! to-do no longer exists: the Outlook task is queued for removal;
+    ''' a cleared one is queued to be cleared.
     ''' </summary>
     Public Sub Check_Which_ACT_Task_Items_Have_Been_Removed(ByVal iUserIndex As Integer)
         Dim Row() As String
+        Dim ACTActivity As Activity
 
         If User_Database_Settings(iUserIndex).bolTodosActivitiesEnabled = False Or RDOTaskFolder Is Nothing Then Exit Sub
         If User_Database_Settings(iUserIndex).Sync_Settings.bolSyncTasksRemoveOutlookWhenRemovedInACT = False Then Exit Sub
         If Current_Database_Settings.bolIgnoreUpdateDates Then Exit Sub
         User_Database_Settings(iUserIndex).Statistics.dSyncTasksACTDeletedBegin = Now()
         For Each Row In Read_Index_Rows(User_Database_Settings(iUserIndex).strTasks_Index_Database)
-            If Get_Activity_Instance_By_ActivityID(Row(0), iUserIndex, False) Is Nothing Then
+            ACTActivity = Get_Activity_Instance_By_ActivityID(Row(0), iUserIndex, False)
+            If ACTActivity Is Nothing Then
                 Add_Item_To_Be_Syncrhonized(ItemsToAddOrDelete.OutlookTask_Delete, Row(0), "Todo Deleted in ACT!", Row(2), Row(1), "")
+            ElseIf ACTActivity.IsCleared Then
+                Add_Item_To_Be_Syncrhonized(ItemsToAddOrDelete.OutlookTask_Clear, Row(0), "Todo Cleared in ACT!", Row(2), Row(1), "I")
             End If
         Next
         User_Database_Settings(iUserIndex).Statistics.dSyncTasksACTDeletedEnd = Now()
@@ -916,7 +971,8 @@ Create_ACT_Calendar_Conversion_Array_Error:
             Rows.Add(New String() {Trim(Check_For_DBNull_String_With_Value(rstIndex.Fields("ACT_Item_ID").Value)),
                                    Trim(Check_For_DBNull_String_With_Value(rstIndex.Fields("Outlook_EntryID").Value)),
                                    Check_For_DBNull_String_With_Value(rstIndex.Fields("Name").Value),
-                                   Check_For_DBNull_String_With_Value(rstIndex.Fields("Outlook_Update_Date").Value)})
+                                   Check_For_DBNull_String_With_Value(rstIndex.Fields("Outlook_Update_Date").Value),
+                                   If(Is_Recurring_Index_Row(rstIndex), "R", "I")})
             rstIndex.MoveNext()
         Loop
         Close_Records(rstIndex)
@@ -926,6 +982,16 @@ Read_Index_Rows_Error:
         PCRM_Status_Handling_Module("Error on Read Index Rows: " & strIndexTable & ". Error: " & Err.Description)
         Err.Clear()
         Return Rows
+    End Function
+
+    ''' <summary>
+    ''' True for a row of an activities or tasks index that holds a recurring series.
+    ''' </summary>
+    Private Function Is_Recurring_Index_Row(ByRef rstIndex As ADODB.Recordset) As Boolean
+        For Each IndexField As ADODB.Field In rstIndex.Fields
+            If IndexField.Name = "IsRecurrence" Then Return Not IsDBNull(IndexField.Value) AndAlso CBool(IndexField.Value)
+        Next
+        Return False
     End Function
 
     Private Function Index_By_EntryID(ByVal strIndexTable As String) As Dictionary(Of String, String())
@@ -988,6 +1054,12 @@ Read_Index_Rows_Error:
 
         PCRM_Status_Handling_Module("Synchronization actions for user " & User_Database_Settings(iUserIndex).strACTUsername & ": " & Total_Records_To_Be_Deleted)
         If Total_Records_To_Be_Deleted = 0 Then Return True
+
+        ' The removal checks close the index tables; the actions update them.
+        With User_Database_Settings(iUserIndex)
+            If .bolCalendarActivitiesEnabled And rstActivitiesSyncDB Is Nothing Then Open_Activity_Synchronization_Database(.strCalendar_Index_Database, "PODSA")
+            If .bolTodosActivitiesEnabled And rstTasksSyncDB Is Nothing Then Open_Tasks_Synchronization_Database(.strTasks_Index_Database, "PODSA")
+        End With
 
         If bolInteractive Then
             Dim frmPreview As New frmPreviewSync

@@ -198,12 +198,6 @@ Partial Module Outlook_Modules
         End If
         ACT_Activity.Details = Get_Clean_Text_From_Body(Check_For_Null_String(OutlookItem.Body), bolIsTask).strCleanText
         ACT_Activity.Update()
-
-        If bolIsTask Then
-            If bolNewActivity Then User_Database_Settings(iUserIndex).Statistics.iACTTasksAdded += 1 Else User_Database_Settings(iUserIndex).Statistics.iACTTasksUpdated += 1
-        Else
-            If bolNewActivity Then User_Database_Settings(iUserIndex).Statistics.iACTCalendarAdded += 1 Else User_Database_Settings(iUserIndex).Statistics.iACTCalendarUpdated += 1
-        End If
         Exit Sub
 
 Process_Appointment_Error:
@@ -395,7 +389,9 @@ Process_Task_Error:
     ''' </summary>
     Public Function Did_Outlook_Calendar_Change(ByVal strOutlookEntryID As String, ByVal dLastModificationTime As Object) As Boolean
         If Not IsDate(dLastModificationTime) Then Return True
-        If Does_Calendar_Exist_By_EntryID(strOutlookEntryID) = False Then Return True
+        ' The caller passes the item's BillingInformation, the ACT! ID of the index row.
+        Find_Record_In_Recordset(rstActivitiesSyncDB, strOutlookEntryID, False, "", False)
+        If rstActivitiesSyncDB.EOF Then Return True
         If IsDBNull(rstActivitiesSyncDB.Fields("Outlook_Update_Date").Value) Then Return True
         Return CDate(dLastModificationTime) > DateAdd(DateInterval.Second, 1, CDate(rstActivitiesSyncDB.Fields("Outlook_Update_Date").Value))
     End Function

@@ -235,4 +235,92 @@ Public Class EngineTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub ACT_Activities_Go_To_Calendar_And_Tasks_And_A_Second_Run_Changes_Nothing()
+        Dim oChris As Act.Framework.ActFramework = Add_Todo_For_Chris()
+        ' One occurrence of the weekly series deleted in ACT!.
+        oChris.Activities.DeleteActivity(oChris.Activities.GetActivityList(Nothing, Nothing, #12/14/2026#, #12/15/2026#).Cast(Of Act.Framework.Activities.Activity).First(Function(a) a.Regarding = "Weekly team stand-up"), Nothing)
+
+        Dim strFirstRun As String = Run_Engine("-N 1 ""Chris Sales""")
+        Assert.Contains("Outlook calendar added: 3, updated: 0, removed: 0", strFirstRun)
+        Assert.Contains("Outlook tasks added: 1, updated: 0, removed: 0", strFirstRun)
+        Dim rstSettings As New ADODB.Recordset
+        rstSettings.Open("SELECT * FROM User_Sync_Settings WHERE User_IndexID = 2", "Provider=Microsoft.ACE.OLEDB.15.0;Data Source=" & Path.Combine(strWork, "123syncU1Index.accdb"), ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockOptimistic)
+        Assert.True(CDate(rstSettings.Fields("Intelligent_Updater_Contact_Last_Update").Value) >= Today)
+        Assert.True(CDate(rstSettings.Fields("Intelligent_Updater_Calendar_Last_Update").Value) >= Today)
+        rstSettings.Close()
+        Dim colCalendar As List(Of Object) = Outlook_Folder(Redemption.rdoDefaultFolders.olFolderCalendar).Items.Cast(Of Object).ToList()
+        Dim colTasks As List(Of Object) = Outlook_Folder(Redemption.rdoDefaultFolders.olFolderTasks).Items.Cast(Of Object).ToList()
+        Dim oCall As Object = colCalendar.Single(Function(o) CStr(o.Subject).Contains("Call Maria about delivery schedule"))
+        Assert.Equal("44444444-0000-0000-0000-000000000001", oCall.BillingInformation)
+        Assert.Equal(#12/16/2026 10:00:00 AM#, CDate(oCall.Start).ToUniversalTime())
+        Assert.Contains(colCalendar, Function(o) CStr(o.Subject).Contains("Meeting with John Baker"))
+        Assert.DoesNotContain(colCalendar, Function(o) CStr(o.Subject).Contains("Order brochures"))
+        Assert.Contains(colTasks, Function(o) CStr(o.Subject).Contains("Order brochures"))
+        Dim oSeries As Redemption.RDORecurrencePattern = colCalendar.Single(Function(o) CStr(o.Subject).Contains("Weekly team stand-up")).GetRecurrencePattern()
+        Assert.Equal(1, oSeries.RecurrenceType)
+        Assert.Equal(#12/21/2026 9:00:00 AM#, oSeries.GetOccurence(#12/21/2026#).Start.ToUniversalTime())
+        Assert.ThrowsAny(Of Exception)(Function() oSeries.GetOccurence(#12/14/2026#))
+
+        Dim strSecondRun As String = Run_Engine("-N 1 ""Chris Sales""")
+        Assert.Contains("Outlook calendar added: 0, updated: 0, removed: 0", strSecondRun)
+        Assert.Contains("Outlook tasks added: 0, updated: 0, removed: 0", strSecondRun)
+        Assert.Equal(colCalendar.Count, Outlook_Folder(Redemption.rdoDefaultFolders.olFolderCalendar).Items.Count)
+        Assert.Equal(colTasks.Count, Outlook_Folder(Redemption.rdoDefaultFolders.olFolderTasks).Items.Count)
+    End Sub
+
+    ''' <summary>The ACT! database as Chris Sales, with a to-do of his own added.</summary>
+    Private Function Add_Todo_For_Chris() As Act.Framework.ActFramework
+        Dim oChris As New Act.Framework.ActFramework
+        oChris.LogOn(Path.Combine(strWork, "Sample.pad"), "Chris Sales", "chris")
+        Dim oTodo As Act.Framework.Activities.ActivityTemplate = oChris.Activities.CreateActivity(3)
+        oTodo.Regarding = "Order brochures"
+        oTodo.StartTime = Today.AddDays(3).AddHours(9)
+        oTodo.EndTime = oTodo.StartTime
+        oTodo.Update()
+        Return oChris
+    End Function
+
+    <Fact>
+    Public Sub Activities_Changed_Cleared_Deleted_Or_Added_On_One_Side_Reach_The_Other()
+        Dim oChris As Act.Framework.ActFramework = Add_Todo_For_Chris()
+        For Each strRegarding As String In {"Call Tom about the invoice", "Call Priya about the review"}
+            Dim oCall As Act.Framework.Activities.ActivityTemplate = oChris.Activities.CreateActivity(1)
+            oCall.Regarding = strRegarding
+            oCall.StartTime = Today.AddDays(4).AddHours(15)
+            oCall.EndTime = oCall.StartTime.AddMinutes(15)
+            oCall.Update()
+        Next
+        Run_Engine("-N 1 ""Chris Sales""")
+        Dim colActivities As List(Of Act.Framework.Activities.Activity) = oChris.Activities.GetActivityList(Nothing, Nothing, #1/1/2000#, #1/1/2100#).Cast(Of Act.Framework.Activities.Activity).ToList()
+        Dim oMeeting As Act.Framework.Activities.Activity = colActivities.First(Function(a) a.Regarding = "Meeting with John Baker")
+        oMeeting.Regarding = "Meeting with John Baker and Maria"
+        oMeeting.Update()
+        oChris.Activities.ClearActivity(colActivities.First(Function(a) a.Regarding = "Call Maria about delivery schedule"), Nothing, Nothing, False, Now, Now, "")
+        oChris.Activities.DeleteActivity(colActivities.First(Function(a) a.Regarding = "Order brochures"), Nothing, True)
+        Outlook_Folder(Redemption.rdoDefaultFolders.olFolderCalendar).Items.Cast(Of Object).Single(Function(o) CStr(o.Subject).Contains("Call Tom about the invoice")).Delete()
+        ' Changes are told by modification times kept to the second.
+        Threading.Thread.Sleep(2000)
+        Dim oPriya As Object = Outlook_Folder(Redemption.rdoDefaultFolders.olFolderCalendar).Items.Cast(Of Object).Single(Function(o) CStr(o.Subject).Contains("Call Priya about the review"))
+        oPriya.Subject = "Call Priya about the new review"
+        oPriya.Start = Today.AddDays(5).AddHours(16)
+        oPriya.End = Today.AddDays(5).AddHours(16).AddMinutes(15)
+        oPriya.Save()
+        Dim oLunch As Object = Outlook_Folder(Redemption.rdoDefaultFolders.olFolderCalendar).Items.Add()
+        oLunch.Subject = "Lunch with Priya"
+        oLunch.Start = Today.AddDays(2).AddHours(12)
+        oLunch.End = Today.AddDays(2).AddHours(13)
+        oLunch.Save()
+
+        Dim strLog As String = Run_Engine("-N 1 ""Chris Sales""")
+        Dim colCalendar As List(Of Object) = Outlook_Folder(Redemption.rdoDefaultFolders.olFolderCalendar).Items.Cast(Of Object).ToList()
+        Assert.Contains(colCalendar, Function(o) CStr(o.Subject).Contains("Meeting with John Baker and Maria"))
+        Assert.DoesNotContain(colCalendar, Function(o) CStr(o.Subject).Contains("Call Maria"))
+        Assert.Empty(Outlook_Folder(Redemption.rdoDefaultFolders.olFolderTasks).Items.Cast(Of Object).Where(Function(o) CStr(o.Subject).Contains("Order brochures")))
+        Dim colACT As List(Of Act.Framework.Activities.Activity) = ACT_Database().Activities.GetActivityList(Nothing, Nothing, #1/1/2000#, #1/1/2100#).Cast(Of Act.Framework.Activities.Activity).ToList()
+        Assert.Contains(colACT, Function(a) a.Regarding = "Lunch with Priya")
+        Assert.DoesNotContain(colACT, Function(a) a.Regarding = "Call Tom about the invoice")
+        Assert.Equal(Today.AddDays(5).AddHours(16), colACT.Single(Function(a) a.Regarding = "Call Priya about the new review").StartTime)
+    End Sub
+
 End Class
