@@ -106,6 +106,7 @@ Public Class EmailIntegrationTests
         oStart.WorkingDirectory = strInstall
         oStart.EnvironmentVariables("XDG_CONFIG_HOME") = strConfig
         oStart.EnvironmentVariables("MONO_IOMAP") = "all"
+        oStart.EnvironmentVariables("TORVOLIO_OUTLOOK_STORE") = Path.Combine(strWork, "OutlookStore")
         Using oEngine As Process = Process.Start(oStart)
             Assert.True(oEngine.WaitForExit(300000), "The engine did not end.")
         End Using
