@@ -912,7 +912,7 @@ Module Registry_Routines
         Is_Sync_Running_In_Background = False
         ' If the calling program has this same name, it finds itself, and the result is always
         ' True.
-        proc = Process.GetProcessesByName(strSyncExecutableName)
+        proc = Processes_Named(strSyncExecutableName)
         ' GetProcessesByName returns an empty array when nothing matches, and UBound of an empty
         ' array is -1, so only one or more matches give True.
         If UBound(proc) >= 0 Then
@@ -920,5 +920,20 @@ Module Registry_Routines
         Else
             Is_Sync_Running_In_Background = False
         End If
+    End Function
+    ''' <summary>
+    ''' The processes of this name, as GetProcessesByName finds them. Mono names every program it
+    ''' runs after the runtime, so there a program is also found by the "name.exe" its command line runs.
+    ''' </summary>
+    Public Function Processes_Named(ByVal strProcessName As String) As Process()
+        Return Process.GetProcesses().Where(Function(p) p.ProcessName = strProcessName OrElse Command_Line_Program(p.Id) = strProcessName & ".exe").ToArray()
+    End Function
+
+    Private Function Command_Line_Program(ByVal iProcessID As Integer) As String
+        Try
+            Return Path.GetFileName(File.ReadAllText("/proc/" & iProcessID & "/cmdline").Split(ChrW(0)).First(Function(a) a.EndsWith(".exe")).Replace("\", "/"))
+        Catch ex As Exception
+            Return ""
+        End Try
     End Function
 End Module

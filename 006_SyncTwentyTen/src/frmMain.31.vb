@@ -196,7 +196,7 @@ SaveError:
         ' GetProcessesByName expects the name without ".exe". Example:
         ' "torvolio-Sync-Background-Manager.exe" becomes "torvolio-Sync-Background-Manager".
         strProcess = Replace(strProcessName, ".exe", "")
-        objProcess = System.Diagnostics.Process.GetProcessesByName((strProcess))
+        objProcess = Processes_Named(strProcess)
         ' UBound of an empty array is -1, so nothing is killed when no process matches. Only the
         ' first match is stopped.
         If UBound(objProcess) >= 0 Then

@@ -907,7 +907,7 @@ End Function
     ''' </summary>
     Public Function Is_Background_Running() As Boolean
         Dim myProcess As Process = Process.GetCurrentProcess()
-        Dim MyList() As Process = Process.GetProcessesByName(myProcess.ProcessName)
+        Dim MyList() As Process = Processes_Named(myProcess.ProcessName)
         Dim lngIndex As Long
         Is_Background_Running = False
 
@@ -920,6 +920,22 @@ End Function
             Is_Background_Running = False
         End If
 
+    End Function
+
+    ''' <summary>
+    ''' The processes of this name, as GetProcessesByName finds them. Mono names every program it
+    ''' runs after the runtime, so there a program is also found by the "name.exe" its command line runs.
+    ''' </summary>
+    Public Function Processes_Named(ByVal strProcessName As String) As Process()
+        Return Process.GetProcesses().Where(Function(p) p.ProcessName = strProcessName OrElse Command_Line_Program(p.Id) = strProcessName & ".exe").ToArray()
+    End Function
+
+    Private Function Command_Line_Program(ByVal iProcessID As Integer) As String
+        Try
+            Return System.IO.Path.GetFileName(System.IO.File.ReadAllText("/proc/" & iProcessID & "/cmdline").Split(ChrW(0)).First(Function(a) a.EndsWith(".exe")).Replace("\", "/"))
+        Catch ex As Exception
+            Return ""
+        End Try
     End Function
 
     Public Function This_Process_Name() As String

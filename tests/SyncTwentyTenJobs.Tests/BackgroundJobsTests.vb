@@ -22,6 +22,18 @@ Public Class BackgroundJobsTests
     End Sub
 
     <Fact>
+    Public Sub Stop_Ongoing_Sync_Asks_A_Running_Sync_To_Stop()
+        ' A program that runs under the sync engine's name.
+        Using oEngine As Process = Process.Start("sh", "-c ""sleep 30"" torvolio-sync-svc-21.1.exe")
+            Threading.Thread.Sleep(500)
+            Run(Sub() Click(frmMainInterface.MenuItem8))
+            oEngine.Kill()
+        End Using
+        Assert.Equal({"Background processing has been stopped."}, colMessages)
+        Assert.True(CBool(Get_Application_Registry_Data(200)))
+    End Sub
+
+    <Fact>
     Public Sub The_Service_Is_Registered_Started_Stopped_And_Unregistered()
         Run(Sub() Click(frmMainInterface.MenuItem213))
         Assert.Contains(colMessages, Function(m) m.StartsWith("torvolio Sync Windows Service torvolio.Sync.SVC has been CREATED."))
@@ -50,10 +62,13 @@ Public Class BackgroundJobsTests
         Run(Sub() Click(frmMainInterface.MenuItem218))
         Assert.Equal({"System Tray Background Process Installed. torvolio Sync will ONLY sync when the current user is logged in."}, colMessages)
         Assert.Contains(File.ReadAllLines(strShortcut), Function(l) l.StartsWith("TargetPath=" & Home_Directory) AndAlso l.EndsWith("torvolio-Sync-Background-Manager.exe"))
-        Assert.Equal(1, Stop_Started("torvolio-Sync-Background-Manager.exe"))
+        ' Uninstalled once the manager runs.
+        Threading.Thread.Sleep(1000)
         Run(Sub() Click(frmMainInterface.MenuItem219))
         Assert.Equal("System Tray Background Process Uninstalled.", colMessages.Last())
         Assert.False(File.Exists(strShortcut))
+        ' The running manager was stopped.
+        Assert.Equal(0, Stop_Started("torvolio-Sync-Background-Manager.exe"))
     End Sub
 
 End Class
