@@ -205,7 +205,7 @@ Module EasyStartMain
                         strVersion = "13.1"
                     End If
                 Case "12"
-                    If Mid(strVersion, 3, 1) = "0" Then
+                    If Mid(strVersion, 4, 1) = "0" Then
                         strVersion = "12"
                     Else
                         strVersion = "12.1"

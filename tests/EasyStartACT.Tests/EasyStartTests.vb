@@ -44,11 +44,23 @@ Public Class EasyStartTests
         Assert.Equal("21.2", GetValue("SyncExec"))
     End Sub
 
+    <Fact>
+    Public Sub GivesUpWhenTheChosenVersionHasNoSyncProgram()
+        SetValue(Registry.CurrentUser, Settings, "SyncExec", "24")
+        Answer = Function(Open) Choose_Version(Open, "24")
+
+        EasyStartMain.Main()
+
+        Assert.Equal({"Could not find torvolio Sync Executable " & Folder & "torvolio-sync-24.exe for your version of ACT!. Contact torvolio Sync Support."}, Messages)
+        Assert.False(File.Exists(Folder & "started.txt"))
+    End Sub
+
     ' The installed release maps to the version the sync programs are named for; only a listed major
     ' is stored, so an unlisted one is detected again on the next start.
     <Theory>
     <InlineData("21.2.5", "21.2", "21.2")>
     <InlineData("16.7.0", "16.1", "16.1")>
+    <InlineData("12.0.1", "12", "12")>
     <InlineData("22.0.1", "22", Nothing)>
     <InlineData("ACT", "", Nothing)>
     Public Sub MapsTheInstalledReleaseToTheSyncVersion(Installed As String, Version As String, Stored As String)
