@@ -88,6 +88,9 @@ Public Class LicenseTests
         Assert.Equal(200, oLicense.Counter_Remain)
         oLicense.Decrease_Counter()
         Assert.Equal(199, oLicense.Counter_Remain)
+        ' M1 removes the record: the next start makes a new trial.
+        oLicense.M1()
+        Assert.False(oLicense.Check_If_Software_Already_Installed)
     End Sub
 
     <Fact>
@@ -158,25 +161,31 @@ Public Class LicenseTests
     End Sub
 
     <Fact>
-    Public Sub U23_Refuses_A_Wrong_Unlock_Code()
+    Public Sub Unlock_Code_Entries_Refuse_A_Wrong_Code()
         oLicense.Create_Hidden_Key()
         Dim strTrialKey As String = oLicense.varLicenseNumber
+        ' Both entry forms (U23's frmLicense, U27's frmLicense_Activation2) get a licence and a wrong code.
+        Dim oEnter As Action(Of Form) = Sub(oForm)
+                                            If TypeOf oForm Is frmLicense OrElse TypeOf oForm Is frmLicense_Activation2 Then
+                                                Dim oEntry As Object = oForm
+                                                oEntry.txtLicense.Text = "12345-6789-0123-4567"
+                                                oEntry.txtUnlockCode.Text = "1111-2222-3333"
+                                                oEntry.SaveData.PerformClick()
+                                            Else
+                                                oForm.Close()
+                                            End If
+                                        End Sub
         Dim bolAccepted As Boolean = True
 
-        Dim colSeen = Run_With_Dialogs(Sub() bolAccepted = oLicense.U23(1, "ONEYEAR", "THREEMONTH", "TENYEAR", "RESETEXP"),
-            Sub(oForm)
-                Dim frmEntry = TryCast(oForm, frmLicense)
-                If frmEntry Is Nothing Then
-                    oForm.Close()
-                Else
-                    frmEntry.txtLicense.Text = "12345-6789-0123-4567"
-                    frmEntry.txtUnlockCode.Text = "1111-2222-3333"
-                    frmEntry.SaveData.PerformClick()
-                End If
-            End Sub)
-
+        Dim colSeen = Run_With_Dialogs(Sub() bolAccepted = oLicense.U23(1, "ONEYEAR", "THREEMONTH", "TENYEAR", "RESETEXP"), oEnter)
         Assert.False(bolAccepted)
         Assert.Equal("MessageBoxForm|Unlock Code Acceptance|OK", colSeen(1))
+
+        bolAccepted = True
+        colSeen = Run_With_Dialogs(Sub() bolAccepted = oLicense.U27(5, "ONEYEAR", "THREEMONTH", "TENYEAR", "RESETEXP"), oEnter)
+        Assert.False(bolAccepted)
+        Assert.Equal("MessageBoxForm|Unlock Code Acceptance|OK", colSeen(1))
+
         Assert.Equal(strTrialKey, oLicense.varLicenseNumber)
         Assert.Equal(Melritra54123.licStatus.licEval, oLicense.Is_License_Valid())
     End Sub
