@@ -20,6 +20,19 @@ Public Class StartTests
     End Sub
 
     <Fact>
+    Public Sub AnExpiredTrialStartsWithoutALicenceAndRefusesTheAdministration()
+        Start().Dispose()
+        Set_Registration_Data(2, Today.AddDays(-1))
+
+        Dim oMainWindow As frmMain = Start()
+
+        Assert.Contains("Your License has Expired!", colMessages)
+        Assert.False(bolValidLicense)
+        Click(oMainWindow.MenuChangeAdminLogin)
+        Assert.Equal("Your license has expired.", colMessages.Last())
+    End Sub
+
+    <Fact>
     Public Sub TheCommandLineNamesTheSyncDatabase()
         Dim strDatabase As String = Path.Combine(strHome, "other.accdb")
         File.Copy(Path.Combine(strInstall, "123syncU1Index.accdb"), strDatabase)
