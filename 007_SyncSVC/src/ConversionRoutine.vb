@@ -161,12 +161,6 @@ Module ConversionRoutine
         Next
 
         oContact.Update()
-
-        If bolNewContact Then
-            User_Database_Settings(iUserIndex).Statistics.iACTContactsAdded += 1
-        Else
-            User_Database_Settings(iUserIndex).Statistics.iACTContactsUpdated += 1
-        End If
         Exit Sub
 
 Process_Contact_Error:

@@ -471,7 +471,13 @@ Namespace Act.Framework.Activities
                 Row("RECURMONTH") = m_RecurSpec.Month
                 Row("RECURENDDATE") = If(m_RecurSpec.IsEndless OrElse m_RecurSpec.EndDate = Date.MinValue, DBNull.Value, CType(m_RecurSpec.EndDate, Object))
             End If
-            If m_Contacts IsNot Nothing Then Fm.Database().SetLinks("ActivityContact", "ACTIVITYID", ID, "CONTACTID", m_Contacts.Select(Function(c) c.ID))
+            If m_Contacts IsNot Nothing Then
+                ' A user whose own contact is taken off the activity is no longer scheduled for it.
+                Dim lstBefore As List(Of Guid) = Fm.Database().Links("ActivityContact", "ACTIVITYID", ID, "CONTACTID")
+                Dim lstGone As List(Of Guid) = Fm.Users.Users.Where(Function(u) lstBefore.Contains(ActDatabase.GuidValue(u.Item("CONTACTID"))) AndAlso Not m_Contacts.Any(Function(c) c.ID.Equals(u.Item("CONTACTID")))).Select(Function(u) u.ID).ToList()
+                If lstGone.Count > 0 Then m_Users = If(m_Users, Fm.Database().Links("ActivityUser", "ACTIVITYID", ID, "USERID")).Except(lstGone).ToList()
+                Fm.Database().SetLinks("ActivityContact", "ACTIVITYID", ID, "CONTACTID", m_Contacts.Select(Function(c) c.ID))
+            End If
             If m_Users IsNot Nothing Then Fm.Database().SetLinks("ActivityUser", "ACTIVITYID", ID, "USERID", m_Users)
             MyBase.Update()
         End Sub

@@ -43,7 +43,7 @@ Public Class EmailIntegrationTests
         Execute("UPDATE Database_Setting SET [Database] = '" & Path.Combine(strWork, "Sample.pad") & "', Username = 'Alex Admin', [Password] = '" & MyEncryptor.EncryptData("admin") & "'",
                 "INSERT INTO Users (ID, UserName, UserNameLogin, [Password], ACT_Item_ID, strUserMyRecordID, Enabled, Conversion_Type, Outlook_OR_Exchange, Enable_Office365_Auto_Discover, Contact_Folder_EntryID, " &
                 "Calendar_Folder_EntryID, Todo_Folder_EntryID, User_Contacts_Database, User_Activities_Database, User_Tasks_Database, iQueueOrder) VALUES (1, 'Alex Admin', 'Alex Admin', '" & MyEncryptor.EncryptData("admin") &
-                "', '11111111-0000-0000-0000-000000000001', '22222222-0000-0000-0000-000000000001', 1, 0, 0, 1, 'default', 'default', 'default', 'SyncContacts_User1', 'User1_Activities', 'User1_Tasks', 1)",
+                "', '11111111-0000-0000-0000-000000000001', '11111111-0000-0000-0000-000000000001', 1, 0, 0, 1, 'default', 'default', 'default', 'SyncContacts_User1', 'User1_Activities', 'User1_Tasks', 1)",
                 "INSERT INTO User_Sync_Settings (User_IndexID, SyncContacts, SyncAddNewACTContactToOutlook, Intelligent_Updater_Contact_Last_Update, Intelligent_Updater_Calendar_Last_Update) VALUES (1, 1, 1, #1/1/1753#, #1/1/1753#)",
                 "INSERT INTO User_Body_Text_Settings (User_IndexID) VALUES (1)",
                 "INSERT INTO EmailSettings (UserID, bolEmailIntegrationEnabled, EmailMatchupDatabase, EmailInboxEntryID, EmailInboxStoreID, EmailSentItemsEntryID, EmailSentItemsStoreID, EmailIntegrationStartDate, " &

@@ -30,7 +30,7 @@ Public MustInherit Class ToolsWorld
         Dim strFolders As String = String.Join(", ", {Redemption.rdoDefaultFolders.olFolderContacts, Redemption.rdoDefaultFolders.olFolderCalendar, Redemption.rdoDefaultFolders.olFolderTasks}.Select(Function(k) "'" & Outlook_Folder(k).EntryID & "'"))
         Execute("INSERT INTO Users (ID, UserName, UserNameLogin, ACT_Item_ID, strUserMyRecordID, Enabled, IsActive, Outlook_OR_Exchange, Outlook_Profile_Name, Outlook_Profile_Password, Exchange_Server_MailboxName, Exchange_Server_Name, Exchange_Server_Password, Contact_Folder_EntryID, Calendar_Folder_EntryID, Todo_Folder_EntryID, " &
                 "Contact_Folder_StoreID, Calendar_Folder_StoreID, Todo_Folder_StoreID, User_Contacts_Database, User_Activities_Database, User_Tasks_Database) VALUES " &
-                "(1, 'Alex Admin', 'Alex Admin', '11111111-0000-0000-0000-000000000001', '22222222-0000-0000-0000-000000000001', 1, 1, 0, 'Outlook', '', '', '', '', " & strFolders & ", '', '', '', 'SyncContacts_User1', 'User1_Activities', 'User1_Tasks')")
+                "(1, 'Alex Admin', 'Alex Admin', '11111111-0000-0000-0000-000000000001', '11111111-0000-0000-0000-000000000001', 1, 1, 0, 'Outlook', '', '', '', '', " & strFolders & ", '', '', '', 'SyncContacts_User1', 'User1_Activities', 'User1_Tasks')")
         frmStatusFormDisplay = New frmStatusForm
         bolTemporary_License = True
         bolValidLicense = True
