@@ -19,7 +19,7 @@ if [ -z "$DISPLAY" ]; then
 fi
 RUNNER=$(ls ${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
 set +e
-mono "$RUNNER" tests/*/bin/*.Tests.dll -parallel none -noshadow -xml install/TestResults.xml
+mono "$RUNNER" tests/*/bin/*.Tests.dll tests/*/bin/*.Tests.exe -parallel none -noshadow -xml install/TestResults.xml
 rc=$?
 grep -o '<assembly [^>]*' install/TestResults.xml | awk '{ match($0, /total="[0-9]+"/); t += substr($0, RSTART+7, RLENGTH-8); match($0, /failed="[0-9]+"/); f += substr($0, RSTART+8, RLENGTH-9) } END { print t - f " passed, " f " failed" }'
 exit $rc

@@ -59,6 +59,12 @@ Public MustInherit Class JobsWorld
         Return colStarted.Count
     End Function
 
+    ''' <summary>Types the file's full path in Mono's file dialog and presses its Open button, as a user does.</summary>
+    Protected Shared Sub Pick_File(ByVal frmDialog As Form, ByVal strFile As String)
+        frmDialog.Controls.OfType(Of ComboBox).Single(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = strFile
+        frmDialog.AcceptButton.PerformClick()
+    End Sub
+
     ''' <summary>Mono writes registry changes to disk a few seconds later: the programs that a job starts read them now.</summary>
     Protected Shared Sub Save_Registry()
         For Each oRoot As Microsoft.Win32.RegistryKey In {Microsoft.Win32.Registry.CurrentUser, Microsoft.Win32.Registry.LocalMachine}

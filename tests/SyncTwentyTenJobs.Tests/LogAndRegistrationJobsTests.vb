@@ -19,6 +19,16 @@ Public Class LogAndRegistrationJobsTests
     End Sub
 
     <Fact>
+    Public Sub Open_Past_Log_Opens_The_Log_Picked_In_The_Logs_Folder()
+        Dim strPastLog As String = Path.Combine(strWork, "log.2026-12-01.txt")
+        File.WriteAllText(strPastLog, "Done Synchronizing. End.")
+        ' The dialog opens in the processing log's folder: the name alone picks the file.
+        Run(Sub() Click(frmMainInterface.MenuItem154), Sub(frmDialog As Form) Pick_File(frmDialog, "log.2026-12-01.txt"))
+        Assert.StartsWith("The file: " & strPastLog & " failed to open.", colMessages.Single())
+        Assert.Equal(strPastLog & " ", Clipboard.GetText())
+    End Sub
+
+    <Fact>
     Public Sub Email_Log_Puts_The_Log_In_A_Draft_To_Support()
         File.WriteAllText(Log_Filename, "Done Synchronizing. End.")
         Run(Sub() Click(frmMainInterface.MenuItem52))
