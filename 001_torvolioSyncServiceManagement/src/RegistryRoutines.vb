@@ -150,6 +150,9 @@ Module RegistryRoutines
             ' "", but only the missing key shows a message.
             CurKey = UserKey.OpenSubKey(strRegKeyPath)
             varKeyData = CurKey.GetValue(strRegSubKey)
+            ' Closed at once: under Mono an open key keeps the values it first read, and another
+            ' program's changes would not be seen.
+            CurKey.Close()
             If varKeyData Is Nothing Then
                 regQuery_A_Key = ""
             Else
@@ -177,6 +180,8 @@ Module RegistryRoutines
             ' stored as a DWORD and a String as a string, so the caller's type decides how the
             ' value is stored.
             UserKey.SetValue(strRegSubKey, varRegData)
+            ' Closed at once, which also writes it through for the other programs.
+            UserKey.Close()
         Catch ex As Exception
             ' Errors are shown here and never raised, so callers cannot tell whether the write
             ' happened.

@@ -116,6 +116,9 @@ Module RegistryRoutines
             ' then shows a message box and returns an empty string instead of raising an error.
             newKey = UserKey.OpenSubKey(strRegKeyPath)
             regData = newKey.GetValue(strRegSubKey)
+            ' Closed at once: under Mono an open key keeps the values it first read, and another
+            ' program's changes would not be seen.
+            newKey.Close()
             If regData Is Nothing Then
                 ' An absent value also yields an empty string, so callers cannot tell "not set"
                 ' from "set to empty".
@@ -143,6 +146,8 @@ Module RegistryRoutines
             ' SetValue picks the stored kind from the object's type: a String is stored as REG_SZ
             ' and an Integer as REG_DWORD, which then affects how readers see it.
             newKey.SetValue(strRegSubKey, varRegData)
+            ' Closed at once, which also writes it through for the other programs.
+            newKey.Close()
         Catch ex As Exception
             ' Failures are only shown to the user; the caller is never told the write did not
             ' happen.

@@ -1,3 +1,4 @@
+using System;
 using System.Collections.Generic;
 using System.Diagnostics;
 using System.IO;
@@ -33,12 +34,13 @@ namespace SyncCleanup
         private static IEnumerable<Process> Processes_Named(string name)
         {
             foreach (Process process in Process.GetProcesses()) {
-                string program = "";
+                bool named = false;
                 try {
-                    program = File.ReadAllText("/proc/" + process.Id + "/cmdline").Split('\0').FirstOrDefault(arg => arg.EndsWith(".exe")) ?? "";
-                } catch (IOException) {
+                    named = process.ProcessName == name || Path.GetFileName((File.ReadAllText("/proc/" + process.Id + "/cmdline").Split('\0').FirstOrDefault(arg => arg.EndsWith(".exe")) ?? "").Replace('\\', '/')) == name + ".exe";
+                } catch (Exception) {
+                    // A program that ended meanwhile, or no /proc.
                 }
-                if (process.ProcessName == name || Path.GetFileName(program.Replace('\\', '/')) == name + ".exe") {
+                if (named) {
                     yield return process;
                 }
             }

@@ -255,6 +255,9 @@ Module Registry_Routines
             ' boxes for one read.
             StrGood = "REG7"
             RegData = RegKey.GetValue(strRegSubKey)
+            ' Closed at once: under Mono an open key keeps the values it first read, and another
+            ' program's changes would not be seen.
+            RegKey.Close()
             StrGood = "REG8"
             If RegData Is Nothing Then
                 regQuery_A_Key = ""
@@ -288,6 +291,8 @@ Module Registry_Routines
             ' stored as text and an Integer as a DWORD. Either reads back as text through
             ' regQuery_A_Key.
             UserKey.SetValue(strRegSubKey, varRegData)
+            ' Closed at once, which also writes it through for the other programs.
+            UserKey.Close()
         Catch ex As Exception
             MsgBox("Error on Create_Key_Value: " & ex.Message & " on register: " & strRegSubKey)
         End Try
@@ -926,14 +931,16 @@ Module Registry_Routines
     ''' runs after the runtime, so there a program is also found by the "name.exe" its command line runs.
     ''' </summary>
     Public Function Processes_Named(ByVal strProcessName As String) As Process()
-        Return Process.GetProcesses().Where(Function(p) p.ProcessName = strProcessName OrElse Command_Line_Program(p.Id) = strProcessName & ".exe").ToArray()
+        Return Process.GetProcesses().Where(Function(p) Is_Named(p, strProcessName)).ToArray()
     End Function
 
-    Private Function Command_Line_Program(ByVal iProcessID As Integer) As String
+    Private Function Is_Named(ByVal oProcess As Process, ByVal strProcessName As String) As Boolean
         Try
-            Return Path.GetFileName(File.ReadAllText("/proc/" & iProcessID & "/cmdline").Split(ChrW(0)).First(Function(a) a.EndsWith(".exe")).Replace("\", "/"))
+            If oProcess.ProcessName = strProcessName Then Return True
+            Return Path.GetFileName(File.ReadAllText("/proc/" & oProcess.Id & "/cmdline").Split(ChrW(0)).First(Function(a) a.EndsWith(".exe")).Replace("\", "/")) = strProcessName & ".exe"
         Catch ex As Exception
-            Return ""
+            ' A program that ended meanwhile, or one that runs no .exe.
+            Return False
         End Try
     End Function
 End Module

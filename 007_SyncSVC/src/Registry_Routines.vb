@@ -265,6 +265,9 @@ End Function
                 'RegKey is okay... Do nothing here
             End If
             regData = RegKey.GetValue(strRegSubKey)
+            ' Closed at once: under Mono an open key keeps the values it first read, and another
+            ' program's changes would not be seen.
+            RegKey.Close()
 
             If regData Is Nothing Then
                 regQuery_A_Key = ""
@@ -297,8 +300,8 @@ End Function
             ' The registry kind follows the runtime type of the data. An Integer such as 5 is
             ' stored as a DWORD, while a Boolean such as True is stored as the text "True".
             UserKey.SetValue(strRegSubKey, varRegData)
-            ' Written through at once: the engine ends by killing its own process.
-            UserKey.Flush()
+            ' Closed, so written through at once: the engine ends by killing its own process.
+            UserKey.Close()
 
         Catch ex As Exception
             PCRM_Status_Handling_Module("Error on Create_Key_Value: " & ex.Message & " on register: " & strRegSubKey)
@@ -927,14 +930,16 @@ End Function
     ''' runs after the runtime, so there a program is also found by the "name.exe" its command line runs.
     ''' </summary>
     Public Function Processes_Named(ByVal strProcessName As String) As Process()
-        Return Process.GetProcesses().Where(Function(p) p.ProcessName = strProcessName OrElse Command_Line_Program(p.Id) = strProcessName & ".exe").ToArray()
+        Return Process.GetProcesses().Where(Function(p) Is_Named(p, strProcessName)).ToArray()
     End Function
 
-    Private Function Command_Line_Program(ByVal iProcessID As Integer) As String
+    Private Function Is_Named(ByVal oProcess As Process, ByVal strProcessName As String) As Boolean
         Try
-            Return System.IO.Path.GetFileName(System.IO.File.ReadAllText("/proc/" & iProcessID & "/cmdline").Split(ChrW(0)).First(Function(a) a.EndsWith(".exe")).Replace("\", "/"))
+            If oProcess.ProcessName = strProcessName Then Return True
+            Return System.IO.Path.GetFileName(System.IO.File.ReadAllText("/proc/" & oProcess.Id & "/cmdline").Split(ChrW(0)).First(Function(a) a.EndsWith(".exe")).Replace("\", "/")) = strProcessName & ".exe"
         Catch ex As Exception
-            Return ""
+            ' A program that ended meanwhile, or one that runs no .exe.
+            Return False
         End Try
     End Function
 

@@ -181,6 +181,8 @@ Public Declare Function SetWindowPos Lib "user32" ( _
             ' Now, write the value to the subkey
             '
             hRregKey.SetValue(strRegSubKey, varRegData)
+            ' Closed at once, which writes it through for the program started next.
+            hRregKey.Close()
 
         Catch Ex As Exception
             MsgBox("Error on Create_Key_Value: " & Ex.Message)

@@ -181,4 +181,12 @@ Public Class BackgroundManagerTests
         Assert.StartsWith("torvolio-Sync does nor recognise the ACT! Version you are running, namely V:21.1", Messages.Single())
         Assert.False(Manager.TimerSync.Enabled)
     End Sub
+
+    <Fact>
+    Public Sub ReadsTheSettingsAnotherProgramWrites()
+        SetValue(Registry.LocalMachine, Settings, "HomeDir", Folder)
+        Assert.Equal(Folder, RegistryRoutines.Get_Application_Registry_Data(0))
+
+        Assert.Equal(Run_Installer(), RegistryRoutines.Get_Application_Registry_Data(0))
+    End Sub
 End Class

@@ -181,4 +181,12 @@ Public Class ServiceManagementTests
         Assert.Contains("sc delete torvolio.Sync.SVC.21.1", Started("delete"))
         Assert.Equal("torvolio Sync Service Uninstalled.", Messages(2))
     End Sub
+
+    <Fact>
+    Public Sub ReadsTheSettingsAnotherProgramWrites()
+        SetValue(Registry.LocalMachine, Settings, "HomeDir", Folder)
+        Assert.Equal(Folder, Get_Application_Registry_Data(0))
+
+        Assert.Equal(Run_Installer(), Get_Application_Registry_Data(0))
+    End Sub
 End Class

@@ -13,8 +13,8 @@ Public Class EngineTests
     Private ReadOnly strInstall As String = Path.GetFullPath(Path.Combine(Path.GetDirectoryName(GetType(EngineTests).Assembly.Location), "..", "..", "..", "install"))
     Private ReadOnly strConfig As String = Path.Combine(Path.GetTempPath(), "SyncSVC.Tests." & Guid.NewGuid().ToString("N"))
     Private ReadOnly strWork As String
-    Private ReadOnly oSettings As RegistryKey = Registry.CurrentUser.CreateSubKey("Software\123Sync2014")
-    Private ReadOnly objFolderDetection As Object = oSettings.GetValue("Folder_Reset_Detection")
+    Private Const Settings As String = "HKEY_CURRENT_USER\Software\123Sync2014"
+    Private ReadOnly objFolderDetection As Object = Registry.GetValue(Settings, "Folder_Reset_Detection", Nothing)
 
     Public Sub New()
         strWork = Path.Combine(strConfig, "torvolio-Sync-2014")
@@ -22,13 +22,14 @@ Public Class EngineTests
         Ensure_Trial()
         ' Folder detection (setting 350, written by the main window) off: an Outlook folder left
         ' empty would force every run to a full update.
-        oSettings.SetValue("Folder_Reset_Detection", "False")
+        Registry.SetValue(Settings, "Folder_Reset_Detection", "False")
         Prepare_Work_Folder()
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        If objFolderDetection Is Nothing Then oSettings.DeleteValue("Folder_Reset_Detection") Else oSettings.SetValue("Folder_Reset_Detection", objFolderDetection)
-        oSettings.Flush()
+        Using oSettings As RegistryKey = Registry.CurrentUser.CreateSubKey("Software\123Sync2014")
+            If objFolderDetection Is Nothing Then oSettings.DeleteValue("Folder_Reset_Detection") Else oSettings.SetValue("Folder_Reset_Detection", objFolderDetection)
+        End Using
         Directory.Delete(strConfig, True)
     End Sub
 
@@ -63,7 +64,7 @@ Public Class EngineTests
             Dim strPassword As String = If(astrUsers(iUser, 2) = "", "", MyEncryptor.EncryptData(astrUsers(iUser, 2)))
             oConnection.Execute("INSERT INTO Users (ID, UserName, UserNameLogin, [Password], ACT_Item_ID, strUserMyRecordID, Enabled, Conversion_Type, Outlook_OR_Exchange, Enable_Office365_Auto_Discover, " &
                                 "Contact_Folder_EntryID, Calendar_Folder_EntryID, Todo_Folder_EntryID, User_Contacts_Database, User_Activities_Database, User_Tasks_Database, iQueueOrder, iFreqCount) VALUES (" &
-                                strID & ", '" & astrUsers(iUser, 1) & "', '" & astrUsers(iUser, 1) & "', '" & strPassword & "', '11111111-0000-0000-0000-00000000000" & strID & "', '22222222-0000-0000-0000-00000000000" & strID & "', " &
+                                strID & ", '" & astrUsers(iUser, 1) & "', '" & astrUsers(iUser, 1) & "', '" & strPassword & "', '11111111-0000-0000-0000-00000000000" & strID & "', '11111111-0000-0000-0000-00000000000" & strID & "', " &
                                 astrUsers(iUser, 4) & ", 0, 0, 0, '" & Outlook_Folder_ID("Contacts") & "', '" & Outlook_Folder_ID("Calendar") & "', '" & Outlook_Folder_ID("Tasks") & "', 'SyncContacts_User" & strID & "', 'User" & strID & "_Activities', 'User" & strID & "_Tasks', " & strID & ", 0)")
             oConnection.Execute("INSERT INTO User_Sync_Settings (User_IndexID, SyncContacts, SyncAddNewOutlookContactsToAct, SynUpdateACTContactsFromOutlook, SyncContactsUpdateOutlookFromACT, SyncRemoveActContactWhenRemovedInOutlook, SyncRemoveOutlookContactWhenRemovedInACT, SyncAddNewACTContactToOutlook, " &
                                 "SyncAddNewOutlookActivitiesToACT, SyncCalendar, SynUpdateACTActivitiesFromOutlook, SyncCalendarUpdateOutlookFromACT, SyncRemoveACTActivitiesWhenDelInOutlook, SyncRemoveOutlookActivitiesWhenDeletedInACT, SyncAddNewACTActivityToOutlook, " &
@@ -321,6 +322,81 @@ Public Class EngineTests
         Assert.Contains(colACT, Function(a) a.Regarding = "Lunch with Priya")
         Assert.DoesNotContain(colACT, Function(a) a.Regarding = "Call Tom about the invoice")
         Assert.Equal(Today.AddDays(5).AddHours(16), colACT.Single(Function(a) a.Regarding = "Call Priya about the new review").StartTime)
+    End Sub
+
+    <Fact>
+    Public Sub Meeting_Shared_By_Users_And_Deleted_In_One_Users_Outlook_Stays_In_ACT_For_The_Others()
+        Run_Engine("-N 1 ""Alex Admin""")
+        Outlook_Folder(Redemption.rdoDefaultFolders.olFolderCalendar).Items.Cast(Of Object).Single(Function(o) CStr(o.Subject).Contains("Weekly team stand-up")).Delete()
+
+        Run_Engine("-N 1 ""Alex Admin""")
+
+        Dim oStandUp As Act.Framework.Activities.Activity = ACT_Database().Activities.GetActivityList(Nothing, Nothing, #12/1/2026#, #12/31/2026#).Cast(Of Act.Framework.Activities.Activity).First(Function(a) a.Regarding = "Weekly team stand-up")
+        Assert.Equal({"Chris Sales", "Sam Support"}, oStandUp.ActivityContacts.Cast(Of Act.Framework.Contacts.Contact).Select(Function(c) c.FullName))
+        Assert.Equal("Chris Sales", oStandUp.Organizer.Name)
+        Dim rstIndex As New ADODB.Recordset
+        rstIndex.Open("SELECT * FROM User1_Activities WHERE ACT_Item_ID = '" & oStandUp.ID.ToString() & "'", "Provider=Microsoft.ACE.OLEDB.15.0;Data Source=" & Path.Combine(strWork, "123syncU1Index.accdb"), ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockOptimistic)
+        Assert.True(rstIndex.EOF)
+        rstIndex.Close()
+        Assert.DoesNotContain(Outlook_Folder(Redemption.rdoDefaultFolders.olFolderCalendar).Items.Cast(Of Object), Function(o) CStr(o.Subject).Contains("Weekly team stand-up"))
+    End Sub
+
+    <Fact>
+    Public Sub Preview_Lists_The_Pending_Actions_And_Synchronize_Applies_Them()
+        Dim oNew As Object = Outlook_Folder(Redemption.rdoDefaultFolders.olFolderContacts).Items.Add()
+        oNew.FirstName = "Nora"
+        oNew.LastName = "Quinn"
+        oNew.Save()
+        ' What the engine's start with -I -N 1 "Alex Admin" sets up, in this process.
+        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", strConfig)
+        Working_Directory = Get_Application_Registry_Data(1)
+        bolInteractive = True
+        Total_Command_Line_Users_To_Sync = 1
+        Command_Line_Users_To_Sync = {"Alex Admin", Nothing}
+        bolSyncCommandLineUsers_ByName = True
+        ' The user's answers: Synchronize on the preview, Yes on its question.
+        Dim colListed As New List(Of String)
+        Dim colAnswered As New HashSet(Of Form)
+        Dim oTimer As New Timer With {.Interval = 100}
+        AddHandler oTimer.Tick, Sub()
+                                    For Each oForm As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) (TypeOf f Is frmPreviewSync Or f.GetType().Name = "MessageBoxForm") AndAlso colAnswered.Add(f)).ToList()
+                                        Dim oPreview As frmPreviewSync = TryCast(oForm, frmPreviewSync)
+                                        If oPreview IsNot Nothing Then colListed.AddRange(oPreview.ListItemsToBeDeleted.Items.Cast(Of ListViewItem).Select(Function(i) i.Text & ": " & i.SubItems(3).Text))
+                                        Dim oButton As Button = If(oPreview IsNot Nothing, oPreview.DeleteItems, oForm.Controls.OfType(Of Button).First(Function(b) b.Text = "Yes"))
+                                        oForm.BeginInvoke(Sub() oButton.PerformClick())
+                                    Next
+                                End Sub
+        oTimer.Start()
+        Try
+            RunSyncEnabled()
+        Finally
+            oTimer.Dispose()
+            bolInteractive = False
+            bolSyncCommandLineUsers_ByName = False
+            frmStatusFormDisplay.Dispose()
+            frmStatusFormDisplay = Nothing
+        End Try
+
+        Assert.Equal({"ACTContact_ADD: Contact Added in Outlook"}, colListed)
+        Assert.Contains(ACT_Database().Contacts.GetContacts(Nothing).Cast(Of Act.Framework.Contacts.Contact), Function(c) c.FirstName = "Nora" And c.LastName = "Quinn")
+    End Sub
+
+    <Fact>
+    Public Sub A_Second_Engine_Ends_At_Once()
+        Do While Process.GetProcesses().Any(Function(p) Is_Fresh_Cleanup(p.Id))
+            Threading.Thread.Sleep(1000)
+        Loop
+        ' A process that runs under the engine's name, as an engine still at work.
+        Using oFirst As Process = Process.Start("sh", "-c ""sleep 60"" torvolio-sync-svc-21.1.exe")
+            Threading.Thread.Sleep(500)
+            Try
+                Dim strLog As String = Run_Engine("")
+                Assert.Contains("Warning: An existing torvolio Process of torvolio-sync-svc-21.1 is already executing. Exiting...", strLog)
+                Assert.DoesNotContain("PROCESSING USER", strLog)
+            Finally
+                oFirst.Kill()
+            End Try
+        End Using
     End Sub
 
 End Class
