@@ -20,6 +20,11 @@ Public Class SyncProcessorTests
             Next
         End Using
         Directory.CreateDirectory(Folder)
+        ' The programs the service starts.
+        For Each Program As String In {"torvolio-sync-svc-test.exe", "Email_Status_Notifier.exe"}
+            File.WriteAllText(Path.Combine(Folder, Program), "#!/bin/sh" & vbLf)
+            Process.Start("chmod", "+x " & Path.Combine(Folder, Program)).WaitForExit()
+        Next
         Home_Directory = Folder & "/"
         Log_Filename = Path.Combine(Folder, "pcrmlog.txt")
         Set_Registry_Data(SystemRegistryTypes.SyncServiceSyncExecFileToUseID, "test")
@@ -63,7 +68,8 @@ Public Class SyncProcessorTests
     End Function
 
     Private Function Tick_Started_Sync() As Boolean
-        Return Tick().Contains("torvolio-sync-svc-test.exe")
+        Dim Log As String = Tick()
+        Return Log.Contains("Executing: " & Home_Directory & "torvolio-sync-svc-test.exe") AndAlso Not Log.Contains("ERROR")
     End Function
 
     Private Sub Set_Due(ByVal Interval As SyncServiceTimeIntervalTypes, ByVal Due As Date)
@@ -183,7 +189,9 @@ Public Class SyncProcessorTests
     Public Sub Tick_runs_the_email_notifier_on_its_own_schedule()
         Set_Due(SyncServiceTimeIntervalTypes.Every_Five_Minutes, Now.AddMinutes(10))
         Set_Registry_Data(SystemRegistryTypes.SyncServiceEmailStatusNotificationTimeIntervalTypeID, CInt(EmailStatusNotifierTimeIntervalTypes.Every_Two_Hours))
-        Assert.Contains("Email_Status_Notifier.exe", Tick())
+        Dim Log As String = Tick()
+        Assert.Contains("Executing: " & Home_Directory & "Email_Status_Notifier.exe", Log)
+        Assert.DoesNotContain("ERROR", Log)
         Assert.InRange(Next_Due(SystemRegistryTypes.SyncServiceEmailStatusNotificationNextRunTimeID), Now.AddMinutes(119), Now.AddMinutes(120))
 
         Assert.DoesNotContain("Email_Status_Notifier.exe", Tick())
