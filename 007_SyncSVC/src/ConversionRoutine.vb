@@ -126,7 +126,7 @@ Module ConversionRoutine
 #Region "Outlook to ACT! contacts"
     ''' <summary>
     ''' Copies every mapped field (Field_Match) of the Outlook contact onto the ACT! contact and
-    ''' saves it. A new contact also takes the privacy the settings ask for.
+    ''' saves it, new (bolNewContact) or not; the callers count the addition or update.
     ''' </summary>
     Public Sub Process_Contact_From_Outlook_To_ACT(ByRef oContact As Act.Framework.Contacts.Contact, ByRef oOutlookItem As Redemption.RDOContactItem, ByVal iUserIndex As Integer, ByVal bolNewContact As Boolean)
         Dim iField As Integer
