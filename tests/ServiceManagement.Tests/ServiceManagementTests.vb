@@ -158,6 +158,27 @@ Public Class ServiceManagementTests
     End Sub
 
     <Fact>
+    Public Sub AdvancedSettingsSetTheUserToDebugAndTheHungProcessTimer()
+        Window.ExtendedLoggingSettingsToolStripMenuItem.PerformClick()
+        Dim Advanced = OpenForm(Of frmAdvancedSettings)()
+        ' The InputBox is a plain Form: it gets the user's name.
+        Answer = Function(Open)
+                     If Open.GetType() IsNot GetType(Form) Then Return False
+                     Open.Controls.OfType(Of TextBox).First().Text = "Chris Sales"
+                     Open.Controls.OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick()
+                     Return True
+                 End Function
+
+        Advanced.UserChange.PerformClick()
+        Advanced.chkHungProcess.Checked = True
+        Advanced.txtHungProcessTimer.Text = "3"
+
+        Assert.Equal("Chris Sales", Advanced.txtUser.Text)
+        Assert.True(Advanced.txtHungProcessTimer.Enabled)
+        Assert.Equal({"Chris Sales", "True", "3"}, {110, 500, 501}.Select(Function(Setting) CStr(Get_Application_Registry_Data(Setting))))
+    End Sub
+
+    <Fact>
     Public Sub StopSyncSetsBothStopFlags()
         Window.StopSyncToolStripMenuItem.PerformClick()
 
