@@ -160,13 +160,16 @@ Public Class BackgroundManagerTests
     End Sub
 
     <Fact>
-    Public Sub StartsAndStopsTheSyncService()
+    Public Sub OpensTheServicesAndStartsAndStopsTheSyncService()
         Program("sc")
+        Program("services.msc")
         Dim Manager = Start()
 
+        Manager.menuItem8.PerformClick()
         Manager.menuItem13.PerformClick()
         Manager.menuItem12.PerformClick()
 
+        Assert.Contains("services.msc", Started("services.msc"))
         Assert.Contains("sc stop torvolio.Sync.SVC.21.1", Started("stop"))
         Assert.Contains("sc start torvolio.Sync.SVC.21.1", Started("start"))
         Assert.Equal({"Sync Service Started.", "Sync Service Stopped."}, Messages)
