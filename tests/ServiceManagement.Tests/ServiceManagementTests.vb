@@ -97,6 +97,10 @@ Public Class ServiceManagementTests
             View.GetType().GetMethod("PictureBox1_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(View, {Nothing, Nothing})
             WaitFor(Function() View.RichTextBox1.Text.Contains("second line"))
             Assert.Contains("second line", View.RichTextBox1.Text)
+            View.StopRefresh.PerformClick()
+            Assert.Equal({"Start Refresh", "Log File Refresh Stopped!"}, {View.StopRefresh.Text, View.txtTimeUntilRefresh.Text})
+            View.StopRefresh.PerformClick()
+            Assert.True(View.LogTimer.Enabled)
 
             Window.Button4.PerformClick()
             Assert.False(File.Exists(WorkDir & "pcrmlog.txt"))
