@@ -117,6 +117,15 @@ Public Class LicenseTests
             Dim colSeen = Register("ABC-123", Sub(oForm) oForm.Close())
             Assert.Equal(2, colSeen.Count)
             Assert.Null(LicenseServer.LicenseServerMain.Last_Request)
+            ' So is one without the user's name, company and e-mail address.
+            colSeen = Run_With_Dialogs(AddressOf oLicense.Enter_License, Sub(oForm)
+                                                                              Dim frmActivation = TryCast(oForm, frmLicenseActivation)
+                                                                              If frmActivation Is Nothing Then oForm.Close() : Return
+                                                                              frmActivation.txtLicenseNumber.Text = "12345-6789-0123-4567"
+                                                                              frmActivation.RegisterKey.PerformClick()
+                                                                          End Sub)
+            Assert.Equal("MessageBoxForm|License Entry|OK", colSeen(1))
+            Assert.Null(LicenseServer.LicenseServerMain.Last_Request)
 
             colSeen = Register("12345-6789-0123-4567", Sub(oForm) oForm.Close())
             Assert.Equal("MessageBoxForm|License Activation|Yes,No", colSeen(1))
