@@ -16,7 +16,6 @@ Public MustInherit Class JobsWorld
         For Each oSetting In aiSettings.Zip({MainSyncDBPath, Home_Directory, "21.1"}, Function(i, v) New With {i, v})
             Set_Registry_Data(oSetting.i, oSetting.v)
         Next
-        Save_Registry()
         ' The ACT! database and administrator login, as the start keeps them.
         Execute("UPDATE Database_Setting SET Database = '" & frmMainInterface.txtDatabase.Text & "'")
         Update_Main_Database_Username_And_Password("Alex Admin", "admin")
@@ -44,7 +43,6 @@ Public MustInherit Class JobsWorld
         For iSetting As Integer = 0 To aiSettings.Length - 1
             Set_Registry_Data(aiSettings(iSetting), astrSaved(iSetting))
         Next
-        Save_Registry()
         MyBase.Dispose()
     End Sub
 
@@ -63,14 +61,5 @@ Public MustInherit Class JobsWorld
     Protected Shared Sub Pick_File(ByVal frmDialog As Form, ByVal strFile As String)
         frmDialog.Controls.OfType(Of ComboBox).Single(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = strFile
         frmDialog.AcceptButton.PerformClick()
-    End Sub
-
-    ''' <summary>Mono writes registry changes to disk a few seconds later: the programs that a job starts read them now.</summary>
-    Protected Shared Sub Save_Registry()
-        For Each oRoot As Microsoft.Win32.RegistryKey In {Microsoft.Win32.Registry.CurrentUser, Microsoft.Win32.Registry.LocalMachine}
-            Using oKey As Microsoft.Win32.RegistryKey = oRoot.OpenSubKey("Software\123Sync2014")
-                If oKey IsNot Nothing Then oKey.Flush()
-            End Using
-        Next
     End Sub
 End Class
