@@ -124,10 +124,11 @@ Public Class EngineTests
 
     ''' <summary>Starts the engine with these arguments and returns its log.</summary>
     Private Function Run_Engine(ByVal strArguments As String) As String
-        ' Mono keeps registry changes in memory until the key is flushed; the engine reads the files.
-        For Each strKey As String In {"Software\123Sync2014", "Software\Microsoft\Active Setup\Installed Components\{MSFT09ASD20KLJ-DSAFLOEI9309-EIJ90948IJIODL}"}
-            Registry.CurrentUser.OpenSubKey(strKey).Flush()
-        Next
+        ' Mono keeps registry changes in memory until the key is flushed, and the licence routines
+        ' leave their key open; the engine reads the files.
+        Using oLicence As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Microsoft\Active Setup\Installed Components\{MSFT09ASD20KLJ-DSAFLOEI9309-EIJ90948IJIODL}")
+            oLicence.Flush()
+        End Using
         Dim oStart As New ProcessStartInfo("mono", """" & Path.Combine(strInstall, "torvolio-sync-svc-21.1.exe") & """ " & strArguments)
         oStart.UseShellExecute = False
         oStart.WorkingDirectory = strInstall
