@@ -10,6 +10,8 @@ export PATH="$PWD/install:$PATH"
 mono install/ActSetup.exe
 # The installer's step: records the install folder in the registry.
 mono install/Install.exe
+# A Windows user always has a Desktop folder; Mono's file dialogs fall back to it.
+mkdir -p "$HOME/Desktop"
 if [ -z "$DISPLAY" ]; then
   Xvfb :97 -screen 0 1280x1024x24 >/dev/null 2>&1 &
   XVFB=$!
