@@ -35,6 +35,18 @@ Namespace Redemption
             Next
         End Sub
 
+        ''' <summary>The profiles and mailboxes the store serves, one a line in accounts.txt: the name, a tab, the password.</summary>
+        Friend Function Accounts() As Dictionary(Of String, String)
+            Dim dic As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
+            Dim f As String = Path.Combine(Dir, "accounts.txt")
+            If File.Exists(f) Then
+                For Each s As String In File.ReadAllLines(f).Where(Function(l) l.Contains(vbTab))
+                    dic(s.Split(vbTab)(0).Trim) = s.Split(vbTab)(1).Trim
+                Next
+            End If
+            Return dic
+        End Function
+
         Friend ReadOnly Property Root As RDOFolder
             Get
                 Return LoadFolder(Dir)

@@ -5,7 +5,7 @@
 ' %APPDATA%\torvolio-Sync-2014\OutlookStore, so that every program and test sees the same store.
 ' A new store starts as a copy of the sample store (OutlookSample beside this DLL).
 ' There is no mail transport, no Exchange server and no Outlook window: logons open the local
-' store, Send saves, PickFolder answers without a dialog (TORVOLIO_OUTLOOK_PICKFOLDER, a folder
+' store for the profiles and mailboxes it serves (accounts.txt), Send saves, PickFolder answers without a dialog (TORVOLIO_OUTLOOK_PICKFOLDER, a folder
 ' path such as "Inbox\Sub", else the folder passed in, else the default folder that the caption
 ' names, such as Calendar, else the Inbox).
 
@@ -60,18 +60,23 @@ Namespace Redemption
         Public ReadOnly Property Credentials As New RDOCredentials
         Public ReadOnly Property ExchangeConnectionProperties As New RDOExchangeConnectionProperties
 
+        ''' <summary>Opens the store for a profile or mailbox that it serves; a password, where one is passed, must be the account's.</summary>
         Public Sub Logon(Optional ByVal ProfileName As Object = Nothing, Optional ByVal Password As Object = Nothing, Optional ByVal ShowDialog As Object = Nothing, Optional ByVal NewSession As Object = Nothing, Optional ByVal ParentWindow As Object = Nothing, Optional ByVal NoMailIntegration As Object = Nothing)
-            mProfile = If(ProfileName Is Nothing OrElse CStr(ProfileName) = "", LocalStore.DefaultProfile, CStr(ProfileName))
+            Dim strProfile As String = If(ProfileName Is Nothing OrElse CStr(ProfileName) = "", LocalStore.DefaultProfile, CStr(ProfileName))
             LocalStore.Open()
+            Dim strPassword As String = Nothing
+            If Not LocalStore.Accounts().TryGetValue(strProfile, strPassword) Then Throw New COMException("Logon failed: the store serves no profile or mailbox " & strProfile & ".")
+            If Password IsNot Nothing AndAlso CStr(Password) <> "" AndAlso CStr(Password) <> strPassword Then Throw New COMException("Logon failed: wrong password for " & strProfile & ".")
+            mProfile = strProfile
             mLoggedOn = True
         End Sub
 
         Public Sub LogonExchangeMailbox(ByVal User As String, ByVal ServerName As String)
-            Logon(User)
+            Logon(User, Credentials.PasswordOf(User))
         End Sub
 
         Public Sub LogonHostedExchangeMailbox(ByVal Mailbox As String, ByVal ServerName As String, ByVal Password As String)
-            Logon(Mailbox)
+            Logon(Mailbox, Password)
         End Sub
 
         Public Sub Logoff()
@@ -156,10 +161,17 @@ Namespace Redemption
         Inherits RDOSession
     End Class
 
-    ''' <summary>There is no server to sign in to: credentials are taken and not used.</summary>
+    ''' <summary>There is no server to sign in to: a mailbox logon takes the password added for its user name.</summary>
     Public Class RDOCredentials
+        Private ReadOnly mPasswords As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
+
         Public Sub Add(ByVal TargetName As String, ByVal UserName As String, ByVal Password As String, Optional ByVal Persist As Object = Nothing)
+            mPasswords(UserName) = Password
         End Sub
+
+        Friend Function PasswordOf(ByVal UserName As String) As String
+            Return If(mPasswords.ContainsKey(UserName), mPasswords(UserName), Nothing)
+        End Function
     End Class
 
     Public Class RDOExchangeConnectionProperties

@@ -17,12 +17,12 @@ Public Class LoginJobsTests
 
     <Fact>
     Public Sub Test_Exchange_Login_Loads_The_Default_Folders()
-        frmMainInterface.txtExchangeMailbox.Text = "alex@example.com"
+        frmMainInterface.txtExchangeMailbox.Text = "alex.admin@example.com"
         frmMainInterface.ComboOutlookOrExchange.SelectedIndex = 1
         ' Shown by the start when a sync direction is on.
         frmMainInterface.MenuItem81.Visible = True
         Run(Sub() Click(frmMainInterface.btnTestExchangeLogin))
-        Assert.Contains("Succeeded login into Exchange Mailbox: alex@example.com.", colMessages)
+        Assert.Contains("Succeeded login into Exchange Mailbox: alex.admin@example.com.", colMessages)
         Assert.Equal("All folders have been set.", colMessages.Last())
         Assert.Equal({"Inbox", "Sent Items"}, {frmMainInterface.txtEmailInboxName.Text, frmMainInterface.txtEmailSentItemsName.Text})
     End Sub

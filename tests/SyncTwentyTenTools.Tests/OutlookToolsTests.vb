@@ -175,6 +175,25 @@ Public Class OutlookFolderToolsTests
         Assert.Contains("oInboxItem. Subject: Order for next week, Sent on: " & CStr(#12/3/2026 2:30:00 PM#), colMessages)
         Assert.Equal(5, colMessages.Count)
     End Sub
+
+    <Fact>
+    Public Sub Exchange_Login_Tester_Reports_An_Unknown_Mailbox_And_A_Wrong_Password()
+        Click(frmMainInterface.MenuItem40)
+        Dim frmTool = Opened(Of frmExchangeLoginTester)()
+        frmTool.txtServerName.Text = "mail.example.com"
+        Run(Sub()
+                frmTool.txtExchangeUsername.Text = "nobody@example.com"
+                Click(frmTool.Button7)
+                ' A mailbox of the store, with a credential whose password is not its own.
+                frmTool.txtExchangeUsername.Text = "alex.admin@example.com"
+                frmTool.chkCredential1.Checked = True
+                frmTool.txtCred1Username.Text = "alex.admin@example.com"
+                frmTool.txtCred1Password.Text = "wrong"
+                Click(frmTool.Button7)
+            End Sub)
+        Assert.Equal({"Error on Exchange Login Tester at ExRDO-5.5: 0005. Error: Logon failed: the store serves no profile or mailbox nobody@example.com.",
+                      "Error on Exchange Login Tester at ExRDO-5.5: 0005. Error: Logon failed: wrong password for alex.admin@example.com."}, colMessages)
+    End Sub
 End Class
 
 Public Class OutlookFieldToolsTests
