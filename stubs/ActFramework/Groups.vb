@@ -1,6 +1,6 @@
 ' Stand-in for the ACT! SDK's groups (Act.Framework.Groups) and sort criteria (Act.Shared.Collections):
 ' ACT! is a host program and is not rebuilt. Groups are rows of the Group table, their contacts rows of
-' GroupContact.
+' GroupContact; a dynamic group's rule is stored in its row.
 Imports Act.Framework.Contacts
 Imports Act.Framework.Database
 Imports Act.Framework.MutableEntities
@@ -50,8 +50,17 @@ Namespace Act.Framework.Groups
             End Get
         End Property
 
+        ' The contacts linked to the group, and those that meet its rule.
         Public Function GetContacts(ByVal Sorts As IEnumerable) As ContactList
-            Return Fm.Contacts.GetContactsByID(Sorts, Fm.Database().Links("GroupContact", "GROUPID", ID, "CONTACTID"))
+            Dim lst As List(Of Guid) = Fm.Database().Links("GroupContact", "GROUPID", ID, "CONTACTID")
+            lst.AddRange(Fm.Contacts.GetContacts(Nothing).Where(AddressOf MeetsRule).Select(Function(c) c.ID))
+            Return Fm.Contacts.GetContactsByID(Sorts, lst)
+        End Function
+
+        ' A dynamic group keeps its rule with it: the contact field (QUERYFIELD) and the value it must hold (QUERYVALUE).
+        Friend Function MeetsRule(ByVal oContact As Contact) As Boolean
+            Dim strField As String = CStr(Item("QUERYFIELD"))
+            Return strField <> "" AndAlso String.Equals(CStr(oContact.Item(strField)), CStr(Item("QUERYVALUE")), StringComparison.OrdinalIgnoreCase)
         End Function
 
         Public Sub AddContacts(ByVal Contacts As ContactList)
@@ -106,9 +115,9 @@ Namespace Act.Framework.Groups
             Return GetGroupsByID(Sorts, lstIDs.ToArray())
         End Function
 
-        ' Groups here hold no queries, so no contact belongs to one dynamically.
+        ' The groups whose rule the contact meets.
         Public Function GetContactDynamicGroupMembership(ByVal oContact As Contact, ByVal Sorts As IEnumerable) As GroupList
-            Return GetGroupsByID(Sorts, New Guid() {})
+            Return New GroupList(Fm, Fm.Database().SelectRows("Group", Nothing, Sorts).Where(Function(r) New Group(Fm, r).MeetsRule(oContact)))
         End Function
     End Class
 End Namespace

@@ -400,4 +400,23 @@ Public Class EngineTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub Group_Sync_Takes_The_Contacts_That_Meet_A_Dynamic_Groups_Rule()
+        ' Alex Admin syncs only the group "Managed by Chris", as the main window saves the group picked for him.
+        Dim oGroup As Act.Framework.Groups.Group = ACT_Database().Groups.GetGroups(Nothing).Single(Function(g) g.Name = "Managed by Chris")
+        Dim rstUsers As New ADODB.Recordset
+        rstUsers.Open("Users", "Provider=Microsoft.ACE.OLEDB.15.0;Data Source=" & Path.Combine(strWork, "123syncU1Index.accdb"), ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockOptimistic)
+        rstUsers.Find("ID = 1")
+        rstUsers.Fields("Conversion_Type").Value = ContactFilterType.ConvertGroupsOnly
+        rstUsers.Fields("Conversion_Group_Name").Value = oGroup.Name
+        rstUsers.Fields("Conversion_Group_ID").Value = oGroup.ID.ToString
+        rstUsers.Update()
+        rstUsers.Close()
+
+        Run_Engine("-N 1 ""Alex Admin""")
+
+        ' The contacts Chris Sales manages, none of them linked to the group; David Miller is in no other group.
+        Assert.Equal({"David Miller", "John Baker", "Kenji Sato", "Tom O'Neil"}, Outlook_Folder(Redemption.rdoDefaultFolders.olFolderContacts).Items.Cast(Of Object).Select(Function(o) CStr(o.FirstName & " " & o.LastName)).OrderBy(Function(n) n))
+    End Sub
+
 End Class
