@@ -5,9 +5,9 @@
 ' %APPDATA%\torvolio-Sync-2014\OutlookStore, so that every program and test sees the same store.
 ' A new store starts as a copy of the sample store (OutlookSample beside this DLL).
 ' There is no mail transport, no Exchange server and no Outlook window: logons open the local
-' store for the profiles and mailboxes it serves (accounts.txt), Send saves, PickFolder answers without a dialog (TORVOLIO_OUTLOOK_PICKFOLDER, a folder
-' path such as "Inbox\Sub", else the folder passed in, else the default folder that the caption
-' names, such as Calendar, else the Inbox).
+' store for the profiles and mailboxes it serves (accounts.txt), Send saves, PickFolder answers
+' without a dialog (TORVOLIO_OUTLOOK_PICKFOLDER, a folder path such as "Inbox\Sub", else the
+' folder passed in, else the default folder that the caption names, such as Calendar, else the Inbox).
 
 Namespace Redemption
 
