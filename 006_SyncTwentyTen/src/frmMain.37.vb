@@ -259,7 +259,7 @@ Error_Handler:
         End If
     End Sub
 
-    Private Sub MenuItem205_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) 'Rebuild Round Robin List Handles MenuItem205.Click
+    Private Sub MenuItem205_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem205.Click 'Rebuild Round Robin List
         Dim objItem As ListViewItem
         Dim objItem2 As ListViewItem
         Dim lngValue As Integer

@@ -17,6 +17,7 @@ Partial Friend Class frmMain
         Dim sTest As String
 
         Menu = MainMenu1
+        TabPage27.ResumeLayout()
         mnuCustomUsers.Visible = False
 
         On Error GoTo frmMainLoad_Error

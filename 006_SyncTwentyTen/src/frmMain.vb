@@ -49,6 +49,9 @@ Partial Friend Class frmMain
 		'This call is required by the Windows Form Designer.
 		Menu = MainMenu1
 		InitializeComponent()
+        ' The Email tab's inner tab control is anchored to its page: its layout waits for the Load,
+        ' after the form's scaling, so that the page's resize is not applied before the scale.
+        TabPage27.SuspendLayout()
 	End Sub
 	'Form overrides dispose to clean up the component list.
 	Protected Overloads Overrides Sub Dispose(ByVal Disposing As Boolean)
