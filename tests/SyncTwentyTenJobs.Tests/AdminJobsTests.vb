@@ -130,4 +130,27 @@ Public Class AdminJobsTests
         Assert.Empty(colMessages)
         Assert.Equal({4, 7}, {Count("Opportunity_Stage"), Count("Opportunity_Fields")})
     End Sub
+
+    ' Refresh Round Robbin User List adds the checked users after the highest order listed, once.
+    <Fact>
+    Public Sub Refresh_Round_Robin_List_Adds_Each_Checked_User_Once_After_The_Highest_Order()
+        Execute("INSERT INTO Users (ID, UserName, UserNameLogin, ACT_Item_ID, Enabled, IsActive, Conversion_Type) VALUES (2, 'Chris Sales', 'Chris Sales', '11111111-0000-0000-0000-000000000002', 0, 1, 0)")
+        ' The users listed as the start lists them.
+        frmMainInterface.ListUsers.Items.Clear()
+        Run(Sub() User_Data_Retrieve_To_List())
+        frmMainInterface.Current_User = frmMainInterface.ListUsers.Items(0)
+        ' Round robin ownership lists the checked user, Alex Admin, whose order is then set to 3.
+        frmMainInterface.ComboFormParsePostActionOwnership.SelectedIndex = 1
+        Dim lstRoundRobin As ListView = frmMainInterface.ListFormUsersRoundRobbin
+        lstRoundRobin.Handle.ToString()
+        lstRoundRobin.Items(0).Selected = True
+        Run(Of Form)(Sub() Click(frmMainInterface.ChangeOrderNumberToolStripMenuItem), Sub(frmInput)
+                                                                                          frmInput.Controls.OfType(Of TextBox).First().Text = "3"
+                                                                                          frmInput.Controls.OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick()
+                                                                                      End Sub)
+        frmMainInterface.ListUsers.Items(1).Checked = True
+        Run(Sub() Click(frmMainInterface.MenuItem205))
+        Run(Sub() Click(frmMainInterface.MenuItem205))
+        Assert.Equal({"3 Alex Admin", "4 Chris Sales"}, lstRoundRobin.Items.Cast(Of ListViewItem).Select(Function(i) i.Text & " " & i.SubItems(1).Text))
+    End Sub
 End Class

@@ -66,4 +66,16 @@ Public Class FolderJobsTests
         ' The user's contacts folder is now the tree's.
         Assert.Equal(oInbox.Folders.Item("Contacts").EntryID, frmMainInterface.txtContactsEntryID.Text)
     End Sub
+
+    <Fact>
+    Public Sub Pick_Inbox_Stores_The_Stores_Inbox_In_The_Users_Email_Settings()
+        frmMainInterface.txtEmailInboxEntryID.Text = ""
+        Run(Sub() Click(frmMainInterface.PictureBox3))
+        Assert.Equal("Inbox", frmMainInterface.txtEmailInboxName.Text)
+        ' The engine reads the user's Inbox from the saved e-mail settings.
+        Dim oConnection As New ADODB.Connection
+        oConnection.Open("Provider=Microsoft.ACE.OLEDB.15.0;Data Source=" & MainSyncDBPath)
+        Assert.Equal(Outlook_Folder(Redemption.rdoDefaultFolders.olFolderInbox).EntryID, CStr(oConnection.Execute("SELECT EmailInboxEntryID FROM EmailSettings WHERE UserID = 1").Fields(0).Value))
+        oConnection.Close()
+    End Sub
 End Class
