@@ -17,6 +17,7 @@ Partial Friend Class frmMain
         Dim sTest As String
 
         Menu = MainMenu1
+        ' The form is scaled by now: the Email tab's page, suspended in New, lays out its tab control.
         TabPage27.ResumeLayout()
         mnuCustomUsers.Visible = False
 
