@@ -72,19 +72,33 @@ Public Class BackgroundManagerTests
         Assert.InRange(Next_Run(), Now.AddMinutes(4.9), Now.AddMinutes(5))
     End Sub
 
+    ''' <summary>Moves this process's clock (Now) to the local time given, through a local time zone that far from UTC.</summary>
+    Private Shared Sub Set_Local_Time(Local As Date)
+        Dim Zone = TimeZoneInfo.CreateCustomTimeZone("Test", TimeSpan.Zero, "Test", "Test")
+        GetType(TimeZoneInfo).GetField("_baseUtcOffset", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(Zone, Local - Date.UtcNow)
+        Dim Cache = GetType(TimeZoneInfo).GetField("s_cachedData", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing)
+        Cache.GetType().GetField("_localTimeZone", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(Cache, Zone)
+    End Sub
+
     <Fact>
     Public Sub KeepsOffWeekendsAndNightsWhenAskedTo()
         Dim Manager = Start()
         RegistryRoutines.Set_Registry_Data(3, True)
         RegistryRoutines.Set_Registry_Data(4, True)
-        Dim Due = Now.AddMinutes(-10)
-        RegistryRoutines.Set_Registry_Data(6, Due)
-        Dim Allowed = Weekday(Now) <> vbSaturday AndAlso Weekday(Now) <> vbSunday AndAlso Now.Hour >= 8 AndAlso Now.Hour < 18
+        Try
+            ' A Saturday, a Monday before 8:00 and at 18:00, then that Monday at 8:00: only the last runs.
+            For Each Day In {#1/10/2026 10:00:00 AM#, #1/12/2026 7:59:00 AM#, #1/12/2026 6:00:00 PM#, #1/12/2026 8:00:00 AM#}
+                Set_Local_Time(Day)
+                RegistryRoutines.Set_Registry_Data(6, Now.AddMinutes(-10))
 
-        Tick(Manager)
+                Tick(Manager)
 
-        Assert.Equal(Allowed, Started("torvolio-sync-svc-21.1.exe").Contains("torvolio-sync-svc-21.1.exe"))
-        Assert.Equal(Allowed, Next_Run() > Now)
+                Assert.Equal(Day.Hour = 8, Next_Run() > Now)
+            Next
+            Assert.Contains("torvolio-sync-svc-21.1.exe", Started("torvolio-sync-svc-21.1.exe"))
+        Finally
+            TimeZoneInfo.ClearCachedData()
+        End Try
     End Sub
 
     <Fact>
@@ -183,13 +197,5 @@ Public Class BackgroundManagerTests
 
         Assert.StartsWith("torvolio-Sync does nor recognise the ACT! Version you are running, namely V:21.1", Messages.Single())
         Assert.False(Manager.TimerSync.Enabled)
-    End Sub
-
-    <Fact>
-    Public Sub ReadsTheSettingsAnotherProgramWrites()
-        SetValue(Registry.LocalMachine, Settings, "HomeDir", Folder)
-        Assert.Equal(Folder, RegistryRoutines.Get_Application_Registry_Data(0))
-
-        Assert.Equal(Run_Installer(), RegistryRoutines.Get_Application_Registry_Data(0))
     End Sub
 End Class

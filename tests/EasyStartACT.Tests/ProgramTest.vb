@@ -61,13 +61,6 @@ Public MustInherit Class ProgramTest
     End Sub
 
     ''' <summary>Writes a value straight into the registry (Nothing deletes it).</summary>
-    ''' <summary>Runs the installer's step, another program, which records the install folder as HomeDir; returns that folder.</summary>
-    Protected Shared Function Run_Installer() As String
-        Dim Install = Path.GetFullPath(Path.Combine(Path.GetDirectoryName(GetType(ProgramTest).Assembly.Location), "..", "..", "..", "install"))
-        Process.Start(New ProcessStartInfo("mono", Path.Combine(Install, "Install.exe")) With {.UseShellExecute = False}).WaitForExit()
-        Return Install & "/"
-    End Function
-
     Protected Shared Sub SetValue(Hive As RegistryKey, KeyName As String, Name As String, Value As Object)
         Using Key = Hive.CreateSubKey(KeyName)
             If Value Is Nothing Then Key.DeleteValue(Name, False) Else Key.SetValue(Name, Value)

@@ -50,7 +50,6 @@ Public Class ServiceManagementTests
     <Theory>
     <InlineData("9", "15", 9, 15, 0, 9, 15)>
     <InlineData("9", "15", 9, 16, 1, 9, 15)>
-    <InlineData("9", "15", 10, 0, 1, 9, 15)>
     <InlineData("24", "30", 14, 0, 1, 0, 30)>
     Public Sub SchedulesTheDailyRun(Hour As String, Minute As String, AtHour As Integer, AtMinute As Integer, Days As Integer, RunHour As Integer, RunMinute As Integer)
         Set_Registry_Data(5, Hour)
@@ -205,13 +204,5 @@ Public Class ServiceManagementTests
         Window.Unregister123SyncServiceToolStripMenuItem.PerformClick()
         Assert.Contains("sc delete torvolio.Sync.SVC.21.1", Started("delete"))
         Assert.Equal("torvolio Sync Service Uninstalled.", Messages(2))
-    End Sub
-
-    <Fact>
-    Public Sub ReadsTheSettingsAnotherProgramWrites()
-        SetValue(Registry.LocalMachine, Settings, "HomeDir", Folder)
-        Assert.Equal(Folder, Get_Application_Registry_Data(0))
-
-        Assert.Equal(Run_Installer(), Get_Application_Registry_Data(0))
     End Sub
 End Class

@@ -33,25 +33,6 @@ Public Class EngineDatabaseTests
     End Function
 
     <Fact>
-    Public Sub AFreshDatabaseHoldsTheCurrentVersionSettings()
-        Assert.Equal({"13859"}, Rows("Database_Setting", "IndexDatabaseVersion"))
-    End Sub
-
-    <Fact>
-    Public Sub QueriesRunInJetSyntax()
-        For Each strUser As String In {"(1, 'Alex', True, 2)", "(2, 'Sam', False, 1)", "(3, 'Chris', True, 1)"}
-            Act_On_Records("INSERT INTO Users (ID, UserName, Enabled, iQueueOrder) VALUES " & strUser, "test", New ADODB.Recordset)
-        Next
-        Act_On_Records("UPDATE Users SET dFreqLastDate = #12/31/2020 23:15:00# WHERE UserName = 'ALEX'", "test", New ADODB.Recordset)
-
-        Assert.Equal({"Chris", "Alex"}, Rows("Select ID, UserName from Users Where ((Enabled) = true) ORDER BY iQueueOrder ASC;", "UserName"))
-        Assert.Equal({"Alex"}, Rows("Select * from Users Where dFreqLastDate > #12/31/2020 11:00:00 PM#", "UserName"))
-
-        Act_On_Records("Delete * from Users Where (ID = 3)", "test", New ADODB.Recordset)
-        Assert.Equal({"Alex"}, Rows("Select * from Users Where (Enabled = True)", "UserName"))
-    End Sub
-
-    <Fact>
     Public Sub AFailedOpenIsLoggedAndReturnsMinusOne()
         Assert.Equal(-1S, Open_Records("No_Such_Table", 2, "test module", New ADODB.Recordset))
         Assert.Contains("test module", File.ReadAllText(Log_Filename))

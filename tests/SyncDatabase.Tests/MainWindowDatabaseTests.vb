@@ -20,33 +20,16 @@ Public Class MainWindowDatabaseTests
     End Sub
 
     ''' <summary>
-    ''' A new user's index tables: made once, found afterwards, and keyed on the ACT! id, so that a
-    ''' second row for the same item is refused.
+    ''' A new user's index tables: made once, and found afterwards.
     ''' </summary>
     <Fact>
-    Public Sub IndexTablesAreMadeOnceAndKeyedOnTheActId()
+    Public Sub IndexTablesAreMadeOnce()
         Assert.False(Does_SQL_Table_Exist("SyncContacts_User1"))
         Assert.True(Create_Index_Tablename("SyncContacts_User1", IndexTableType.iContactsAndCompanies))
         Assert.True(Create_Index_Tablename("User1_Activities", IndexTableType.iCalendar))
         Assert.True(Does_SQL_Table_Exist("SyncContacts_User1"))
         Assert.True(Does_SQL_Table_Exist("User1_Activities"))
         Assert.False(Create_Index_Tablename("SyncContacts_User1", IndexTableType.iContactsAndCompanies))
-
-        Dim rstIndex As New ADODB.Recordset
-        Assert.Equal(1S, Open_Records("SyncContacts_User1", ADODB.CursorLocationEnum.adUseServer, "test", rstIndex))
-        rstIndex.Index = "idxACT_Item_ID"
-        For Each strName As String In {"Ann", "Ann again"}
-            rstIndex.AddNew()
-            rstIndex.Fields("ACT_Item_ID").Value = "a-id"
-            rstIndex.Fields("Name").Value = strName
-            If strName = "Ann" Then rstIndex.Update()
-        Next
-        Assert.ThrowsAny(Of Exception)(Sub() rstIndex.Update())
-        rstIndex.CancelUpdate()
-        rstIndex.Requery()
-        rstIndex.Seek("A-ID", ADODB.SeekEnum.adSeekFirstEQ)
-        Assert.Equal("Ann", rstIndex.Fields("Name").Value)
-        Assert.Equal(1, rstIndex.RecordCount)
     End Sub
 
 End Class

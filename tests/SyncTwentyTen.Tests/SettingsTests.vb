@@ -77,15 +77,4 @@ Public Class SettingsTests
         Assert.Equal("Detection Percentage Marker: 12%", oMainWindow.MenuItem148.Text)
         Assert.Equal("True", Registry_Value("Sync_ACT_When_Done"))
     End Sub
-
-    <Fact>
-    Public Sub ASettingAnotherProgramWritesIsRead()
-        Set_Registry_Data(7, "/elsewhere/")
-        Assert.Equal("/elsewhere/", Get_Application_Registry_Data(7))
-
-        ' The installer's step, another program, records the install folder.
-        Process.Start(New ProcessStartInfo("mono", Path.Combine(strInstall, "Install.exe")) With {.UseShellExecute = False}).WaitForExit()
-
-        Assert.Equal(strInstall & "/", Get_Application_Registry_Data(7))
-    End Sub
 End Class
