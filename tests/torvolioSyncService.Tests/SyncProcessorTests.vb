@@ -4,7 +4,7 @@ Imports _torvolio.Sync.Service
 
 ''' <summary>
 ''' The service's jobs and its schedule, through its own code. The settings of this user are kept
-''' aside and put back after each test, and the clock is moved by choosing the time zone.
+''' aside and put back after each test, and the clock is moved by setting the local time zone.
 ''' </summary>
 Public Class SyncProcessorTests
     Implements IDisposable
@@ -34,7 +34,6 @@ Public Class SyncProcessorTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Stop_Sync_Timer()
-        Environment.SetEnvironmentVariable("TZ", Nothing)
         Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", Nothing)
         TimeZoneInfo.ClearCachedData()
         Using Key As RegistryKey = Registry.CurrentUser.CreateSubKey("Software\123Sync2014")
@@ -48,17 +47,13 @@ Public Class SyncProcessorTests
         Directory.Delete(Folder, True)
     End Sub
 
-    ''' <summary>Moves this process's clock to the first whole-hour time zone whose local time fits.</summary>
-    Private Shared Function Set_Local_Time(ByVal Fits As Func(Of Date, Boolean)) As Boolean
-        For Offset As Integer = -12 To 14
-            If Fits(Date.UtcNow.AddHours(Offset)) Then
-                Environment.SetEnvironmentVariable("TZ", "Etc/GMT" & (-Offset).ToString("+0;-0"))
-                TimeZoneInfo.ClearCachedData()
-                Return True
-            End If
-        Next
-        Return False
-    End Function
+    ''' <summary>Moves this process's clock (Now) to the local time given, through a local time zone that far from UTC.</summary>
+    Private Shared Sub Set_Local_Time(ByVal Local As Date)
+        Dim Zone As TimeZoneInfo = TimeZoneInfo.CreateCustomTimeZone("Test", TimeSpan.Zero, "Test", "Test")
+        GetType(TimeZoneInfo).GetField("_baseUtcOffset", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(Zone, Local - Date.UtcNow)
+        Dim Cache As Object = GetType(TimeZoneInfo).GetField("s_cachedData", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
+        Cache.GetType().GetField("_localTimeZone", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(Cache, Zone)
+    End Sub
 
     ''' <summary>Runs one timer tick and returns what it wrote to the log.</summary>
     Private Function Tick() As String
@@ -168,7 +163,7 @@ Public Class SyncProcessorTests
     <InlineData(17, True)>
     <InlineData(18, False)>
     Public Sub Tick_with_limited_hours_syncs_from_8_to_18_only(ByVal Hour As Integer, ByVal Expected As Boolean)
-        Set_Local_Time(Function(Local) Local.Hour = Hour)
+        Set_Local_Time(#1/7/2026#.AddHours(Hour).AddMinutes(30))
         Set_Registry_Data(SystemRegistryTypes.SyncServiceLimitTimePeriodFlagID, True)
         Set_Due(SyncServiceTimeIntervalTypes.Every_Five_Minutes, Now.AddMinutes(-1))
         Assert.Equal(Expected, Tick_Started_Sync())
@@ -177,11 +172,11 @@ Public Class SyncProcessorTests
     <Fact>
     Public Sub Tick_skips_weekends_when_asked()
         Set_Registry_Data(SystemRegistryTypes.SyncServiceSkipWeekendFlagID, True)
-        For Each Weekend As Boolean In {True, False}
-            If Set_Local_Time(Function(Local) (Local.DayOfWeek = DayOfWeek.Saturday Or Local.DayOfWeek = DayOfWeek.Sunday) = Weekend) Then
-                Set_Due(SyncServiceTimeIntervalTypes.Every_Five_Minutes, Now.AddMinutes(-1))
-                Assert.Equal(Not Weekend, Tick_Started_Sync())
-            End If
+        ' Saturday, Sunday and Monday.
+        For Each Day As Date In {#1/10/2026 10:30:00 AM#, #1/11/2026 10:30:00 AM#, #1/12/2026 10:30:00 AM#}
+            Set_Local_Time(Day)
+            Set_Due(SyncServiceTimeIntervalTypes.Every_Five_Minutes, Now.AddMinutes(-1))
+            Assert.Equal(Day.DayOfWeek = DayOfWeek.Monday, Tick_Started_Sync())
         Next
     End Sub
 
