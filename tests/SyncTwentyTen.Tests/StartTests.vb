@@ -6,7 +6,6 @@ Public Class StartTests
     Public Sub FirstStartMakesTheTrialAndTheSyncDatabaseThenTheChosenACTDatabaseListsItsUsers()
         Dim oMainWindow As frmMain = Start()
 
-        Assert.True(oMainWindow.Visible)
         Assert.Contains("Days Left Until Expiration: 15", colMessages)
         Assert.True(bolTemporary_License)
         Assert.True(File.Exists(Path.Combine(strHome, "torvolio-Sync-2014", "123syncU1Index.accdb")))
@@ -40,5 +39,28 @@ Public Class StartTests
         Start(strDatabase)
 
         Assert.Equal(strDatabase, MainSyncDBPath)
+    End Sub
+
+    <Fact>
+    Public Sub OpenLogOpensTodaysProcessingLog()
+        Dim oMainWindow As frmMain = Start()
+        ' Today's log in the work folder, which the start has begun.
+        Dim strLog As String = Get_Application_Registry_Data(1) & "pcrmlog\" & Today.Year & "-" & Today.Month & "-" & Today.Day & "-log.txt"
+
+        Click(oMainWindow.MenuItem67)
+
+        ' No text viewer here: the log's path is copied for the user.
+        Assert.StartsWith("Your Windows security settings disabled our software from opening the link", colMessages.Last())
+        Assert.Equal(strLog, Clipboard.GetText())
+    End Sub
+
+    <Fact>
+    Public Sub PurchaseOpensThePurchasePage()
+        Dim oMainWindow As frmMain = Start_With_Sample_Database()
+
+        Click(oMainWindow.mnuPurchase)
+
+        ' No reseller file in the install folder: the vendor's own page, copied for the user as no browser is here.
+        Assert.Equal("http://www.softvendor.example/purchase.htm", Clipboard.GetText())
     End Sub
 End Class

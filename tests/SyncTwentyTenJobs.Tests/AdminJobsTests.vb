@@ -68,8 +68,17 @@ Public Class AdminJobsTests
     End Sub
 
     <Fact>
-    Public Sub Database_Fix_Opens_From_The_Menu()
-        Run(Sub() Click(frmMainInterface.MenuItem72), Sub(frmFix As frmDatabaseFix) Assert.Equal("", frmFix.txtDatabaseToFix.Text))
+    Public Sub Database_Fix_Shows_The_Database_Picked_With_Browse()
+        Dim strPicked As String = Path.Combine(strInstall, "123syncU1Index.accdb")
+        ' The tool's window, then the file dialog that its Browse opens.
+        Run(Sub() Click(frmMainInterface.MenuItem72), Sub(frmForm As Form)
+                                                          If TypeOf frmForm IsNot frmDatabaseFix Then
+                                                              Pick_File(frmForm, strPicked)
+                                                              Return
+                                                          End If
+                                                          Click(CType(frmForm, frmDatabaseFix).Button1)
+                                                          Assert.Equal(strPicked, CType(frmForm, frmDatabaseFix).txtDatabaseToFix.Text)
+                                                      End Sub)
     End Sub
 
     <Fact>
@@ -105,29 +114,5 @@ Public Class AdminJobsTests
         Assert.Equal("torvolio Sync must now exit.", colMessages.Last())
         ' One row for each of the sample database's contact fields.
         Assert.Equal(49, Count("Field_Match"))
-    End Sub
-
-    ''' <summary>Runs a private step of the main window, as its menu item does before the program exits.</summary>
-    Private Sub Run_Step(ByVal strStep As String)
-        Run(Sub() GetType(frmMain).GetMethod(strStep, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frmMainInterface, Nothing))
-    End Sub
-
-    ' Refresh Activities List and Fields ends the program once the activity types are stored.
-    <Fact>
-    Public Sub Refresh_Activities_Stores_The_Act_Activity_Types()
-        Run_Step("Refresh_Activities")
-        Assert.Empty(colMessages)
-        ' The sample database's activity types and activity fields.
-        Assert.Equal({4, 9}, {Count("Activities"), Count("Activity_Fields")})
-    End Sub
-
-    ' Refresh Opportunity Lists and Fields ends the program once the lists and fields are stored.
-    <Fact>
-    Public Sub Refresh_Opportunities_Stores_The_Act_Opportunity_Lists_And_Fields()
-        ACT_Login_With_Username_And_Password("Alex Admin", "Alex Admin", "admin", frmMainInterface.txtDatabase.Text, False)
-        Run_Step("Refresh_Opportunity_Lists")
-        Run(Sub() Refresh_Opportunities_Fields_DB_On_An_Open_ACTFM())
-        Assert.Empty(colMessages)
-        Assert.Equal({4, 7}, {Count("Opportunity_Stage"), Count("Opportunity_Fields")})
     End Sub
 End Class

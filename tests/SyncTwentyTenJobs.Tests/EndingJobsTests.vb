@@ -110,4 +110,34 @@ Public Class EndingJobsTests
                                             End Sub)
         Assert.Equal({"1", "2"}, Rows(strWorld, "SELECT ID FROM Users WHERE Enabled <> 0 ORDER BY ID"))
     End Sub
+
+    <Fact>
+    Public Sub Refresh_Activities_Stores_The_Act_Activity_Types_And_Fields()
+        Dim strWorld As String = Run_Ending(Sub() Run(Sub() Click(frmMainInterface.MenuItem185)))
+        ' The sample database's activity types and activity fields.
+        Assert.Equal({"4", "9"}, {"Activities", "Activity_Fields"}.SelectMany(Function(t) Rows(strWorld, "SELECT COUNT(*) FROM " & t)))
+    End Sub
+
+    <Fact>
+    Public Sub Refresh_Opportunity_Lists_Stores_The_Act_Opportunity_Stages_And_Fields()
+        Dim strWorld As String = Run_Ending(Sub() Run(Sub() Click(frmMainInterface.MenuItem204)))
+        ' The sample database's opportunity stages and opportunity fields.
+        Assert.Equal({"4", "7"}, {"Opportunity_Stage", "Opportunity_Fields"}.SelectMany(Function(t) Rows(strWorld, "SELECT COUNT(*) FROM " & t)))
+    End Sub
+
+    <Fact>
+    Public Sub Browse_Logs_On_To_The_Picked_Act_Database_And_Adds_Its_Users()
+        Dim strPicked As String = Path.Combine(strInstall, "ActSample", "Sample.pad")
+        ' The file dialog, then the ACT! login, which the administrator gives (the country codes are left as they are).
+        Dim strWorld As String = Run_Ending(Sub() Run(Sub() Click(frmMainInterface.BrowseForDatabase), Sub(frmForm As Form)
+                                                                                                           If TypeOf frmForm Is frmValidateUser Then
+                                                                                                               CType(frmForm, frmValidateUser).txtUsername.Text = "Alex Admin"
+                                                                                                               CType(frmForm, frmValidateUser).txtPassword.Text = "admin"
+                                                                                                           ElseIf frmForm.GetType().Namespace <> GetType(frmMain).Namespace Then
+                                                                                                               Pick_File(frmForm, strPicked)
+                                                                                                           End If
+                                                                                                       End Sub))
+        Assert.Equal({strPicked}, Rows(strWorld, "SELECT Database FROM Database_Setting"))
+        Assert.Equal({"Alex Admin", "Chris Sales", "Sam Support"}, Rows(strWorld, "SELECT UserName FROM Users ORDER BY UserName"))
+    End Sub
 End Class

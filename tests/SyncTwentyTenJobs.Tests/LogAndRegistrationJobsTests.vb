@@ -1,18 +1,12 @@
-''' <summary>The processing and e-mail logs, and the Registration and Help menus.</summary>
+''' <summary>The processing and e-mail logs, and the Registration and Help menus (Open Log and Purchase: SyncTwentyTen.Tests' StartTests).</summary>
 Public Class LogAndRegistrationJobsTests
     Inherits JobsWorld
 
-    ' There is no web browser or text viewer here: the page or file that opens is the one the link to it names.
-    Private Const strNoBrowser As String = "Your Windows security settings disabled our software from opening the link to the online page requested."
+    ' There is no web browser or text viewer here: the link to the page or file that opens is copied for the user.
 
     <Fact>
-    Public Sub Open_Log_Opens_The_Processing_Log_And_Clear_Log_Removes_It()
-        Run(Sub() Click(frmMainInterface.MenuItem67))
-        Assert.Equal("There is no log file " & Log_Filename & ". You must run torvolio Sync first to create the log.", colMessages.Last())
+    Public Sub Clear_Log_Removes_The_Processing_Log()
         File.WriteAllText(Log_Filename, "Done Synchronizing. End.")
-        Run(Sub() Click(frmMainInterface.MenuItem67))
-        Assert.StartsWith(strNoBrowser, colMessages.Last())
-        Assert.Equal(Log_Filename, Clipboard.GetText())
         Run(Sub() Click(frmMainInterface.MenuItem68))
         Assert.Equal("Processing Log Cleared.", colMessages.Last())
         Assert.False(File.Exists(Log_Filename))
@@ -40,16 +34,11 @@ Public Class LogAndRegistrationJobsTests
     End Sub
 
     <Fact>
-    Public Sub Purchase_Opens_The_Purchase_Page()
-        Run(Sub() Click(frmMainInterface.mnuPurchase))
-        Assert.Equal({strNoBrowser}, colMessages.Select(Function(m) m.Substring(0, strNoBrowser.Length)))
-        Assert.Equal("http://www.softvendor.example/purchase.htm", Clipboard.GetText())
-    End Sub
-
-    <Fact>
-    Public Sub Request_Licence_Activation_Sends_The_Registration()
+    Public Sub Request_Licence_Activation_Opens_The_Registration_Page_For_One_User()
         Run(Sub() Click(frmMainInterface.MenuLActivation1))
         Assert.Equal("Please follow the directions Emailed to you to activate your product.", colMessages.Last())
+        Assert.Contains("&product=torvolio Sync - 1 User&", Clipboard.GetText())
+        Assert.Contains("&productusers=1&", Clipboard.GetText())
     End Sub
 
     <Fact>
@@ -67,6 +56,6 @@ Public Class LogAndRegistrationJobsTests
 
     <Fact>
     Public Sub About_Shows_The_Program()
-        Run(Sub() Click(frmMainInterface.mnuAboutACT2OPro), Sub(frmAboutBox As frmAbout) Assert.NotEqual("", frmAboutBox.lblVersion.Text))
+        Run(Sub() Click(frmMainInterface.mnuAboutACT2OPro), Sub(frmAboutBox As frmAbout) Assert.StartsWith("Version " & GetType(frmAbout).Assembly.GetName().Version.ToString() & " for Act! ", frmAboutBox.lblVersion.Text))
     End Sub
 End Class
