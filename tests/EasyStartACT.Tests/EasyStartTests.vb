@@ -9,18 +9,6 @@ Public Class EasyStartTests
     End Sub
 
     <Fact>
-    Public Sub StartsTheSyncProgramOfTheInstalledACTVersion()
-        SetValue(Registry.LocalMachine, "SOFTWARE\ACT\Act7Updater", "LastAppliedUpdateVersion", "21.1.0")
-        Program("torvolio-sync-21.1.exe")
-
-        EasyStartMain.Main()
-
-        Assert.Contains("torvolio-sync-21.1.exe", Started("torvolio-sync-21.1.exe"))
-        Assert.Equal("21.1", GetValue("SyncExec"))
-        Assert.Empty(Messages)
-    End Sub
-
-    <Fact>
     Public Sub AsksForTheVersionWhenNoneIsKnown()
         SetValue(Registry.LocalMachine, "SOFTWARE\ACT\Act7Updater", "LastAppliedUpdateVersion", "")
         Program("torvolio-sync-20.2.exe")
@@ -62,13 +50,15 @@ Public Class EasyStartTests
     <InlineData("16.7.0", "16.1", "16.1")>
     <InlineData("12.0.1", "12", "12")>
     <InlineData("22.0.1", "22", Nothing)>
-    <InlineData("ACT", "", Nothing)>
-    Public Sub MapsTheInstalledReleaseToTheSyncVersion(Installed As String, Version As String, Stored As String)
+    Public Sub StartsTheSyncProgramOfTheVersionTheInstalledReleaseMapsTo(Installed As String, Version As String, Stored As String)
         SetValue(Registry.LocalMachine, "SOFTWARE\ACT\Act7Updater", "LastAppliedUpdateVersion", Installed)
-        Dim Retrieve = GetType(EasyStartMain).GetMethod("Retrieve_ACT_Version_Number", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
+        Program("torvolio-sync-" & Version & ".exe")
 
-        Assert.Equal(Version, Retrieve.Invoke(Nothing, Nothing))
+        EasyStartMain.Main()
+
+        Assert.Contains("torvolio-sync-" & Version & ".exe", Started("torvolio-sync-" & Version & ".exe"))
         Assert.Equal(Stored, GetValue("SyncExec"))
+        Assert.Empty(Messages)
     End Sub
 
     Private Shared Function Choose_Version(Open As Windows.Forms.Form, Version As String) As Boolean

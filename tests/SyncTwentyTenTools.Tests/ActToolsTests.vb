@@ -37,7 +37,7 @@ Public Class ActToolsTests
     End Sub
 
     <Fact>
-    Public Sub Remove_Contacts_After_Date_Lists_Them_And_The_Trial_Refuses_The_Removal()
+    Public Sub Remove_Contacts_After_Date_Lists_The_Contacts_Made_After_It()
         Run(Sub() Click(frmMainInterface.MenuItem173),
             Sub(frmTool As frmRemoveACTContactsAfterDate)
                 frmTool.dDateToCut.Value = #11/10/2026#
@@ -45,10 +45,8 @@ Public Class ActToolsTests
                 Click(frmTool.Button2)
                 Assert.Equal(4, frmTool.listContacts.Items.Count)
                 Assert.Equal("Total Contacts: 4", frmTool.ToolStripStatusLabel1.Text)
-                Click(frmTool.Button1)
             End Sub)
-        Assert.Equal({"This tool is only valid on the licensed product."}, colMessages)
-        Assert.Equal(12, Act_Database().Contacts.GetContacts(Nothing).Count)
+        Assert.Empty(colMessages)
     End Sub
 
     <Fact>
@@ -188,14 +186,23 @@ Public Class ActActivityToolsTests
         Assert.Equal(0, Act_Database().Histories.GetHistories(Nothing, oTom).Count)
     End Sub
 
+    ''' <summary>The tools of the licensed product, each refused on the trial before it changes anything.</summary>
     <Fact>
-    Public Sub The_Trial_Refuses_The_Licensed_Activity_And_History_Cleaners()
+    Public Sub The_Trial_Refuses_The_Licensed_Tools()
         Dim iActivities As Integer = Act_Database().Activities.GetActivityList(Nothing, Nothing, #1/1/2026#, #1/1/2027#).Count
+        ' ACT!: removing contacts after a date, the activity and history cleaners.
+        Run(Sub() Click(frmMainInterface.MenuItem173), Sub(frmTool As frmRemoveACTContactsAfterDate) Click(frmTool.Button1))
         Run(Sub() Click(frmMainInterface.MenuItem63), Sub(frmTool As frmCleanupActivitiesTable) Click(frmTool.Button1))
         Run(Sub() Click(frmMainInterface.MenuItem73), Sub(frmTool As frmRecurring_Tap_Events) Click(frmTool.Button1))
         Run(Sub() Click(frmMainInterface.MenuItem158))
         Run(Sub() Call New frmDuplicateHistoryRemover().ShowDialog(), Sub(frmTool As frmDuplicateHistoryRemover) Click(frmTool.Button2))
-        Assert.Equal({"This tool can only be used on the licensed product.", "This tool can only be used on the licensed product.", "Act! Tools are only available on the licensed product.", "This tool can only be used on the licensed product."}, colMessages)
+        ' Outlook: the folder clearing tools; e-mail: adding unmatched e-mails.
+        For Each oMenu As MenuItem In {frmMainInterface.MenuItem168, frmMainInterface.MenuItem166, frmMainInterface.MenuItem71, frmMainInterface.MenuItem198}
+            Run(Sub() Click(oMenu))
+        Next
+        Assert.Equal({"This tool is only valid on the licensed product.", "This tool can only be used on the licensed product.", "This tool can only be used on the licensed product.", "Act! Tools are only available on the licensed product.", "This tool can only be used on the licensed product.",
+                      "This tool is only available on the fully licensed product.", "This tool is only available on the fully licensed product.", "This tool is only available on the licensed product.", "This tool is only available with the licensed version."}, colMessages)
+        Assert.Equal(12, Act_Database().Contacts.GetContacts(Nothing).Count)
         Assert.Equal(iActivities, Act_Database().Activities.GetActivityList(Nothing, Nothing, #1/1/2026#, #1/1/2027#).Count)
     End Sub
 

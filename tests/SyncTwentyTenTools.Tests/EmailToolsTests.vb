@@ -58,12 +58,6 @@ Public Class EmailToolsTests
     End Sub
 
     <Fact>
-    Public Sub The_Trial_Refuses_Adding_Unmatched_Emails()
-        Run(Sub() Click(frmMainInterface.MenuItem198))
-        Assert.Equal({"This tool is only available with the licensed version."}, colMessages)
-    End Sub
-
-    <Fact>
     Public Sub Parsing_Strategy_Test_Parses_The_Sample_Mail_By_The_Labels()
         Dim oField As ListViewItem = frmMainInterface.ListACTFieldMatch.Items.Add("Company")
         oField.Tag = "TBL_CONTACT.COMPANYNAME"

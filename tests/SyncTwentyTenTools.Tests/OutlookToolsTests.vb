@@ -97,14 +97,6 @@ Public Class OutlookFolderToolsTests
     End Sub
 
     <Fact>
-    Public Sub The_Trial_Refuses_The_Folder_Clearing_Tools()
-        Run(Sub() Click(frmMainInterface.MenuItem168))
-        Run(Sub() Click(frmMainInterface.MenuItem166))
-        Run(Sub() Click(frmMainInterface.MenuItem71))
-        Assert.Equal({"This tool is only available on the fully licensed product.", "This tool is only available on the fully licensed product.", "This tool is only available on the licensed product."}, colMessages)
-    End Sub
-
-    <Fact>
     Public Sub List_Outlook_Contacts_Lists_The_Contacts_Folder()
         Add_Outlook_Item(rdoDefaultFolders.olFolderContacts, "Maria Lopez")
         Add_Outlook_Item(rdoDefaultFolders.olFolderContacts, "John Baker")

@@ -8,13 +8,20 @@ Public Class SettingsToolsTests
 
     <Fact>
     Public Sub Field_Map_Lists_Each_Act_Field_With_Its_Outlook_Field()
+        ' The ACT! contact fields, stored by Refresh Contact Fields on the administrator's login and listed as the window lists them.
+        ACT_Admin_Username = "Alex Admin"
+        ACT_Admin_Password = "admin"
+        Run(Sub() Click(frmMainInterface.MenuItem186))
+        List_Stored_Field_Descriptors()
+        List_The_Field_Matches()
         Run(Sub() Click(frmMainInterface.ShowFieldMap),
             Sub(frmTool As frmFieldMap)
-                Dim oCompany As ListViewItem = frmTool.ListFieldItems.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = "Company")
-                Assert.Equal({"Company", "TBL_CONTACT.COMPANYNAME", "CompanyName"}, oCompany.SubItems.Cast(Of ListViewItem.ListViewSubItem).Take(3).Select(Function(s) s.Text))
-                Assert.Equal(3, frmTool.ListFieldItems.Items.Count)
+                ' The sample database's contact fields; one that no Outlook field is matched to.
+                Assert.Equal(49, frmTool.ListFieldItems.Items.Count)
+                Dim oBirthDate As ListViewItem = frmTool.ListFieldItems.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = "Birth Date")
+                Assert.Equal({"Birth Date", "TBL_CONTACT.BIRTHDATE", "", "-", "-"}, oBirthDate.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(s) s.Text))
             End Sub)
-        Assert.Empty(colMessages)
+        Assert.Equal({"torvolio Sync must now exit."}, colMessages)
     End Sub
 
     <Fact>
