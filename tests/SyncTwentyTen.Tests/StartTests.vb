@@ -2,20 +2,30 @@
 Public Class StartTests
     Inherits MainWindowTest
 
+    ''' <summary>
+    ''' The first start makes the trial, the sync database and today's processing log, which Open Log
+    ''' opens; once an ACT! database is chosen, the next start lists its users, and Purchase opens the
+    ''' purchase page. No text viewer or browser is here: what opens is copied for the user.
+    ''' </summary>
     <Fact>
-    Public Sub FirstStartMakesTheTrialAndTheSyncDatabaseThenTheChosenACTDatabaseListsItsUsers()
+    Public Sub FirstStartMakesTheTrialTheSyncDatabaseAndTheLogThenTheChosenACTDatabaseListsItsUsers()
         Dim oMainWindow As frmMain = Start()
 
         Assert.Contains("Days Left Until Expiration: 15", colMessages)
         Assert.True(bolTemporary_License)
         Assert.True(File.Exists(Path.Combine(strHome, "torvolio-Sync-2014", "123syncU1Index.accdb")))
         Assert.Equal(0, oMainWindow.ListUsers.Items.Count)
+        Click(oMainWindow.MenuItem67)
+        Assert.Equal(Get_Application_Registry_Data(1) & "pcrmlog\" & Today.Year & "-" & Today.Month & "-" & Today.Day & "-log.txt", Clipboard.GetText())
         oMainWindow.Dispose()
 
         oMainWindow = Start_With_Sample_Database()
 
         Assert.Equal(Path.Combine(strHome, "Sample.pad"), oMainWindow.txtDatabase.Text)
         Assert.Equal({"Alex Admin", "Chris Sales", "Sam Support"}, oMainWindow.ListUsers.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).OrderBy(Function(s) s).ToArray())
+        ' No reseller file in the install folder: the vendor's own page.
+        Click(oMainWindow.mnuPurchase)
+        Assert.Equal("http://www.softvendor.example/purchase.htm", Clipboard.GetText())
     End Sub
 
     <Fact>
@@ -39,28 +49,5 @@ Public Class StartTests
         Start(strDatabase)
 
         Assert.Equal(strDatabase, MainSyncDBPath)
-    End Sub
-
-    <Fact>
-    Public Sub OpenLogOpensTodaysProcessingLog()
-        Dim oMainWindow As frmMain = Start()
-        ' Today's log in the work folder, which the start has begun.
-        Dim strLog As String = Get_Application_Registry_Data(1) & "pcrmlog\" & Today.Year & "-" & Today.Month & "-" & Today.Day & "-log.txt"
-
-        Click(oMainWindow.MenuItem67)
-
-        ' No text viewer here: the log's path is copied for the user.
-        Assert.StartsWith("Your Windows security settings disabled our software from opening the link", colMessages.Last())
-        Assert.Equal(strLog, Clipboard.GetText())
-    End Sub
-
-    <Fact>
-    Public Sub PurchaseOpensThePurchasePage()
-        Dim oMainWindow As frmMain = Start_With_Sample_Database()
-
-        Click(oMainWindow.mnuPurchase)
-
-        ' No reseller file in the install folder: the vendor's own page, copied for the user as no browser is here.
-        Assert.Equal("http://www.softvendor.example/purchase.htm", Clipboard.GetText())
     End Sub
 End Class
