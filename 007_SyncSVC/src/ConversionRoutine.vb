@@ -328,8 +328,10 @@ Create_Contact_Last_Edit_Array_Error:
     End Sub
 
     ''' <summary>
-    ''' The same for a group: the group's contacts (and, with bolActivityContacts, the contacts of
-    ''' their activities) that were edited since the last sync.
+    ''' The same for a group: the group's contacts that were edited since the last sync and, with
+    ''' bolActivityContacts, the contacts of the group's activities (the user's activities that have
+    ''' a contact of the group), which Convert_ALL_Database_Contacts adds to Outlook when they are not
+    ''' there yet.
     ''' </summary>
     Public Sub Create_Contact_Last_Edit_Date_Array_From_Group_Contactlist(ByRef GroupContactList As ContactList, ByVal iUserIndex As Integer, ByVal bolActivityContacts As Boolean)
         Dim iCounter As Integer
@@ -348,6 +350,7 @@ Create_Contact_Last_Edit_Array_Error:
             ReDim Preserve Group_Contacts(Total_Group_Contacts)
             Group_Contacts(Total_Group_Contacts - 1) = GroupContactList(iCounter).ID
         Next
+        If bolActivityContacts Then Create_ACT_Calendar_Conversion_Array(iUserIndex, True, True, False, False, Total_Group_Contacts, Group_Contacts, GroupContactList)
         Exit Sub
 
 Create_From_Group_Error:
@@ -652,11 +655,13 @@ Convert_Task_Error:
     End Sub
 
     ''' <summary>
-    ''' Collects into Group_Contacts the contacts of the ACT! activities that the user's calendar
-    ''' filter selects (calendar-only conversion), and with bolOutlookLinks the contacts linked to
-    ''' Outlook calendar items changed since the last sync.
+    ''' Collects into ContactIDs the contacts of the ACT! activities that the user's calendar
+    ''' (bolCalendar) and to-do (bolTasks) filters select; with GroupContactList, only of those
+    ''' activities that have a contact of that list (a group's activities). bolOutlookLinks is not
+    ''' used: the calendar-only sync that passes it adds the contacts linked to changed Outlook
+    ''' calendar items itself, with Create_Outlook_Calendar_Modification_Array_For_User.
     ''' </summary>
-    Public Sub Create_ACT_Calendar_Conversion_Array(ByVal iUserIndex As Integer, ByVal bolCalendar As Boolean, ByVal bolTasks As Boolean, ByVal bolOutlookLinks As Boolean, ByVal bolResetArray As Boolean, ByRef iTotalContacts As Integer, ByRef ContactIDs() As Guid)
+    Public Sub Create_ACT_Calendar_Conversion_Array(ByVal iUserIndex As Integer, ByVal bolCalendar As Boolean, ByVal bolTasks As Boolean, ByVal bolOutlookLinks As Boolean, ByVal bolResetArray As Boolean, ByRef iTotalContacts As Integer, ByRef ContactIDs() As Guid, Optional ByRef GroupContactList As ContactList = Nothing)
         Dim ActivityList As ActivityList
         Dim iCounter As Integer
         Dim iContact As Integer
@@ -669,11 +674,11 @@ Convert_Task_Error:
 
         If bolCalendar And Not User_Database_Settings(iUserIndex).actCalendarFilter Is Nothing Then
             ActivityList = ACTFM.Activities.GetTaskListItems(Nothing, User_Database_Settings(iUserIndex).actCalendarFilter, d_ACT_BeginDate, d_ACT_EndDate, FirstInstanceRestriction.All, False)
-            Add_Activity_Contacts_To_Array(ActivityList, iTotalContacts, ContactIDs)
+            Add_Activity_Contacts_To_Array(ActivityList, iTotalContacts, ContactIDs, GroupContactList)
         End If
         If bolTasks And Not User_Database_Settings(iUserIndex).actTasksFilter Is Nothing Then
             ActivityList = ACTFM.Activities.GetTaskListItems(Nothing, User_Database_Settings(iUserIndex).actTasksFilter, d_ACT_BeginDate, d_ACT_EndDate, FirstInstanceRestriction.All, False)
-            Add_Activity_Contacts_To_Array(ActivityList, iTotalContacts, ContactIDs)
+            Add_Activity_Contacts_To_Array(ActivityList, iTotalContacts, ContactIDs, GroupContactList)
         End If
         Exit Sub
 
@@ -682,13 +687,23 @@ Create_ACT_Calendar_Conversion_Array_Error:
         Err.Clear()
     End Sub
 
-    Private Sub Add_Activity_Contacts_To_Array(ByRef ActivityList As ActivityList, ByRef iTotalContacts As Integer, ByRef ContactIDs() As Guid)
+    Private Sub Add_Activity_Contacts_To_Array(ByRef ActivityList As ActivityList, ByRef iTotalContacts As Integer, ByRef ContactIDs() As Guid, ByRef GroupContactList As ContactList)
         Dim iCounter As Integer
         Dim iContact As Integer
         Dim iSearch As Integer
+        Dim bolInGroup As Boolean
 
         If ActivityList Is Nothing Then Exit Sub
         For iCounter = 0 To ActivityList.Count - 1
+            If Not GroupContactList Is Nothing Then
+                bolInGroup = False
+                For iContact = 0 To ActivityList(iCounter).ActivityContacts.Count - 1
+                    For iSearch = 0 To GroupContactList.Count - 1
+                        If GroupContactList(iSearch).ID = ActivityList(iCounter).ActivityContacts(iContact).Key Then bolInGroup = True
+                    Next
+                Next
+                If bolInGroup = False Then Continue For
+            End If
             For iContact = 0 To ActivityList(iCounter).ActivityContacts.Count - 1
                 Dim ContactID As Guid = ActivityList(iCounter).ActivityContacts(iContact).Key
                 For iSearch = 0 To iTotalContacts - 1
@@ -713,10 +728,12 @@ Create_ACT_Calendar_Conversion_Array_Error:
     End Sub
 
     ''' <summary>
-    ''' Group sync: the activities of the group's contacts.
+    ''' Group sync: adds to Group_Contacts the contacts of the group's activities, the user's
+    ''' activities that have a contact of the group, whose contacts the group sync holds in
+    ''' ACT_Contact_List when it calls this.
     ''' </summary>
     Public Sub Create_Calendar_Array_For_Group_And_Activities_Matching(ByVal iUserIndex As Integer, ByVal bolOnlyTasks As Boolean, ByVal bolResetArray As Boolean)
-        Create_ACT_Calendar_Conversion_Array(iUserIndex, Not bolOnlyTasks, True, False, bolResetArray, Total_Group_Contacts, Group_Contacts)
+        Create_ACT_Calendar_Conversion_Array(iUserIndex, Not bolOnlyTasks, True, False, bolResetArray, Total_Group_Contacts, Group_Contacts, ACT_Contact_List)
     End Sub
 #End Region
 

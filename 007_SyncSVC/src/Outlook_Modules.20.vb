@@ -185,7 +185,10 @@ Partial Module Outlook_Modules
 #Region "Outlook appointments to ACT!"
     ''' <summary>
     ''' Copies an Outlook appointment or task onto its ACT! activity (Regarding without the sync
-    ''' tags, times, details from the body) and saves the activity.
+    ''' tags, times, details from the body) and saves the activity. bolPrivateActivity (the
+    ''' "Private" category or the new-activity privacy setting) makes the activity private; without
+    ''' it the activity keeps its own privacy. A new activity (bolNewActivity) made from a recurring
+    ''' Outlook appointment takes its recurrence, so that the series' exceptions can be set on it.
     ''' </summary>
     Public Sub Process_Appointment_From_Outlook_To_ACT(ByVal iUserIndex As Integer, ByRef OutlookItem As Object, ByRef ACT_Activity As Activity, ByVal bolPrivateActivity As Boolean, ByVal bolNewActivity As Boolean, ByVal iRecurClearedItems As Integer, ByVal iRecurDeletedItems As Integer)
         Dim bolIsTask As Boolean = TypeOf OutlookItem Is RDOTaskItem
@@ -195,8 +198,10 @@ Partial Module Outlook_Modules
         If bolIsTask = False Then
             ACT_Activity.StartTime = Round_Off_The_Date(OutlookItem.Start)
             ACT_Activity.EndTime = Round_Off_The_Date(OutlookItem.End)
+            If bolNewActivity And OutlookItem.IsRecurring Then Set_ACT_Recurrence_From_Outlook(ACT_Activity, OutlookItem.GetRecurrencePattern())
         End If
         ACT_Activity.Details = Get_Clean_Text_From_Body(Check_For_Null_String(OutlookItem.Body), bolIsTask).strCleanText
+        If bolPrivateActivity Then ACT_Activity.IsPrivate = True
         ACT_Activity.Update()
         Exit Sub
 
@@ -207,7 +212,8 @@ Process_Appointment_Error:
 
     ''' <summary>
     ''' Copies an Outlook task onto its ACT! to-do: Regarding without the sync tags, the due date as
-    ''' the start, details from the body, then saves the to-do.
+    ''' the start, details from the body, private when bolPrivateActivity is set (else it keeps its
+    ''' own privacy), then saves the to-do.
     ''' </summary>
     Public Sub Process_Task_From_Outlook_To_ACT(ByVal iUserIndex As Integer, ByRef OutlookTask As RDOTaskItem, ByRef ACT_Activity As Activity, ByVal bolPrivateActivity As Boolean)
         On Error GoTo Process_Task_Error
@@ -217,6 +223,7 @@ Process_Appointment_Error:
             If ACT_Activity.EndTime < ACT_Activity.StartTime Then ACT_Activity.EndTime = ACT_Activity.StartTime
         End If
         ACT_Activity.Details = Get_Clean_Text_From_Body(Check_For_Null_String(OutlookTask.Body), True).strCleanText
+        If bolPrivateActivity Then ACT_Activity.IsPrivate = True
         ACT_Activity.Update()
         User_Database_Settings(iUserIndex).Statistics.iACTTasksUpdated += 1
         Exit Sub
@@ -271,26 +278,98 @@ Process_Task_Error:
     End Function
 
     ''' <summary>
-    ''' A recurring Outlook item and a recurring ACT! activity hold the same series when the
-    ''' Outlook pattern has an occurrence on the activity's start day.
+    ''' A recurring Outlook item and a recurring ACT! activity hold the same series when every part
+    ''' the caller asks for agrees: the pattern's start date, from iStartOffset days before to
+    ''' iEndOffset days after the activity's (bolCompareStart); the start and end times to the
+    ''' minute (bolCompareTimes); the period, interval and days of the pattern (bolCompareDays);
+    ''' and the end date, or no end (bolCompareEnd). strDifferenceReason names the first part that
+    ''' differs.
     ''' </summary>
     Public Function Check_If_Recurring_Pattern_Is_The_Same(ByRef rdoRec As RDORecurrencePattern, ByRef ACT_Activity As Activity, ByVal iUserIndex As Integer, ByVal bolCompareStart As Boolean, ByVal iStartOffset As Integer, ByVal iEndOffset As Integer, ByVal bolCompareTimes As Boolean, ByVal bolCompareDays As Boolean, ByVal bolCompareEnd As Boolean) As OutlookObjectComparison
         Dim Comparison As New OutlookObjectComparison
-        Dim Occurrence As Object = Nothing
+        Dim RecurSpec As ActivityRecurSpec
+        Dim dACTStart As Date
+        Dim dOutlookStart As Date
+        Dim bolACTEndless As Boolean
 
         Comparison.bolEqual = False
+        Comparison.strDifferenceReason = ""
         Try
-            Occurrence = rdoRec.GetOccurence(Date_Remove_Time_From_Date(ACT_Activity.StartTime))
+            RecurSpec = ACT_Activity.RecurSpec
+            dACTStart = ACT_Activity.StartTime
+            dOutlookStart = Date_Remove_Time_From_Date(rdoRec.PatternStartDate)
+
+            If bolCompareStart Then
+                If dOutlookStart < DateAdd(DateInterval.Day, -iStartOffset, dACTStart.Date) Or dOutlookStart > DateAdd(DateInterval.Day, iEndOffset, dACTStart.Date) Then
+                    Comparison.strDifferenceReason = "Start date: Outlook " & dOutlookStart.ToShortDateString & ", ACT! " & dACTStart.ToShortDateString
+                    Return Comparison
+                End If
+            End If
+
+            If bolCompareTimes Then
+                If Format(rdoRec.StartTime, "HH:mm") <> Format(dACTStart, "HH:mm") Or Format(rdoRec.EndTime, "HH:mm") <> Format(ACT_Activity.EndTime, "HH:mm") Then
+                    Comparison.strDifferenceReason = "Times: Outlook " & Format(rdoRec.StartTime, "HH:mm") & "-" & Format(rdoRec.EndTime, "HH:mm") & ", ACT! " & Format(dACTStart, "HH:mm") & "-" & Format(ACT_Activity.EndTime, "HH:mm")
+                    Return Comparison
+                End If
+            End If
+
+            If bolCompareDays Then
+                ' The days as Set_Outlook_Recurrence_From_ACT writes them: an ACT! series repeats on
+                ' its start day of the week, month or year.
+                If Get_ACT_Recur_Period_From_Outlook(rdoRec.RecurrenceType) <> RecurSpec.Period Or Math.Max(rdoRec.Interval, 1) <> Math.Max(RecurSpec.Frequency, 1) Then
+                    Comparison.strDifferenceReason = "Pattern: Outlook type " & rdoRec.RecurrenceType & " every " & rdoRec.Interval & ", ACT! " & RecurSpec.Period.ToString & " every " & RecurSpec.Frequency
+                    Return Comparison
+                End If
+                If (rdoRec.RecurrenceType = 1 And rdoRec.DayOfWeekMask <> (1 << dACTStart.DayOfWeek)) _
+                    Or ((rdoRec.RecurrenceType = 2 Or rdoRec.RecurrenceType = 5) And rdoRec.DayOfMonth <> 0 And rdoRec.DayOfMonth <> dACTStart.Day) _
+                    Or (rdoRec.RecurrenceType = 5 And rdoRec.MonthOfYear <> 0 And rdoRec.MonthOfYear <> dACTStart.Month) Then
+                    Comparison.strDifferenceReason = "Days: Outlook " & rdoRec.DayOfWeekMask & "/" & rdoRec.DayOfMonth & "/" & rdoRec.MonthOfYear & ", ACT! " & dACTStart.DayOfWeek.ToString & " " & dACTStart.Day & "/" & dACTStart.Month
+                    Return Comparison
+                End If
+            End If
+
+            If bolCompareEnd Then
+                bolACTEndless = RecurSpec.IsEndless Or RecurSpec.EndDate = Date.MaxValue
+                If rdoRec.NoEndDate <> bolACTEndless OrElse (Not bolACTEndless AndAlso rdoRec.PatternEndDate.Date <> RecurSpec.EndDate.Date) Then
+                    Comparison.strDifferenceReason = "End date: Outlook " & If(rdoRec.NoEndDate, "none", rdoRec.PatternEndDate.ToShortDateString) & ", ACT! " & If(bolACTEndless, "none", RecurSpec.EndDate.ToShortDateString)
+                    Return Comparison
+                End If
+            End If
+            Comparison.bolEqual = True
         Catch ex As Exception
+            Comparison.strDifferenceReason = "Pattern not readable: " & ex.Message
             Err.Clear()
         End Try
-        If Occurrence Is Nothing Then
-            Comparison.strDifferenceReason = "No Outlook occurrence on " & ACT_Activity.StartTime.ToShortDateString
-        Else
-            Comparison.bolEqual = True
-        End If
         Return Comparison
     End Function
+
+    ''' <summary>
+    ''' The ACT! period of an Outlook recurrence type: 0 daily, 1 weekly, 2 and 3 monthly, 5 and 6
+    ''' yearly.
+    ''' </summary>
+    Private Function Get_ACT_Recur_Period_From_Outlook(ByVal iRecurrenceType As Integer) As ActivityRecurPeriod
+        Select Case iRecurrenceType
+            Case 0 : Return ActivityRecurPeriod.Daily
+            Case 1 : Return ActivityRecurPeriod.Weekly
+            Case 2, 3 : Return ActivityRecurPeriod.Monthly
+            Case 5, 6 : Return ActivityRecurPeriod.Yearly
+        End Select
+        Return ActivityRecurPeriod.None
+    End Function
+
+    ''' <summary>
+    ''' Gives a new ACT! activity the recurrence of its Outlook appointment: the period, every
+    ''' Interval periods, up to the pattern's end date or without end.
+    ''' </summary>
+    Private Sub Set_ACT_Recurrence_From_Outlook(ByRef ACT_Activity As Activity, ByRef rdoRec As RDORecurrencePattern)
+        ACT_Activity.RecurSpec.Period = Get_ACT_Recur_Period_From_Outlook(rdoRec.RecurrenceType)
+        ACT_Activity.RecurSpec.Frequency = Math.Max(rdoRec.Interval, 1)
+        If rdoRec.NoEndDate Then
+            ACT_Activity.RecurSpec.IsEndless = True
+        Else
+            ACT_Activity.RecurSpec.EndDate = rdoRec.PatternEndDate
+        End If
+    End Sub
 #End Region
 
 #Region "Misc"

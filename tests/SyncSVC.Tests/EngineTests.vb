@@ -400,4 +400,106 @@ Public Class EngineTests
         End Using
     End Sub
 
+    ''' <summary>Changes settings of the sync database as the main window saves them.</summary>
+    Private Sub Change_Settings(ByVal ParamArray astrUpdates() As String)
+        Dim oConnection As New ADODB.Connection
+        oConnection.Open("Provider=Microsoft.ACE.OLEDB.15.0;Data Source=" & Path.Combine(strWork, "123syncU1Index.accdb"))
+        For Each strUpdate As String In astrUpdates
+            oConnection.Execute(strUpdate)
+        Next
+        oConnection.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Recurring_Outlook_Meeting_Pairs_Only_With_The_ACT_Series_Of_The_Same_Times_And_Days()
+        Dim oChris As Act.Framework.ActFramework = Add_Todo_For_Chris()
+        Dim dMonday As Date = Today.AddDays(7 - (Today.DayOfWeek + 6) Mod 7)
+        ' Each subject: Outlook's series (0 daily or 1 weekly on Monday, its hour) and ACT!'s (period, hour), both from the same Monday.
+        Dim aPairs As Object(,) = {{"Budget review", 1, 9, Act.Framework.Activities.ActivityRecurPeriod.Daily, 14},
+                                   {"Design review", 1, 9, Act.Framework.Activities.ActivityRecurPeriod.Weekly, 14},
+                                   {"Sales review", 0, 9, Act.Framework.Activities.ActivityRecurPeriod.Weekly, 9},
+                                   {"Sprint review", 1, 11, Act.Framework.Activities.ActivityRecurPeriod.Weekly, 11}}
+        For iPair As Integer = 0 To 3
+            Dim oSeries As Act.Framework.Activities.ActivityTemplate = oChris.Activities.CreateActivity(2)
+            oSeries.Regarding = CStr(aPairs(iPair, 0))
+            oSeries.StartTime = dMonday.AddHours(CInt(aPairs(iPair, 4)))
+            oSeries.EndTime = oSeries.StartTime.AddHours(1)
+            oSeries.RecurSpec.Period = CType(aPairs(iPair, 3), Act.Framework.Activities.ActivityRecurPeriod)
+            oSeries.RecurSpec.Frequency = 1
+            oSeries.RecurSpec.IsEndless = True
+            oSeries.Update()
+            Dim oMeeting As Object = Outlook_Folder(Redemption.rdoDefaultFolders.olFolderCalendar).Items.Add()
+            oMeeting.Subject = aPairs(iPair, 0)
+            oMeeting.Start = dMonday.AddHours(CInt(aPairs(iPair, 2)))
+            oMeeting.End = dMonday.AddHours(CInt(aPairs(iPair, 2)) + 1)
+            Dim oPattern As Redemption.RDORecurrencePattern = oMeeting.GetRecurrencePattern()
+            oPattern.RecurrenceType = CInt(aPairs(iPair, 1))
+            If oPattern.RecurrenceType = 1 Then oPattern.DayOfWeekMask = 2
+            oMeeting.Save()
+        Next
+
+        Run_Engine("-N 1 ""Chris Sales""")
+
+        Dim colACT As List(Of Act.Framework.Activities.Activity) = ACT_Database().Activities.GetActivityList(Nothing, Nothing, dMonday, dMonday.AddDays(1)).Cast(Of Act.Framework.Activities.Activity).ToList()
+        ' Days and times, times, days differ: the Outlook series is a new ACT! series. The same series is paired.
+        For Each strSubject As String In {"Budget review", "Design review", "Sales review"}
+            Assert.Equal(2, colACT.Where(Function(a) a.Regarding = strSubject).Select(Function(a) a.ID).Distinct().Count())
+        Next
+        Assert.Equal(1, colACT.Where(Function(a) a.Regarding = "Sprint review").Select(Function(a) a.ID).Distinct().Count())
+        Assert.Equal(dMonday.AddHours(14), colACT.First(Function(a) a.Regarding = "Budget review" And a.RecurPeriod = Act.Framework.Activities.ActivityRecurPeriod.Daily).StartTime)
+    End Sub
+
+    <Fact>
+    Public Sub Private_Outlook_Meeting_And_Task_Become_Private_ACT_Activities_And_A_Series_Stays_A_Series()
+        Change_Settings("UPDATE Database_Setting SET iACTCalendarCategoriesSelection = 1, iACTTasksCategoriesSelection = 1")
+        Dim dMonday As Date = Today.AddDays(7 - (Today.DayOfWeek + 6) Mod 7)
+        Dim oDentist As Object = Outlook_Folder(Redemption.rdoDefaultFolders.olFolderCalendar).Items.Add()
+        oDentist.Subject = "Dentist"
+        oDentist.Categories = "Meeting, Private"
+        oDentist.Start = dMonday.AddHours(8)
+        oDentist.End = dMonday.AddHours(9)
+        Dim oPattern As Redemption.RDORecurrencePattern = oDentist.GetRecurrencePattern()
+        oPattern.RecurrenceType = 1
+        oPattern.DayOfWeekMask = 2
+        oDentist.Save()
+        Dim oErrand As Object = Outlook_Folder(Redemption.rdoDefaultFolders.olFolderTasks).Items.Add()
+        oErrand.Subject = "Pick up the passport"
+        oErrand.Categories = "To-do, Private"
+        oErrand.DueDate = dMonday.AddHours(17)
+        oErrand.Save()
+
+        Run_Engine("-N 1 ""Chris Sales""")
+
+        Dim colACT As List(Of Act.Framework.Activities.Activity) = ACT_Database().Activities.GetActivityList(Nothing, Nothing, dMonday, dMonday.AddDays(8)).Cast(Of Act.Framework.Activities.Activity).ToList()
+        Assert.All(colACT.Where(Function(a) a.Regarding = "Dentist"), Sub(a) Assert.True(a.IsPrivate And a.RecurPeriod = Act.Framework.Activities.ActivityRecurPeriod.Weekly))
+        Assert.Equal(2, colACT.Where(Function(a) a.Regarding = "Dentist").Count())
+        Assert.True(colACT.Single(Function(a) a.Regarding = "Pick up the passport").IsPrivate)
+    End Sub
+
+    <Fact>
+    Public Sub Group_Sync_Brings_The_Contacts_Of_The_Groups_Activities_And_Removes_Them_When_The_Activity_Leaves_The_Group()
+        Dim oChris As Act.Framework.ActFramework = Add_Todo_For_Chris()
+        Dim colContacts As List(Of Act.Framework.Contacts.Contact) = oChris.Contacts.GetContacts(Nothing).Cast(Of Act.Framework.Contacts.Contact).ToList()
+        Dim oVisit As Act.Framework.Activities.ActivityTemplate = oChris.Activities.CreateActivity(2)
+        oVisit.Regarding = "Visit Maria with Olivia"
+        oVisit.StartTime = Today.AddDays(2).AddHours(10)
+        oVisit.EndTime = oVisit.StartTime.AddHours(1)
+        oVisit.ActivityContacts.Add(colContacts.Single(Function(c) c.LastName = "Lopez"))
+        oVisit.ActivityContacts.Add(colContacts.Single(Function(c) c.LastName = "Brown"))
+        oVisit.Update()
+        ' Chris syncs the group Customers (Maria Lopez is in it, Olivia Brown is not) with the contacts of its activities.
+        Change_Settings("UPDATE Users SET Conversion_Type = 2, Conversion_Group_ID = '33333333-0000-0000-0000-000000000001', Conversion_Group_Name = 'Customers', Conversion_Group_Add_Any_Calendar_Contacts = 1 WHERE ID = 2")
+
+        Run_Engine("-N 1 ""Chris Sales""")
+        Assert.Contains(Outlook_Folder(Redemption.rdoDefaultFolders.olFolderContacts).Items.Cast(Of Object), Function(o) o.LastName = "Brown")
+
+        Dim oLeft As Act.Framework.Activities.Activity = oChris.Activities.GetActivityList(Nothing, Nothing, #1/1/2000#, #1/1/2100#).Cast(Of Act.Framework.Activities.Activity).First(Function(a) a.Regarding = "Visit Maria with Olivia")
+        oLeft.ActivityContacts.RemoveAll(Function(c) c.LastName = "Lopez")
+        oLeft.Update()
+        Run_Engine("-N 1 ""Chris Sales""")
+        Dim colOutlook As List(Of Object) = Outlook_Folder(Redemption.rdoDefaultFolders.olFolderContacts).Items.Cast(Of Object).ToList()
+        Assert.DoesNotContain(colOutlook, Function(o) o.LastName = "Brown")
+        Assert.Contains(colOutlook, Function(o) o.LastName = "Lopez")
+    End Sub
+
 End Class
