@@ -225,7 +225,6 @@ Process_Appointment_Error:
         ACT_Activity.Details = Get_Clean_Text_From_Body(Check_For_Null_String(OutlookTask.Body), True).strCleanText
         If bolPrivateActivity Then ACT_Activity.IsPrivate = True
         ACT_Activity.Update()
-        User_Database_Settings(iUserIndex).Statistics.iACTTasksUpdated += 1
         Exit Sub
 
 Process_Task_Error:

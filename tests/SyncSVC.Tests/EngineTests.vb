@@ -468,8 +468,9 @@ Public Class EngineTests
         oErrand.DueDate = dMonday.AddHours(17)
         oErrand.Save()
 
-        Run_Engine("-N 1 ""Chris Sales""")
+        Dim strLog As String = Run_Engine("-N 1 ""Chris Sales""")
 
+        Assert.Contains("ACT! to-dos added: 1, updated: 0", strLog)
         Dim colACT As List(Of Act.Framework.Activities.Activity) = ACT_Database().Activities.GetActivityList(Nothing, Nothing, dMonday, dMonday.AddDays(8)).Cast(Of Act.Framework.Activities.Activity).ToList()
         Assert.All(colACT.Where(Function(a) a.Regarding = "Dentist"), Sub(a) Assert.True(a.IsPrivate And a.RecurPeriod = Act.Framework.Activities.ActivityRecurPeriod.Weekly))
         Assert.Equal(2, colACT.Where(Function(a) a.Regarding = "Dentist").Count())
