@@ -1,7 +1,6 @@
 ''' <summary>
-''' The tools' world, with what the main window's start sets for a trial (licence manager, 1000 users,
-''' the purchase page), the ACT! version chosen, the registry's folders set for the programs that the
-''' jobs start (restored afterwards), and Alex Admin selected in the users list as a click selects him.
+''' The tools' world, with the ACT! version chosen and the registry's folders set for the programs
+''' that the jobs start (restored afterwards).
 ''' </summary>
 Public MustInherit Class JobsWorld
     Inherits ToolsWorld
@@ -16,27 +15,6 @@ Public MustInherit Class JobsWorld
         For Each oSetting In aiSettings.Zip({MainSyncDBPath, Home_Directory, "21.1"}, Function(i, v) New With {i, v})
             Set_Registry_Data(oSetting.i, oSetting.v)
         Next
-        ' The ACT! database and administrator login, as the start keeps them.
-        Execute("UPDATE Database_Setting SET Database = '" & frmMainInterface.txtDatabase.Text & "'")
-        Update_Main_Database_Username_And_Password("Alex Admin", "admin")
-        ACT_Admin_Username = "Alex Admin"
-        ACT_Admin_Password = "admin"
-        Our_License_Manager = New Melritra54123
-        Set_Registration_And_Encryption_Variables()
-        ' The trial, as the first start makes it.
-        If Not Our_License_Manager.Check_If_Software_Already_Installed Then
-            Our_License_Manager.Create_Hidden_Key()
-            Our_License_Manager.UserRegistry5 = CStr(495)
-            Our_License_Manager.UserRegistry7 = CStr(Now)
-            Our_License_Manager.varRegister243 = CStr(2)
-            Our_License_Manager.varVersionCheck35 = CStr(DateAdd(DateInterval.Day, 7, Now))
-        End If
-        iMaxNumberOfUsers = 1000
-        Reseller_Pages.strReseller_Purchase_Page_1_Users = "http://www.softvendor.example/purchase.htm"
-        ' The list keeps a selection only once its window exists.
-        frmMainInterface.ListUsers.Handle.ToString()
-        frmMainInterface.ListUsers.Items(0).Selected = True
-        frmMainInterface.txtACTUserPassword.Text = "admin"
     End Sub
 
     Public Shadows Sub Dispose() Implements IDisposable.Dispose

@@ -227,7 +227,7 @@ Public Class ActActivityToolsTests
         Run(Sub() Click(frmMainInterface.MenuItem227))
         Assert.StartsWith("Found Activity by External ID: ", Assert.Single(colMessages))
         Dim oTest = Act_Database().Activities.GetActivityList(Nothing, Nothing, Today, Today.AddDays(1)).Cast(Of Act.Framework.Activities.Activity).First(Function(a) a.Regarding = "1111 Test for ID 1111")
-        Assert.Equal("11111111-0000-0000-0000-000000000001", oTest.ActivityContacts.Cast(Of Contact).Single().ID.ToString())
+        Assert.Equal(frmMainInterface.txtContactMyRecordID.Text, oTest.ActivityContacts.Cast(Of Contact).Single().ID.ToString())
     End Sub
 
     <Fact>

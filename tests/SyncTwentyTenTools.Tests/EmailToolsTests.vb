@@ -14,7 +14,7 @@ Public Class EmailToolsTests
             End Sub)
         Assert.Equal({"No Avatar has been selected."}, colMessages)
         Assert.Equal("Alex Admin", frmMainInterface.txtEmailManagerName.Text)
-        Assert.Equal("11111111-0000-0000-0000-000000000001", frmMainInterface.txtEmailManagerID.Text)
+        Assert.Equal(frmMainInterface.txtCurrentUserID.Text, frmMainInterface.txtEmailManagerID.Text)
     End Sub
 
     <Fact>
@@ -22,7 +22,7 @@ Public Class EmailToolsTests
         Dim frmTool = Open(Of frmSelectEmailReportAvatar)()
         frmTool.ListAvatarUsers.Items(0).Selected = True
         Assert.Equal("Alex Admin", frmTool.txtAvatar.Text)
-        Assert.Equal("11111111-0000-0000-0000-000000000001", frmTool.ListAvatarUsers.Items(0).Tag)
+        Assert.Equal(frmMainInterface.txtCurrentUserID.Text, frmTool.ListAvatarUsers.Items(0).Tag)
     End Sub
 
     <Fact>

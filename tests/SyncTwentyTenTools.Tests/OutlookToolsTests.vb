@@ -6,8 +6,7 @@ Public Class OutlookToolsTests
 
     <Fact>
     Public Sub Outlook_Cleaner_Empties_The_Checked_Users_Folders_And_Their_Indexes()
-        Create_Index_Tablename("SyncContacts_User1", IndexTableType.iContactsAndCompanies)
-        Execute("INSERT INTO SyncContacts_User1 (ACT_Item_ID, Name) VALUES ('22222222-0000-0000-0000-000000000004', 'Maria Lopez')")
+        Execute("INSERT INTO " & frmMainInterface.txtContactsDatabaseName.Text & " (ACT_Item_ID, Name) VALUES ('22222222-0000-0000-0000-000000000004', 'Maria Lopez')")
         Add_Outlook_Item(rdoDefaultFolders.olFolderContacts, "Maria Lopez")
         Add_Outlook_Item(rdoDefaultFolders.olFolderCalendar, "Lunch")
         Add_Outlook_Item(rdoDefaultFolders.olFolderTasks, "Call back")
@@ -25,15 +24,13 @@ Public Class OutlookToolsTests
         Assert.Equal(0, Outlook_Folder(rdoDefaultFolders.olFolderCalendar).Items.Count)
         Assert.Equal(1, Outlook_Folder(rdoDefaultFolders.olFolderTasks).Items.Count)
         Dim rstIndex As New ADODB.Recordset
-        Open_Records("SyncContacts_User1", ADODB.CursorLocationEnum.adUseServer, "test", rstIndex)
+        Open_Records(frmMainInterface.txtContactsDatabaseName.Text, ADODB.CursorLocationEnum.adUseServer, "test", rstIndex)
         Assert.True(rstIndex.EOF)
     End Sub
 
     <Fact>
     Public Sub Outlook_Cleaner_Clears_Billing_And_Indexes_And_The_Tasks()
-        Create_Index_Tablename("SyncContacts_User1", IndexTableType.iContactsAndCompanies)
-        Create_Index_Tablename("User1_Tasks", IndexTableType.iTasks)
-        Execute("INSERT INTO SyncContacts_User1 (ACT_Item_ID, Name) VALUES ('22222222-0000-0000-0000-000000000004', 'Maria Lopez')")
+        Execute("INSERT INTO " & frmMainInterface.txtContactsDatabaseName.Text & " (ACT_Item_ID, Name) VALUES ('22222222-0000-0000-0000-000000000004', 'Maria Lopez')")
         Dim oContact = Add_Outlook_Item(rdoDefaultFolders.olFolderContacts, "Maria Lopez")
         oContact.BillingInformation = "22222222-0000-0000-0000-000000000004"
         oContact.Save()
@@ -48,7 +45,7 @@ Public Class OutlookToolsTests
         Assert.Equal("", Outlook_Folder(rdoDefaultFolders.olFolderContacts).Items.Item(1).BillingInformation)
         Assert.Equal(0, Outlook_Folder(rdoDefaultFolders.olFolderTasks).Items.Count)
         Dim rstIndex As New ADODB.Recordset
-        Open_Records("SyncContacts_User1", ADODB.CursorLocationEnum.adUseServer, "test", rstIndex)
+        Open_Records(frmMainInterface.txtContactsDatabaseName.Text, ADODB.CursorLocationEnum.adUseServer, "test", rstIndex)
         Assert.True(rstIndex.EOF)
     End Sub
 End Class
@@ -144,8 +141,7 @@ Public Class OutlookFolderToolsTests
     <Fact>
     Public Sub Exchange_Dates_Normalization_Sets_The_Index_Dates_To_Outlook_Modification_Times()
         Dim oContact = Add_Outlook_Item(rdoDefaultFolders.olFolderContacts, "Maria Lopez")
-        Create_Index_Tablename("SyncContacts_User1", IndexTableType.iContactsAndCompanies)
-        Execute("INSERT INTO SyncContacts_User1 (ACT_Item_ID, Name, Outlook_EntryID, Outlook_Update_Date) VALUES ('22222222-0000-0000-0000-000000000004', 'Maria Lopez', '" & oContact.EntryID & "', #1/1/2000#)")
+        Execute("INSERT INTO " & frmMainInterface.txtContactsDatabaseName.Text & " (ACT_Item_ID, Name, Outlook_EntryID, Outlook_Update_Date) VALUES ('22222222-0000-0000-0000-000000000004', 'Maria Lopez', '" & oContact.EntryID & "', #1/1/2000#)")
         frmMainInterface.ListUsers.Items(0).Checked = True
         Run(Sub() Click(frmMainInterface.MenuItem49),
             Sub(frmTool As frmExchange_Dates_Normalization)
@@ -157,7 +153,7 @@ Public Class OutlookFolderToolsTests
             End Sub)
         Assert.Equal({"All Indexing Date Normalization Done."}, colMessages)
         Dim rstIndex As New ADODB.Recordset
-        Open_Records("SyncContacts_User1", ADODB.CursorLocationEnum.adUseServer, "test", rstIndex)
+        Open_Records(frmMainInterface.txtContactsDatabaseName.Text, ADODB.CursorLocationEnum.adUseServer, "test", rstIndex)
         Assert.Equal(CDate(Outlook_Folder(rdoDefaultFolders.olFolderContacts).Items.Item(1).LastModificationTime).ToString("s"), CDate(rstIndex.Fields("Outlook_Update_Date").Value).ToString("s"))
     End Sub
 

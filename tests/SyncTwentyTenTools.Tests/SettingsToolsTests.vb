@@ -12,7 +12,7 @@ Public Class SettingsToolsTests
             Sub(frmTool As frmFieldMap)
                 Dim oCompany As ListViewItem = frmTool.ListFieldItems.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = "Company")
                 Assert.Equal({"Company", "TBL_CONTACT.COMPANYNAME", "CompanyName"}, oCompany.SubItems.Cast(Of ListViewItem.ListViewSubItem).Take(3).Select(Function(s) s.Text))
-                Assert.Equal(3, frmTool.ListFieldItems.Items.Count)
+                Assert.Equal(49, frmTool.ListFieldItems.Items.Count)
             End Sub)
         Assert.Empty(colMessages)
     End Sub

@@ -1,11 +1,14 @@
 Imports System.Reflection
 
 ''' <summary>
-''' The world a tool form runs in, set up as the main window leaves it after its first start: a trial
-''' licence, a work folder of its own with the sync database made from the install folder's template,
-''' the ACT! sample database and the Outlook sample store; the main window made (not loaded) as
-''' frmMainInterface with the administrator's ACT! login; one enabled user (Alex Admin) whose folders
-''' are the store's default folders. Message boxes and modal forms are answered from a timer (Run).
+''' The world a tool form runs in, as the main window leaves it: once for all, the main window's
+''' first start (the trial, the sync database copied into its work folder), its logon to the ACT!
+''' sample database as the administrator (which adds the ACT! users) and the store's default folders
+''' set for Alex Admin, the one user the logon enables. Each world then has a work folder of its own
+''' with that sync database and Outlook store, the ACT! database as the sample has it, and a main
+''' window made (not loaded) as frmMainInterface, filled from the sync database as the start fills it,
+''' showing Alex Admin as a click on him in its users list does. Message boxes and modal forms are
+''' answered from a timer (Run).
 ''' </summary>
 Public MustInherit Class ToolsWorld
     Implements IDisposable
@@ -15,47 +18,82 @@ Public MustInherit Class ToolsWorld
     Protected ReadOnly colMessages As New List(Of String)
     ''' <summary>The button that answers a message box that offers it (else OK, else it is closed).</summary>
     Protected strAnswer As String = "Yes"
+    ''' <summary>The first start's work folder, which also holds the ACT! database it logged on to.</summary>
+    Private Shared strFirstStart As String
 
     Public Sub New()
+        If strFirstStart Is Nothing Then First_Start()
         Directory.CreateDirectory(strWork)
         For Each strFile As String In {"Sample.pad", "Sample.xml"}
-            File.Copy(Path.Combine(strInstall, "ActSample", strFile), Path.Combine(strWork, strFile))
+            File.Copy(Path.Combine(strInstall, "ActSample", strFile), Path.Combine(strFirstStart, strFile), True)
         Next
+        FileIO.FileSystem.CopyDirectory(Path.Combine(strFirstStart, "OutlookStore"), Path.Combine(strWork, "OutlookStore"))
         Environment.SetEnvironmentVariable("TORVOLIO_OUTLOOK_STORE", Path.Combine(strWork, "OutlookStore"))
         MainSyncDBPath = Path.Combine(strWork, "123syncU1Index.accdb")
-        File.Copy(Path.Combine(strInstall, "123syncU1Index.accdb"), MainSyncDBPath)
+        File.Copy(Path.Combine(strFirstStart, "torvolio-Sync-2014", "123syncU1Index.accdb"), MainSyncDBPath)
         Working_Directory = strWork & "/"
-        Home_Directory = strInstall & "/"
         Log_Filename = Path.Combine(strWork, "log.txt")
-        Dim strFolders As String = String.Join(", ", {Redemption.rdoDefaultFolders.olFolderContacts, Redemption.rdoDefaultFolders.olFolderCalendar, Redemption.rdoDefaultFolders.olFolderTasks}.Select(Function(k) "'" & Outlook_Folder(k).EntryID & "'"))
-        Execute("INSERT INTO Users (ID, UserName, UserNameLogin, ACT_Item_ID, strUserMyRecordID, Enabled, IsActive, Outlook_OR_Exchange, Outlook_Profile_Name, Outlook_Profile_Password, Exchange_Server_MailboxName, Exchange_Server_Name, Exchange_Server_Password, Contact_Folder_EntryID, Calendar_Folder_EntryID, Todo_Folder_EntryID, " &
-                "Contact_Folder_StoreID, Calendar_Folder_StoreID, Todo_Folder_StoreID, User_Contacts_Database, User_Activities_Database, User_Tasks_Database) VALUES " &
-                "(1, 'Alex Admin', 'Alex Admin', '11111111-0000-0000-0000-000000000001', '11111111-0000-0000-0000-000000000001', 1, 1, 0, 'Outlook', '', '', '', '', " & strFolders & ", '', '', '', 'SyncContacts_User1', 'User1_Activities', 'User1_Tasks')")
         frmStatusFormDisplay = New frmStatusForm
-        bolTemporary_License = True
-        bolValidLicense = True
         frmMainInterface = New frmMain
-        frmMainInterface.txtAdminUsername.Text = "Alex Admin"
-        frmMainInterface.txtAdminPassword.Text = "admin"
-        frmMainInterface.txtDatabase.Text = Path.Combine(strWork, "Sample.pad")
-        ' The user selected in the main window's list.
+        ' Filled from the sync database as the start fills it, and Alex Admin shown as a click on him in the users list shows him.
+        GetType(frmMain).GetMethod("Display_General_Database_Settings", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frmMainInterface, Nothing)
         User_Data_Retrieve_To_List()
-        frmMainInterface.Current_User = frmMainInterface.ListUsers.Items(0)
-        frmMainInterface.txtCurrentUserID.Text = "11111111-0000-0000-0000-000000000001"
-        frmMainInterface.txtUsernameLogin.Text = "Alex Admin"
-        frmMainInterface.txtACTUserPassword.Text = "admin"
-        frmMainInterface.txtOutlookProfile.Text = "Outlook"
-        frmMainInterface.ComboOutlookOrExchange.SelectedIndex = 0
-        frmMainInterface.txtContactFolder.Text = "Contacts"
-        frmMainInterface.txtContactsEntryID.Text = Outlook_Folder(Redemption.rdoDefaultFolders.olFolderContacts).EntryID
-        frmMainInterface.txtAppointment_EntryID.Text = Outlook_Folder(Redemption.rdoDefaultFolders.olFolderCalendar).EntryID
-        frmMainInterface.txtEmailInboxEntryID.Text = Outlook_Folder(Redemption.rdoDefaultFolders.olFolderInbox).EntryID
-        frmMainInterface.txtEmailSentItemsEntryID.Text = Outlook_Folder(Redemption.rdoDefaultFolders.olFolderSentMail).EntryID
+        frmMainInterface.Current_User = frmMainInterface.ListUsers.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = "Alex Admin")
+        frmMainInterface.Display_Selected_User(True)
+    End Sub
+
+    ''' <summary>
+    ''' The main window's first start, in a work folder of its own, the administrator's logon to the
+    ''' ACT! sample database, Alex Admin selected and the store's default folders set for him; then
+    ''' the window is closed as the user closes it.
+    ''' </summary>
+    Private Sub First_Start()
+        strFirstStart = Path.Combine(Path.GetTempPath(), "SyncTwentyTen.FirstStart." & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(strFirstStart)
+        AddHandler AppDomain.CurrentDomain.DomainUnload, Sub() Directory.Delete(strFirstStart, True)
+        For Each strFile As String In {"Sample.pad", "Sample.xml"}
+            File.Copy(Path.Combine(strInstall, "ActSample", strFile), Path.Combine(strFirstStart, strFile))
+        Next
+        ' A new machine's settings folder (%APPDATA%), and no sync database named yet.
+        Dim strConfig As String = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME")
+        Dim strIndexDatabase As String = Get_Application_Registry_Data(2)
+        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", strFirstStart)
+        Environment.SetEnvironmentVariable("TORVOLIO_OUTLOOK_STORE", Path.Combine(strFirstStart, "OutlookStore"))
+        Set_Registry_Data(2, "")
+        Dim oApplication As New Sync_Twenty_Ten.My.MyApplication
+        Dim frmFirst As frmMain = Nothing
+        Try
+            Run(Sub()
+                    GetType(Sync_Twenty_Ten.My.MyApplication).GetMethod("OnCreateMainForm", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(oApplication, Nothing)
+                    frmFirst = CType(GetType(Sync_Twenty_Ten.My.MyApplication).GetProperty("MainForm", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(oApplication), frmMain)
+                    frmFirst.Show()
+                End Sub)
+            Run(Sub() frmFirst.Open_New_ACT_Database_Login_And_Set_All_Fields(Path.Combine(strFirstStart, "Sample.pad"), True),
+                Sub(frmLogin As frmValidateUser)
+                    frmLogin.txtUsername.Text = "Alex Admin"
+                    frmLogin.txtPassword.Text = "admin"
+                End Sub)
+            ' The logon leaves him selected, not yet shown: the user selects him anew.
+            Dim oAlex As ListViewItem = frmFirst.ListUsers.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = "Alex Admin")
+            oAlex.Selected = False
+            oAlex.Selected = True
+            Run(Sub() Click(frmFirst.PictureBox12))
+            ' His Inbox and Sent Items for the e-mail integration, picked as the store offers them.
+            Run(Sub() Click(frmFirst.PictureBox3))
+            Run(Sub() Click(frmFirst.PictureBox5))
+            Run(Sub() frmFirst.Close())
+        Finally
+            If frmFirst IsNot Nothing Then Dispose_Window(frmFirst)
+            Close_And_Clear_ACT_Database_Object()
+            Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", strConfig)
+            Set_Registry_Data(2, strIndexDatabase)
+        End Try
+        colMessages.Clear()
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Close_And_Clear_ACT_Database_Object()
-        frmMainInterface.Dispose()
+        Dispose_Window(frmMainInterface)
         For Each oForm As Form In Application.OpenForms.Cast(Of Form).ToList()
             oForm.Dispose()
         Next
@@ -63,19 +101,40 @@ Public MustInherit Class ToolsWorld
         Directory.Delete(strWork, True)
     End Sub
 
+    ''' <summary>
+    ''' Disposes the main window with the windows that Mono keeps apart from it, which would keep it
+    ''' alive: its context menus (left out of its components), their submenus and its date pickers'
+    ''' calendars. Each window left alive would slow the GC.Collect that every closed recordset runs.
+    ''' </summary>
+    Private Shared Sub Dispose_Window(ByVal frmWindow As frmMain)
+        Dim oDispose As Action(Of ToolStripDropDown) = Nothing
+        oDispose = Sub(oMenu As ToolStripDropDown)
+                       For Each oItem As ToolStripDropDownItem In oMenu.Items.OfType(Of ToolStripDropDownItem).Where(Function(i) i.HasDropDownItems).ToList()
+                           oDispose(oItem.DropDown)
+                       Next
+                       oMenu.Dispose()
+                   End Sub
+        For Each oField As FieldInfo In GetType(frmMain).GetFields(BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance)
+            Dim oControl As Object = oField.GetValue(frmWindow)
+            If TypeOf oControl Is ContextMenuStrip Then oDispose(CType(oControl, ContextMenuStrip))
+            If TypeOf oControl Is DateTimePicker Then
+                For Each oCalendar As FieldInfo In GetType(DateTimePicker).GetFields(BindingFlags.NonPublic Or BindingFlags.Instance).Where(Function(f) f.FieldType Is GetType(MonthCalendar))
+                    CType(oCalendar.GetValue(oControl), MonthCalendar)?.Dispose()
+                Next
+            End If
+        Next
+        frmWindow.Dispose()
+    End Sub
+
     ''' <summary>The ACT! database as another ACT! session sees it.</summary>
     Protected Function Act_Database() As Act.Framework.ActFramework
         Dim oFramework As New Act.Framework.ActFramework
-        oFramework.LogOn(Path.Combine(strWork, "Sample.pad"), "Alex Admin", "admin")
+        oFramework.LogOn(Path.Combine(strFirstStart, "Sample.pad"), "Alex Admin", "admin")
         Return oFramework
     End Function
 
     ''' <summary>The field matches the main window keeps, listed in it as it lists them.</summary>
     Protected Sub List_Field_Matches()
-        For Each astrField As String() In {New String() {"First Name", "TBL_CONTACT.FIRSTNAME", "FirstName"}, New String() {"Last Name", "TBL_CONTACT.LASTNAME", "LastName"},
-                                           New String() {"Company", "TBL_CONTACT.COMPANYNAME", "CompanyName"}}
-            Execute("INSERT INTO Field_Match (ACT_Field_Name, ACT_Field_Number, ACT_Field_Type, Outlook_Field_Name, Outlook_User_Defined_Field) VALUES ('" & astrField(0) & "', '" & astrField(1) & "', 1, '" & astrField(2) & "', 0)")
-        Next
         List_Stored_Field_Descriptors()
         List_The_Field_Matches()
     End Sub
