@@ -20,18 +20,17 @@ Public Class AdminJobsTests
 
     <Fact>
     Public Sub Copy_User_Settings_Copies_The_Current_Users_Settings_To_The_Checked_Users()
-        Execute("INSERT INTO Users (ID, UserName, UserNameLogin, ACT_Item_ID, Enabled, IsActive, Conversion_Type) VALUES (2, 'Chris Sales', 'Chris Sales', '11111111-0000-0000-0000-000000000002', 1, 1, 0)")
-        Run(Sub() User_Data_Retrieve_To_List())
-        frmMainInterface.Current_User = frmMainInterface.ListUsers.Items(0)
+        ' Chris Sales checked in the users list as a click checks him.
+        Run(Sub() frmMainInterface.ListUsers.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = "Chris Sales").Checked = True)
         ' No setting pending in the window: the stored ones are copied.
         frmMainInterface.bolUserSettingsChanged = False
-        Execute("UPDATE Users SET Conversion_Type = 3, Tag_Calls_Text = 'Call:' WHERE ID = 1")
+        Execute("UPDATE Users SET Conversion_Type = 3, Tag_Calls_Text = 'Call:' WHERE ID = " & frmMainInterface.txtA2OID.Text)
         Run(Sub() Click(frmMainInterface.MenuItem141), Sub(frmCopy As frmCopyUserSettings)
                                                               Assert.Equal({"Chris Sales"}, frmCopy.ListDestinationUsers.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
                                                               Click(frmCopy.Button1)
                                                           End Sub)
         Assert.Equal("All settings have been copied.", colMessages.Last())
-        Assert.Equal("3 Call:", CStr(Query("SELECT Conversion_Type || ' ' || Tag_Calls_Text FROM Users WHERE ID = 2")))
+        Assert.Equal("3 Call:", CStr(Query("SELECT Conversion_Type || ' ' || Tag_Calls_Text FROM Users WHERE UserName = 'Chris Sales'")))
     End Sub
 
     <Fact>
@@ -43,7 +42,7 @@ Public Class AdminJobsTests
                                                            Click(frmQueue.Button1)
                                                        End Sub)
         Assert.Contains("Queue Order Settings saved.", colMessages)
-        Assert.Equal(3, CInt(Query("SELECT iFreqProcess FROM Users WHERE ID = 1")))
+        Assert.Equal(3, CInt(Query("SELECT iFreqProcess FROM Users WHERE ID = " & frmMainInterface.txtA2OID.Text)))
     End Sub
 
     <Fact>
@@ -57,8 +56,7 @@ Public Class AdminJobsTests
 
     <Fact>
     Public Sub List_Activities_Index_Lists_The_Users_Activities_Table()
-        Create_Index_Tablename("User1_Activities", IndexTableType.iCalendar)
-        Execute("INSERT INTO User1_Activities (Regarding, ACT_Item_ID) VALUES ('Call Maria', '33333333-0000-0000-0000-000000000001')")
+        Execute("INSERT INTO " & frmMainInterface.txtCalendarDatabaseName.Text & " (Regarding, ACT_Item_ID) VALUES ('Call Maria', '33333333-0000-0000-0000-000000000001')")
         Run(Sub() Click(frmMainInterface.MenuItem77))
         Dim frmList = Opened(Of frmToolsListActivitiesDatabase)()
         Run(Sub() Click(frmList.AllContacts))

@@ -67,14 +67,12 @@ Public Class EndingJobsTests
     <Fact>
     Public Sub Remove_Duplicate_User_Removes_Only_The_Current_Users_Rows()
         Dim strWorld As String = Run_Ending(Sub()
-                                                Execute("INSERT INTO Users (ID, UserName, ACT_Item_ID, Enabled) VALUES (2, 'Alex Admin', '11111111-0000-0000-0000-000000000001', 1)")
-                                                For Each iUser As Integer In {1, 2}
-                                                    Execute("INSERT INTO ActivitiesEnabled (Contact_Index_ID, ActivityName) VALUES (" & iUser & ", 'Call')")
-                                                    Execute("INSERT INTO EmailSettings (UserID) VALUES (" & iUser & ")")
-                                                Next
+                                                Execute("INSERT INTO Users (ID, UserName, ACT_Item_ID, Enabled) VALUES (4, 'Alex Admin', '" & frmMainInterface.txtCurrentUserID.Text & "', 1)")
+                                                Execute("INSERT INTO ActivitiesEnabled (Contact_Index_ID, ActivityName) VALUES (4, 'Call')")
+                                                Execute("INSERT INTO EmailSettings (UserID) VALUES (4)")
                                                 Run(Sub() Click(frmMainInterface.MenuRemoveDuplicateUser))
                                             End Sub)
-        Assert.Equal({"2", "2", "2"}, {"SELECT ID FROM Users", "SELECT Contact_Index_ID FROM ActivitiesEnabled", "SELECT UserID FROM EmailSettings"}.SelectMany(Function(q) Rows(strWorld, q)))
+        Assert.Equal({"4", "4", "4"}, {"SELECT ID FROM Users WHERE UserName = 'Alex Admin'", "SELECT Contact_Index_ID FROM ActivitiesEnabled", "SELECT UserID FROM EmailSettings"}.SelectMany(Function(q) Rows(strWorld, q)))
     End Sub
 
     <Fact>
@@ -95,19 +93,18 @@ Public Class EndingJobsTests
     <Fact>
     Public Sub Remove_Non_Existent_Users_Keeps_Only_The_Act_Users()
         Dim strWorld As String = Run_Ending(Sub()
-                                                Execute("INSERT INTO Users (ID, UserName, ACT_Item_ID) VALUES (2, 'Chris Sales', '11111111-0000-0000-0000-000000000002'), (3, 'Gone User', '11111111-0000-0000-0000-000000000009')")
+                                                Execute("INSERT INTO Users (UserName, ACT_Item_ID) VALUES ('Gone User', '11111111-0000-0000-0000-000000000009')")
                                                 Run(Sub() Click(frmMainInterface.MenuItem202))
                                             End Sub)
-        Assert.Equal({"1", "2"}, Rows(strWorld, "SELECT ID FROM Users ORDER BY ID"))
+        Assert.Equal({"Alex Admin", "Chris Sales", "Sam Support"}, Rows(strWorld, "SELECT UserName FROM Users ORDER BY UserName"))
     End Sub
 
     <Fact>
     Public Sub Enable_All_Users_Enables_Every_User()
         Dim strWorld As String = Run_Ending(Sub()
                                                 Execute("UPDATE Users SET Enabled = 0")
-                                                Execute("INSERT INTO Users (ID, UserName, ACT_Item_ID) VALUES (2, 'Chris Sales', '11111111-0000-0000-0000-000000000002')")
                                                 Run(Sub() Click(frmMainInterface.MenuItem69))
                                             End Sub)
-        Assert.Equal({"1", "2"}, Rows(strWorld, "SELECT ID FROM Users WHERE Enabled <> 0 ORDER BY ID"))
+        Assert.Equal({"Alex Admin", "Chris Sales", "Sam Support"}, Rows(strWorld, "SELECT UserName FROM Users WHERE Enabled <> 0 ORDER BY UserName"))
     End Sub
 End Class

@@ -1,6 +1,6 @@
 ''' <summary>
-''' The tools' world, with the ACT! version chosen and the registry's folders set for the programs
-''' that the jobs start (restored afterwards).
+''' The tools' world, with the ACT! version chosen, the registry's folders set for the programs that
+''' the jobs start (restored afterwards), and Alex Admin selected in the users list as a click selects him.
 ''' </summary>
 Public MustInherit Class JobsWorld
     Inherits ToolsWorld
@@ -15,6 +15,9 @@ Public MustInherit Class JobsWorld
         For Each oSetting In aiSettings.Zip({MainSyncDBPath, Home_Directory, "21.1"}, Function(i, v) New With {i, v})
             Set_Registry_Data(oSetting.i, oSetting.v)
         Next
+        ' The list keeps a selection only once its window exists.
+        frmMainInterface.ListUsers.Handle.ToString()
+        frmMainInterface.ListUsers.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = "Alex Admin").Selected = True
     End Sub
 
     Public Shadows Sub Dispose() Implements IDisposable.Dispose
