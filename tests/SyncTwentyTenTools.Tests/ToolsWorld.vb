@@ -50,7 +50,7 @@ Public MustInherit Class ToolsWorld
     Private Sub First_Start()
         strFirstStart = Path.Combine(Path.GetTempPath(), "SyncTwentyTen.FirstStart." & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(strFirstStart)
-        AddHandler AppDomain.CurrentDomain.DomainUnload, Sub() Directory.Delete(strFirstStart, True)
+        AddHandler AppDomain.CurrentDomain.DomainUnload, Sub() If Directory.Exists(strFirstStart) Then Directory.Delete(strFirstStart, True)
         For Each strFile As String In {"Sample.pad", "Sample.xml"}
             File.Copy(Path.Combine(strInstall, "ActSample", strFile), Path.Combine(strFirstStart, strFile))
         Next
