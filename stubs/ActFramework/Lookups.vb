@@ -94,13 +94,15 @@ Namespace Act.Framework.Lookups
             Return FieldDescriptor.List(Fm, "TBL_CONTACT").Select(Function(r) New CriteriaColumn(CStr(r("COLUMNNAME")))).ToArray()
         End Function
 
-        ' The contacts that meet the criteria, read left to right.
+        ' The contacts that meet the criteria, read left to right: a criterion's logical operator joins it to the next.
         Public Function LookupContactsReplace(ByVal CriteriaList As Criteria(), ByVal bolIncludePrivate As Boolean, ByVal bolIncludeUsers As Boolean) As ContactLookup
             Dim strExpression As String = ""
+            Dim eJoin As LogicalOperator = LogicalOperator.None
             For Each c As Criteria In CriteriaList
                 If c Is Nothing OrElse c.oColumn Is Nothing Then Continue For
-                If strExpression <> "" Then strExpression &= If(c.eLogical = LogicalOperator.Or, " OR ", " AND ")
+                If strExpression <> "" Then strExpression &= If(eJoin = LogicalOperator.Or, " OR ", " AND ")
                 strExpression &= c.Clause()
+                eJoin = c.eLogical
             Next
             If Not bolIncludeUsers Then strExpression = If(strExpression = "", "", "(" & strExpression & ") AND ") & "ISUSER = False"
             Return New ContactLookup(Fm, strExpression)

@@ -117,7 +117,6 @@ Public Class AdminJobsTests
     ' Refresh Round Robbin User List adds the checked users after the highest order listed, once.
     <Fact>
     Public Sub Refresh_Round_Robin_List_Adds_Each_Checked_User_Once_After_The_Highest_Order()
-        Execute("INSERT INTO Users (ID, UserName, UserNameLogin, ACT_Item_ID, Enabled, IsActive, Conversion_Type) VALUES (2, 'Chris Sales', 'Chris Sales', '11111111-0000-0000-0000-000000000002', 0, 1, 0)")
         ' The users listed as the start lists them.
         frmMainInterface.ListUsers.Items.Clear()
         Run(Sub() User_Data_Retrieve_To_List())

@@ -68,14 +68,19 @@ Public Class FolderJobsTests
     End Sub
 
     <Fact>
-    Public Sub Pick_Inbox_Stores_The_Stores_Inbox_In_The_Users_Email_Settings()
-        frmMainInterface.txtEmailInboxEntryID.Text = ""
-        Run(Sub() Click(frmMainInterface.PictureBox3))
-        Assert.Equal("Inbox", frmMainInterface.txtEmailInboxName.Text)
+    Public Sub Pick_Inbox_Stores_The_Folder_Picked_In_The_Users_Email_Settings()
+        ' The world's start picked the store's Inbox: the user picks another folder to integrate.
+        Environment.SetEnvironmentVariable("TORVOLIO_OUTLOOK_PICKFOLDER", "Drafts")
+        Try
+            Run(Sub() Click(frmMainInterface.PictureBox3))
+        Finally
+            Environment.SetEnvironmentVariable("TORVOLIO_OUTLOOK_PICKFOLDER", Nothing)
+        End Try
+        Assert.Equal("Drafts", frmMainInterface.txtEmailInboxName.Text)
         ' The engine reads the user's Inbox from the saved e-mail settings.
         Dim oConnection As New ADODB.Connection
         oConnection.Open("Provider=Microsoft.ACE.OLEDB.15.0;Data Source=" & MainSyncDBPath)
-        Assert.Equal(Outlook_Folder(Redemption.rdoDefaultFolders.olFolderInbox).EntryID, CStr(oConnection.Execute("SELECT EmailInboxEntryID FROM EmailSettings WHERE UserID = 1").Fields(0).Value))
+        Assert.Equal(Outlook_Folder(Redemption.rdoDefaultFolders.olFolderDrafts).EntryID, CStr(oConnection.Execute("SELECT EmailInboxEntryID FROM EmailSettings WHERE UserID = 1").Fields(0).Value))
         oConnection.Close()
     End Sub
 End Class
