@@ -60,13 +60,13 @@ Namespace Redemption
         Public ReadOnly Property Credentials As New RDOCredentials
         Public ReadOnly Property ExchangeConnectionProperties As New RDOExchangeConnectionProperties
 
-        ''' <summary>Opens the store for a profile or mailbox that it serves; a password, where one is passed, must be the account's.</summary>
+        ''' <summary>Opens the store for a profile or mailbox that it serves; a password, where one is passed, must be the account's (an account without one, as an Outlook profile without a protected data file, takes any).</summary>
         Public Sub Logon(Optional ByVal ProfileName As Object = Nothing, Optional ByVal Password As Object = Nothing, Optional ByVal ShowDialog As Object = Nothing, Optional ByVal NewSession As Object = Nothing, Optional ByVal ParentWindow As Object = Nothing, Optional ByVal NoMailIntegration As Object = Nothing)
             Dim strProfile As String = If(ProfileName Is Nothing OrElse CStr(ProfileName) = "", LocalStore.DefaultProfile, CStr(ProfileName))
             LocalStore.Open()
             Dim strPassword As String = Nothing
             If Not LocalStore.Accounts().TryGetValue(strProfile, strPassword) Then Throw New COMException("Logon failed: the store serves no profile or mailbox " & strProfile & ".")
-            If Password IsNot Nothing AndAlso CStr(Password) <> "" AndAlso CStr(Password) <> strPassword Then Throw New COMException("Logon failed: wrong password for " & strProfile & ".")
+            If strPassword <> "" AndAlso Password IsNot Nothing AndAlso CStr(Password) <> "" AndAlso CStr(Password) <> strPassword Then Throw New COMException("Logon failed: wrong password for " & strProfile & ".")
             mProfile = strProfile
             mLoggedOn = True
         End Sub
