@@ -404,14 +404,7 @@ Public Class EngineTests
     Public Sub Group_Sync_Takes_The_Contacts_That_Meet_A_Dynamic_Groups_Rule()
         ' Alex Admin syncs only the group "Managed by Chris", as the main window saves the group picked for him.
         Dim oGroup As Act.Framework.Groups.Group = ACT_Database().Groups.GetGroups(Nothing).Single(Function(g) g.Name = "Managed by Chris")
-        Dim rstUsers As New ADODB.Recordset
-        rstUsers.Open("Users", "Provider=Microsoft.ACE.OLEDB.15.0;Data Source=" & Path.Combine(strWork, "123syncU1Index.accdb"), ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockOptimistic)
-        rstUsers.Find("ID = 1")
-        rstUsers.Fields("Conversion_Type").Value = ContactFilterType.ConvertGroupsOnly
-        rstUsers.Fields("Conversion_Group_Name").Value = oGroup.Name
-        rstUsers.Fields("Conversion_Group_ID").Value = oGroup.ID.ToString
-        rstUsers.Update()
-        rstUsers.Close()
+        Change_Settings("Users", "ID = 1", "Conversion_Type", ContactFilterType.ConvertGroupsOnly, "Conversion_Group_Name", oGroup.Name, "Conversion_Group_ID", oGroup.ID.ToString)
 
         Run_Engine("-N 1 ""Alex Admin""")
 
@@ -419,14 +412,16 @@ Public Class EngineTests
         Assert.Equal({"David Miller", "John Baker", "Kenji Sato", "Tom O'Neil"}, Outlook_Folder(Redemption.rdoDefaultFolders.olFolderContacts).Items.Cast(Of Object).Select(Function(o) CStr(o.FirstName & " " & o.LastName)).OrderBy(Function(n) n))
     End Sub
 
-    ''' <summary>Changes settings of the sync database as the main window saves them.</summary>
-    Private Sub Change_Settings(ByVal ParamArray astrUpdates() As String)
-        Dim oConnection As New ADODB.Connection
-        oConnection.Open("Provider=Microsoft.ACE.OLEDB.15.0;Data Source=" & Path.Combine(strWork, "123syncU1Index.accdb"))
-        For Each strUpdate As String In astrUpdates
-            oConnection.Execute(strUpdate)
+    ''' <summary>Sets fields of a row of the sync database (the first, or the one found), as the main window saves its settings.</summary>
+    Private Sub Change_Settings(ByVal strTable As String, ByVal strRow As String, ByVal ParamArray aoFields() As Object)
+        Dim rstTable As New ADODB.Recordset
+        rstTable.Open(strTable, "Provider=Microsoft.ACE.OLEDB.15.0;Data Source=" & Path.Combine(strWork, "123syncU1Index.accdb"), ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockOptimistic)
+        If strRow <> "" Then rstTable.Find(strRow)
+        For iField As Integer = 0 To aoFields.Length - 1 Step 2
+            rstTable.Fields(CStr(aoFields(iField))).Value = aoFields(iField + 1)
         Next
-        oConnection.Close()
+        rstTable.Update()
+        rstTable.Close()
     End Sub
 
     <Fact>
@@ -470,7 +465,7 @@ Public Class EngineTests
 
     <Fact>
     Public Sub Private_Outlook_Meeting_And_Task_Become_Private_ACT_Activities_And_A_Series_Stays_A_Series()
-        Change_Settings("UPDATE Database_Setting SET iACTCalendarCategoriesSelection = 1, iACTTasksCategoriesSelection = 1")
+        Change_Settings("Database_Setting", "", "iACTCalendarCategoriesSelection", 1, "iACTTasksCategoriesSelection", 1)
         Dim dMonday As Date = Today.AddDays(7 - (Today.DayOfWeek + 6) Mod 7)
         Dim oDentist As Object = Outlook_Folder(Redemption.rdoDefaultFolders.olFolderCalendar).Items.Add()
         oDentist.Subject = "Dentist"
@@ -508,7 +503,7 @@ Public Class EngineTests
         oVisit.ActivityContacts.Add(colContacts.Single(Function(c) c.LastName = "Brown"))
         oVisit.Update()
         ' Chris syncs the group Customers (Maria Lopez is in it, Olivia Brown is not) with the contacts of its activities.
-        Change_Settings("UPDATE Users SET Conversion_Type = 2, Conversion_Group_ID = '33333333-0000-0000-0000-000000000001', Conversion_Group_Name = 'Customers', Conversion_Group_Add_Any_Calendar_Contacts = 1 WHERE ID = 2")
+        Change_Settings("Users", "ID = 2", "Conversion_Type", 2, "Conversion_Group_ID", "33333333-0000-0000-0000-000000000001", "Conversion_Group_Name", "Customers", "Conversion_Group_Add_Any_Calendar_Contacts", 1)
 
         Run_Engine("-N 1 ""Chris Sales""")
         Assert.Contains(Outlook_Folder(Redemption.rdoDefaultFolders.olFolderContacts).Items.Cast(Of Object), Function(o) o.LastName = "Brown")
