@@ -352,7 +352,9 @@ Namespace Act.Framework.Contacts
         End Function
 
         Public Function GetMyRecord() As Contact
-            Return Fm.CurrentUser.MyRecord
+            Dim r As DataRow = Fm.Database().FindRow("Contact", Fm.CurrentUser.MyRecord)
+            If r Is Nothing Then Return Nothing
+            Return New Contact(Fm, r)
         End Function
 
         Public Function GetContactFieldDescriptor(ByVal strName As String, Optional ByVal bolRealName As Boolean = False) As ContactFieldDescriptor

@@ -67,12 +67,10 @@ Namespace Act.Framework.Users
             End Get
         End Property
 
-        ' The user's own contact record.
-        Public ReadOnly Property MyRecord() As Contact
+        ' The ID of the user's own contact record.
+        Public ReadOnly Property MyRecord() As Guid
             Get
-                Dim r As DataRow = Fm.Database().FindRow("Contact", ActDatabase.GuidValue(Row("CONTACTID")))
-                If r Is Nothing Then Return Nothing
-                Return New Contact(Fm, r)
+                Return ActDatabase.GuidValue(Row("CONTACTID"))
             End Get
         End Property
     End Class
