@@ -2,124 +2,28 @@ Imports Microsoft.Win32
 Imports Sync_SVC
 
 ''' <summary>
-''' The sync engine started as the user starts it: torvolio-sync-svc-21.1.exe under Mono, on a work
-''' folder of its own (XDG_CONFIG_HOME is %APPDATA% under Mono) that holds the sync database made
-''' from the install folder's template, the ACT! sample database and the Outlook store. The
-''' licence trial is the one 006's first start makes.
+''' The sync engine started as the user starts it: torvolio-sync-svc-21.1.exe under Mono, on the work
+''' folder that the main window's first start made (MainWindowWorld): its licence trial, its sync
+''' database and the ACT! sample database it logged on to, with two users set up in it for sync (Alex
+''' Admin, the administrator, and Chris Sales; Sam Support not checked), and the Outlook store.
 ''' </summary>
 Public Class EngineTests
     Implements IDisposable
 
     Private ReadOnly strInstall As String = Path.GetFullPath(Path.Combine(Path.GetDirectoryName(GetType(EngineTests).Assembly.Location), "..", "..", "..", "install"))
     Private ReadOnly strConfig As String = Path.Combine(Path.GetTempPath(), "SyncSVC.Tests." & Guid.NewGuid().ToString("N"))
-    Private ReadOnly strWork As String
-    Private Const Settings As String = "HKEY_CURRENT_USER\Software\123Sync2014"
-    Private ReadOnly objFolderDetection As Object = Registry.GetValue(Settings, "Folder_Reset_Detection", Nothing)
+    Private ReadOnly strWork As String = Path.Combine(strConfig, "torvolio-Sync-2014")
+    Private ReadOnly oMainWindow As New MainWindowWorld(strInstall, strConfig)
 
     Public Sub New()
-        strWork = Path.Combine(strConfig, "torvolio-Sync-2014")
-        Directory.CreateDirectory(strWork)
-        Ensure_Trial()
-        ' Folder detection (setting 350, written by the main window) off: an Outlook folder left
-        ' empty would force every run to a full update.
-        Registry.SetValue(Settings, "Folder_Reset_Detection", "False")
-        Prepare_Work_Folder()
+        oMainWindow.Set_Up_User("Alex Admin", "admin")
+        oMainWindow.Set_Up_User("Chris Sales", "chris")
+        oMainWindow.Window.Close()
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        Using oSettings As RegistryKey = Registry.CurrentUser.CreateSubKey("Software\123Sync2014")
-            If objFolderDetection Is Nothing Then oSettings.DeleteValue("Folder_Reset_Detection") Else oSettings.SetValue("Folder_Reset_Detection", objFolderDetection)
-        End Using
+        oMainWindow.Dispose()
         Directory.Delete(strConfig, True)
-    End Sub
-
-    ''' <summary>As 006's first start: the hidden licence keys and a trial for 495 users.</summary>
-    Private Sub Ensure_Trial()
-        Our_License_Manager = New Melritra54123
-        Set_Registration_And_Encryption_Variables(1)
-        If Not Our_License_Manager.Check_If_Software_Already_Installed Then
-            Our_License_Manager.Create_Hidden_Key()
-            Our_License_Manager.UserRegistry5 = CStr(495)
-            Our_License_Manager.varVersionCheck35 = CStr(DateAdd(DateInterval.Day, 7, Now))
-        End If
-    End Sub
-
-    ''' <summary>
-    ''' The sync database from the template, set up as the main window leaves it: the ACT! sample
-    ''' database, two enabled users (Alex Admin, Chris Sales) and one disabled (Sam Support), each
-    ''' with its index tables, calls and meetings to the calendar and to-dos to tasks.
-    ''' </summary>
-    Private Sub Prepare_Work_Folder()
-        For Each strFile As String In {"Sample.pad", "Sample.xml"}
-            File.Copy(Path.Combine(strInstall, "ActSample", strFile), Path.Combine(strWork, strFile))
-        Next
-        File.Copy(Path.Combine(strInstall, "123syncU1Index.accdb"), Path.Combine(strWork, "123syncU1Index.accdb"))
-
-        Dim oConnection As New ADODB.Connection
-        oConnection.Open("Provider=Microsoft.ACE.OLEDB.15.0;Data Source=" & Path.Combine(strWork, "123syncU1Index.accdb"))
-        oConnection.Execute("UPDATE Database_Setting SET [Database] = '" & Path.Combine(strWork, "Sample.pad") & "', Username = 'Alex Admin', [Password] = '" & MyEncryptor.EncryptData("admin") & "'")
-        Dim astrUsers(,) As String = {{"1", "Alex Admin", "admin", "1", "1"}, {"2", "Chris Sales", "chris", "2", "1"}, {"3", "Sam Support", "", "3", "0"}}
-        For iUser As Integer = 0 To 2
-            Dim strID As String = astrUsers(iUser, 0)
-            Dim strPassword As String = If(astrUsers(iUser, 2) = "", "", MyEncryptor.EncryptData(astrUsers(iUser, 2)))
-            oConnection.Execute("INSERT INTO Users (ID, UserName, UserNameLogin, [Password], ACT_Item_ID, strUserMyRecordID, Enabled, Conversion_Type, Outlook_OR_Exchange, Enable_Office365_Auto_Discover, " &
-                                "Contact_Folder_EntryID, Calendar_Folder_EntryID, Todo_Folder_EntryID, User_Contacts_Database, User_Activities_Database, User_Tasks_Database, iQueueOrder, iFreqCount) VALUES (" &
-                                strID & ", '" & astrUsers(iUser, 1) & "', '" & astrUsers(iUser, 1) & "', '" & strPassword & "', '11111111-0000-0000-0000-00000000000" & strID & "', '11111111-0000-0000-0000-00000000000" & strID & "', " &
-                                astrUsers(iUser, 4) & ", 0, 0, 0, '" & Outlook_Folder_ID("Contacts") & "', '" & Outlook_Folder_ID("Calendar") & "', '" & Outlook_Folder_ID("Tasks") & "', 'SyncContacts_User" & strID & "', 'User" & strID & "_Activities', 'User" & strID & "_Tasks', " & strID & ", 0)")
-            oConnection.Execute("INSERT INTO User_Sync_Settings (User_IndexID, SyncContacts, SyncAddNewOutlookContactsToAct, SynUpdateACTContactsFromOutlook, SyncContactsUpdateOutlookFromACT, SyncRemoveActContactWhenRemovedInOutlook, SyncRemoveOutlookContactWhenRemovedInACT, SyncAddNewACTContactToOutlook, " &
-                                "SyncAddNewOutlookActivitiesToACT, SyncCalendar, SynUpdateACTActivitiesFromOutlook, SyncCalendarUpdateOutlookFromACT, SyncRemoveACTActivitiesWhenDelInOutlook, SyncRemoveOutlookActivitiesWhenDeletedInACT, SyncAddNewACTActivityToOutlook, " &
-                                "SyncTasks, SyncTasksUpdateACTFromOutlook, SyncTasksUpdateOutlookFromACT, SyncTasksRemoveInACTWhenRemInOutlook, SyncTasksRemoveInOutlookWhenRemInACT, SyncTasksAddNewACTTaskToOutlook, SyncTasksAddFromOutlook, " &
-                                "ContactsSyncCounter, CalendarSyncCounter, TasksSyncCounter, Intelligent_Updater_Contact_Last_Update, Intelligent_Updater_Calendar_Last_Update) VALUES (" &
-                                strID & ", 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 0, 0, 0, #1/1/1753#, #1/1/1753#)")
-            oConnection.Execute("INSERT INTO User_Body_Text_Settings (User_IndexID, bolActivitiesBodyTextEnable) VALUES (" & strID & ", 1)")
-            oConnection.Execute("INSERT INTO EmailSettings (UserID, bolEmailIntegrationEnabled) VALUES (" & strID & ", 0)")
-            For Each astrType As String() In {New String() {"1", "Call", "0"}, New String() {"2", "Meeting", "0"}, New String() {"3", "To-do", "1"}}
-                oConnection.Execute("INSERT INTO ActivitiesEnabled (Contact_Index_ID, ActivityIDEnabled, ActivityName, CalOrTask) VALUES (" & strID & ", " & astrType(0) & ", '" & astrType(1) & "', " & astrType(2) & ")")
-            Next
-            Create_Index_Table(oConnection, "SyncContacts_User" & strID, "")
-            Create_Index_Table(oConnection, "User" & strID & "_Activities", "Regarding VARCHAR(255), IsRecurrence BIT, RecurClearedItems INTEGER, RecurDeletedItems INTEGER, User_Record_ID INTEGER, ")
-            Create_Index_Table(oConnection, "User" & strID & "_Tasks", "Regarding VARCHAR(255), IsTodo BIT, IsRecurrence BIT, RecurClearedItems INTEGER, RecurDeletedItems INTEGER, User_Record_ID INTEGER, ")
-        Next
-        For Each astrField As String() In {New String() {"First Name", "FIRSTNAME", "FirstName"}, New String() {"Last Name", "LASTNAME", "LastName"},
-                                           New String() {"Company", "COMPANYNAME", "CompanyName"}, New String() {"E-mail", "BUSINESS_EMAIL", "Email1Address"}}
-            oConnection.Execute("INSERT INTO Field_Match (ACT_Field_Name, ACT_Field_Number, ACT_Field_Type, Outlook_Field_Name, Outlook_User_Defined_Field) VALUES ('" & astrField(0) & "', '" & astrField(1) & "', 1, '" & astrField(2) & "', 0)")
-        Next
-        oConnection.Close()
-        For Each strTable As String In {"Database_Setting", "Users", "User_Sync_Settings", "User_Body_Text_Settings", "EmailSettings"}
-            Fill_Empty_Fields(strTable)
-        Next
-    End Sub
-
-    ''' <summary>The main window saves every setting of its rows: empty text, 0 and 1/1/1753 for the unset ones.</summary>
-    Private Sub Fill_Empty_Fields(ByVal strTable As String)
-        Dim rstTable As New ADODB.Recordset
-        rstTable.Open(strTable, "Provider=Microsoft.ACE.OLEDB.15.0;Data Source=" & Path.Combine(strWork, "123syncU1Index.accdb"), ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockOptimistic)
-        Do While Not rstTable.EOF
-            For Each oField As ADODB.Field In rstTable.Fields
-                If IsDBNull(oField.Value) Then
-                    Select Case oField.Type
-                        Case ADODB.DataTypeEnum.adVarWChar, ADODB.DataTypeEnum.adLongVarWChar : oField.Value = ""
-                        Case CType(7, ADODB.DataTypeEnum) : oField.Value = #1/1/1753#
-                        Case Else : oField.Value = 0
-                    End Select
-                End If
-            Next
-            rstTable.Update()
-            rstTable.MoveNext()
-        Loop
-        rstTable.Close()
-    End Sub
-
-    ''' <summary>The EntryID of a folder of the sample Outlook store, as the main window's folder pick stores it.</summary>
-    Private Function Outlook_Folder_ID(ByVal strFolder As String) As String
-        Return XDocument.Load(Path.Combine(strInstall, "OutlookSample", strFolder, "folder.xml")).Root.@EntryID
-    End Function
-
-    ''' <summary>An index table as 006 creates it for a user's contacts, calendar or tasks.</summary>
-    Private Sub Create_Index_Table(ByVal oConnection As ADODB.Connection, ByVal strTable As String, ByVal strExtraColumns As String)
-        oConnection.Execute("CREATE TABLE " & strTable & " (ACT_Item_ID CHARACTER(36), ACT_Contact_ID CHARACTER(36), ACT_Item_Update_Date DATETIME, ACT_Item_Create_Date DATETIME, Outlook_Item_Create_Date DATETIME, " &
-                            "Outlook_EntryID VARCHAR(255), Outlook_Update_Date DATETIME, Name VARCHAR(255), SyncCounter INTEGER, InSyncScope BIT, CheckSum INTEGER, CheckedWithACT INTEGER, " & strExtraColumns & "Change_Check VARCHAR(140))")
-        oConnection.Execute("CREATE INDEX idxACT_Item_ID ON " & strTable & " (ACT_Item_ID)")
     End Sub
 
     ''' <summary>Starts the engine with these arguments and returns its log.</summary>
