@@ -2,62 +2,39 @@ Imports Sync_SVC
 
 ''' <summary>
 ''' The sync engine's e-mail integration, started as the user starts the engine
-''' (torvolio-sync-svc-21.1.exe under Mono) on a work folder of its own: the sync database from the
-''' install folder's template with Alex Admin's e-mail settings as the main window saves them, the
-''' ACT! sample database and the Outlook sample store (Inbox: Maria Lopez, John Baker, an unknown
-''' sender and a bounce; Sent Items: to Priya Shah and Lena Fischer).
+''' (torvolio-sync-svc-21.1.exe under Mono) on the work folder that the main window's first start
+''' made (MainWindowWorld), logged on to the ACT! sample database, with Alex Admin set up for sync
+''' and his e-mail integration enabled there on the Outlook store's Inbox (Maria Lopez, John Baker, an
+''' unknown sender and a bounce) and Sent Items (to Priya Shah and Lena Fischer), from 1 November on.
 ''' </summary>
 Public Class EmailIntegrationTests
     Implements IDisposable
 
-    Private Const Inbox_ID As String = "08DF59E827A52F669BEFAB496CC64BA9"
-    Private Const Sent_Items_ID As String = "08DF59E827A52C6E171514D075BC4848"
     Private Const Store_ID As String = "0000000050455253304E414C464F4C44"
     Private Const Web_Form_From_Nora_Quinn As String = "First Name: Nora" & vbLf & "Last Name: Quinn" & vbLf & "Email: nora@quinn.example" & vbLf & "Company: Quinn Ltd" & vbLf
     Private ReadOnly strInstall As String = Path.GetFullPath(Path.Combine(Path.GetDirectoryName(GetType(EmailIntegrationTests).Assembly.Location), "..", "..", "..", "install"))
     Private ReadOnly strConfig As String = Path.Combine(Path.GetTempPath(), "SyncSVCEmail.Tests." & Guid.NewGuid().ToString("N"))
-    Private ReadOnly strWork As String
-    Private ReadOnly strDatabase As String
+    Private ReadOnly strWork As String = Path.Combine(strConfig, "torvolio-Sync-2014")
+    Private ReadOnly strDatabase As String = Path.Combine(strWork, "123syncU1Index.accdb")
+    Private ReadOnly oMainWindow As New MainWindowWorld(strInstall, strConfig)
 
     Public Sub New()
-        strWork = Path.Combine(strConfig, "torvolio-Sync-2014")
-        strDatabase = Path.Combine(strWork, "123syncU1Index.accdb")
-        FileIO.FileSystem.CopyDirectory(Path.Combine(strInstall, "OutlookSample"), Path.Combine(strWork, "OutlookStore"))
-        For Each strFile As String In {"Sample.pad", "Sample.xml"}
-            File.Copy(Path.Combine(strInstall, "..", "stubs", "ActFramework", "sample", strFile), Path.Combine(strWork, strFile))
-        Next
-        File.Copy(Path.Combine(strInstall, "123syncU1Index.accdb"), strDatabase)
-
-        ' As 006's first start: the hidden licence keys and a trial.
-        Our_License_Manager = New Melritra54123
-        Set_Registration_And_Encryption_Variables(1)
-        If Not Our_License_Manager.Check_If_Software_Already_Installed Then
-            Our_License_Manager.Create_Hidden_Key()
-            Our_License_Manager.UserRegistry5 = CStr(495)
-        End If
-        Set_Registry_Data(7, strInstall & "/")
-        Set_Registry_Data(104, "4")
-
-        ' Alex Admin syncs contacts only and files the mails of the Inbox and Sent Items into
-        ' ACT! by the sender's or recipient's address, from 1 November on.
-        Execute("UPDATE Database_Setting SET [Database] = '" & Path.Combine(strWork, "Sample.pad") & "', Username = 'Alex Admin', [Password] = '" & MyEncryptor.EncryptData("admin") & "'",
-                "INSERT INTO Users (ID, UserName, UserNameLogin, [Password], ACT_Item_ID, strUserMyRecordID, Enabled, Conversion_Type, Outlook_OR_Exchange, Enable_Office365_Auto_Discover, Contact_Folder_EntryID, " &
-                "Calendar_Folder_EntryID, Todo_Folder_EntryID, User_Contacts_Database, User_Activities_Database, User_Tasks_Database, iQueueOrder) VALUES (1, 'Alex Admin', 'Alex Admin', '" & MyEncryptor.EncryptData("admin") &
-                "', '11111111-0000-0000-0000-000000000001', '11111111-0000-0000-0000-000000000001', 1, 0, 0, 1, 'default', 'default', 'default', 'SyncContacts_User1', 'User1_Activities', 'User1_Tasks', 1)",
-                "INSERT INTO User_Sync_Settings (User_IndexID, SyncContacts, SyncAddNewACTContactToOutlook, Intelligent_Updater_Contact_Last_Update, Intelligent_Updater_Calendar_Last_Update) VALUES (1, 1, 1, #1/1/1753#, #1/1/1753#)",
-                "INSERT INTO User_Body_Text_Settings (User_IndexID) VALUES (1)",
-                "INSERT INTO EmailSettings (UserID, bolEmailIntegrationEnabled, EmailMatchupDatabase, EmailInboxEntryID, EmailInboxStoreID, EmailSentItemsEntryID, EmailSentItemsStoreID, EmailIntegrationStartDate, " &
-                "EmailIntegrationFieldID1, bolAttachEmailToContact) VALUES (1, 1, 'EmailMatchup1', '" & Inbox_ID & "', '" & Store_ID & "', '" & Sent_Items_ID & "', '" & Store_ID & "', #11/1/2026#, 'TBL_CONTACT.BUSINESS_EMAIL', 1)",
-                "CREATE TABLE EmailMatchup1 ([ID] AUTOINCREMENT, [Date_Record_Created] DATETIME, [Email_Address] VARCHAR(255), [Email_Address_Sender_Name] VARCHAR(255), [iActionTaken] INT, [InboxItem] BIT, [Date_Received] DATETIME, " &
-                "[Date_Senton] DATETIME, [Date_Expire_Check] DATETIME, [Subject] VARCHAR(255), [Entry_ID] LONGTEXT, [Store_ID] LONGTEXT, [ACT_Contact_Match] VARCHAR (255))")
-        For Each strTable As String In {"SyncContacts_User1", "User1_Activities", "User1_Tasks"}
-            Execute("CREATE TABLE " & strTable & " (ACT_Item_ID CHARACTER(36), ACT_Contact_ID CHARACTER(36), ACT_Item_Update_Date DATETIME, ACT_Item_Create_Date DATETIME, Outlook_Item_Create_Date DATETIME, Outlook_EntryID VARCHAR(255), " &
-                    "Outlook_Update_Date DATETIME, Name VARCHAR(255), SyncCounter INTEGER, InSyncScope BIT, CheckSum INTEGER, CheckedWithACT INTEGER, Regarding VARCHAR(255), IsTodo BIT, IsRecurrence BIT, RecurClearedItems INTEGER, " &
-                    "RecurDeletedItems INTEGER, User_Record_ID INTEGER, Change_Check VARCHAR(140))", "CREATE INDEX idxACT_Item_ID ON " & strTable & " (ACT_Item_ID)")
-        Next
+        oMainWindow.Set_Up_User("Alex Admin", "admin")
+        With oMainWindow.Window
+            .chkEmailIntegrationEnabled.Checked = True
+            .dEmailIntegrationStartDate.Value = #11/1/2026#
+            ' The Inbox and Sent Items picked in Outlook's folder dialog.
+            For Each oPick As Tuple(Of String, Control) In {Tuple.Create(Of String, Control)("Inbox", .PictureBox3), Tuple.Create(Of String, Control)("Sent Items", .PictureBox5)}
+                Environment.SetEnvironmentVariable("TORVOLIO_OUTLOOK_PICKFOLDER", oPick.Item1)
+                MainWindowWorld.Click(oPick.Item2)
+            Next
+            Environment.SetEnvironmentVariable("TORVOLIO_OUTLOOK_PICKFOLDER", Nothing)
+            .Close()
+        End With
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        oMainWindow.Dispose()
         If Environ("KEEP_SYNCSVC") = "" Then Directory.Delete(strConfig, True)
     End Sub
 
@@ -70,32 +47,9 @@ Public Class EmailIntegrationTests
         oConnection.Close()
     End Sub
 
-    ''' <summary>The main window saves every setting of its rows: empty text, 0 and 1/1/1753 for the unset ones.</summary>
-    Private Sub Fill_Empty_Fields()
-        For Each strTable As String In {"Database_Setting", "Users", "User_Sync_Settings", "User_Body_Text_Settings", "EmailSettings"}
-            Dim rstTable As New ADODB.Recordset
-            rstTable.Open(strTable, "Provider=Microsoft.ACE.OLEDB.15.0;Data Source=" & strDatabase, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockOptimistic)
-            Do While Not rstTable.EOF
-                For Each oField As ADODB.Field In rstTable.Fields
-                    If IsDBNull(oField.Value) Then
-                        Select Case oField.Type
-                            Case ADODB.DataTypeEnum.adVarWChar, ADODB.DataTypeEnum.adLongVarWChar : oField.Value = ""
-                            Case CType(7, ADODB.DataTypeEnum) : oField.Value = #1/1/1753#
-                            Case Else : oField.Value = 0
-                        End Select
-                    End If
-                Next
-                rstTable.Update()
-                rstTable.MoveNext()
-            Loop
-            rstTable.Close()
-        Next
-    End Sub
-
     ''' <summary>Sets Alex Admin's e-mail settings, starts the engine with these arguments and returns its log.</summary>
     Private Function Run_Engine(ByVal strSettings As String, Optional ByVal strArguments As String = "") As String
         If strSettings <> "" Then Execute("UPDATE EmailSettings SET " & strSettings)
-        Fill_Empty_Fields()
         ' The clean-up helper that each engine run starts ends every running engine 25 seconds later:
         ' an earlier run's helper about to do so is waited for.
         Do While Process.GetProcesses().Any(Function(p) Clean_Up_Age(p) > 15 AndAlso Clean_Up_Age(p) < 28)
