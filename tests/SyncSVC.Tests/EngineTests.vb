@@ -18,6 +18,9 @@ Public Class EngineTests
     Public Sub New()
         oMainWindow.Set_Up_User("Alex Admin", "admin")
         oMainWindow.Set_Up_User("Chris Sales", "chris")
+        ' Folder detection (setting 350) off in the window's menu: Alex Admin's empty Tasks folder
+        ' would force each of his runs to a full update.
+        MainWindowWorld.Click(oMainWindow.Window.MenuItem146)
         oMainWindow.Window.Close()
     End Sub
 
