@@ -43,29 +43,11 @@ Public Class EngineTests
         oStart.EnvironmentVariables("MONO_IOMAP") = "all"
         oStart.EnvironmentVariables("TORVOLIO_OUTLOOK_STORE") = Path.Combine(strWork, "OutlookStore")
         If Directory.Exists(Path.Combine(strWork, "pcrmlog")) Then Directory.Delete(Path.Combine(strWork, "pcrmlog"), True)
-        End_Fresh_Cleanups()
+        MainWindowWorld.End_Fresh_Cleanups()
         Using oEngine As Process = Process.Start(oStart)
             Assert.True(oEngine.WaitForExit(300000), "The engine did not end.")
         End Using
         Return String.Join(vbLf, Directory.GetFiles(Path.Combine(strWork, "pcrmlog")).Select(Function(f) File.ReadAllText(f)))
-    End Function
-
-    ''' <summary>The clean-up (syveVelCleanup.exe) that an earlier run starts ends every engine of this name 25 seconds later: it is ended first.</summary>
-    Private Sub End_Fresh_Cleanups()
-        For Each oCleanup As Process In Process.GetProcesses().Where(Function(p) Is_Fresh_Cleanup(p.Id))
-            Try
-                oCleanup.Kill()
-            Catch ex As InvalidOperationException
-            End Try
-        Next
-    End Sub
-
-    Private Function Is_Fresh_Cleanup(ByVal iProcess As Integer) As Boolean
-        Try
-            Return File.ReadAllText("/proc/" & iProcess & "/cmdline").Contains("syveVelCleanup.exe") AndAlso Process.GetProcessById(iProcess).StartTime > Now.AddSeconds(-27)
-        Catch ex As Exception
-            Return False
-        End Try
     End Function
 
     <Fact>
@@ -296,7 +278,7 @@ Public Class EngineTests
 
     <Fact>
     Public Sub A_Second_Engine_Ends_At_Once()
-        End_Fresh_Cleanups()
+        MainWindowWorld.End_Fresh_Cleanups()
         ' A process that runs under the engine's name, as an engine still at work.
         Using oFirst As Process = Process.Start("sh", "-c ""sleep 60"" torvolio-sync-svc-21.1.exe")
             Threading.Thread.Sleep(500)

@@ -17,6 +17,7 @@ Friend Class MainWindowWorld
     Private ReadOnly astrKeys As String() = {Settings, "Software\Microsoft\Active Setup\Installed Components\{MSFT09ASD20KLJ-DSAFLOEI9309-EIJ90948IJIODL}", "Software\Microsoft\Active Setup\Installed Components\{390939623-34198JKLDS90-JKBOILKJDF0)"}
     Private ReadOnly colSaved As New Dictionary(Of String, Dictionary(Of String, Object))
     Private ReadOnly colSeen As New HashSet(Of Form)
+    Private ReadOnly colAnswers As New Dictionary(Of Type, Action(Of Form))
     Private WithEvents DialogTimer As New Timer With {.Interval = 50}
     Friend Window As frmMain
 
@@ -84,6 +85,29 @@ Friend Class MainWindowWorld
         Application.DoEvents()
     End Sub
 
+    ''' <summary>What the user does in a dialog of this type when the window opens it.</summary>
+    Friend Sub Answer(Of T As Form)(ByVal oAnswer As Action(Of T))
+        colAnswers(GetType(T)) = Sub(f) oAnswer(CType(f, T))
+    End Sub
+
+    ''' <summary>The clean-up (syveVelCleanup.exe) that an earlier engine run starts ends every engine of this name 25 seconds later: it is ended first.</summary>
+    Friend Shared Sub End_Fresh_Cleanups()
+        For Each oCleanup As Process In Process.GetProcesses().Where(Function(p) Is_Fresh_Cleanup(p.Id))
+            Try
+                oCleanup.Kill()
+            Catch ex As InvalidOperationException
+            End Try
+        Next
+    End Sub
+
+    Private Shared Function Is_Fresh_Cleanup(ByVal iProcess As Integer) As Boolean
+        Try
+            Return File.ReadAllText("/proc/" & iProcess & "/cmdline").Contains("syveVelCleanup.exe") AndAlso Process.GetProcessById(iProcess).StartTime > Now.AddSeconds(-27)
+        Catch ex As Exception
+            Return False
+        End Try
+    End Function
+
     Public Sub Dispose() Implements IDisposable.Dispose
         If Not Window.IsDisposed Then Window.Close()
         DialogTimer.Stop()
@@ -109,6 +133,8 @@ Friend Class MainWindowWorld
                 oForm.BeginInvoke(Sub() oForm.Close())
             ElseIf TypeOf oForm Is frmWelcomeScreen Or TypeOf oForm Is frmEvalConformity Then
                 oForm.BeginInvoke(Sub() oForm.Close())
+            ElseIf colAnswers.ContainsKey(oForm.GetType()) Then
+                oForm.BeginInvoke(Sub() colAnswers(oForm.GetType())(oForm))
             End If
         Next
     End Sub
