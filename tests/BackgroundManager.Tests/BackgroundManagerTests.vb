@@ -116,6 +116,10 @@ Public Class BackgroundManagerTests
         File.Copy("/bin/sleep", Folder & "torvolio.Sync.Service")
         Using Service = Process.Start(Folder & "torvolio.Sync.Service", "30")
             Try
+                ' Until the new process has run the program, it still goes by its parent's name.
+                Do Until Process.GetProcessesByName("torvolio.Sync.Service").Any()
+                    Threading.Thread.Sleep(50)
+                Loop
                 Tick(Manager)
                 Assert.Equal("Next Sync at 1/5/2026 10:20:00", Manager.menuItem5.Text)
                 Manager.menuItem1.PerformClick()

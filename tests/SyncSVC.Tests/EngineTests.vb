@@ -21,7 +21,6 @@ Public Class EngineTests
         ' Folder detection (setting 350) off in the window's menu: Alex Admin's empty Tasks folder
         ' would force each of his runs to a full update.
         MainWindowWorld.Click(oMainWindow.Window.MenuItem146)
-        oMainWindow.Window.Close()
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -29,8 +28,9 @@ Public Class EngineTests
         Directory.Delete(strConfig, True)
     End Sub
 
-    ''' <summary>Starts the engine with these arguments and returns its log.</summary>
+    ''' <summary>Closes the main window, which saves its settings, then starts the engine with these arguments and returns its log.</summary>
     Private Function Run_Engine(ByVal strArguments As String) As String
+        If oMainWindow.Window.Visible Then oMainWindow.Window.Close()
         ' Mono keeps registry changes in memory until the key is flushed, and the licence routines
         ' leave their key open; the engine reads the files.
         Using oLicence As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Microsoft\Active Setup\Installed Components\{MSFT09ASD20KLJ-DSAFLOEI9309-EIJ90948IJIODL}")
@@ -242,6 +242,7 @@ Public Class EngineTests
         oNew.FirstName = "Nora"
         oNew.LastName = "Quinn"
         oNew.Save()
+        oMainWindow.Window.Close()
         ' What the engine's start with -I -N 1 "Alex Admin" sets up, in this process.
         Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", strConfig)
         Working_Directory = Get_Application_Registry_Data(1)
@@ -294,9 +295,7 @@ Public Class EngineTests
 
     <Fact>
     Public Sub Group_Sync_Takes_The_Contacts_That_Meet_A_Dynamic_Groups_Rule()
-        ' Alex Admin syncs only the group "Managed by Chris", as the main window saves the group picked for him.
-        Dim oGroup As Act.Framework.Groups.Group = ACT_Database().Groups.GetGroups(Nothing).Single(Function(g) g.Name = "Managed by Chris")
-        Change_Settings("Users", "ID = 1", "Conversion_Type", ContactFilterType.ConvertGroupsOnly, "Conversion_Group_Name", oGroup.Name, "Conversion_Group_ID", oGroup.ID.ToString)
+        Sync_Group("Alex Admin", "Managed by Chris")
 
         Run_Engine("-N 1 ""Alex Admin""")
 
@@ -304,16 +303,15 @@ Public Class EngineTests
         Assert.Equal({"David Miller", "John Baker", "Kenji Sato", "Tom O'Neil"}, Outlook_Folder(Redemption.rdoDefaultFolders.olFolderContacts).Items.Cast(Of Object).Select(Function(o) CStr(o.FirstName & " " & o.LastName)).OrderBy(Function(n) n))
     End Sub
 
-    ''' <summary>Sets fields of a row of the sync database (the first, or the one found), as the main window saves its settings.</summary>
-    Private Sub Change_Settings(ByVal strTable As String, ByVal strRow As String, ByVal ParamArray aoFields() As Object)
-        Dim rstTable As New ADODB.Recordset
-        rstTable.Open(strTable, "Provider=Microsoft.ACE.OLEDB.15.0;Data Source=" & Path.Combine(strWork, "123syncU1Index.accdb"), ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockOptimistic)
-        If strRow <> "" Then rstTable.Find(strRow)
-        For iField As Integer = 0 To aoFields.Length - 1 Step 2
-            rstTable.Fields(CStr(aoFields(iField))).Value = aoFields(iField + 1)
-        Next
-        rstTable.Update()
-        rstTable.Close()
+    ''' <summary>The user selected in the window syncs only this ACT! group, picked in the dialog of the window's group button.</summary>
+    Private Sub Sync_Group(ByVal strUser As String, ByVal strGroup As String)
+        oMainWindow.Window.ListUsers.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = strUser).Selected = True
+        Application.DoEvents()
+        oMainWindow.Window.ComboConversionType.SelectedIndex = 2
+        MainWindowWorld.Click(oMainWindow.Window.Button29)
+        Dim frmGroups As Sync_Twenty_Ten.frmSelectGroup = Application.OpenForms.OfType(Of Sync_Twenty_Ten.frmSelectGroup).Single()
+        frmGroups.TreeViewGroup.SelectedNode = frmGroups.TreeViewGroup.Nodes.Cast(Of TreeNode).Single(Function(n) n.Text = strGroup)
+        MainWindowWorld.Click(frmGroups.SelectGroup)
     End Sub
 
     <Fact>
@@ -357,7 +355,8 @@ Public Class EngineTests
 
     <Fact>
     Public Sub Private_Outlook_Meeting_And_Task_Become_Private_ACT_Activities_And_A_Series_Stays_A_Series()
-        Change_Settings("Database_Setting", "", "iACTCalendarCategoriesSelection", 1, "iACTTasksCategoriesSelection", 1)
+        oMainWindow.Window.ComboACTCalendarCategories.SelectedIndex = 1
+        oMainWindow.Window.ComboACTTasksCategories.SelectedIndex = 1
         Dim dMonday As Date = Today.AddDays(7 - (Today.DayOfWeek + 6) Mod 7)
         Dim oDentist As Object = Outlook_Folder(Redemption.rdoDefaultFolders.olFolderCalendar).Items.Add()
         oDentist.Subject = "Dentist"
@@ -395,7 +394,8 @@ Public Class EngineTests
         oVisit.ActivityContacts.Add(colContacts.Single(Function(c) c.LastName = "Brown"))
         oVisit.Update()
         ' Chris syncs the group Customers (Maria Lopez is in it, Olivia Brown is not) with the contacts of its activities.
-        Change_Settings("Users", "ID = 2", "Conversion_Type", 2, "Conversion_Group_ID", "33333333-0000-0000-0000-000000000001", "Conversion_Group_Name", "Customers", "Conversion_Group_Add_Any_Calendar_Contacts", 1)
+        Sync_Group("Chris Sales", "Customers")
+        oMainWindow.Window.chkGroupAddActivityRelatedContacts.Checked = True
 
         Run_Engine("-N 1 ""Chris Sales""")
         Assert.Contains(Outlook_Folder(Redemption.rdoDefaultFolders.olFolderContacts).Items.Cast(Of Object), Function(o) o.LastName = "Brown")
