@@ -7,8 +7,9 @@ Imports Sync_Twenty_Ten
 ''' under Mono) makes the licence trial and the sync database; the administrator logs on to a copy of
 ''' the ACT! sample database there, which adds its users; each user to sync is selected, checked,
 ''' given the Outlook profile, its ACT! password and the store's default folders; closing the window
-''' saves it. Message boxes are answered Yes and the welcome and evaluation screens closed. The
-''' registry keys the window writes are put back on Dispose.
+''' saves it. Message boxes are answered Yes, the welcome and evaluation screens closed, and other
+''' dialogs answered as a test's Answer says. The registry keys the window writes are put back on
+''' Dispose.
 ''' </summary>
 Friend Class MainWindowWorld
     Implements IDisposable
