@@ -17,8 +17,11 @@ Partial Friend Class frmMain
         Dim sTest As String
 
         Menu = MainMenu1
-        ' The form is scaled by now: the Email tab's page, suspended in New, lays out its tab control.
+        ' The form is scaled by now: the pages suspended in New lay out their anchored controls.
         TabPage27.ResumeLayout()
+        TabPage5.ResumeLayout()
+        TabPage9.ResumeLayout()
+        TabPage20.ResumeLayout()
         mnuCustomUsers.Visible = False
 
         On Error GoTo frmMainLoad_Error

@@ -49,9 +49,13 @@ Partial Friend Class frmMain
 		'This call is required by the Windows Form Designer.
 		Menu = MainMenu1
 		InitializeComponent()
-        ' The Email tab's inner tab control is anchored to its page: its layout waits for the Load,
-        ' after the form's scaling, so that the page's resize is not applied before the scale.
+        ' The Email tab's inner tab control, the activities list, the notes box and the activities'
+        ' custom fields box are anchored to their pages: their layout waits for the Load, after the
+        ' form's scaling, so that the page's resize is not applied before the scale.
         TabPage27.SuspendLayout()
+        TabPage5.SuspendLayout()
+        TabPage9.SuspendLayout()
+        TabPage20.SuspendLayout()
 	End Sub
 	'Form overrides dispose to clean up the component list.
 	Protected Overloads Overrides Sub Dispose(ByVal Disposing As Boolean)

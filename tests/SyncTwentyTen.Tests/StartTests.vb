@@ -41,6 +41,31 @@ Public Class StartTests
         Assert.Equal("Your license has expired.", colMessages.Last())
     End Sub
 
+    ''' <summary>
+    ''' Under Mono the window scales its controls once as it is shown; a control anchored to its tab
+    ''' page's sides was scaled a second time by the page's resize (the Email tab's inner tabs, the
+    ''' activities list, the notes box, the activities' custom fields box).
+    ''' </summary>
+    <Fact>
+    Public Sub EveryControlIsShownAtTheWindowsOwnScale()
+        Dim frmDesigned As New frmMain
+        Dim oMainWindow As frmMain = Start()
+        Dim sScale As Single = CSng(oMainWindow.SSTab1.Width / frmDesigned.SSTab1.Width)
+        Dim colShrunk As New List(Of String)
+        Dim oCompare As Action(Of Control, Control) = Nothing
+        oCompare = Sub(oDesigned, oShown)
+                       For iControl As Integer = 0 To oDesigned.Controls.Count - 1
+                           Dim oSize As Drawing.Size = oDesigned.Controls(iControl).Size
+                           If (oSize.Width > 40 AndAlso oShown.Controls(iControl).Width < oSize.Width * sScale * 0.75) OrElse (oSize.Height > 40 AndAlso oShown.Controls(iControl).Height < oSize.Height * sScale * 0.75) Then colShrunk.Add(oShown.Controls(iControl).Name)
+                           oCompare(oDesigned.Controls(iControl), oShown.Controls(iControl))
+                       Next
+                   End Sub
+        oCompare(frmDesigned, oMainWindow)
+        frmDesigned.Dispose()
+
+        Assert.Empty(colShrunk)
+    End Sub
+
     <Fact>
     Public Sub TheCommandLineNamesTheSyncDatabase()
         Dim strDatabase As String = Path.Combine(strHome, "other.accdb")
