@@ -230,6 +230,7 @@ Public Class EmailIntegrationTests
 
     <Fact>
     Public Sub Unmatched_Mails_Are_Tried_Again_And_Old_Rows_Pruned()
+        ' The matchup rows that earlier engine runs left, yesterday (two mails not matched then) and 60 days ago.
         Dim oConnection As New ADODB.Connection
         oConnection.Open("Provider=Microsoft.ACE.OLEDB.15.0;Data Source=" & strDatabase)
         For Each strSQL As String In {"INSERT INTO EmailMatchup1 (Date_Record_Created, Email_Address, iActionTaken, InboxItem, Subject, Entry_ID, Store_ID) VALUES (#" & Format(Now.AddDays(-1), "MM/dd/yyyy") & "#, 'maria@lopez-logistics.example', 4, True, 'Delivery schedule for March', '08DF59E827A8FB820A8E5710F8924C3B', '" & Store_ID & "')",
