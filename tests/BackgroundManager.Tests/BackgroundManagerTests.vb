@@ -72,14 +72,6 @@ Public Class BackgroundManagerTests
         Assert.InRange(Next_Run(), Now.AddMinutes(4.9), Now.AddMinutes(5))
     End Sub
 
-    ''' <summary>Moves this process's clock (Now) to the local time given, through a local time zone that far from UTC.</summary>
-    Private Shared Sub Set_Local_Time(Local As Date)
-        Dim Zone = TimeZoneInfo.CreateCustomTimeZone("Test", TimeSpan.Zero, "Test", "Test")
-        GetType(TimeZoneInfo).GetField("_baseUtcOffset", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(Zone, Local - Date.UtcNow)
-        Dim Cache = GetType(TimeZoneInfo).GetField("s_cachedData", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing)
-        Cache.GetType().GetField("_localTimeZone", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(Cache, Zone)
-    End Sub
-
     <Fact>
     Public Sub KeepsOffWeekendsAndNightsWhenAskedTo()
         Dim Manager = Start()

@@ -47,14 +47,6 @@ Public Class SyncProcessorTests
         Directory.Delete(Folder, True)
     End Sub
 
-    ''' <summary>Moves this process's clock (Now) to the local time given, through a local time zone that far from UTC.</summary>
-    Private Shared Sub Set_Local_Time(ByVal Local As Date)
-        Dim Zone As TimeZoneInfo = TimeZoneInfo.CreateCustomTimeZone("Test", TimeSpan.Zero, "Test", "Test")
-        GetType(TimeZoneInfo).GetField("_baseUtcOffset", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(Zone, Local - Date.UtcNow)
-        Dim Cache As Object = GetType(TimeZoneInfo).GetField("s_cachedData", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
-        Cache.GetType().GetField("_localTimeZone", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(Cache, Zone)
-    End Sub
-
     ''' <summary>Runs one timer tick and returns what it wrote to the log.</summary>
     Private Function Tick() As String
         If File.Exists(Log_Filename) Then File.Delete(Log_Filename)
