@@ -42,24 +42,14 @@ Public Class FolderJobsTests
 
     <Fact>
     Public Sub Pick_Contacts_Folder_Sets_The_Folder_Picked()
-        Environment.SetEnvironmentVariable("TORVOLIO_OUTLOOK_PICKFOLDER", "Contacts")
         frmMainInterface.txtContactFolder.Text = ""
-        Try
-            Run(Sub() Click(frmMainInterface.PictureBox1))
-        Finally
-            Environment.SetEnvironmentVariable("TORVOLIO_OUTLOOK_PICKFOLDER", Nothing)
-        End Try
+        Picking_Folder("Contacts", Sub() Run(Sub() Click(frmMainInterface.PictureBox1)))
         Assert.Equal("Contacts", frmMainInterface.txtContactFolder.Text)
     End Sub
 
     <Fact>
     Public Sub Create_Folder_Tree_Makes_The_Folders_And_Gives_Them_To_The_Users()
-        Environment.SetEnvironmentVariable("TORVOLIO_OUTLOOK_PICKFOLDER", "Inbox")
-        Try
-            Run(Sub() Click(frmMainInterface.MenuItem2), Sub(frmTree As frmSelectTreeFormat) Click(frmTree.NextAction))
-        Finally
-            Environment.SetEnvironmentVariable("TORVOLIO_OUTLOOK_PICKFOLDER", Nothing)
-        End Try
+        Picking_Folder("Inbox", Sub() Run(Sub() Click(frmMainInterface.MenuItem2), Sub(frmTree As frmSelectTreeFormat) Click(frmTree.NextAction)))
         Dim oInbox = Outlook_Folder(Redemption.rdoDefaultFolders.olFolderInbox)
         Assert.Equal("Successfully created and mapped the folders.", colMessages.Last())
         Assert.Equal({"Calendar", "Contacts", "Tasks"}, oInbox.Folders.Cast(Of Redemption.RDOFolder).Select(Function(f) f.Name).OrderBy(Function(n) n))
@@ -70,12 +60,7 @@ Public Class FolderJobsTests
     <Fact>
     Public Sub Pick_Inbox_Stores_The_Folder_Picked_In_The_Users_Email_Settings()
         ' The world's start picked the store's Inbox: the user picks another folder to integrate.
-        Environment.SetEnvironmentVariable("TORVOLIO_OUTLOOK_PICKFOLDER", "Drafts")
-        Try
-            Run(Sub() Click(frmMainInterface.PictureBox3))
-        Finally
-            Environment.SetEnvironmentVariable("TORVOLIO_OUTLOOK_PICKFOLDER", Nothing)
-        End Try
+        Picking_Folder("Drafts", Sub() Run(Sub() Click(frmMainInterface.PictureBox3)))
         Assert.Equal("Drafts", frmMainInterface.txtEmailInboxName.Text)
         ' The engine reads the user's Inbox from the saved e-mail settings.
         Dim oConnection As New ADODB.Connection

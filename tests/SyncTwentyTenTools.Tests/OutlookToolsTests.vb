@@ -79,11 +79,8 @@ Public Class OutlookFolderToolsTests
         Click(frmMainInterface.MenuItem163)
         Dim frmTool = Opened(Of frmCopyFromToExchange)()
         Run(Sub()
-                Environment.SetEnvironmentVariable("TORVOLIO_OUTLOOK_PICKFOLDER", "Calendar")
-                Click(frmTool.Button1)
-                Environment.SetEnvironmentVariable("TORVOLIO_OUTLOOK_PICKFOLDER", "Calendar\Copy")
-                Click(frmTool.Button2)
-                Environment.SetEnvironmentVariable("TORVOLIO_OUTLOOK_PICKFOLDER", Nothing)
+                Picking_Folder("Calendar", Sub() Click(frmTool.Button1))
+                Picking_Folder("Calendar\Copy", Sub() Click(frmTool.Button2))
                 frmTool.ComboFolderType.SelectedIndex = 1
                 Click(frmTool.Button3)
             End Sub)
@@ -193,14 +190,12 @@ Public Class OutlookFieldToolsTests
         oContact.FullName = "Maria Lopez"
         oContact.UserProperties.Add("Account Code").Value = "LL-7"
         oContact.Save()
-        Environment.SetEnvironmentVariable("TORVOLIO_OUTLOOK_PICKFOLDER", "Contacts")
-        Run(Sub() Click(frmMainInterface.RetrieveProperty),
-            Sub(frmTool As frmRetrieveUserFields)
-                frmTool.ListNewContacts.Items(0).Selected = True
-                Assert.Equal("Account Code", frmTool.ListNewUserfields.Items(0).Text)
-                Click(frmTool.RetrieveUserFields)
-            End Sub)
-        Environment.SetEnvironmentVariable("TORVOLIO_OUTLOOK_PICKFOLDER", Nothing)
+        Picking_Folder("Contacts", Sub() Run(Sub() Click(frmMainInterface.RetrieveProperty),
+                                             Sub(frmTool As frmRetrieveUserFields)
+                                                 frmTool.ListNewContacts.Items(0).Selected = True
+                                                 Assert.Equal("Account Code", frmTool.ListNewUserfields.Items(0).Text)
+                                                 Click(frmTool.RetrieveUserFields)
+                                             End Sub))
         Assert.Equal({"You will be asked to pick a contact folder to retrieve the User Defined Properties from." & vbCrLf & vbCrLf & "Upon selection of the folder, select a contact that has data in the user fields you are trying to retrieve."}, colMessages)
         Assert.Contains("Account Code", frmMainInterface.ListNewOutlookFields.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
         Dim rstFields As New ADODB.Recordset

@@ -232,6 +232,16 @@ Public MustInherit Class ToolsWorld
         If oFailure IsNot Nothing Then Throw New Exception("On the form: " & oFailure.Message, oFailure)
     End Sub
 
+    ''' <summary>Runs the job while Outlook's folder dialog answers with this folder of the store.</summary>
+    Protected Shared Sub Picking_Folder(ByVal strFolder As String, ByVal oJob As Action)
+        Environment.SetEnvironmentVariable("TORVOLIO_OUTLOOK_PICKFOLDER", strFolder)
+        Try
+            oJob()
+        Finally
+            Environment.SetEnvironmentVariable("TORVOLIO_OUTLOOK_PICKFOLDER", Nothing)
+        End Try
+    End Sub
+
     ''' <summary>Raises a control's or menu item's Click, as a user's click does.</summary>
     Protected Shared Sub Click(ByVal oItem As Object)
         oItem.GetType().GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {GetType(EventArgs)}, Nothing).Invoke(oItem, {EventArgs.Empty})
