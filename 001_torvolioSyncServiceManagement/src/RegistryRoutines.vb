@@ -445,6 +445,7 @@ Module RegistryRoutines
         Try
             CurKey = thisKey.OpenSubKey(baseKey)
             keyData = CurKey.GetValue("LastAppliedUpdateVersion")
+            CurKey.Close()
             If keyData Is Nothing Then
                 strWhatBuild = "0"
             Else
