@@ -169,6 +169,9 @@ ErrSub:
 
                 End If
 
+            Case Else 'no interval selected, treated like none
+                GoTo ExitSub
+
         End Select
 
         ' This is reached only when no error occurred, so a failed calculation leaves the previous
@@ -254,9 +257,13 @@ ErrSub:
         If My.Computer.FileSystem.FileExists(path & "torvolio.Sync.Service.exe") Then
 
             ServicePath = "create torvolio.Sync.SVC." & Get_Application_Registry_Data(116) & " binPath= " & Chr(34) & path & "torvolio.Sync.Service.exe" & Chr(34)
-            ' Process.Start does not wait for sc, so the messages below appear whether or not the
-            ' service was created.
-            Process.Start("sc", ServicePath)
+            ' sc's exit code tells whether the service was created.
+            Dim scProcess As Process = Process.Start("sc", ServicePath)
+            scProcess.WaitForExit()
+            If scProcess.ExitCode <> 0 Then
+                MsgBox("Error on installing torvolio Sync Service. sc exit code: " & scProcess.ExitCode)
+                Exit Sub
+            End If
 
         Else
 
@@ -278,11 +285,16 @@ ErrSub:
 
         Try
 
-            ' The catch covers only a failure to launch sc. sc's own result is not read, so the
-            ' success message shows either way.
-            Process.Start("sc", ServiceDelete)
+            ' The catch covers only a failure to launch sc. sc's exit code decides which message
+            ' shows.
+            Dim scProcess As Process = Process.Start("sc", ServiceDelete)
+            scProcess.WaitForExit()
 
-            MsgBox("torvolio Sync Service Uninstalled.")
+            If scProcess.ExitCode = 0 Then
+                MsgBox("torvolio Sync Service Uninstalled.")
+            Else
+                MsgBox("Error on uninstalling torvolio Sync Service. sc exit code: " & scProcess.ExitCode)
+            End If
 
         Catch ex As Exception
 
@@ -424,9 +436,17 @@ ErrSub:
 
         If My.Computer.FileSystem.FileExists(FileSpec) Then
 
-            My.Computer.FileSystem.DeleteFile(FileSpec)
+            Try
 
-            MsgBox("Processing Log Cleared.")
+                My.Computer.FileSystem.DeleteFile(FileSpec)
+
+                MsgBox("Processing Log Cleared.")
+
+            Catch ex As Exception
+
+                MsgBox("Failed to clear processing log " & FileSpec & " Error: " & ex.Message)
+
+            End Try
 
         Else
 
