@@ -306,11 +306,11 @@ Public NotInheritable Class frmBackgroundManager
 
 
         Try
-            ' Process.Start returns once sc is launched. The message appears before the service
-            ' has changed state, and the Catch covers only a failure to launch sc, not sc's own
-            ' result.
-            System.Diagnostics.Process.Start("sc", "start torvolio.Sync.SVC." & Background_Match_To_ACT.strACTVersion)
-            MsgBox("Sync Service Started.")
+            ' The Catch covers only a failure to launch sc; sc's exit code decides which message
+            ' shows.
+            Dim scProcess As Process = System.Diagnostics.Process.Start("sc", "start torvolio.Sync.SVC." & Background_Match_To_ACT.strACTVersion)
+            scProcess.WaitForExit()
+            If scProcess.ExitCode = 0 Then MsgBox("Sync Service Started.") Else MsgBox("Error on start Sync Service. sc exit code: " & scProcess.ExitCode)
         Catch ex As Exception
             MsgBox("Error on start Sync Service. Error: " & Err.Description)
             Err.Clear()
@@ -325,9 +325,10 @@ Public NotInheritable Class frmBackgroundManager
 
     Private Sub Stop_Sync_Service() Handles menuItem12.Click
         Try
-            ' As with starting, the message only confirms that sc was launched.
-            System.Diagnostics.Process.Start("sc", "stop torvolio.Sync.SVC." & Background_Match_To_ACT.strACTVersion)
-            MsgBox("Sync Service Stopped.")
+            ' As with starting, sc's exit code decides which message shows.
+            Dim scProcess As Process = System.Diagnostics.Process.Start("sc", "stop torvolio.Sync.SVC." & Background_Match_To_ACT.strACTVersion)
+            scProcess.WaitForExit()
+            If scProcess.ExitCode = 0 Then MsgBox("Sync Service Stopped.") Else MsgBox("Error on Stop Sync Service. sc exit code: " & scProcess.ExitCode)
         Catch ex As Exception
             MsgBox("Error on Stop Sync Service. Error: " & Err.Description)
             Err.Clear()
@@ -400,7 +401,7 @@ Public NotInheritable Class frmBackgroundManager
                     GoTo SkipSection
                 End If
             End If
-            If Val(RegistryRoutines.Get_Application_Registry_Data(2)) <> 0 Then
+            If Val(RegistryRoutines.Get_Application_Registry_Data(2)) > 0 Then
                 If DateDiff("n", dDateTime, dDateTimeOnWakeUp) > 0 Then
 
                     ' The next time is stored before running and is counted from the wake-up time,
@@ -426,6 +427,8 @@ SkipSection:
 L1:
         Exit Sub
 L2:     MsgBox("Error on Timer in torvolio Sync Processing. Error: " & Err.Description)
+        Me.TimerSync.Interval = 5000
+        Me.TimerSync.Enabled = True
         Resume L1
 
     End Sub
@@ -448,11 +451,12 @@ L2:     MsgBox("Error on Timer in torvolio Sync Processing. Error: " & Err.Descr
         Dim iHours, iMinutes As Integer
 
         lngOption = Val(RegistryRoutines.Get_Application_Registry_Data(2))
-        ' Option 0 is off. Options 1 to 6 add 5, 15 or 30 minutes, or 1, 2 or 4 hours. Option 7 is
-        ' daily at the hour in setting 5 and the minute in setting 7. For 0 or any other value,
-        ' dNextTime keeps its default Date, which is still written to setting 6.
+        ' Option 0, or -1 when no interval was selected, is off. Options 1 to 6 add 5, 15 or 30
+        ' minutes, or 1, 2 or 4 hours. Option 7 is daily at the hour in setting 5 and the minute in
+        ' setting 7. For off or any other value, dNextTime keeps its default Date, which is still
+        ' written to setting 6; the tick runs nothing while the option is not above 0.
         Select Case lngOption
-            Case 0
+            Case Is <= 0
                 menuItem5.Text = "Background Sync Disabled"
 
             Case 1
@@ -516,7 +520,7 @@ L1:     MsgBox("Error on Schedule Next Action in torvolio Sync Background Proces
         'make the executable the background manager should run
         Dim strACTVersion As String = Globals.Background_Match_To_ACT.strACTVersion
 
-        If Globals.Background_Match_To_ACT.str123SyncVersion.Length = 0 Then
+        If Not System.IO.File.Exists(Globals.Background_Match_To_ACT.str123SyncVersion) Then
             MsgBox("torvolio Sync Background Manager does nor recognise the ACT! Version you are running, namely V:" & strACTVersion & ControlChars.NewLine & ". Please match the ACT! version to a torvolio Sync Executable using the Tools->Background Processing->Edit Background Processing Matches.")
         Else
             Call Run_File_In_Windows(Globals.Background_Match_To_ACT.str123SyncVersion, "")
