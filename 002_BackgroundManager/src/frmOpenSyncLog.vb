@@ -25,7 +25,7 @@ Public Class frmOpenSyncLog
         iSecondsLeft = 0
     End Sub
     Public Sub Display_Log()
-        Dim oFromLog As StreamReader
+        Dim oFromLog As StreamReader = Nothing
         On Error GoTo L1
 
         If File.Exists(Me.txtLogPath.Text) Then
@@ -34,7 +34,7 @@ Public Class frmOpenSyncLog
             oFromLog.Close()
 
             RichTextBox1.Focus()
-            RichTextBox1.SelectionStart = RichTextBox1.TextLength - 1
+            RichTextBox1.SelectionStart = Math.Max(0, RichTextBox1.TextLength - 1)
             RichTextBox1.SelectionLength = 1
         Else
             RichTextBox1.Text = "Log File has not yet been created."
@@ -42,6 +42,7 @@ Public Class frmOpenSyncLog
 L0:     Exit Sub
 ' This message sits in the countdown box until the next tick overwrites it.
 L1:     Me.txtTimeUntilRefresh.Text = "Error " & Err.Description & " on reading log file."
+        If oFromLog IsNot Nothing Then oFromLog.Close()
         Resume L0
     End Sub
     Public Sub Enable_Timer()
