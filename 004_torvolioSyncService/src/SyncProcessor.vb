@@ -79,9 +79,10 @@ Module SyncProcessor
 
         sProcessStepID = "T000"
         profile_value = SystemRegistryTypes.SyncServiceSyncTimeIntervalTypeID
-        ' When the sync interval is Off, the tick ends here and the notifier is not checked
-        ' either. The timer was never disabled on this path, so polling carries on.
-        If CInt(Get_Application_Registry_Data(profile_value)) = SyncServiceTimeIntervalTypes.Off Then Exit Sub
+        ' When the sync interval is Off, or -1 because none was selected, the tick ends here and the
+        ' notifier is not checked either. The timer was never disabled on this path, so polling
+        ' carries on.
+        If CInt(Get_Application_Registry_Data(profile_value)) <= SyncServiceTimeIntervalTypes.Off Then Exit Sub
 
         sProcessStepID = "T0001"
         If bolTimerDebug = True Then PCRM_Status_Handling_Module("Time Tick 1")
@@ -391,8 +392,9 @@ PROC_ERR:
     End Sub
 
     ''' <summary>
-    ''' It keeps retrying the open-write-close until one attempt succeeds. After a failure it closes
-    ''' file number 1 so the next FileOpen can reuse that number. iCount counts the failures.
+    ''' It retries the open-write-close, with a short pause, until one attempt succeeds or three
+    ''' attempts have failed. After a failure it closes file number 1 so the next FileOpen can reuse
+    ''' that number. iCount counts the failures.
     ''' </summary>
     Public Sub Write_Message_To_Log_File(ByVal Error_Messages As String)
 
@@ -425,9 +427,10 @@ PROC_ERR:
                 Catch ex2
                     Err.Clear()
                 End Try
+                If iCount < 3 Then System.Threading.Thread.Sleep(50)
             End Try
 
-        Loop
+        Loop While iCount < 3
 
     End Sub
 
