@@ -53,13 +53,17 @@ Partial Module Database_Access_Routines
                 Call PCRM_Status_Handling_Module("RAOAOA 1006-1, iMyActivity: " & iMY_ACTIVITY, True, 0)
             End If
 
-            ' This stays in force for the rest of the routine. A row that fails is skipped and
-            ' Err_Handler is no longer reached.
+            ' A row that fails is reported and skipped, and Err_Handler is restored after each row.
             On Error Resume Next
             rstActivities.AddNew()
             rstActivities!Activity_Name = ActivityTypesInACT(iMY_ACTIVITY).Name
             rstActivities!Activity_Index = ActivityTypesInACT(iMY_ACTIVITY).ActivityTypeId
             rstActivities.Update()
+            If Err.Number <> 0 Then
+                Call MsgBox("Error on Refresh Activities on an open Actfm. Error: " & Err.Description)
+                rstActivities.CancelUpdate()
+            End If
+            On Error GoTo Err_Handler
 
         Next iMY_ACTIVITY
         ' Requery so the recordset holds the rows just written before it is closed.
@@ -91,7 +95,7 @@ Partial Module Database_Access_Routines
                 ' empty recordset is already at BOF, and MoveFirst would raise an error there.
                 If Not rstActivities.BOF Then rstActivities.MoveFirst()
 
-                rstActivities.Find("[ACT_Table_Name] = '" & myActivityFieldsDescriptor.Name & "'", , ADODB.SearchDirectionEnum.adSearchForward)
+                rstActivities.Find("[ACT_Display_Name] = '" & Replace(myActivityFieldsDescriptor.DisplayName, "'", "''") & "'", , ADODB.SearchDirectionEnum.adSearchForward)
 
                 ' EOF after Find means no matching row was found.
                 If rstActivities.EOF Then
@@ -156,7 +160,7 @@ Err_Handler:
             Call PCRM_Status_Handling_Module("IDF 1003-a1-1", True, 0)
         End If
         ' The refresh stops when the user's own contact record cannot be read.
-        If myContact Is Nothing Then MsgBox("Failed to get MyRecord.") : Exit Sub
+        If myContact Is Nothing Then MsgBox("Failed to get MyRecord.") : Call Close_Records(rst) : Exit Sub
         If DB_Level.iDB_Login_And_Database = True Then
             Call PCRM_Status_Handling_Module("IDF 1003-a1-2", True, 0)
         End If
@@ -198,6 +202,7 @@ Get_Out:
         Exit Sub
 Err_Handler:
         Call MsgBox("Error: " & record_to_open & " on Refreash Contact Fields DB on an Open ACTFM. Error: " & Err.Description)
+        If Not rst Is Nothing Then Call Close_Records(rst)
 
     End Sub
 
@@ -240,7 +245,7 @@ Err_Handler:
                     If rst.BOF = False Then rst.MoveFirst()
                     ' Matching is on display name, so descriptors sharing a display name produce
                     ' one row.
-                    rst.Find("[ACT_Display_Name] = '" & oppFieldDescriptor.DisplayName & "'", , ADODB.SearchDirectionEnum.adSearchForward)
+                    rst.Find("[ACT_Display_Name] = '" & Replace(oppFieldDescriptor.DisplayName, "'", "''") & "'", , ADODB.SearchDirectionEnum.adSearchForward)
                     If rst.EOF Then
                         rst.AddNew()
 
@@ -262,6 +267,7 @@ Err_Handler:
         Exit Sub
 Err_Handler:
         Call MsgBox("Error: " & record_to_open & " on Refresh Opportunitie Fields DB on an Open ACTFM. Error: " & Err.Description)
+        If Not rst Is Nothing Then Call Close_Records(rst)
 
     End Sub
 
