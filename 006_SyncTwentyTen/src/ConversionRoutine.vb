@@ -82,6 +82,7 @@ L0:
 ' Reports the failure with its location, then Resume L0 clears the error and leaves the sub.
 L1:
         PCRM_Status_Handling_Module("Error: " & strLocation & " on Update Conversion Date for User. Error: " & Err.Description, True, 0)
+        Close_Records(rstUserIDs)
         Resume L0
     End Sub
 
