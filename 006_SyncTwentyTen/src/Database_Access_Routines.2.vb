@@ -215,6 +215,8 @@ Check_Error:
 
         strErrorLocation = "CT1008"
 
+        On Error GoTo Check_Error
+
         If bolOnErrorResumeNext Then On Error Resume Next
 
         RDOAppointmentsFolder = RDOSession.GetFolderFromID(strEntryID, strStoreID)
@@ -273,6 +275,8 @@ Check_Error:
         strStoreID = User_Database_Settings(iUserIndex).strTasksFolderStoreID
 
         strErrorLocation = "CT1006"
+
+        On Error GoTo Check_Error
 
         If bolOnErrorResumeNext Then On Error Resume Next
 
