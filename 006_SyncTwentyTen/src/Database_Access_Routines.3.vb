@@ -308,6 +308,7 @@ ErrorHandler:
         PCRM_Status_Handling_Module(
             "Error: " & Err.Number & ", " & Err.Description & " Query: " & strQuery & " Module: " & strCalling_Module, True, 0)
         Err.Clear()
+        Act_On_Records_By_Database_Name = -1
     End Function
 
     Public Function Open_Records_By_Database_Name(
@@ -420,7 +421,7 @@ ErrorHandler:
                 Create_Index_Tablename("", IndexTableType.iActivitiesEnabledTable)
                 If Open_Records(strQuery, CursorLocationEnum.adUseClient, "DASO", rstActivitiesSelected) = -1 Then
                     MsgBox("Failed to create Enabled Activities Database. Contact vendor.example Support.")
-                    Exit Sub
+                    GoTo ExitHandler
                 End If
             End If
 
@@ -431,10 +432,12 @@ ErrorHandler:
                 ' the loop reopens the table.
                 Dim bolTest As Boolean = rstActivitiesSelected.Fields("CalOrTask").Value
                 If Err.Number <> 0 Then
+                    On Error GoTo ErrorHandler
                     Close_Records(rstActivitiesSelected)
                     rstActivitiesSelected = New Recordset
                     Act_On_Records("ALTER TABLE ActivitiesEnabled ADD CalOrTask BIT", "DASO: 001", rstActivitiesSelected)
                 Else
+                    On Error GoTo ErrorHandler
                     Exit Do
                 End If
             Else
