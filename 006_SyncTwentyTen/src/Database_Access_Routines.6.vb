@@ -275,8 +275,9 @@ Partial Module Database_Access_Routines
             If .EOF = False And .BOF = False Then .Move(0)
             .Requery()
         End With
-        Close_Records(RST_ES)
 UES_Exit:
+        On Error Resume Next
+        Close_Records(RST_ES)
         Exit Sub
 UES_err:
         ' Errors anywhere above, including ones raised from called routines that do not handle
