@@ -17,6 +17,7 @@ Partial Module Database_Access_Routines
         strSql = "Select Activity_Type from ActivitiesHistoryType Where ((Activity_Type_Name) = '" & Replace(strActivityTypeName, "'", "''") & "')"
         Open_Records(strSql, 3, "Retrieve Activity Type from database", tblRecords)
         If tblRecords.EOF Then
+            Close_Records(tblRecords)
             Return -1
         Else
             Retrieve_Activity_Type_From_Database = tblRecords("Activity_Type").Value
