@@ -56,6 +56,7 @@ Try_Again:
         End With
         Check_For_Index_Database_Provider = True
 
+        rstJetProvidersTest.ActiveConnection.Close()
         rstJetProvidersTest = Nothing
 
     End Function
@@ -329,12 +330,16 @@ Err_Open_Records_By_Table:
                                            "bolBeginOfSubject BIT " & _
                                            ")"
                 connection_object1.Execute(strSQL)
+                connection_object1.Close()
+                Release_Com_Object(connection_object1)
                 Exit Function
             Case IndexTableType.iBouncedEmailsExceptions
                 strSQL = "CREATE TABLE BouncedEmailsExceptions " & _
                                            "(" & Chr(91) & "ID" & Chr(93) & " AUTOINCREMENT, " & _
                                            Chr(91) & "Bounced_Emails_Exceptions" & Chr(93) & " LONGTEXT)"
                 connection_object1.Execute(strSQL)
+                connection_object1.Close()
+                Release_Com_Object(connection_object1)
                 Exit Function
             Case IndexTableType.iActivitiesEnabledTable
                 strSQL = "CREATE TABLE ActivitiesEnabled " & _
@@ -352,6 +357,8 @@ Err_Open_Records_By_Table:
                 ' WITH PRIMARY makes Contact_Index_ID the primary key, giving at most one row per
                 ' contact index id.
                 connection_object1.Execute(strSQL)
+                connection_object1.Close()
+                Release_Com_Object(connection_object1)
                 Exit Function
             Case IndexTableType.iCalendarMashup
                 strSQL = "CREATE TABLE CalendarMashupMainDB " & _
@@ -367,6 +374,8 @@ Err_Open_Records_By_Table:
                         Chr(91) & "bolMultiUserEnabled" & Chr(93) & " BIT" & _
                         ")"
                 connection_object1.Execute(strSQL)
+                connection_object1.Close()
+                Release_Com_Object(connection_object1)
                 Exit Function
             Case IndexTableType.iEmailMatchList
                 On Error GoTo Err_Create_Index_Tablename
@@ -398,6 +407,8 @@ Err_Open_Records_By_Table:
                 Exit Function
             Case Else
                 MsgBox("Error on creating Index. Incorrect Table Type: " & CStr(iTableType))
+                connection_object1.Close()
+                Release_Com_Object(connection_object1)
                 Exit Function
 
         End Select
@@ -432,6 +443,8 @@ Exit_Create_Index_Tablename:
         Exit Function
 
 Err_Create_Index_Tablename:
+        PCRM_Status_Handling_Module("Error at Create_Index_Tablename: " & strTransactionPoint & " Err Number: " & Err().Number & ", " & Err().Description, True, 0)
+        If connection_object1.State = ADODB.ObjectStateEnum.adStateOpen Then connection_object1.Close()
         Create_Index_Tablename = False
         Resume Exit_Create_Index_Tablename
 
@@ -466,10 +479,12 @@ Err_Create_Index_Tablename:
         adoRecordSetVar = adoconnection.OpenSchema(ADODB.SchemaEnum.adSchemaTables)
         Do Until adoRecordSetVar.EOF
             If adoRecordSetVar.Fields("Table_Name").Value = strTableName Then
-                Return True
+                Does_SQL_Table_Exist = True
+                Exit Do
             End If
             adoRecordSetVar.MoveNext()
         Loop
+        adoRecordSetVar.Close()
         adoRecordSetVar = Nothing
         If InternalConnection = True Then
             adoconnection.Close()
@@ -566,6 +581,7 @@ Err_Does_SQL_Table_Exist:
             End If
 
         Next iIndexCounter
+        connection_object1.Close()
 
 ' Both normal completion and the error handler arrive here, so the interactive message is shown in
 ' either case.
@@ -580,6 +596,7 @@ Exit_Remove_All_Indexes:
 
 Err_Remove_All_Indexes:
         PCRM_Status_Handling_Module("Error at Remove ALl Indexes " & strTransactionPoint & " Err Number: " & Err().Number & ", " & Err().Description, True, 0)
+        If connection_object1.State = ADODB.ObjectStateEnum.adStateOpen Then connection_object1.Close()
         Resume Exit_Remove_All_Indexes
     End Function
     Function Remove_Calendar_Mashup_Table() As Boolean
@@ -626,6 +643,7 @@ Exit_Remove_Calendar_Mashup_Table:
 
 Err_Remove_Calendar_Mashup_Table:
         PCRM_Status_Handling_Module("Error at Remove Calendar Mashup Table" & strTransactionPoint & " Err Number: " & Err().Number & ", " & Err().Description, True, 0)
+        If connection_object1.State = ADODB.ObjectStateEnum.adStateOpen Then connection_object1.Close()
         Resume Exit_Remove_Calendar_Mashup_Table
     End Function
 #End Region
@@ -787,6 +805,7 @@ Try_Again:
 Err_Act_On_Records:
         PCRM_Status_Handling_Module("Error: " & Err().Number & ", " & Err().Description & " Query: " & strQuery & " Module: " & strCalling_Module, True, 0)
         Err().Clear()
+        Act_On_Records = -1
     End Function
 
 #End Region
