@@ -102,7 +102,7 @@ Module HTML_To_Text
                 tagstart = counter + 1
 
                 ' stop if at end of file
-                If tagstart >= LenHTML Then Exit For
+                If tagstart > LenHTML Then Exit For
 
                 innerchar = Mid$(property1, tagstart, 1)
                 ' When whitespace between two tags runs on to another "<", spaceflag stays True
@@ -267,6 +267,11 @@ Module HTML_To_Text
                                             Exit Do
                                         End If
 
+                                        If RemoveAllSpaces(strTDValue) = "/TR" Or RemoveAllSpaces(strTDValue) = "/TABLE" Then
+                                            rowtag = RemoveAllSpaces(strTDValue)
+                                            Exit Do
+                                        End If
+
                                         ' A P or BR inside a cell pushes rowlength past the limit,
                                         ' so the row is laid out one cell per line.
                                         If (strTDValue = "P" Or Left(strTDValue, 2) = "P " Or strTDValue = "BR" Or Left(strTDValue, 3) = "BR ") And Not inScript Then
@@ -285,6 +290,11 @@ Module HTML_To_Text
 
                                     tagstart = tagstart + 1
                                 Loop
+
+                                If rowtag = "/TR" Or rowtag = "/TABLE" Then
+                                    shortrow = rowlength < 65
+                                    Exit Do
+                                End If
                             End If
 
                             If tagstart = LenHTML Then Exit For
@@ -428,12 +438,12 @@ Module HTML_To_Text
                             ' handle HTML dashed <--comments go here-->
                             If char1 = "-" Then
 
-                                ' A dash is handled only after ordinary text has been seen; before
-                                ' that it is dropped. When a comment is being discarded, the scan
-                                ' looks for the first ">" where the collected text, with spaces
-                                ' removed, ends in "-->" (for example "-- >"). Otherwise the dash
-                                ' is output as text.
-                                If blockquote Then
+                                ' Outside a discarded comment, a dash is handled only after ordinary
+                                ' text has been seen; before that it is dropped. When a comment is
+                                ' being discarded, the scan looks for the first ">" where the
+                                ' collected text, with spaces removed, ends in "-->" (for example
+                                ' "-- >"). Otherwise the dash is output as text.
+                                If blockquote Or discardText Then
                                     If discardText Then
                                         HTMLCode = ""
                                         tagstart = counter
@@ -604,7 +614,7 @@ HTML2Text_Error:
         If Left(strOutput, 1) = "#" Then strOutput = Mid(strOutput, 2)
         If IsNumeric(strOutput) Then
             ' some bullets returned by the search engine sites are unknown &#908; types
-            If Val(strOutput) > 256 Then
+            If Val(strOutput) > 255 Then
                 HTMLSpecChar2ASCII = ""
             Else
                 HTMLSpecChar2ASCII = Chr(Val(strOutput))
@@ -671,7 +681,7 @@ HTML2Text_Error:
                     HTMLSpecChar2ASCII = Chr(183)
                 Case "cedil"
                     HTMLSpecChar2ASCII = Chr(184)
-                Case "supl"
+                Case "sup1"
                     HTMLSpecChar2ASCII = Chr(185)
                 Case "ordm"
                     HTMLSpecChar2ASCII = Chr(186)
