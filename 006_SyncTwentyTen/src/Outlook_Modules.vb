@@ -1379,12 +1379,21 @@ Exit_Complete:
             Case "Email1Address"
                 bolFound = True
                 vReturn = OutlookContactItem.Email1Address
+            Case "Email1AddressType"
+                bolFound = True
+                vReturn = OutlookContactItem.Email1AddressType
             Case "Email2Address"
                 bolFound = True
                 vReturn = OutlookContactItem.Email2Address
+            Case "Email2AddressType"
+                bolFound = True
+                vReturn = OutlookContactItem.Email2AddressType
             Case "Email3Address"
                 bolFound = True
                 vReturn = OutlookContactItem.Email3Address
+            Case "Email3AddressType"
+                bolFound = True
+                vReturn = OutlookContactItem.Email3AddressType
             Case "EntryID"
                 bolFound = True
                 vReturn = OutlookContactItem.EntryID
@@ -1416,7 +1425,7 @@ Exit_Complete:
                 vReturn = OutlookContactItem.Home2TelephoneNumber
             Case "HomeAddress"
                 bolFound = True
-                vReturn = OutlookContactItem.HomeAddressStreet
+                vReturn = OutlookContactItem.HomeAddress
             Case "HomeAddressCity"
                 bolFound = True
                 vReturn = OutlookContactItem.HomeAddressCity
