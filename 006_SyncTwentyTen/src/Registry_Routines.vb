@@ -284,8 +284,8 @@ Module Registry_Routines
         'This function will create a subkey if necessary, then Sets the Subkeys Data
         Try
             ' UserKey is ByRef, so a caller that passes its own variable gets it replaced by the
-            ' opened subkey. A second call with that same variable would then nest the path one
-            ' level deeper.
+            ' subkey, which is closed before return. That same variable cannot be used for a
+            ' second call.
             UserKey = UserKey.CreateSubKey(strRegKeyPath)
             ' SetValue picks the registry kind from the runtime type of varRegData. A String is
             ' stored as text and an Integer as a DWORD. Either reads back as text through
@@ -870,7 +870,7 @@ Module Registry_Routines
         Dim Act_Version_Path As String = "SOFTWARE\ACT\Act7Updater"
         Dim Root_Reg As RegistryKey
         Dim Query_Reg As Object
-        Dim RegObj As RegistryKey
+        Dim RegObj As RegistryKey = Nothing
 
         Root_Reg = Registry.LocalMachine
         Try
@@ -883,6 +883,8 @@ Module Registry_Routines
         Catch ex As Exception
             ' The numeric 0 is converted to the String return type, so callers receive "0".
             Get_ACT_Version_Number = 0
+        Finally
+            If RegObj IsNot Nothing Then RegObj.Close()
         End Try
     End Function
 
