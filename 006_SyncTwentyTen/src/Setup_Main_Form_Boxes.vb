@@ -169,7 +169,7 @@ Module Setup_Main_Form_Boxes
         strValue = Get_Application_Registry_Data(540)
         If Not IsNumeric(strValue) Then
             Set_Registry_Data(540, 12)
-            frmMainInterface.MenuItem233.Text = "Email Inbox Time Offset (In Hours): -1"
+            frmMainInterface.MenuItem233.Text = "Email Inbox Time Offset (In Hours): -12"
         Else
             ' The label puts a minus sign before the stored hours, so a stored 12 shows "-12".
             frmMainInterface.MenuItem233.Text = "Email Inbox Time Offset (In Hours): -" & Get_Application_Registry_Data(540)
@@ -178,7 +178,7 @@ Module Setup_Main_Form_Boxes
         strValue = Get_Application_Registry_Data(541)
         If Not IsNumeric(strValue) Then
             Set_Registry_Data(541, 2)
-            frmMainInterface.MenuItem234.Text = "Email Sent Items Time Offset (In Hours): -1"
+            frmMainInterface.MenuItem234.Text = "Email Sent Items Time Offset (In Hours): -2"
         Else
             frmMainInterface.MenuItem234.Text = "Email Sent Items Time Offset (In Hours): -" & Get_Application_Registry_Data(541)
         End If
