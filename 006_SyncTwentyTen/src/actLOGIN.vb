@@ -1051,6 +1051,8 @@ error_handler:
 
         Exit Sub
 error_handler:
+        GlobalVariables.bolFirstTimeUp = bolFirstTimeUp
+        Close_Records(rstMyHistoryFilterFields)
         MsgBox("Error: " & strErrorMessage & " on Display History Types. Error: " & Err.Description)
     End Sub
 
@@ -1161,7 +1163,7 @@ error_handler:
                 myListViewItem.SubItems(1).Text = "b"
             Case 7
                 myListViewItem.SubItems(1).Text = "t"
-            Case 1
+            Case 11
                 myListViewItem.SubItems(1).Text = "k"
 
             Case 12
@@ -1522,8 +1524,8 @@ error_handler:
         strErrorMessage = "300031b"
 
         With rstMyOutlook_Fields
+            iNumber_Of_User_Defined_Outlook_Fields = 0
             While .EOF = False
-                iNumber_Of_User_Defined_Outlook_Fields = 0
                 ' Each custom field goes through the same type translation as the built-in ones;
                 ' the True argument marks it bold and user-defined.
                 Add_Outlook_Field(.Fields("Outlook_Field").Value, .Fields("Outlook_Field_Type").Value, True)
