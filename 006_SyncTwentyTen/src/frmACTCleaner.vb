@@ -46,6 +46,7 @@ Public Class frmACTCleaner
             If Err.Number <> 0 Then
                 GoTo NextContact
             End If
+            On Error GoTo ProcessingError
             For Each FieldDescriptor In FieldDescriptors
                 ' Only these four Act! date types are examined, so fields of any other type are
                 ' never changed.
@@ -144,6 +145,7 @@ ProcessingError:
             End If
 NextActivity:
             ' Clears any error from this activity before the next one is read.
+            On Error GoTo -1
             Err.Clear()
             If Counter Mod 5 = 0 Then
                 ToolStripStatusLabel1.Text = "Processing Activity " & Counter & " of " & ActivityCount
