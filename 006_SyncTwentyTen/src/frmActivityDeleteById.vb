@@ -53,8 +53,8 @@ Partial Public Class frmActivityDeleteById
         Dim strLogPrefix As String = "ADEL 1"
 
         Dim objActList As Act.Framework.Activities.ActivityList
-        ' Text that is not a GUID makes this return Nothing. The Count check then raises an error,
-        ' reported as "ADEL 3".
+        ' Text that is not a GUID makes this raise an error, reported as "ADEL 1" with its
+        ' original description.
         objActList = Get_ActivityList_By_MasterActivityID(txtActivityID.Text)
 
         strLogPrefix = "ADEL 2"
@@ -96,7 +96,7 @@ DIDbE_Err:
     ''' </summary>
     ''' <param name="strMasterActivityID">Master Activity ID</param>
     Private Function Get_ActivityList_By_MasterActivityID(strMasterActivityID As String) As Act.Framework.Activities.ActivityList
-        ' Any failure, including a bad GUID at the constructor, leaves the result as Nothing.
+        ' Any failure, including a bad GUID at the constructor, is raised again to the caller.
         On Error GoTo DAct_Err
 
         Dim objOwner As Act.Framework.ActivityAccessors.ActivityAccessor
@@ -129,6 +129,7 @@ FNExit:
         Exit Function
 DAct_Err:
         Get_ActivityList_By_MasterActivityID = Nothing
+        Err.Raise(Err.Number, Err.Source, Err.Description)
         Resume FNExit
     End Function
 
