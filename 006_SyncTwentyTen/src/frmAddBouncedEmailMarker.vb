@@ -62,9 +62,13 @@ EndRoutine:
         txtBouncedEmailMarkers.Text = ""
         Exit Sub
 
+ErrorExit:
+        Call Close_Records(rsBouncedMarkers)
+        Exit Sub
+
 ProcessingError:
         MsgBox("Error: " & Err.Description & ". Bounced email markers not added.")
-        Resume EndRoutine
+        Resume ErrorExit
 
     End Sub
 
