@@ -73,6 +73,8 @@ Friend Class frmAddOutlookUserProperty
                     Case Else
 
                         MsgBox("Invalid Type Chosen")
+                        Outlook_Fields.CancelUpdate()
+                        Close_Records(Outlook_Fields)
                         Exit Sub
                 End Select
 
