@@ -52,12 +52,12 @@ Public Class frmAddUnmatchedEmails
                     ' Rows arrive ordered by address, so duplicates are adjacent and only the
                     ' first row of each address (case-insensitive) is shown. Its ID goes in Tag,
                     ' so a later delete removes only that one row.
-                    If PreviousEmail <> UCase(EmailRecords("Email_Address").Value) Then
-                        li = ListEmailAddresses.Items.Add(EmailRecords("Email_Address").Value)
-                        li.SubItems.Add(EmailRecords("Email_Address_Sender_Name").Value)
-                        li.SubItems.Add(EmailRecords("Subject").Value)
+                    If PreviousEmail <> UCase(Convert.ToString(EmailRecords("Email_Address").Value)) Then
+                        li = ListEmailAddresses.Items.Add(Convert.ToString(EmailRecords("Email_Address").Value))
+                        li.SubItems.Add(Convert.ToString(EmailRecords("Email_Address_Sender_Name").Value))
+                        li.SubItems.Add(Convert.ToString(EmailRecords("Subject").Value))
                         li.Tag = EmailRecords("ID").Value
-                        PreviousEmail = UCase(EmailRecords("Email_Address").Value)
+                        PreviousEmail = UCase(Convert.ToString(EmailRecords("Email_Address").Value))
                     End If
 
                     EmailRecords.MoveNext()
