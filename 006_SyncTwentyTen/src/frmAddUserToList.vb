@@ -10,7 +10,7 @@ Public Class frmAddUserToList
     End Sub
 
     Private Sub SelectDatabase_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SelectDatabase.Click
-        ' Any runtime error here, such as a missing fourth subitem, jumps to L1 and the click ends
+        ' Any runtime error here jumps to L1 and the click ends
         ' without a message.
         On Error GoTo L1
         If bolValidLicense = False Then
@@ -19,7 +19,7 @@ Public Class frmAddUserToList
 
             'DONT MESS AROUND WITH THIS CODE!!!!!!!!! - 36568
             'This shows the browsing dialogue
-            If frmMainInterface.ListUsers.SelectedItems.Count > 0 Then
+            If frmMainInterface.ListUsers.SelectedItems.Count > 0 AndAlso frmMainInterface.ListUsers.SelectedItems(0).SubItems.Count > 3 Then
                 ' Uses the fourth column of the first selected main-list user as the starting file
                 ' name.
                 OpenFileDialog1.FileName = frmMainInterface.ListUsers.SelectedItems(0).SubItems(3).Text
