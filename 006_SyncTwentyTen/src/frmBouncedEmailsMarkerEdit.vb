@@ -35,13 +35,13 @@ Public Class frmBouncedEmailsMarkerEdit
                 End If
 
                 RecBoundcedEmails.Update()
+                MsgBox("Bounced Email Identifier Edited and Saved.")
 
             End If
 
         End If
 
         Close_Records(RecBoundcedEmails)
-        MsgBox("Bounced Email Identifier Edited and Saved.")
 
     End Sub
 
