@@ -59,9 +59,9 @@ Public Class frmCleanOutlookCalendarDuplicates
         Try
             MyMapiTable.Item = MyCalendarFolder.Items
 
-            ' Sorting by Subject places same-subject rows next to each other, because the scan
+            ' Sorting by Subject, Start and End places identical rows next to each other, because the scan
             ' below compares each row only with the row just before it.
-            My_SQL = "Select Subject, Start, End, EntryID from Folder Order By Subject ASC"
+            My_SQL = "Select Subject, Start, End, EntryID from Folder Order By Subject ASC, Start ASC, End ASC"
             MyMapiRecordset = MyMapiTable.ExecSQL(My_SQL)
         Catch ex As Exception
             MsgBox("Error retrieving Mapi Table. Error: " & Err.Description)
