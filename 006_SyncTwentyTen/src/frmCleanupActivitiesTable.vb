@@ -37,7 +37,7 @@ Public Class frmCleanupActivitiesTable
         Dim intLoop As Integer = 0
 
         ' retrieve the CalendarDelegationGrantor...
-        Dim Grantor As Act.Framework.CalendarDelegates.CalendarDelegateGrantor = ACTFM.CalendarDelegates.UserAsDelegationGrantor()
+        Dim Grantor As Act.Framework.CalendarDelegates.CalendarDelegateGrantor
 
         Dim UIDsToInclude(0) As Guid
 
@@ -52,6 +52,7 @@ Public Class frmCleanupActivitiesTable
             MsgBox("ACTFM is nothing. Exiting...")
             Exit Sub
         End If
+        Grantor = ACTFM.CalendarDelegates.UserAsDelegationGrantor()
 
         ToolStripStatusLabel1.Text = "Retrieving Activities for user: " & frmMainInterface.Current_User.Text
         Application.DoEvents()
@@ -111,7 +112,7 @@ Start:
         Dim bolOrphan As Boolean
         ActivitiesCount = ActList.Count
         strRegarding2 = ""
-        Do While ActivityIndex < ActList.Count - 1
+        Do While ActivityIndex < ActList.Count
             bolOrphan = False
             Set_Registry_Data(400, ActList.Item(ActivityIndex).ActivityId.ToString)
             Set_Registry_Data(402, ActList.Item(ActivityIndex).StartTime.ToString)
@@ -300,7 +301,7 @@ Next_Activity:
             End Try
             ActivityStartDatePrevious = ActList.Item(ActivityIndex).StartTime
             ActivityEndDatePrevious = ActList.Item(ActivityIndex).EndTime
-            ActivityStartDatePrevious = ActList.Item(ActivityIndex).OccurTime
+            dOccurTimePrevious = ActList.Item(ActivityIndex).OccurTime
             dOccurEndTimePrevious = ActList.Item(ActivityIndex).OccurEndTime
             Try
                 If ActList.Item(ActivityIndex).ActivityContacts.Count > 0 Then
