@@ -61,6 +61,7 @@ TheError:
         Dim oFolder As Redemption.RDOFolder
         Dim maxMails As Integer
         Dim ii As Integer
+        Dim failCount As Integer = 0
 
         If Start_RDO_Session(frmMainInterface.txtOutlookProfile.Text, frmMainInterface.txtUserProfilePassword.Text, frmMainInterface.txtExchangeMailbox.Text, frmMainInterface.txtExchangeServerName.Text, frmMainInterface.txtExchangePassword.Text, CType(frmMainInterface.ComboOutlookOrExchange.SelectedIndex, Transport_Options)) = 0 Then
             If frmMainInterface.ComboOutlookOrExchange.Text = "Outlook" Then
@@ -92,10 +93,11 @@ TheError:
         ' forward walk would skip every other item.
         For ii = maxMails To 1 Step -1
             Try
-                ' A failed delete is swallowed and the item stays in place; the loop still moves
+                ' A failed delete is counted and the item stays in place; the loop still moves
                 ' on to the next lower index.
                 oFolder.Items.Item(ii).Delete()
             Catch ex As Exception
+                failCount += 1
                 Err.Clear()
             End Try
             ' Refresh the status only on every fifth index (for 12 items it shows 10 and then 5),
@@ -112,6 +114,7 @@ TheError:
             Try
                 oFolder.Folders.Item(ii).Delete()
             Catch ex As Exception
+                failCount += 1
                 Err.Clear()
             End Try
             If ii Mod 5 = 0 Then
@@ -121,7 +124,11 @@ TheError:
         Next
 
         ToolStripStatusLabel1.Text = "Clearing Done"
-        MsgBox("All Items and Folders cleared from folder: " & txtFromExchange.Text)
+        If failCount > 0 Then
+            MsgBox(failCount & " Items or Folders could not be deleted from folder: " & txtFromExchange.Text)
+        Else
+            MsgBox("All Items and Folders cleared from folder: " & txtFromExchange.Text)
+        End If
         ToolStripStatusLabel1.Text = ""
     End Sub
 End Class
