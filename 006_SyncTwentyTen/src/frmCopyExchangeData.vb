@@ -48,6 +48,8 @@ L1:
             Exit Sub
         End If
 
+        CopyExchangeData.Enabled = False
+        Try
         For Each CurItem In ListACTUsers.CheckedItems
 
             ToolStripStatusLabel1.Text = "Processing " & CurItem.Text
@@ -85,6 +87,9 @@ L1:
 Next_CurItem:
             End With
         Next
+        Finally
+            CopyExchangeData.Enabled = True
+        End Try
         Close_Records(rst1)
         MsgBox("All Copy of Items has finished.")
 
@@ -225,6 +230,7 @@ not_a_match:
         End With
 
         ToolStripStatusLabel2.Text = ""
+        Copy_Items_From_Folder = True
 
     End Function
 
