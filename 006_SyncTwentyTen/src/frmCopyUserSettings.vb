@@ -554,9 +554,9 @@ Error_Handler:
     End Sub
 
     ''' <summary>
-    ''' Unlike the other copy routines, this one sets no error handler of its own. An error raised
-    ''' here goes to the handler of the calling button, which ends that button's loop over the
-    ''' remaining users.
+    ''' Unlike the other copy routines, this one shows no message of its own. An error raised
+    ''' here closes both recordsets and is then passed on to the handler of the calling button,
+    ''' which ends that button's loop over the remaining users.
     ''' </summary>
     Public Sub Copy_Activities_Selected_Settings(ByVal strSourceACTUserID As String, ByVal strDestinationUserID As String)
         'Copy from the source to destination 
@@ -564,6 +564,11 @@ Error_Handler:
         Dim objSourceRecordset = New ADODB.Recordset
         Dim objRecordSet = New ADODB.Recordset
         Dim strSearchCriteria As String
+        Dim lngErrNumber As Integer
+        Dim strErrSource As String
+        Dim strErrDescription As String
+
+        On Error GoTo Error_Handler
 
         'Retrieve the current Act! user
         strSearchCriteria = "Select * from ActivitiesEnabled Where ((Contact_Index_ID = " & Val(strSourceACTUserID) & "))"
@@ -604,6 +609,16 @@ Error_Handler:
 Exit_Routine:
         Call Close_Records(objSourceRecordset)
         Call Close_Records(objRecordSet)
+
+        Exit Sub
+
+Error_Handler:
+        lngErrNumber = Err.Number
+        strErrSource = Err.Source
+        strErrDescription = Err.Description
+        Call Close_Records(objSourceRecordset)
+        Call Close_Records(objRecordSet)
+        Err.Raise(lngErrNumber, strErrSource, strErrDescription)
 
     End Sub
 
