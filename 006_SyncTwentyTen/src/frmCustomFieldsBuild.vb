@@ -32,7 +32,7 @@ Public Class frmCustomFieldsBuild
         ' break.
         selectStart = selectStart + Len(replaceStringWith)
         txtCustomFieldBuild.SelectionStart = selectStart
-        txtCustomFieldBuild.SelectionLength = 1
+        txtCustomFieldBuild.SelectionLength = 0
     End Sub
 
     Private Sub btnInsertCRLF_Click(sender As Object, e As EventArgs) Handles btnInsertCRLF.Click
