@@ -22,6 +22,10 @@ Public Class frmDuplicateHistoryRemover
         Dim ContactQuery As ContactList
         Dim lvitem As ListViewItem
 
+        If ACTFM Is Nothing Then
+            MsgBox("ACTFM is nothing. Exiting...")
+            Exit Sub
+        End If
         Dim Start_Time As HistoryFieldDescriptor = ACTFM.Histories.GetFieldDescriptor("STARTTIME")
         Dim History_Type As HistoryFieldDescriptor = ACTFM.Histories.GetFieldDescriptor(CStr(18))
         ' Upper bound 1, so the array holds two sort criteria.
@@ -258,6 +262,10 @@ not_same:
         Dim QueryResults As HistoryList
         Dim ContactQuery As ContactList
 
+        If ACTFM Is Nothing Then
+            MsgBox("ACTFM is nothing. Exiting...")
+            Exit Sub
+        End If
         Dim Start_Time As HistoryFieldDescriptor = ACTFM.Histories.GetFieldDescriptor("STARTTIME")
         Dim History_Type As HistoryFieldDescriptor = ACTFM.Histories.GetFieldDescriptor(CStr(18))
         Dim Sort_Criteria_By_Definition(1) As HistorySortCriteria
