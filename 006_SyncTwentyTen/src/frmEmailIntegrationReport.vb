@@ -57,7 +57,7 @@ Public Class frmEmailIntegrationReport
             While Not tblEmailSyncTable.EOF
 
                 EmailRow = ListEmailIntegration.Items.Add(tblEmailSyncTable.Fields("Date_Record_Created").Value)
-                EmailRow.SubItems.Add(tblEmailSyncTable.Fields("Email_Address").Value)
+                EmailRow.SubItems.Add(Convert.ToString(tblEmailSyncTable.Fields("Email_Address").Value))
 
                 'Action Taken
                 Select Case tblEmailSyncTable.Fields("iActionTaken").Value
@@ -89,7 +89,7 @@ Public Class frmEmailIntegrationReport
 
                 EmailRow.SubItems.Add(tblEmailSyncTable.Fields("Date_Received").Value)
                 EmailRow.SubItems.Add(tblEmailSyncTable.Fields("Date_Senton").Value)
-                EmailRow.SubItems.Add(tblEmailSyncTable.Fields("Subject").Value)
+                EmailRow.SubItems.Add(Convert.ToString(tblEmailSyncTable.Fields("Subject").Value))
 
 
                 ' Without MoveNext the loop would never reach EOF.
@@ -132,6 +132,7 @@ Public Class frmEmailIntegrationReport
 
         Dim EnumDeletion As GlobalVariables.eCopyMove
         Dim Filename As String
+        Dim ExportFailed As Boolean = False
 
 
         If ListEmailIntegration.Items.Count = 0 Then
@@ -198,13 +199,14 @@ CloseExport:
         If cexport IsNot Nothing Then cexport.Close()
 
 
-        MsgBox("Done exporting email integration report. The CSV file is TAB delimited. ")
+        If Not ExportFailed Then MsgBox("Done exporting email integration report. The CSV file is TAB delimited. ")
 
         Exit Sub
 
 
 TheError:
         MsgBox("Error on saving email integration report to file. Error: " & Err.Description)
+        ExportFailed = True
         Resume CloseExport
 
     End Sub
@@ -230,7 +232,7 @@ TheError:
 
         Act_On_Records(sSQL, 3, tblEmailSyncTable)
 
-        ListEmailIntegration.Clear()
+        ListEmailIntegration.Items.Clear()
         MsgBox("Email Integration Log Cleared")
     End Sub
 End Class
