@@ -35,8 +35,6 @@ Public Class frmExchangeLoginTester
                 If chkCredential1.Checked Then RDOSession.Credentials.Add(txtCred1Server.Text, txtCred1Username.Text, txtCred1Password.Text)
                 strErrorInfo = "ExRDO-5.5: 0004"
                 If chkCredential2.Checked Then RDOSession.Credentials.Add(txtCred2Server.Text, txtCred2Username.Text, txtCred2Password.Text)
-                strErrorInfo = "ExRDO-5.5: 0005"
-                RDOSession.LogonExchangeMailbox(txtExchangeUsername.Text, txtServerName.Text)
                 If chkIncludeServerCredential.Checked Then
                     strErrorInfo = "ExRDO-5.5: 0006"
                     RDOSession.ExchangeConnectionProperties.Credentials_UserName = txtServerCredentialUsername.Text
@@ -46,6 +44,8 @@ Public Class frmExchangeLoginTester
                     RDOSession.ExchangeConnectionProperties.UseROH = True
                     strErrorInfo = "ExRDO-5.5: 0009"
                 End If
+                strErrorInfo = "ExRDO-5.5: 0005"
+                RDOSession.LogonExchangeMailbox(txtExchangeUsername.Text, txtServerName.Text)
             Case Else
                 strErrorInfo = "ExRDO-5.5: 0001"
                 RDOSession = CreateObject("pcrmx64v61.pcrmx64v61RDOSession")
@@ -58,8 +58,6 @@ Public Class frmExchangeLoginTester
                 If chkCredential1.Checked Then RDOSession.Credentials.Add(txtCred1Server.Text, txtCred1Username.Text, txtCred1Password.Text)
                 strErrorInfo = "ExRDO-5.5: 0004"
                 If chkCredential2.Checked Then RDOSession.Credentials.Add(txtCred2Server.Text, txtCred2Username.Text, txtCred2Password.Text)
-                strErrorInfo = "ExRDO-5.5: 0005"
-                RDOSession.LogonExchangeMailbox(txtExchangeUsername.Text, txtServerName.Text)
                 If chkIncludeServerCredential.Checked Then
                     strErrorInfo = "ExRDO-5.5: 0006"
                     RDOSession.ExchangeConnectionProperties.Credentials_UserName = txtServerCredentialUsername.Text
@@ -69,6 +67,8 @@ Public Class frmExchangeLoginTester
                     RDOSession.ExchangeConnectionProperties.UseROH = True
                     strErrorInfo = "ExRDO-5.5: 0009"
                 End If
+                strErrorInfo = "ExRDO-5.5: 0005"
+                RDOSession.LogonExchangeMailbox(txtExchangeUsername.Text, txtServerName.Text)
         End Select
 
         RDOSession.ParentWindow = Me.Handle
@@ -561,13 +561,15 @@ ERROR_HANDLER:
                 If bolStopListing = True Then
                     MsgBox("Stopped Listing")
                     ' Rows already listed stay in the list.
-                    Exit Sub
+                    GoTo EXIT_HANDLER
                 End If
             End If
 
         Next
 
 EXIT_HANDLER:
+        On Error Resume Next
+        Logout_From_ACTFM()
         Exit Sub
 ERROR_HANDLER:
         MsgBox("Failed on login test. Error: " & Err.Description, , "torvolio Sync")
