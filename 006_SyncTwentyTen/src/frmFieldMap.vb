@@ -38,6 +38,7 @@ Public Class frmFieldMap
                     End If
                    
                 Next
+                If lviTarget.SubItems.Count < 4 Then lviTarget.SubItems.Add("-")
             End If
         Next
 L0:
@@ -110,6 +111,7 @@ L0:
         Exit Sub
 L1:
         MsgBox("Error on saving field map to file. Error: " & Err.Description)
-        Resume L0
+        If objFile IsNot Nothing Then objFile.Close()
+        Exit Sub
     End Sub
 End Class
