@@ -28,7 +28,7 @@ Public Class frmFindRogueActivity
         'Setup the Filter values
         Dim CDO_Delegates_Scheduled As Act.Framework.CalendarDelegates.CalendarDelegateGrantor
 
-        CDO_Delegates_Scheduled = ACTFM.CalendarDelegates.UserAsDelegationGrantor
+        If ACTFM IsNot Nothing Then CDO_Delegates_Scheduled = ACTFM.CalendarDelegates.UserAsDelegationGrantor
 
         Dim CO_Users_scheduled(0) As Guid
         CO_Users_scheduled(0) = New Guid(frmMainInterface.txtCurrentUserID.Text)
