@@ -5,6 +5,9 @@ Public Class frmListACTActivityDetails
     Dim iCurrentPosition As Integer
     Dim ActivitiesList As Act.Framework.Activities.ActivityList
     Dim sortColumn As Integer = 0
+    Dim fontBold As Font
+    Dim fontStrikeout As Font
+    Dim fontRegular As Font
 
     Private Sub ListAllActivities_Click(sender As Object, e As EventArgs)
 
@@ -84,6 +87,12 @@ Public Class frmListACTActivityDetails
             Exit Sub
         End If
 
+        If fontBold Is Nothing Then
+            fontBold = New Font(ListActActivities.Font, FontStyle.Bold)
+            fontStrikeout = New Font(ListActActivities.Font, FontStyle.Strikeout)
+            fontRegular = New Font(ListActActivities.Font, FontStyle.Regular)
+        End If
+
         Dim row_count As Integer
         Dim passes_count As Integer = 0
         Dim passes As Integer = 0
@@ -150,27 +159,27 @@ Public Class frmListACTActivityDetails
                     lvi.BackColor = Color.Beige
                 Case Else
                     lvi.BackColor = Color.White
-                    passes = 0
+                    passes = 1
             End Select
             'Color the font if the item exists elsewhere in the list
-            If sSavedRegarding = ActivitiesList(row_count).Regarding.ToString And _
+            If sSavedRegarding = Check_For_Null_String(ActivitiesList(row_count).Regarding) And _
                 dateTimeSavedStartTime = ActivitiesList(row_count).StartTime And _
                 dateTimeSavedEndTime = ActivitiesList(row_count).EndTime And _
                 sSavedContactID = sSavedContactCompare Then
-                lvi.Font = New Font(lvi.Font, FontStyle.Bold)
+                lvi.Font = fontBold
             End If
 
             'has the item been cleared
             If ActivitiesList(row_count).IsCleared = True Or ActivitiesList(row_count).IsClearedWithHistory = True Then
-                ' Each New Font replaces the whole style, so a later rule wins. Cleared drops
+                ' Each font assignment replaces the whole style, so a later rule wins. Cleared drops
                 ' bold, and deleted at 640 drops both bold and strikeout.
-                lvi.Font = New Font(lvi.Font, FontStyle.Strikeout)
+                lvi.Font = fontStrikeout
                 lvi.ForeColor = Color.OrangeRed
 
             End If
             'has the item been deleted
             If ActivitiesList(row_count).IsDeleted Then
-                lvi.Font = New Font(lvi.Font, FontStyle.Regular)
+                lvi.Font = fontRegular
                 lvi.ForeColor = Color.Red
 
 
@@ -182,7 +191,7 @@ Public Class frmListACTActivityDetails
 
 
             'Save the contact details for the next pass test
-            sSavedRegarding = ActivitiesList(row_count).Regarding.ToString
+            sSavedRegarding = Check_For_Null_String(ActivitiesList(row_count).Regarding)
             dateTimeSavedStartTime = ActivitiesList(row_count).StartTime
             dateTimeSavedEndTime = ActivitiesList(row_count).EndTime
             dateTimeSavedOccurTime = ActivitiesList(row_count).OccurTime
@@ -254,8 +263,8 @@ Public Class frmListACTActivityDetails
         'Create the sort details
         Dim cCriteria As ActivitySortCriteria
         Dim ActFieldFirst As ActivityFieldDescriptor
-        ' The combo offers "Start Time", which matches no case here and falls to Case Else,
-        ' sorting by Regarding. "ActivityID" is not among the combo items.
+        ' Labels that match no case here fall to Case Else, sorting by Regarding.
+        ' "ActivityID" is not among the combo items.
         Select Case ComboACTSortField.Text
             Case "ActivityID"
                 ActFieldFirst = Nothing
@@ -266,7 +275,7 @@ Public Class frmListACTActivityDetails
             Case "Regarding"
                 ActFieldFirst = New ActivityFieldDescriptor(ActivityField.Regarding)
                 cCriteria = New ActivitySortCriteria(ActFieldFirst, System.ComponentModel.ListSortDirection.Ascending)
-            Case "Start Date"
+            Case "Start Date", "Start Time"
                 ActFieldFirst = New ActivityFieldDescriptor(ActivityField.StartTime)
                 cCriteria = New ActivitySortCriteria(ActFieldFirst, System.ComponentModel.ListSortDirection.Ascending)
             Case "Occur Date"
@@ -314,6 +323,8 @@ Public Class frmListACTActivityDetails
         Catch ex As Exception
             MsgBox("Error: " & Err.Description, , "torvolio Sync")
             Err.Clear()
+            ActivitiesList = Nothing
+            Exit Sub
         End Try
 
 
@@ -369,6 +380,12 @@ Public Class frmListACTActivityDetails
 
     Private Sub dEndDate_ValueChanged(sender As Object, e As EventArgs) Handles dEndDate.ValueChanged
         Set_Registry_Data(531, dEndDate.Value)
+    End Sub
+
+    Private Sub frmListACTActivityDetails_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
+        If fontBold IsNot Nothing Then fontBold.Dispose()
+        If fontStrikeout IsNot Nothing Then fontStrikeout.Dispose()
+        If fontRegular IsNot Nothing Then fontRegular.Dispose()
     End Sub
 
     Private Sub CopyIDsToClipboardToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CopyIDsToClipboardToolStripMenuItem.Click
