@@ -175,8 +175,8 @@ Public Class frmListOutlookCalendarDetails
         Dim iCounter As Integer
 
         ' Every column is prefixed with ", ", so a row with subject Lunch gives text starting ",
-        ' Lunch" followed by the other columns. A row must have been selected at some point, since
-        ' Current_ListItem is read without a check.
+        ' Lunch" followed by the other columns. Nothing is copied until a row has been selected.
+        If Current_ListItem Is Nothing Then Exit Sub
         For iCounter = 0 To ListCalendar.Columns.Count - 1
             sTempString = sTempString & ", " & Current_ListItem.SubItems(iCounter).Text
         Next
@@ -207,6 +207,8 @@ Public Class frmListOutlookCalendarDetails
             Open_Outlook_Calendar_Folder()
         End Try
 
+        If MyMapiRecordset Is Nothing Then Exit Sub
+
         If MyMapiRecordset.RecordCount = 0 Then
             MsgBox("There are no calendar items.")
             Exit Sub
@@ -223,16 +225,17 @@ Public Class frmListOutlookCalendarDetails
         Dim sSubject As String = ""
         Dim ListEntry As ListViewItem
         ListCalendar.Items.Clear()
+        Current_ListItem = Nothing
         ' On any error the message is shown and the rows added so far stay, with the status count
         ' reflecting them.
         On Error GoTo Block_Err
 
         If iNumberOfItems > MyMapiRecordset.RecordCount Then iNumberOfItems = MyMapiRecordset.RecordCount
 
-        ' The bound is inclusive, so a request for 200 reads up to 201 rows. Reading starts at the
+        ' A request for 200 reads up to 200 rows. Reading starts at the
         ' recordset's current position and leaves it after the last row read; EOF ends the loop
         ' early on the last page.
-        For iCurrentItem = 0 To iNumberOfItems
+        For iCurrentItem = 0 To iNumberOfItems - 1
             If MyMapiRecordset.EOF Then Exit For
 
             ListEntry = ListCalendar.Items.Add(Check_For_DBNull_String_With_Value(MyMapiRecordset.Fields("Subject").Value))
@@ -270,6 +273,7 @@ Block_Err:
         Dim ListEntry As ListViewItem
         Dim iNumberOfItems As Integer
         ListCalendar.Items.Clear()
+        Current_ListItem = Nothing
         On Error GoTo Block_Err
 
         iNumberOfItems = MyMapiRecordset.RecordCount
@@ -277,9 +281,9 @@ Block_Err:
         ' Scans every row from the current position to EOF; the caller rewinds first.
         For iCurrentItem = 0 To iNumberOfItems
             If MyMapiRecordset.EOF Then Exit For
-            ' The pickers keep a time of day as well as the date. With dEndDate set from Now at
-            ' 14:30, an item ending at 16:00 on that date is left out.
-            If MyMapiRecordset.Fields("Start").Value >= dStartDate.Value And MyMapiRecordset.Fields("End").Value <= dEndDate.Value Then
+            ' The pickers keep a time of day as well as the date. Both dates are compared by whole
+            ' day, so an item starting or ending at any time on those dates is kept.
+            If MyMapiRecordset.Fields("Start").Value >= dStartDate.Value.Date And MyMapiRecordset.Fields("End").Value < dEndDate.Value.Date.AddDays(1) Then
                 ListEntry = ListCalendar.Items.Add(Check_For_DBNull_String_With_Value(MyMapiRecordset.Fields("Subject").Value))
                 ListEntry.SubItems.Add(Check_For_DBNull_String_With_Value(MyMapiRecordset.Fields("Start").Value))
                 ListEntry.SubItems.Add(Check_For_DBNull_String_With_Value(MyMapiRecordset.Fields("End").Value))
@@ -359,6 +363,9 @@ Block_Err:
 
     Private Sub AllContacts_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AllContacts.Click
 
+        If MyMapiRecordset Is Nothing OrElse MyMapiRecordset.State = ADODB.ObjectStateEnum.adStateClosed Then Open_Outlook_Calendar_Folder()
+        If MyMapiRecordset Is Nothing Then Exit Sub
+
         If Not MyMapiRecordset.BOF Then MyMapiRecordset.MoveFirst()
 
         ListCalendar.ListViewItemSorter = Nothing
@@ -392,16 +399,15 @@ Block_Err:
 
         sCaseString = UCase(txtFindString.Text)
 
-        ' Only the Subject column is searched, without regard to case. The loop does not stop at a
-        ' hit: with MultiSelect off each hit replaces the selection, so the last match ends up
-        ' selected and stored in iCurrentFindLocation. An empty search text matches every row.
-        ' Index Items.Count is past the end and raises, and On Error ends the search quietly.
-        For iCounter = iCurrentFindLocation To ListCalendar.Items.Count
+        ' Only the Subject column is searched, without regard to case. The first match is selected
+        ' and stored in iCurrentFindLocation. An empty search text matches every row.
+        For iCounter = iCurrentFindLocation To ListCalendar.Items.Count - 1
             sTempString = UCase(ListCalendar.Items(iCounter).Text)
             If sTempString.IndexOf(sCaseString) > -1 Then
                 iCurrentFindLocation = iCounter
                 ListCalendar.Items(iCounter).EnsureVisible()
                 ListCalendar.Items(iCounter).Selected = True
+                Exit For
             End If
         Next
 
@@ -541,6 +547,8 @@ Block_Err:
             Err.Clear()
             Open_Outlook_Calendar_Folder()
         End Try
+
+        If MyMapiRecordset Is Nothing Then Exit Sub
 
         If MyMapiRecordset.RecordCount = 0 Then
             MsgBox("There are no calendar items.")
