@@ -263,7 +263,7 @@ ErrorHandler:
                 ' the first selected row is copied.
                 StringBuilder = "---------------------------------------------" & vbCrLf & "*** Field: " & ListContacts.Columns.Item(k).Text & " = " & MyListItem.SubItems(k).Text
             Else
-                StringBuilder = StringBuilder & vbCrLf & "---------------------------------------------" & vbCrLf & "*** Field: " & ListContacts.Columns.Item(k).Text & " = " & MyListItem.SubItems(k).Text
+                StringBuilder = StringBuilder & vbCrLf & "---------------------------------------------" & vbCrLf & "*** Field: " & ListContacts.Columns.Item(k).Text & " = " & If(k < MyListItem.SubItems.Count, MyListItem.SubItems(k).Text, "")
             End If
         Next
         Clipboard.Clear()
@@ -384,11 +384,11 @@ ErrorHandler:
             ContactItem = Nothing
             Outlook_Items = Folderlist.Items
             ' The end index is the current position plus the page size, capped at the item count;
-            ' e.g. position 50, size 50 and 120 items read indexes 50 to 100 and store 100, and
-            ' the following click reads 100 to 120.
+            ' e.g. position 50, size 50 and 120 items read indexes 51 to 100 and store 100, and
+            ' the following click reads 101 to 120.
             Starting_Contact = CInt(txtCurrentCount.Text) + CInt(txtContactRange.Text)
             If Starting_Contact > Outlook_Items.Count Then Starting_Contact = Outlook_Items.Count
-            For Cycle = txtCurrentCount.Text To Starting_Contact
+            For Cycle = CInt(txtCurrentCount.Text) + 1 To Starting_Contact
                 On Error Resume Next
                 oItem = Outlook_Items.Item(Cycle)
                 If Err.Number Then
