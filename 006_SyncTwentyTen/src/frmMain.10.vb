@@ -276,6 +276,7 @@ PROC_ERR:
         ' The step code identifies which group of reads failed, because the handler covers the
         ' whole routine.
         MsgBox("Error at " & strError & " on Retrieve Overall Database Settings. Error: " & Err.Description, vbOKOnly, "torvolio Sync")
+        Close_Records(rstDatabaseSettings)
         ' Resuming at PROC_EXIT clears the error and still restores bolFirstTimeUp.
         Resume PROC_EXIT
 
