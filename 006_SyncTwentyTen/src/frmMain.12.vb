@@ -130,16 +130,17 @@ TryAgainPoint:
                 ' Each column is dropped in its own statement. A column that is already gone fails
                 ' only its own DROP, and the rest still run.
                 For lngCounter = 0 To UBound(arrDeleteList)
-                    ' This Resume Next stays in force for the rest of case 13835, since no other
-                    ' On Error statement follows in this Case. From here on, errors raised in this
-                    ' procedure skip to the next statement instead of reaching the handler,
-                    ' including those from the record copies, the column drops and the login.
+                    ' This Resume Next stays in force until the handler is set again after this
+                    ' loop, so a failed DROP skips to the next statement. The later drop loops set
+                    ' Resume Next again, and it stays in force through the login.
                     On Error Resume Next
 
                     strSQL = "ALTER TABLE Users DROP " & arrDeleteList(lngCounter)
                     cnIndexDatabase.Execute(strSQL)
                     Err.Clear()
                 Next lngCounter
+
+                On Error GoTo TryAgainPointError
 
                 ssd = "CIFU-014"
 
@@ -181,6 +182,9 @@ TryAgainPoint:
                         ' If the User does not exist in User_Sync_Settings then this is a new user and we need to add them in at this time.
 
                         rstIndexSettings.AddNew()
+                        ' A value that cannot be written, such as an empty iExtra in a number column, is
+                        ' skipped; a failed open, Seek or Update reaches the handler before any column drop.
+                        On Error Resume Next
                         ' Users.ID becomes the key that later Seeks on this table look up.
                         rstIndexSettings.Fields("User_IndexID").Value = rstIndexDatabase.Fields("ID").Value
 
@@ -240,6 +244,7 @@ TryAgainPoint:
                         rstIndexSettings.Fields("Intelligent_Updater_Calendar_Last_Update").Value = rstIndexDatabase.Fields("Intelligent_Updater_Calendar_Last_Update").Value
                         rstIndexSettings.Fields("SyncTasksAddNewPrivacySettings").Value = Check_For_DBNull_String_With_Value(rstIndexDatabase.Fields("iExtra3").Value)
 
+                        On Error GoTo TryAgainPointError
                         rstIndexSettings.Update()
                         ' Re-reads the table after each insert and before the next Seek.
                         rstIndexSettings.Requery()
@@ -278,6 +283,7 @@ TryAgainPoint:
                     If rstIndexSettings.EOF = True Then
 
                         rstIndexSettings.AddNew()
+                        On Error Resume Next
                         rstIndexSettings.Fields("User_IndexID").Value = rstIndexDatabase.Fields("ID").Value
 
                         ' Every column listed in CIFU-009 and CIFU-010 is filled from the Users
@@ -318,6 +324,7 @@ TryAgainPoint:
                         rstIndexSettings.Fields("bolBodyTextContactIncludePrivateHistories").Value = rstIndexDatabase.Fields("bolBodyTextContactIncludePrivateHistories").Value
                         rstIndexSettings.Fields("bolBodyTextActivitiesIncludePrivateHistories").Value = rstIndexDatabase.Fields("bolBodyTextActivitiesIncludePrivateHistories").Value
 
+                        On Error GoTo TryAgainPointError
                         rstIndexSettings.Update()
                         rstIndexSettings.Requery()
 
@@ -349,7 +356,7 @@ TryAgainPoint:
 
                 ssd = "CIFU-014"
 
-                Dim arrDeleteList3() As String = {"SyncCalendar", "SyncCalendarDominantDatabase", "SynUpdateACTActivitiesFromOutlook", "SyncCalendarUpdateOutlookFromACT", "SyncRemoveACTActivitiesWhenDelInOutlook", "SyncRemoveOutlookActivitiesWhenDeletedInACT", "SyncAddNewACTActivityToOutlook", "SyncActivitiesIndependentAction,SyncActivitiesIndependentContact_Name",
+                Dim arrDeleteList3() As String = {"SyncCalendar", "SyncCalendarDominantDatabase", "SynUpdateACTActivitiesFromOutlook", "SyncCalendarUpdateOutlookFromACT", "SyncRemoveACTActivitiesWhenDelInOutlook", "SyncRemoveOutlookActivitiesWhenDeletedInACT", "SyncAddNewACTActivityToOutlook", "SyncActivitiesIndependentAction", "SyncActivitiesIndependentContact_Name",
                                                   "SyncActivitiesIndependentContact_ID", "CalendarSyncCounter", "SyncCalendarAddNewPrivacySettings"}
                 For lngCounter = 0 To UBound(arrDeleteList3)
                     On Error Resume Next
@@ -1097,6 +1104,8 @@ TryAgainPoint:
                 cnIndexDatabase.Execute(strSQL)
                 Err.Clear()
 
+                cnIndexDatabase.Close()
+
                 rstDatabaseSettings.Fields("IndexDatabaseVersion").Value = 13851
 
                 rstDatabaseSettings.Update()
@@ -1114,6 +1123,8 @@ TryAgainPoint:
                 strSQL = "ALTER TABLE EmailSettings ADD bolCategoriesExcludeEnabled BIT, strCategoriesExcludeValue VARCHAR(255) WITH COMPRESSION, iSubjectLineMatchStrategy INT, iMatchByFirstAndLastNames BIT"
                 cnIndexDatabase.Execute(strSQL)
                 Err.Clear()
+
+                cnIndexDatabase.Close()
 
                 ' Under Resume Next the version moves on even when the ADD above failed, since the
                 ' error is cleared and not tested. Only case 13858 holds the version back on
@@ -1138,6 +1149,8 @@ TryAgainPoint:
                 cnIndexDatabase.Execute(strSQL)
                 Err.Clear()
 
+                cnIndexDatabase.Close()
+
                 rstDatabaseSettings.Fields("IndexDatabaseVersion").Value = 13853
 
                 rstDatabaseSettings.Update()
@@ -1155,6 +1168,8 @@ TryAgainPoint:
                 strSQL = "ALTER TABLE EmailSettings ADD bolMatchOnlyWhenNameAndEmailMatch BIT"
                 cnIndexDatabase.Execute(strSQL)
                 Err.Clear()
+
+                cnIndexDatabase.Close()
 
                 rstDatabaseSettings.Fields("IndexDatabaseVersion").Value = 13854
 
@@ -1292,6 +1307,7 @@ TryAgainPoint:
                 If Err.Number <> 0 Then
                     Err.Clear()
                     Close_Records(rstDatabaseSettings)
+                    cnIndexDatabase.Close()
                     GoTo ExitPoint
                 End If
 
@@ -1325,6 +1341,8 @@ TryAgainPointError:
         ' whatever the last completed Update wrote, so the same Case is entered again on the next
         ' call.
         MsgBox("Error at " & ssd & " on Retrieve Overall Database Settings. Error: " & Err.Description, MsgBoxStyle.OkOnly, "torvolio Sync")
+        If cnIndexDatabase.State <> ADODB.ObjectStateEnum.adStateClosed Then cnIndexDatabase.Close()
+        If rstDatabaseSettings.State <> ADODB.ObjectStateEnum.adStateClosed Then Close_Records(rstDatabaseSettings)
         Resume ExitPoint
     End Function
 
