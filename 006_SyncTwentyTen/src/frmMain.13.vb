@@ -82,6 +82,10 @@ Error_Routine:
 
 		MsgBox("Error on Update_Database_Settings. Error: " & Err.Description, MsgBoxStyle.OkOnly, "torvolio Sync")
 
+		If GlobalVariables.rstDatabaseSettings.State = ADODB.ObjectStateEnum.adStateOpen Then
+			Close_Records(GlobalVariables.rstDatabaseSettings)
+		End If
+
 		Resume Exit_Sub
 
 	End Sub
@@ -317,6 +321,10 @@ Error_Routine:
 
 		MsgBox("Error on Update_ALL_Database_Settings. Error: " & Err.Description, MsgBoxStyle.OkOnly, "torvolio Sync")
 
+		If GlobalVariables.rstDatabaseSettings.State = ADODB.ObjectStateEnum.adStateOpen Then
+			Close_Records(GlobalVariables.rstDatabaseSettings)
+		End If
+
 		Resume Exit_Sub
 	End Sub
 
@@ -324,6 +332,7 @@ Error_Routine:
 	Private Sub Update_All_User_Settings(strFromPoint As String)
 		Dim strCurrentUserName As String
 		Dim bolError As Boolean
+		Dim rstUserSettings As ADODB.Recordset = Nothing
 
 		If Len(txtA2OID.Text) = 0 Then
 			Exit Sub
@@ -356,7 +365,7 @@ Error_Routine:
 		bolAccessingUsersDatabase = True
 
 		If bolUserSettingsChanged = True Then
-			Dim rstUserSettings As New ADODB.Recordset ' define recordset
+			rstUserSettings = New ADODB.Recordset ' define recordset
 
 			Open_Records("Users", 2, "Update Users Settings", rstUserSettings)
 
@@ -524,6 +533,10 @@ Error_Routine:
 
 		MsgBox("Error on Update_ALL_User_Settings. Error: " & Err.Description & " from " & strFromPoint, MsgBoxStyle.OkOnly, _
 			   "torvolio Sync")
+
+		If rstUserSettings IsNot Nothing AndAlso rstUserSettings.State = ADODB.ObjectStateEnum.adStateOpen Then
+			Close_Records(rstUserSettings)
+		End If
 
 		Resume Exit_Sub
 	End Sub
