@@ -95,6 +95,11 @@ Partial Friend Class frmMain
 Proc_Exit:
         ' This runs after a successful save and after an error alike. A failed save also clears
         ' the changed flag, so it is not saved again automatically.
+        On Error Resume Next
+        If Not rst_Prefs Is Nothing AndAlso rst_Prefs.State <> ADODB.ObjectStateEnum.adStateClosed Then
+            If rst_Prefs.EditMode <> ADODB.EditModeEnum.adEditNone Then rst_Prefs.CancelUpdate()
+            Close_Records(rst_Prefs)
+        End If
         bolAccessingUsersDatabase = False
         bolUserSettingBodyTextChanged = False
 
@@ -182,6 +187,11 @@ Proc_Error:
         Close_Records(rst_Prefs)
 
 Proc_Exit:
+        On Error Resume Next
+        If Not rst_Prefs Is Nothing AndAlso rst_Prefs.State <> ADODB.ObjectStateEnum.adStateClosed Then
+            If rst_Prefs.EditMode <> ADODB.EditModeEnum.adEditNone Then rst_Prefs.CancelUpdate()
+            Close_Records(rst_Prefs)
+        End If
         bolAccessingUsersDatabase = False
         bolUserSettingSyncChanged = False
 
@@ -374,9 +384,9 @@ Proc_Error:
 
             Application.DoEvents()
 
-            ' From here on, errors resume at the next statement instead of reaching Proc_Error.
-            ' Each folder lookup checks Err and falls back to Nothing, which leads to a plain
-            ' PickFolder with no starting folder.
+            ' Until the picker opens, errors resume at the next statement instead of reaching
+            ' Proc_Error. Each folder lookup checks Err and falls back to Nothing, which leads to a
+            ' plain PickFolder with no starting folder.
             On Error Resume Next
 
             ' A saved folder is reopened only when both the entry ID and the store ID are present.
@@ -426,7 +436,7 @@ Proc_Error:
 
             End If
 
-            On Error Resume Next
+            On Error GoTo Proc_Error
 
             If appoint_Folder Is Nothing Then
 
@@ -464,8 +474,7 @@ Proc_Error:
             strFolderID = appoint_Folder.EntryID
             strStoreID = appoint_Folder.StoreID
 
-            ' Resume Next is still in effect here. A non-numeric txtA2OID makes CInt fail, and
-            ' this call is skipped without any message.
+            ' A non-numeric txtA2OID makes CInt fail, and Proc_Error reports it.
             Set_Calendar_Folder_Settings_For_User(strFolderName, strFolderID, strStoreID, CInt(txtA2OID.Text), appoint_Folder.Parent.Store.Name)
 
             ' The rest of this block runs only in Outlook mode. The profile actually used by the
@@ -497,7 +506,7 @@ Proc_Exit:
 
 Proc_Error:
 
-        ' Only errors raised before Resume Next takes effect arrive here.
+        ' Errors during the folder lookups do not arrive here; they fall back to no folder.
         MsgBox("Failed retrieving Activities folder. Error: " & Err.Description)
         Resume Proc_Exit
 
