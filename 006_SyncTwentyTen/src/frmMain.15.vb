@@ -94,6 +94,7 @@ Partial Friend Class frmMain
             End If
         End If
 
+        On Error GoTo DisplayError
         ' The folder found above is only the picker's starting point. The user's choice replaces
         ' it.
         If objRdoFolder Is Nothing Then
@@ -178,7 +179,8 @@ DisplayUserInRecords:
         Call Open_Records("Users", ADODB.LockTypeEnum.adLockOptimistic, "Display User Information 1", rstUsers)
 
         If Len(strID) = 0 Then
-            Exit Sub
+            Call Close_Records(rstUsers)
+            GoTo DisplayUserInfoExitSub
         ElseIf rstUsers.BOF = False Then
             rstUsers.MoveFirst()
         End If
@@ -205,6 +207,7 @@ DisplayUserInRecords:
             Me.txtContactMyRecordID.Text = Check_For_Null(rstUsers.Fields("strUserMyRecordID"))
 
             If Err.Number <> 0 Then 'missing field. Add it. 
+                If i > 1 Then GoTo DisplayError
                 Err.Clear()
                 Call Close_Records(rstUsers)
                 rstUsers = New ADODB.Recordset
@@ -370,6 +373,7 @@ DisplayUserInfoExitSub:
 
 DisplayError:
         MsgBox("Error on Display User Information by ID. Error: " & Err.Description)
+        Call Close_Records(rstUsers)
         GoTo DisplayUserInfoExitSub
 
     End Sub
