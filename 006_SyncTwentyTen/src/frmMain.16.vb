@@ -19,7 +19,7 @@ Partial Friend Class frmMain
         ComboFormOpportunityProduct.Items.Clear()
         ComboFormOpportunityReason.Items.Clear()
         ComboFormOpportunityStage.Items.Clear()
-        ' From here, any failure jumps to the exit without a message. Lists filled before the
+        ' From here, any failure shows a message and jumps to the exit. Lists filled before the
         ' failure keep their items, and the later lists stay empty.
         On Error GoTo Form_Parse_Actions_Combo_Lists_Err
         RS = New ADODB.Recordset
@@ -85,6 +85,8 @@ Form_Parse_Actions_Combo_Lists_Exit:
         Exit Sub
 
 Form_Parse_Actions_Combo_Lists_Err:
+        MsgBox("Error on populate combo lists. Error: " & Err.Description)
+        Call Close_Records(RS)
 
         Resume Form_Parse_Actions_Combo_Lists_Exit
 
