@@ -152,6 +152,10 @@ ErrorHandler:
         ' With a one-user licence the first row is always processed, checked or not. That is why
         ' the empty-selection check above only runs for multi-user licences.
         If iMaxNumberOfUsers = 1 Then
+            If ListUsers.Items.Count = 0 Then
+                MsgBox("Error. There are no users selected to be processed.", MsgBoxStyle.OkOnly, "torvolio Sync")
+                Exit Sub
+            End If
             objListItem = Display_PreConvert_frmMain.ListUsers.Items.Add(ListUsers.Items(0).Text)
             ' The Tag is copied along with the text, so the pre-convert screen keeps the coded
             ' user string.
@@ -168,8 +172,10 @@ ErrorHandler:
         If bolTemporary_License = True Then
             Dim objEvalInfo As New frmEvalInformation
             objEvalInfo.ShowDialog()
+            objEvalInfo.Dispose()
         End If
         Display_PreConvert_frmMain.ShowDialog()
+        Display_PreConvert_frmMain.Dispose()
     End Sub
 
     Private Sub PictureBox1_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox1.Click
@@ -274,7 +280,7 @@ ErrorHandler:
             PCRM_Status_Handling_Module("Selecting Contacts Folder. 009", True, 0)
             strLastOperation = "CTFLD 003"
             ' From here to the end of the branch an error skips to the next statement instead of
-            ' reaching ErrHandler. This also covers the folder reads and the save below.
+            ' reaching ErrHandler. The folder reads and the save below go back to ErrHandler.
             On Error Resume Next
             PCRM_Status_Handling_Module("Selecting Contacts Folder. 010", True, 0)
             If objShowNewFolder Is Nothing Then
@@ -303,6 +309,7 @@ ErrorHandler:
             PCRM_Status_Handling_Module("Selecting Contacts Folder. 0015", True, 0)
             StatusBar1.Panels(0).Text = ""
             strLastOperation = "SCNT 1"
+            On Error GoTo ErrHandler
         End If
         If objShowNewFolder Is Nothing = False Then
             PCRM_Status_Handling_Module("Selecting Contacts Folder. 016", True, 0)
