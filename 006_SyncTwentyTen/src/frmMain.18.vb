@@ -110,6 +110,7 @@ Partial Class frmMain
                     .Fields("Contact_Folder_Store_Name").Value = strStoreName
                     .Fields("User_Contacts_Database").Value = iLoop.strTableName
                     .Fields("Convert_Private_Contacts").Value = True
+                    .Fields("User_Contacts_Database_Shared").Value = False
                     Call Database_Access_Routines.PCRM_Status_Handling_Module("Set Contact Folder Settings For User. 011", True, 0)
 
                     ' The profile is only filled in when none is set yet. The calendar and tasks
@@ -120,6 +121,7 @@ Partial Class frmMain
                     End If
 
                     chkIncludePrivate.Checked = True
+                    txtContactFolderSharedInfo.Visible = False
                     Call Database_Access_Routines.PCRM_Status_Handling_Module("Set Contact Folder Settings For User. 012", True, 0)
                     Call .Update()
                     Call Database_Access_Routines.PCRM_Status_Handling_Module("Set Contact Folder Settings For User. 013", True, 0)
@@ -291,11 +293,13 @@ Retrieve_New_Activity_Table_Name_Error:
                 Call .Find("EmailMatchupDatabase = 'EmailMatchup" & iTableNumber & "'")
                 If .EOF Then
                     Call Database_Access_Routines.Create_Index_Tablename("EmailMatchup" & iTableNumber, IndexTableType.iEmailMatchList)
-                    Return "EmailMatchup" & iTableNumber
+                    Create_New_Email_Matchup_Table_Name = "EmailMatchup" & iTableNumber
+                    Exit For
                 End If
             End With
         Next
 Create_New_Email_Matchup_Table_Name_Exit:
+        Call Database_Access_Routines.Close_Records(rstEmailMatchup)
         Exit Function
 Create_New_Email_Matchup_Table_Name_Error:
         MsgBox("Failed Create New Email Matchup Table Name. Error: " & Err.Description, MsgBoxStyle.OkOnly, "torvolio Sync")
