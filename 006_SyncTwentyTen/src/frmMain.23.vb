@@ -214,6 +214,12 @@ Partial Class frmMain
         End If
         bolCreatedContactDB = False
 
+        ' Without a selected user the routine stops, as the Seek below needs the user ID.
+        If Len(txtCurrentUserID.Text) = 0 Then
+            MsgBox("You must first select a user.", , "torvolio Sync")
+            Exit Sub
+        End If
+
         StatusBar1.Panels(0).Text = "Starting Exchange/Outlook"
 
         ' The session uses the Outlook or Exchange mode chosen in the combo. On failure nothing in
@@ -360,6 +366,8 @@ Partial Class frmMain
 ExitHere:
         ' Reached on success and, through Resume ExitHere, after an error, so the label's
         ' highlight is always reset to the default back color.
+        On Error Resume Next
+        Close_Records(rst_Current_User_Temp)
         lblContactFolder.BackColor = Color.Empty
         Exit Sub
 
@@ -391,9 +399,11 @@ ErrorTrap:
         End If
 
 
-        ' The message is shown but the routine continues, and the Seek below then uses the empty
-        ' user ID.
-        If Len(txtCurrentUserID.Text) = 0 Then MsgBox("You must first select a user.", , "torvolio Sync")
+        ' Without a selected user the routine stops, as the Seek below needs the user ID.
+        If Len(txtCurrentUserID.Text) = 0 Then
+            MsgBox("You must first select a user.", , "torvolio Sync")
+            Exit Sub
+        End If
 
         StatusBar1.Panels(0).Text = "Starting Exchange/Outlook"
 
@@ -501,6 +511,8 @@ ErrorTrap:
         End If
 ExitHere:
         ' Reached after success or error, so the highlight is always cleared.
+        On Error Resume Next
+        Close_Records(rstDatabaseSettings)
         lblTodosFolder.BackColor = Color.Empty
         Exit Sub
 ErrorTrap:
@@ -529,9 +541,11 @@ ErrorTrap:
         End If
 
 
-        ' The message is shown but the routine continues, and the Seek below then uses the empty
-        ' user ID.
-        If Len(txtCurrentUserID.Text) = 0 Then MsgBox("You must first select a user.", , "torvolio Sync")
+        ' Without a selected user the routine stops, as the Seek below needs the user ID.
+        If Len(txtCurrentUserID.Text) = 0 Then
+            MsgBox("You must first select a user.", , "torvolio Sync")
+            Exit Sub
+        End If
 
         StatusBar1.Panels(0).Text = "Starting Exchange/Outlook"
 
@@ -633,6 +647,8 @@ ErrorTrap:
         End If
 ExitHere:
         ' Reached after success or error, so the highlight is always cleared.
+        On Error Resume Next
+        Close_Records(rstDatabaseSettings)
         lblAppointmentFolder.BackColor = Color.Empty
         Exit Sub
 ErrorTrap:
