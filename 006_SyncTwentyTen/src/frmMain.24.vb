@@ -389,7 +389,7 @@ Err_Handler:
         Else
             sender.Checked = True
         End If
-        DB_Level.iDebug_Interface = True
+        DB_Level.iDebug_Interface = MenuItem106.Checked
     End Sub
 
     Private Sub MenuItem107_Click(sender As System.Object, e As System.EventArgs) Handles MenuItem107.Click
