@@ -503,8 +503,7 @@ Partial Class frmMain
         '
         'Button34
         '
-        Me.Button34.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Button34.Location = New System.Drawing.Point(1742, -348)
+        Me.Button34.Location = New System.Drawing.Point(1890, 0)
         Me.Button34.Name = "Button34"
         Me.Button34.Size = New System.Drawing.Size(359, 71)
         Me.Button34.TabIndex = 4
