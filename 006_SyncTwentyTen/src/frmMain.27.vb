@@ -284,7 +284,7 @@ Partial Friend Class frmMain
         ' Setting Checked to True below raises this event again only when the box was unchecked.
         ' The re-entered pass finds the box already checked, so it causes no further change.
         If Not GlobalVariables.bolFirstTimeUp Then
-            If Not chkAttachEmailToContact.Checked Then
+            If Not chkAttachEmailToContact.Checked And Not chkEmailExtractText.Checked Then
                 MsgBox("Email Attachment is disabled. You can not disable Email Extraction. Enable Email Attachment.", MsgBoxStyle.OkOnly, "torvolio Sync")
                 chkEmailExtractText.Checked = True
             End If
