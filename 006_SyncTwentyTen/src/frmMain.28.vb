@@ -127,6 +127,8 @@ Partial Friend Class frmMain
             Exit Sub
         End If
 
+        On Error GoTo PROC_ERR
+
         strStepLog = "SCNT 1"
         ' Give focus back to the main window once the modal dialog closes.
         frmMainInterface.Activate()
@@ -255,6 +257,12 @@ PROC_ERR:
             fldSelectedInboxDestination = RDOSession.PickFolder(, "Select the Inbox Destination Folder", Me)
         End If
         StatusBar1.Panels(0).Text = ""
+        If Err.Number <> 0 Then
+            MsgBox("Error on folder selection. Error: " & Err.Description)
+            Err.Clear()
+            Exit Sub
+        End If
+        On Error GoTo PROC_ERR
         strStepLog = "SCNT 1"
         frmMainInterface.Activate()
 
@@ -370,6 +378,12 @@ PROC_ERR:
             fldSelectedSentItems = RDOSession.PickFolder(, "Select the Sent Items Destination Folder", Me)
         End If
         StatusBar1.Panels(0).Text = ""
+        If Err.Number <> 0 Then
+            MsgBox("Error on folder selection. Error: " & Err.Description)
+            Err.Clear()
+            Exit Sub
+        End If
+        On Error GoTo PROC_ERR
         strStepLog = "SCNT 1"
         frmMainInterface.Activate()
 
