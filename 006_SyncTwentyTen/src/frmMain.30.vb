@@ -52,7 +52,7 @@ Partial Friend Class frmMain
         Database_Access_Routines.Open_Records("Users", 3, "Enable ALl Users", rsUsers)
         ' End after the loop stops the process, so the enabled flags are read again on the next
         ' start.
-        If rsUsers.EOF Then rsUsers.MoveFirst()
+        If Not rsUsers.EOF Then rsUsers.MoveFirst()
         Do While Not rsUsers.EOF
             rsUsers.Fields("Enabled").Value = True
             rsUsers.Update()
@@ -110,6 +110,7 @@ L0:
             Exit Sub
 L1:
             MsgBox("Set Users Act! Login. Error: " & Err.Description)
+            Database_Access_Routines.Close_Records(rsUsers)
             Resume L0
         End If
     End Sub
@@ -293,14 +294,14 @@ L1:
                     ' new row, and the folder IDs refer to the old mail store.
                     If strFieldName = "ID" Or strFieldName = "UserName" Or strFieldName = "Contact_Folder_Name" Or strFieldName = "Contact_Folder_EntryID" Or strFieldName = "Contact_Folder_StoreID" Or strFieldName = "Calendar_Folder_Name" Or strFieldName = "Calendar_Folder_EntryID" Or strFieldName = "Calendar_Folder_StoreID" Or strFieldName = "Todo_Folder_Name" Or strFieldName = "Todo_Folder_EntryID" Or strFieldName = "Todo_Folder_StoreID" Then
                     Else
-                        ' From here on, errors resume next for the rest of this sub. A column
-                        ' missing from the new Users table is then skipped, and later failures no
-                        ' longer jump to L1.
+                        ' Errors resume next for this one copy, so a column missing from the new
+                        ' Users table is skipped. Later failures still jump to L1.
                         On Error Resume Next
                         rsUsers.Fields(strFieldName).Value = rsOldUsers.Fields(strFieldName).Value
                         If Err.Number <> 0 Then
                             Err.Clear()
                         End If
+                        On Error GoTo L1
                     End If
                     ' These resets run after every field copy, so whatever column order the legacy
                     ' table has, these fields always end up blank or False. That includes the
@@ -328,14 +329,15 @@ L1:
         Loop
         Database_Access_Routines.Close_Records(rsOldUsers)
         Database_Access_Routines.Close_Records(rsUsers)
+        MsgBox("All Data Copied.")
 L0:
         Database_Access_Routines.Close_Records(rsOldUsers)
         Database_Access_Routines.Close_Records(rsUsers)
-        MsgBox("All Data Copied.")
         Exit Sub
 L1:
         ' strLocation names the last step reached before the failure, for example
         ' Copy_User_Records1006 when the legacy table would not open.
+        MsgBox("Copy Legacy User Settings. Error: " & Err.Description)
         Database_Access_Routines.PCRM_Status_Handling_Module("Error at " & strLocation & " Err Number: " & Err.Number & ", " & Err.Description & "Called From Module:  Copy User Database to New Index.", True, 0)
         Resume L0
     End Sub
