@@ -136,14 +136,14 @@ Partial Friend Class frmMain
         End If
         WshShell = CreateObject("WScript.Shell")
         strStartupPath = WshShell.SpecialFolders("Startup")
-        If System.IO.File.Exists(strStartupPath & "torvolio-Sync-Background.lnk") Then
-            System.IO.File.Delete(strStartupPath & "torvolio-Sync-Background.lnk")
-        End If
 
         ' Without a Startup folder path, no shortcut can be written.
         If Len(strStartupPath) = 0 Then MsgBox("Failed to retrieve Start Menu. Shortcut has to be created manually in the Start Menu.") : Exit Sub
         If Microsoft.VisualBasic.Right(strStartupPath, 1) <> "\" Then
             strStartupPath = strStartupPath & "\"
+        End If
+        If System.IO.File.Exists(strStartupPath & "torvolio-Sync-Background.lnk") Then
+            System.IO.File.Delete(strStartupPath & "torvolio-Sync-Background.lnk")
         End If
         shortcut = WshShell.CreateShortcut(strStartupPath & "torvolio-Sync-Background.lnk")
         shortcut.TargetPath = Mydirectory & "torvolio-Sync-Background-Manager.exe"
