@@ -94,6 +94,7 @@ Partial Friend Class frmMain
 
         ' ACTFM.Users is only read after this login succeeds.
         If ACT_Login_With_Username_And_Password(frmMainInterface.Current_User.Text, frmMainInterface.txtUsernameLogin.Text, frmMainInterface.txtACTUserPassword.Text, frmMainInterface.txtDatabase.Text, True).bolLoginSuccess = False Then
+            Close_Records(Calendar_Mashup_Recordset)
             Exit Sub
         End If
 
@@ -105,7 +106,7 @@ Partial Friend Class frmMain
         Dim varACT_ID As String
 
         ' Each row is compared with the row after it, and the later one is deleted when the IDs
-        ' match. After a delete the cursor steps past the deleted row before the next comparison.
+        ' match. After a delete the cursor steps back to the kept row so it is compared with the next one.
         Do While Not (Calendar_Mashup_Recordset.EOF)
 
             '#------- force MoveNext() right at the beginning
@@ -127,7 +128,7 @@ Partial Friend Class frmMain
                 Calendar_Mashup_Recordset.Delete(AffectEnum.adAffectCurrent)
 
                 If (Not (Calendar_Mashup_Recordset.EOF)) Then
-                    Calendar_Mashup_Recordset.MoveNext()
+                    Calendar_Mashup_Recordset.MovePrevious()
                 End If
 
             End If
@@ -450,6 +451,13 @@ rndMash:
         End If
 
 
+        If rdoCalendar_Store Is Nothing Then
+            If bolMessage = True Then
+                MsgBox("There is no store saved for the destination Calendar folder. Select the Calendar folder again.")
+            End If
+            Exit Sub
+        End If
+
         Dim rdoCategories As Redemption.RDOCategories
         rdoCategories = rdoCalendar_Store.Categories
 
@@ -520,7 +528,7 @@ rndMash:
             Exit Sub
         End If
 
-        If Current_Calendar_Mashup_User Is Nothing Then
+        If Current_Calendar_Mashup_User Is Nothing OrElse Current_Calendar_Mashup_User.ListView Is Nothing Then
             MsgBox("You must select a Calendar Mashup User to copy the category to.")
             Exit Sub
         End If
@@ -750,6 +758,7 @@ rndMash:
 
         If Inbox_Folder Is Nothing Then
             MsgBox("There is no Inbox folder defined.")
+            Exit Sub
         End If
 
         On Error GoTo ErrorHandler
@@ -760,6 +769,10 @@ rndMash:
         txtInboxStoreName.Text = Inbox_Folder.Parent.Store.Name
 
         bolUserSettingsChanged = True
+
+        On Error Resume Next
+
+        Err.Clear()
 
         SentItems_Folder = RDOSession.Stores.GetDefaultFolder(Redemption.rdoDefaultFolders.olFolderSentMail)
 
