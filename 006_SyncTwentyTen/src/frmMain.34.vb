@@ -144,6 +144,8 @@ Partial Friend Class frmMain
         Call Set_Contact_Folder_Settings_For_User(txtContactFolder.Text, _
                     txtContactsEntryID.Text, txtContactsStoreID.Text, txtA2OID.Text, _
                   txtContactStoreName.Text)
+        On Error Resume Next
+        Err.Clear()
         recFolderItems1 = RDOSession.Stores.GetDefaultFolder(rdoDefaultFolders.olFolderCalendar)
 
         If Err.Number <> 0 Then
@@ -179,6 +181,8 @@ Partial Friend Class frmMain
         Dim strTasksEntryID As String
 
         ' The Tasks folder is stored without the EntryID check used for Contacts and Calendar.
+        On Error Resume Next
+        Err.Clear()
         recFolderItems2 = RDOSession.Stores.GetDefaultFolder(rdoDefaultFolders.olFolderTasks)
 
         If recFolderItems2 Is Nothing Then
