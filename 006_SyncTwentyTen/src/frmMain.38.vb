@@ -203,6 +203,7 @@ Partial Friend Class frmMain
                 rs.Update()
                 rs.Requery()
             Else
+                Outlook_Field_Type = rs.Fields("Outlook_Field_Type").Value
                 MsgBox("The field " & Outlook_Field_Name & " already exists.")
             End If
             Close_Records(rs)
@@ -241,9 +242,10 @@ Partial Friend Class frmMain
 
 exitSub:
         Exit Sub
-' Only rs is closed here. The message shows Err.Description from the line that failed.
+' Both recordsets are closed here. The message shows Err.Description from the line that failed.
 errorHandler:
         Close_Records(rs)
+        If rs1 IsNot Nothing Then Close_Records(rs1)
         MsgBox("Error on adding Outlook Field from Field Map. Error: " & Err.Description)
         Resume exitSub
 
@@ -434,7 +436,7 @@ errorHandler:
                "   2- Make sure that you have permission to create services on your system" & vbCrLf &
                "   3- When Windows does not allow torvolio Sync to create the service, torvolio Sync may exit prematurely." & vbCrLf &
                "   4- To start the torvolio Sync Windows Service manually, enter the command on the Windows Command Screen:" & vbCrLf & vbCrLf &
-                     "              SC start torvolio.Sync.SVC" & vbCrLf & vbCrLf &
+                     "              SC start torvolio.Sync.SVC." & Service_Suffix & vbCrLf & vbCrLf &
                "   5- After the service is registered, you must open the torvolio.Sync.SVC properties (using services.msc) and set the logon username (" & Our_License_Manager.varUsername & ") and password.")
 
         my_program_path = Get_Application_Registry_Data(7)
@@ -540,7 +542,21 @@ errorHandler:
             Err.Clear()
         End Try
 
-        MsgBox("torvolio Sync Service has been stopped.")
+        frmMainInterface.StatusBarPanel1.Text = "Checking for torvolio.Sync.SVC." & Service_Suffix
+        pause_time(7)
+
+        Try
+            OutlookService.Refresh()
+            If OutlookService.Status = ServiceControllerStatus.Stopped Then
+                MsgBox("torvolio Sync Service has been stopped.")
+            Else
+                MsgBox("torvolio Sync Windows Service torvolio.Sync.SVC." & Service_Suffix & " did not stop.")
+            End If
+        Catch ex As Exception
+            MsgBox("torvolio Sync could not read the status of torvolio.Sync.SVC." & Service_Suffix & ". Error: " & Err.Description)
+            Err.Clear()
+        End Try
+
         frmMainInterface.StatusBarPanel1.Text = ""
 
     End Sub

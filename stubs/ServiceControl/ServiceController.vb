@@ -26,6 +26,10 @@ Namespace System.ServiceProcess
             End Get
         End Property
 
+        ''' <summary>Nothing to do: Status reads the records anew each time.</summary>
+        Public Sub Refresh()
+        End Sub
+
     End Class
 
 End Namespace
