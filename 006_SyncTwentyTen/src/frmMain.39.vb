@@ -276,9 +276,9 @@ Partial Friend Class frmMain
         ' Setting Sorted after filling sorts the items already added, so index 0 is the
         ' alphabetically first history type.
         ComboInboxHistoryType.Sorted = True
-        ' At least one history type must match, because index 0 on an empty list is out of range.
-        ' Setting the index also raises SelectedIndexChanged on this combo.
-        ComboInboxHistoryType.SelectedIndex = 0
+        ' Index 0 is selected only when a history type matches, because index 0 on an empty list
+        ' is out of range. Setting the index also raises SelectedIndexChanged on this combo.
+        If ComboInboxHistoryType.Items.Count > 0 Then ComboInboxHistoryType.SelectedIndex = 0
     End Sub
 
     Private Sub ComboDefaultSentItemsActivity_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboDefaultSentItemsActivity.SelectedIndexChanged
@@ -300,9 +300,9 @@ Partial Friend Class frmMain
         Loop
         Close_Records(History_Types)
         ComboSentItemsHistoryType.Sorted = True
-        ' At least one matching history type is needed here too, since index 0 on an empty list is
-        ' out of range.
-        ComboSentItemsHistoryType.SelectedIndex = 0
+        ' Index 0 is selected only when a history type matches here too, since index 0 on an
+        ' empty list is out of range.
+        If ComboSentItemsHistoryType.Items.Count > 0 Then ComboSentItemsHistoryType.SelectedIndex = 0
 
         ' Here the changed flag is set after the history list is rebuilt, whereas the inbox
         ' handler sets it before.
