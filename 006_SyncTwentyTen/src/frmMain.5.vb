@@ -113,6 +113,12 @@ Private Sub BrowseForDatabase_Click(ByVal eventSender As System.Object, ByVal ev
 
     bolLoginResult = Open_New_ACT_Database_Login_And_Set_All_Fields(cFileName, True)
 
+    If Err.Number <> 0 Then
+        MsgBox("Error during database login: " & Err.Description, MsgBoxStyle.OkOnly, "torvolio Sync")
+        Err.Clear()
+        bolLoginResult = False
+    End If
+
     If (DB_Level.iDB_Login_And_Database = True) Then PCRM_Status_Handling_Module("DBG1002-c: After the Login ", True, 0)
 
     ' Both outcomes close the window, so the new database is only used after a restart.
@@ -122,6 +128,11 @@ Private Sub BrowseForDatabase_Click(ByVal eventSender As System.Object, ByVal ev
         frmCountryCode.ShowDialog()
 
         Call Refresh_Opportunity_Fields_and_Lists(Nothing, Nothing)
+
+        If Err.Number <> 0 Then
+            MsgBox("Error while refreshing the opportunity fields: " & Err.Description, MsgBoxStyle.OkOnly, "torvolio Sync")
+            Err.Clear()
+        End If
 
         MsgBox("torvolio Sync must now exit. Please restart torvolio Sync from the Start menu in Windows.")
         Me.Close()
@@ -176,14 +187,17 @@ Private Sub frmMain_FormClosing(sender As Object, e As FormClosingEventArgs) Han
             Call Update_ALL_Database_Settings()
         End If
 
+    Catch ex As Exception
+
+        MsgBox("Settings could not be saved: " & ex.Message, MsgBoxStyle.OkOnly, "torvolio Sync")
+        Err.Clear()
+
+    Finally
+
         Call Close_Records(rstActivitiesSyncDB)
         Call Close_Records(rstContactSyncDB)
         Call Close_Records(rstDatabaseSettings)
         Call Close_Records(rstUsers)
-
-    Catch ex As Exception
-
-        Err.Clear()
 
     End Try
 
