@@ -54,8 +54,8 @@ Partial Friend Class frmMain
 
         'create the log directory if it doesn't exist:
 
-        If Not System.IO.Directory.Exists(Working_Directory & "pcrmlog") Then
-            System.IO.Directory.CreateDirectory(Working_Directory & "pcrmlog")
+        If Not System.IO.Directory.Exists(System.IO.Path.Combine(Working_Directory, "pcrmlog")) Then
+            System.IO.Directory.CreateDirectory(System.IO.Path.Combine(Working_Directory, "pcrmlog"))
         End If
 
         'Create the log filename
