@@ -381,7 +381,7 @@ ErrorHandler:
         End If
 
         On Error GoTo ErrorHandler
-        If Not actLOGIN.ACT_Login_With_Username_And_Password(frmMainInterface.Current_User.Text, frmMainInterface.txtUsernameLogin.Text, frmMainInterface.txtACTUserPassword.Text, frmMainInterface.txtDatabase.Text, True).bolLoginSuccess Then Exit Sub
+        If Not actLOGIN.ACT_Login_With_Username_And_Password(frmMainInterface.Current_User.Text, frmMainInterface.txtUsernameLogin.Text, frmMainInterface.txtACTUserPassword.Text, frmMainInterface.txtDatabase.Text, True).bolLoginSuccess Then GoTo ResumeLine
 
         For Each Current_User In ACTFM.Users.Users
             With Current_User
