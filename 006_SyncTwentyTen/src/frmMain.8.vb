@@ -397,12 +397,12 @@ ExitHandler:
                             Dim strTemp_ID As String = .Fields("ID").Value
 
                             ' With no admin name every user writes key 10, so the last user
-                            ' processed wins. The comparison here is case-sensitive, unlike the
+                            ' processed wins. The comparison here ignores case, like the
                             ' Enabled check above.
                             If frmMainInterface.txtAdminUsername.Text = "" Then
                                 Call Set_Registry_Data(10, strTemp_ID)
                             Else
-                                If ACTFM.Users.Users.Item(iUserCounter).UserLogOn.ToString = frmMainInterface.txtAdminUsername.Text Then
+                                If UCase(ACTFM.Users.Users.Item(iUserCounter).UserLogOn.ToString) = UCase(frmMainInterface.txtAdminUsername.Text) Then
                                     Call Set_Registry_Data(10, strTemp_ID)
                                 End If
                             End If
@@ -423,6 +423,7 @@ ExitHandler:
         Exit Sub
 ErrorHandler:
         MsgBox("Error on Add ACT Users To User Database. Error: " & Err.Description, , "torvolio Sync")
+        Close_Records(rstTemp)
         Resume ExitHandler
 
 ExitHandler:
@@ -569,6 +570,7 @@ ExitHandler:
         Exit Sub
 ErrorHandler:
         MsgBox("Error on Add ACT Users To User Database. Error: " & Err.Description, , "torvolio Sync")
+        Close_Records(rstTemp)
         Resume ExitHandler
 
 ExitHandler:
@@ -635,7 +637,9 @@ ErrorHandler:
     End Sub
 
     Private Sub ListNewOutlookFields_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ListNewOutlookFields.Click
-        Current_Outlook_Item = ListNewOutlookFields.SelectedItems(0)
+        If ListNewOutlookFields.SelectedItems.Count > 0 Then
+            Current_Outlook_Item = ListNewOutlookFields.SelectedItems(0)
+        End If
     End Sub
 
     Private Sub UnsetACTFieldMatch_Click_1(sender As Object, e As EventArgs) Handles UnsetACTFieldMatch.Click
