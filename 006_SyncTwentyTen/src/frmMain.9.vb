@@ -127,6 +127,10 @@ ProgramExit:
 
 HandleErrors:
         MsgBox("Error on Update Act! Field Map. Error: " & Err.Description)
+        If actFieldMatch.State <> ADODB.ObjectStateEnum.adStateClosed Then
+            If actFieldMatch.EditMode <> ADODB.EditModeEnum.adEditNone Then actFieldMatch.CancelUpdate()
+            Call Close_Records(actFieldMatch)
+        End If
         Resume ProgramExit
 
     End Sub
@@ -187,6 +191,10 @@ ProgramExit:
 
 HandleErrors:
         MsgBox("Error on Update the Whole Act! Field Map. Error: " & Err.Description)
+        If actFieldMatch.State <> ADODB.ObjectStateEnum.adStateClosed Then
+            If actFieldMatch.EditMode <> ADODB.EditModeEnum.adEditNone Then actFieldMatch.CancelUpdate()
+            Call Close_Records(actFieldMatch)
+        End If
         Resume ProgramExit
 
     End Sub
