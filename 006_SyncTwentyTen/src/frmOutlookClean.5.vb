@@ -281,12 +281,14 @@ ErrorHandler:
                 Application.DoEvents()
             End If
 
-            ' The item is assigned to an RDOTaskItem, so anything in the folder that is not a task
-            ' raises an error here.
-            propDistListItem = objFolderItems.Item(lngCount)
-
-            If propDistListItem.Complete = True Then
-                propDistListItem.Delete()
+            ' Only items that are tasks are assigned to an RDOTaskItem; anything else in the folder
+            ' is skipped.
+            Dim objLoopItem As Object = objFolderItems.Item(lngCount)
+            If TypeOf objLoopItem Is Redemption.RDOTaskItem Then
+                propDistListItem = objLoopItem
+                If propDistListItem.Complete = True Then
+                    propDistListItem.Delete()
+                End If
             End If
         Next
         ' When bolOnErrorResumeNext is set, errors inside the loop do not stop it. Any error still
@@ -438,6 +440,7 @@ ErrorHandler:
     ''' Brings the current status window back to the front after it has been covered or hidden.
     ''' </summary>
     Private Sub btnViewStatus_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnViewStatus.Click
+        If frmStatusFormDisplay.IsDisposed Then frmStatusFormDisplay = New frmStatusForm
         frmStatusFormDisplay.Show()
         frmStatusFormDisplay.BringToFront()
     End Sub
