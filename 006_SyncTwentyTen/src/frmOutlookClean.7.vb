@@ -248,6 +248,7 @@ Exit_Execute:
 
 Err_Execute:
         PCRM_Status_Handling_Module("Error at " & strActID & " on Clean Contact Index. Error: " & Err.Description, True, 0)
+        Close_Records(rstContacts)
         Resume Exit_Execute
 
     End Sub
@@ -334,6 +335,7 @@ Exit_Execute:
 
 Err_Execute:
         PCRM_Status_Handling_Module("Error at " & strActID & " on Clean Calendar Index. Error: " & Err.Description, True, 0)
+        Close_Records(rstContacts)
         Resume Exit_Execute
 
     End Sub
