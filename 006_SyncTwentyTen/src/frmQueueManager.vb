@@ -10,6 +10,10 @@ Public Class frmQueueManager
             ' Answering No closes the window and discards the changes.
             If Answer = MsgBoxResult.Yes Then
                 Save_Settings()
+                If bolQueueChanges = True Then
+                    MsgBox("Changes could not be saved.")
+                    Exit Sub
+                End If
                 MsgBox("Changes Saved.")
             End If
         End If
