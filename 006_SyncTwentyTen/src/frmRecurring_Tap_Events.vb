@@ -51,7 +51,7 @@ Public Class frmRecurring_Tap_Events
         Dim DescOther As ActivityFieldDescriptor
         Dim inFilter As ActivityInFilterCriteria()
 
-        DelegatorDelegationGrantor = GlobalVariables.ACTFM.CalendarDelegates.UserAsDelegationGrantor
+        If GlobalVariables.ACTFM IsNot Nothing Then DelegatorDelegationGrantor = GlobalVariables.ACTFM.CalendarDelegates.UserAsDelegationGrantor
 
         ReDim DelegatorIDRestricted(0)
         ' New Guid throws if the text box does not hold a GUID, before any status or login step.
@@ -154,10 +154,11 @@ Public Class frmRecurring_Tap_Events
                 sActivityRecurFrequency = oActivity1.RecurPeriod.ToString
                 Dim recurSpecification As ActivityRecurSpec
                 recurSpecification = oActivity1.RecurSpec
+                Dim dOldEndDate As DateTime = recurSpecification.EndDate
+                Dim bWasEndless As Boolean = recurSpecification.IsEndless
                 If recurSpecification.IsEndless = True Then
-                    ' IsEndless is cleared before the combo choice is read, so an endless series
-                    ' whose frequency is set to "<None>" or is not listed still becomes bounded,
-                    ' with no EndDate set here.
+                    ' IsEndless is cleared before the combo choice is read; it is restored below
+                    ' when no EndDate is set here.
                     recurSpecification.IsEndless = False
                     iEndlessCounter = iEndlessCounter + 1
                 End If
@@ -223,6 +224,11 @@ Public Class frmRecurring_Tap_Events
                         End Select
                 End Select
 
+                If bWasEndless AndAlso recurSpecification.EndDate = dOldEndDate Then
+                    recurSpecification.IsEndless = True
+                    iEndlessCounter = iEndlessCounter - 1
+                End If
+
                 ' Update runs for every recurring series that has not expired, including those
                 ' where no field was changed.
                 TaskListItems.Item(iLoop).Update()
@@ -275,7 +281,7 @@ Public Class frmRecurring_Tap_Events
         Dim DescOther As ActivityFieldDescriptor
         Dim inFilter As ActivityInFilterCriteria()
 
-        DelegatorDelegationGrantor = GlobalVariables.ACTFM.CalendarDelegates.UserAsDelegationGrantor
+        If GlobalVariables.ACTFM IsNot Nothing Then DelegatorDelegationGrantor = GlobalVariables.ACTFM.CalendarDelegates.UserAsDelegationGrantor
 
         ReDim DelegatorIDRestricted(0)
         DelegatorIDRestricted(0) = New Guid(GlobalVariables.frmMainInterface.txtCurrentUserID.Text)
