@@ -23,9 +23,8 @@ Public Class frmRemoveACTActivitiesAfterDate
         '================================================================================================================================================
 
         strAct_ID_Modfier = DatePart(DateInterval.Month, dDateToCut.Value) & "/" & DatePart(DateInterval.Day, dDateToCut.Value) & "/" & DatePart(DateInterval.Year, dDateToCut.Value) & " " & DatePart(DateInterval.Hour, dTimeToCut.Value) & ":" & DatePart(DateInterval.Minute, dTimeToCut.Value)
-        ' The string is converted with the current culture, so this relies on the culture reading
-        ' month before day.
-        datModifiedDate = strAct_ID_Modfier
+        ' The string is read as month before day whatever the current culture.
+        datModifiedDate = Date.ParseExact(strAct_ID_Modfier, "M/d/yyyy H:m", System.Globalization.CultureInfo.InvariantCulture)
 
 
         ' Create a filter to return all contacts created after a certain date.
@@ -97,6 +96,7 @@ Public Class frmRemoveACTActivitiesAfterDate
     End Sub
     Private Sub Btn_Preview50(sender As Object, e As EventArgs) Handles Button3.Click
         Dim ModifiedDate As Date
+        ModifiedDate = New Date(dDateToCut.Value.Year, dDateToCut.Value.Month, dDateToCut.Value.Day, dTimeToCut.Value.Hour, dTimeToCut.Value.Minute, 0)
         'Start a connection to the Act! Server
         '================================================================================================================================================
         If ACT_Login_With_Username_And_Password(frmMainInterface.txtAdminUsername.Text, frmMainInterface.txtAdminUsername.Text, frmMainInterface.txtAdminPassword.Text, frmMainInterface.txtDatabase.Text, False).bolLoginSuccess = False Then
