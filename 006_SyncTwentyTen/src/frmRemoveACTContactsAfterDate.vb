@@ -30,7 +30,7 @@ Public Class frmRemoveACTContactsAfterDate
             strDateTimeToSet = DatePart(DateInterval.Month, Me.dDateToCut.Value) & "/" & DatePart(DateInterval.Day, Me.dDateToCut.Value) & "/" & _
                 DatePart(DateInterval.Year, Me.dDateToCut.Value) & " " & DatePart(DateInterval.Hour, Me.dTimeToCut.Value) & ":" & _
                 DatePart(DateInterval.Minute, Me.dTimeToCut.Value)
-            dDateTimeToSet = CDate(strDateTimeToSet)
+            dDateTimeToSet = Date.ParseExact(strDateTimeToSet, "M/d/yyyy H:m", System.Globalization.CultureInfo.InvariantCulture)
 
             Dim MyFilter(0) As Act.Framework.IFilterCriteria
             Dim cContacts As ContactList
@@ -124,7 +124,7 @@ skipme:
             strDateTimeToSet = DatePart(DateInterval.Month, Me.dDateToCut.Value) & "/" & DatePart(DateInterval.Day, Me.dDateToCut.Value) & "/" & _
                 DatePart(DateInterval.Year, Me.dDateToCut.Value) & " " & DatePart(DateInterval.Hour, Me.dTimeToCut.Value) & ":" & _
                 DatePart(DateInterval.Minute, Me.dTimeToCut.Value)
-            dDateTimeToSet = CDate(strDateTimeToSet)
+            dDateTimeToSet = Date.ParseExact(strDateTimeToSet, "M/d/yyyy H:m", System.Globalization.CultureInfo.InvariantCulture)
 
             Dim MyFilter(0) As Act.Framework.IFilterCriteria
             Dim cContacts As ContactList
