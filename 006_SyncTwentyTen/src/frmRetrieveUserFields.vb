@@ -106,7 +106,6 @@ Friend Class frmRetrieveUserFields
         Dim oContacts As Redemption.RDOFolder
         oContacts = CType(GlobalVariables.RDOSession.PickFolder, Redemption.RDOFolder)
 
-        StoreID = oContacts.StoreID
         Me.Activate()
 
         If oContacts Is Nothing Then
@@ -114,6 +113,7 @@ Friend Class frmRetrieveUserFields
             Me.Close()
             Exit Sub
         End If
+        StoreID = oContacts.StoreID
 
         ' Only the first 11 characters are compared, upper-cased, so derived classes such as
         ' "IPM.Contact.Custom" are accepted.
@@ -121,6 +121,7 @@ Friend Class frmRetrieveUserFields
             MsgBox("Choose an Outlook Folder that contains contacts.")
             GlobalVariables.frmMainInterface.Activate()
             Me.Close()
+            Exit Sub
         End If
 
         Me.Activate()
@@ -314,6 +315,7 @@ Finished_New_Field:
 
 RetrieveUserFields_Error:
         MsgBox("Error: " & Current_String & " on Item click. Error: " & Err.Description)
+        If adoOutlookFields.State <> ADODB.ObjectStateEnum.adStateClosed Then Close_Records(adoOutlookFields)
 
     End Sub
 
