@@ -93,6 +93,7 @@ Friend Class frmSelectContacts
 
             If My.Computer.FileSystem.FileExists(strDatabase) = False Then
                 MsgBox("Database " & strDatabase & "does not exist. Cannot list contacts for user: " & ADO_Recordset.Fields("UserName").Value)
+                Close_Records(ADO_Recordset)
                 Exit Sub
             End If
 
@@ -146,6 +147,7 @@ Friend Class frmSelectContacts
             udtLogin = ACT_Login_With_Username_And_Password((ListUsers.SelectedItems(0).Text), strUsername, strPassword, strDatabase, True)
             If udtLogin.bolLoginSuccess = False Then
                 MsgBox("Failed to login to the Act! Database:" & strDatabase)
+                Close_Records(ADO_Recordset)
                 ListContacts.Items.Clear()
                 StatusBar1.Panels.Item(0).Text = "Total Contacts: 0"
             Else
@@ -358,6 +360,9 @@ DoneWithListing:
         Exit Sub
 ErrorHandler:
         MsgBox("Error: " & strErrorMsg & ". Error: " & Err.Description)
+        bolListingContacts = False
+        bolStopListingContacts = False
+        CancelConvert.Text = "Close"
     End Sub
 
     Private Sub frmSelectContacts_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
@@ -441,7 +446,9 @@ errHandler:
 
 		On Error GoTo ErrorHandler
         SaveFileDialog1.Title = "Select Destination File"
-        SaveFileDialog1.ShowDialog()
+        If SaveFileDialog1.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then
+            Exit Sub
+        End If
 
         If (SaveFileDialog1 Is Nothing) Then
             Exit Sub
@@ -449,7 +456,7 @@ errHandler:
 
         strOutputFileName = SaveFileDialog1.FileName
 
-        Dim myStream As New IO.FileStream(strOutputFileName, IO.FileMode.OpenOrCreate, IO.FileAccess.Write, IO.FileShare.Delete)
+        Dim myStream As New IO.FileStream(strOutputFileName, IO.FileMode.Create, IO.FileAccess.Write, IO.FileShare.Delete)
         Dim myOutput As New IO.StreamWriter(myStream)
 
         Dim itmX As ListViewItem
@@ -465,6 +472,9 @@ errHandler:
         MsgBox("Done exporting the GUID's for " & ListContacts.Items.Count & " Contacts.")
 
 EndThisFunction:
+        On Error Resume Next
+        If myOutput IsNot Nothing Then myOutput.Close()
+        If myStream IsNot Nothing Then myStream.Close()
 		Exit Sub
 ErrorHandler:
         MsgBox("Error on writing to file: " & strOutputFileName & "Error: " & Err.Description)
