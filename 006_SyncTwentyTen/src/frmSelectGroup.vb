@@ -134,6 +134,7 @@ LocalULtimo:
     End Sub
 
     Private Sub SelectGroup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SelectGroup.Click
+        If TreeViewGroup.SelectedNode Is Nothing Then Exit Sub
         frmMainInterface.txtGroupSelected.Text = TreeViewGroup.SelectedNode.Text
         ' The group ID comes from the Tag, which was stored as a string when the node was added.
         frmMainInterface.txtGroupID.Text = TreeViewGroup.SelectedNode.Tag
