@@ -26,6 +26,7 @@ Public Class frmSelectTreeFormat
 
         ' Layout 1 is shown as selected at start. FixedSingle marks the current choice and Fixed3D
         ' the other one.
+        iSelectedTree = 1
         CurrentTreeViewSelected = TreeView_Common1
         CurrentTreeViewSelected.BorderStyle = BorderStyle.FixedSingle
         CurrentTreeTextSelected = Label3
