@@ -155,6 +155,19 @@ Public Class frmTestEmailParsingStrategy
 
         ' RDO collections are 1-based.
         For i = 1 To myActivityItems.Count
+            ' Runs for every item whose index is a multiple of 10, before any filtering. The
+            ' DoEvents here is the only point during listing where a click on the Stop button gets
+            ' processed.
+            If i Mod 10 = 0 Then
+                ToolStripStatusLabel1.Text = "Listing Emails. " & CStr(i) & " out of " & CStr(lngTotalItemCount)
+                Application.DoEvents()
+
+                If bolStopListing = True Then
+                    MsgBox("Email Listing Stopped.")
+                    Exit For
+                End If
+            End If
+
             On Error Resume Next
             rdoEmail = myActivityItems.Item(i)
 
@@ -206,19 +219,6 @@ Public Class frmTestEmailParsingStrategy
             mividItems.SubItems.Add(rdoEmail.To)
             ' SelectedIndexChanged and Button3 find the email through the EntryID kept in Tag.
             mividItems.Tag = rdoEmail.EntryID
-
-            ' Runs only for items that passed the filter and whose index is a multiple of 10. The
-            ' DoEvents here is the only point during listing where a click on the Stop button gets
-            ' processed.
-            If i Mod 10 = 0 Then
-                ToolStripStatusLabel1.Text = "Listing Emails. " & CStr(i) & " out of " & CStr(lngTotalItemCount)
-                Application.DoEvents()
-
-                If bolStopListing = True Then
-                    MsgBox("Email Listing Stopped.")
-                    Exit For
-                End If
-            End If
 
         Next
 
@@ -600,9 +600,9 @@ ErrHandler:
         If i < 0 Then Return ""
         temp1 = strTextToParse
 
-        ' IndexOf is 0-based but Mid is 1-based and rejects a start of 0, so a label at the very
-        ' start of the text is read from position 1.
-        If i = 0 Then i = 1
+        ' IndexOf is 0-based but Mid is 1-based and rejects a start of 0, so i is turned into the
+        ' 1-based position of the label.
+        i = i + 1
 
         'Now, find the next vbcrlf after the date success. If there is an issue here, it means parsing was not successful. Return empty.
         j = temp1.IndexOf(vbLf, i)
@@ -610,9 +610,9 @@ ErrHandler:
         ' j is -1 when no LF follows the label, and the slice then runs to the end of the text.
         If j > i Then
             'We have our end of text string
-            temp1 = Mid(temp1, i, j - i)
+            temp1 = Mid(temp1, i, j - i + 1)
         Else
-            temp1 = Mid(temp1, i, strTextToParse.Length - i)
+            temp1 = Mid(temp1, i, strTextToParse.Length - i + 1)
         End If
 
         ' Replace removes every copy of the label in the slice, not only the first.
@@ -818,22 +818,22 @@ ErrHandler:
     Private Sub CopySubjectLineToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CopySubjectLineToolStripMenuItem.Click
         If lstCurrentItem Is Nothing Then Return
 
-        txtSubjectLineMatch.Text = lstCurrentItem.Text
-        frmMainInterface.txtSubjectLineMatch.Text = lstCurrentItem.Text
         ComboEmailMatchField.SelectedIndex = 0
         frmMainInterface.ComboParseEmailFieldMatch.SelectedIndex = 0
+        txtSubjectLineMatch.Text = lstCurrentItem.Text
+        frmMainInterface.txtSubjectLineMatch.Text = lstCurrentItem.Text
         Display_Inbox_Email_For_Test_Parsing()
     End Sub
 
     Private Sub CopyEmailFromToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CopyEmailFromToolStripMenuItem.Click
         If lstCurrentItem Is Nothing Then Return
 
+        ComboEmailMatchField.SelectedIndex = 1
+        frmMainInterface.ComboParseEmailFieldMatch.SelectedIndex = 1
+
         ' SubItems 2 and 3 are the From and To columns.
         txtSubjectLineMatch.Text = lstCurrentItem.SubItems(2).Text
         frmMainInterface.txtSubjectLineMatch.Text = lstCurrentItem.SubItems(2).Text
-
-        ComboEmailMatchField.SelectedIndex = 1
-        frmMainInterface.ComboParseEmailFieldMatch.SelectedIndex = 1
         Display_Inbox_Email_For_Test_Parsing()
 
     End Sub
@@ -841,11 +841,11 @@ ErrHandler:
     Private Sub CopyEmailToToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CopyEmailToToolStripMenuItem.Click
         If lstCurrentItem Is Nothing Then Return
 
-        txtSubjectLineMatch.Text = lstCurrentItem.SubItems(3).Text
-        frmMainInterface.txtSubjectLineMatch.Text = lstCurrentItem.SubItems(3).Text
-
         ComboEmailMatchField.SelectedIndex = 2
         frmMainInterface.ComboParseEmailFieldMatch.SelectedIndex = 2
+
+        txtSubjectLineMatch.Text = lstCurrentItem.SubItems(3).Text
+        frmMainInterface.txtSubjectLineMatch.Text = lstCurrentItem.SubItems(3).Text
         Display_Inbox_Email_For_Test_Parsing()
     End Sub
 
@@ -891,7 +891,7 @@ ErrHandler:
     Private Sub txtSubjectLineMatch_TextChanged(sender As Object, e As EventArgs) Handles txtSubjectLineMatch.TextChanged
         If bolFirstTimeTest = True Then Return
 
-        Display_Inbox_Email_For_Test_Parsing()
         frmMainInterface.txtSubjectLineMatch.Text = txtSubjectLineMatch.Text
+        Display_Inbox_Email_For_Test_Parsing()
     End Sub
 End Class
