@@ -111,12 +111,13 @@ Public Class frmToolsListActivitiesDatabase
         sFindString = UCase(txtFindString.Text)
 
         ' The search starts at iCurrentFindLocation itself, and that index is included.
-        For l = iCurrentFindLocation To ListCalendar.Items.Count
+        For l = iCurrentFindLocation To ListCalendar.Items.Count - 1
             sString = UCase(ListCalendar.Items(l).Text)
             If sString.IndexOf(sFindString) > -1 Then
                 iCurrentFindLocation = l
                 ListCalendar.Items(l).EnsureVisible()
                 ListCalendar.Items(l).Selected = True
+                Exit For
             End If
         Next l
 
@@ -131,14 +132,15 @@ PROC_ERR:
     Private Sub AllContacts_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AllContacts.Click
 
         Dim rsCurrentUserAllContacts As New ADODB.Recordset
-        ' This local hides the form-level Current_ListItem, so filling the list never changes the
-        ' row the copy menu uses.
+        ' This local hides the form-level Current_ListItem, so filling the list does not set the
+        ' row the copy menu uses; clearing the list resets that row.
         Dim Current_ListItem As ListViewItem
         ' Uses the value Load read from the Users table as the record source, so listing depends
         ' on Load having found one.
         Call Open_Records(strActivitiesDatabase, 3, "List Cal 3", rsCurrentUserAllContacts)
 
         ListCalendar.Items.Clear()
+        Me.Current_ListItem = Nothing
 
         While rsCurrentUserAllContacts.EOF = False
             ' Subitems must be added in the same order as the designer columns, because the copy
