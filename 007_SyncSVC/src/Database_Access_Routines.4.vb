@@ -549,7 +549,7 @@ ERROR_ROUTINE:
 
             With rstCalRecordset
                 ' had to add this in case the ACTID is no longer valid
-                On Error Resume Next
+                On Error GoTo ERROR_ROUTINE
                 Find_Record_In_Recordset(rstCalRecordset, strActivityUniqueID, False, "", False)
 
                 If .EOF = False Then
