@@ -138,6 +138,7 @@ Partial Module Database_Access_Routines
                         ElseIf Not ConversionRoutine.CompareFullDate(ACT11DateText, OUT11DateText) Then
                             Check_If_Contacts_Are_Equal.bolEqual = False
                             Check_If_Contacts_Are_Equal.strDifferenceReason = "Field:" & ContactFieldDescriptor.Name & "D3:" & ACT11DateText & ", D4: " & OUT11DateText
+                            Exit Function
                         End If
                     Case 11
                         ACT11DateText = ContactFieldDescriptor.GetValue(ACT_Contact_Record)
@@ -152,6 +153,7 @@ Partial Module Database_Access_Routines
                         ElseIf Not ConversionRoutine.CompareFullDate(ACT11DateText, OUT11DateText) Then
                             Check_If_Contacts_Are_Equal.bolEqual = False
                             Check_If_Contacts_Are_Equal.strDifferenceReason = "Field:" & ContactFieldDescriptor.Name & "T-5:" & ACT11DateText & ", T-6: " & OUT11DateText
+                            Exit Function
                         End If
                     Case 12
                         ACT11DateText = ContactFieldDescriptor.GetValue(ACT_Contact_Record)
@@ -166,6 +168,7 @@ Partial Module Database_Access_Routines
                         ElseIf Not ConversionRoutine.CompareFullDate(ACT11DateText, OUT11DateText) Then
                             Check_If_Contacts_Are_Equal.bolEqual = False
                             Check_If_Contacts_Are_Equal.strDifferenceReason = "Field:" & ContactFieldDescriptor.Name & "D5:" & ACT11DateText & ", D6: " & OUT11DateText
+                            Exit Function
                         End If
                     Case 13
                         ACT11DateText = ContactFieldDescriptor.GetValue(ACT_Contact_Record)
@@ -180,6 +183,7 @@ Partial Module Database_Access_Routines
                         ElseIf Not ConversionRoutine.CompareFullDate(ACT11DateText, OUT11DateText) Then
                             Check_If_Contacts_Are_Equal.bolEqual = False
                             Check_If_Contacts_Are_Equal.strDifferenceReason = "Field:" & ContactFieldDescriptor.Name & "D1:" & ACT11DateText & ", D2: " & OUT11DateText
+                            Exit Function
                         End If
                     ' Field type 14 has no comparison, so such fields never make two contacts
                     ' differ.
@@ -282,6 +286,7 @@ Partial Module Database_Access_Routines
                                 Else
                                     strOut11 = ContactFieldDescriptor.GetValue(ACT_Contact_Record)
                                 End If
+                                On Error GoTo L3
                             End If
                             ' The ACT suffix goes through Clean_Up_Phone_Number before it is
                             ' compared, so it is measured against the parsed Outlook extension in
@@ -312,6 +317,7 @@ Partial Module Database_Access_Routines
                                 Else
                                     Check_If_Contacts_Are_Equal.bolEqual = False
                                     Check_If_Contacts_Are_Equal.strDifferenceReason = "Field:" & ContactFieldDescriptor.Name & "PH3-31:" & OutPhoneNumberRecord.strPhoneNumberAreaCode & ", PH4-41: " & UserPhoneNumberRecord.strPhoneNumberAreaCode
+                                    Exit Function
                                 End If
                             End If
                             If UserPhoneNumberRecord.strPhoneNumberOnly <> OutPhoneNumberRecord.strPhoneNumberOnly Then
@@ -434,7 +440,7 @@ Partial Module Database_Access_Routines
                         End If
                     Case 10
                         If ACTFieldValue Is Nothing Then
-                            If UserPropertyField Is Nothing Then
+                            If UserPropertyField IsNot Nothing Then
                                 If IsDate(UserPropertyField.Value) Then
                                     ACT11DateText = DateSerial(4501, 1, 1)
                                     If Not ConversionRoutine.CompareDateOnly(ACT11DateText, UserPropertyField.Value) Then
@@ -463,7 +469,7 @@ Partial Module Database_Access_Routines
                         End If
                     Case 11
                         If ACTFieldValue Is Nothing Then
-                            If UserPropertyField Is Nothing Then
+                            If UserPropertyField IsNot Nothing Then
                                 If IsDate(UserPropertyField.Value) Then
                                     ACT11DateText = DateSerial(4501, 1, 1)
                                     If Not ConversionRoutine.CompareDateOnly(ACT11DateText, UserPropertyField.Value) Then
@@ -489,7 +495,7 @@ Partial Module Database_Access_Routines
                         End If
                     Case 12
                         If ACTFieldValue Is Nothing Then
-                            If UserPropertyField Is Nothing Then
+                            If UserPropertyField IsNot Nothing Then
                                 If IsDate(UserPropertyField.Value) Then
                                     ACT11DateText = DateSerial(4501, 1, 1)
                                     If Not ConversionRoutine.CompareDateOnly(ACT11DateText, UserPropertyField.Value) Then
@@ -515,7 +521,7 @@ Partial Module Database_Access_Routines
                         End If
                     Case 13
                         If ACTFieldValue Is Nothing Then
-                            If UserPropertyField Is Nothing Then
+                            If UserPropertyField IsNot Nothing Then
                                 If IsDate(UserPropertyField.Value) Then
                                     ACT11DateText = DateSerial(4501, 1, 1)
                                     If Not ConversionRoutine.CompareDateOnly(ACT11DateText, UserPropertyField.Value) Then
@@ -603,6 +609,7 @@ Partial Module Database_Access_Routines
                                 Else
                                     strOut11 = ContactFieldDescriptor.GetValue(ACT_Contact_Record)
                                 End If
+                                On Error GoTo L3
                             End If
                             ' The ACT suffix is compared raw here, without Clean_Up_Phone_Number,
                             ' unlike in the standard phone field branch.
@@ -731,7 +738,7 @@ L2:
         Exit Function
 L3:
         Check_If_Contacts_Are_Equal.bolEqual = False
-        Resume L2
+        Exit Function
 
     End Function
 End Module
