@@ -450,8 +450,8 @@ ErrHandler: ' Unexpected error handling
                 End If
             End If
             ' The list is sorted only when a delimiter was found. The array is always one slot
-            ' longer than iTotalCat, and that spare slot is sorted too.
-            Array.Sort(strCategoriesArray)
+            ' longer than iTotalCat, and that spare slot is left out of the sort.
+            Array.Sort(strCategoriesArray, 0, iTotalCat)
 
         Else
 
