@@ -454,7 +454,7 @@ Partial Module Database_Access_Routines
         With rstHistoryFilters
             If Not .EOF Then
                 ' ReDim with RecordCount gives RecordCount + 1 slots. Only the first RecordCount
-                ' are filled, and the spare slot keeps 0 and is sorted in with the IDs. Use
+                ' are filled, and the spare slot keeps 0 at the end, outside the sort. Use
                 ' iTotalHistoryEnabledFilter, not the array length, as the count of loaded
                 ' filters.
                 ReDim History_Enabled_Filter(.RecordCount)
@@ -466,7 +466,7 @@ Partial Module Database_Access_Routines
                     Call .MoveNext()
                 Next
                 ' The IDs are sorted ascending so later lookups can rely on the order.
-                Array.Sort(History_Enabled_Filter)
+                Array.Sort(History_Enabled_Filter, 0, iTotalHistoryEnabledFilter)
             Else
                 ' With no enabled history type, a one-slot array and a count of 0 are left for
                 ' later code.
@@ -506,6 +506,7 @@ Partial Module Database_Access_Routines
     ' that point keep their earlier values, and the array setup calls and the post action reset
     ' are skipped.
     Err_Handler:
+        Call Close_Records(rstDatabaseSettings)
         Call PCRM_Status_Handling_Module("Error on Get_Database_Settings_Into_Record_Directly_From_Database. Error: " &
                                          Err.Description)
         Resume Exit_Here
