@@ -434,11 +434,12 @@ GER_End:
         If swFileWriter IsNot Nothing Then swFileWriter.Close()
         Close_Records(rsEmailReport)
         ' The file name is returned even when no rows matched, in which case the file was never
-        ' created. The same holds after an error, when the file holds only the lines written so
-        ' far.
+        ' created. After an error an empty string is returned instead.
         Return strFileName
 
 GER_Error:
+        PCRM_Status_Handling_Module("Error on Generate Email Report. Error: " & Err.Description)
+        strFileName = ""
         Resume GER_End
     End Function
 
