@@ -420,8 +420,9 @@ Partial Module EmailIntegrationModule
         If Current_Database_Settings.iInbox_Total_Exclusion = 0 Then Exit Function
 
         ' Rules are tried in order, and the first one that excludes ends the loop with True. A
-        ' rule whose mail field or configured value cannot be read as the needed type also jumps
-        ' to the label. The rules after it are then not checked, and the result stays False.
+        ' date rule whose mail field or configured value cannot be read as a date is skipped. A
+        ' yes/no rule whose mail field or configured value cannot be read as yes/no jumps to the
+        ' label. The rules after it are then not checked, and the result stays False.
         For iCounter = 0 To (Current_Database_Settings.iInbox_Total_Exclusion - 1)
 
             Select Case Current_Database_Settings.Inbox_Exclusion_Array(iCounter).iFieldType
@@ -433,14 +434,14 @@ Partial Module EmailIntegrationModule
                         DTDate_Value = CDate(Get_Outlook_Standard_Field(Current_Database_Settings.Inbox_Exclusion_Array(iCounter).strFieldName, RDOMyEmailItem))
                     Else
                         ' Do nothing (default to no match)
-                        GoTo sjmpNoMatchInboxDate
+                        Continue For
                     End If
 
                     If IsDate(Current_Database_Settings.Inbox_Exclusion_Array(iCounter).strFieldValue) = True Then
                         DTDate_Value_From_Exclusion = CDate(Current_Database_Settings.Inbox_Exclusion_Array(iCounter).strFieldValue)
                     Else
                         PCRM_Status_Handling_Module("Invalid Exclusion Date: " & Current_Database_Settings.Inbox_Exclusion_Array(iCounter).strFieldValue & " on Inbox Exclusion of field: " & Current_Database_Settings.Inbox_Exclusion_Array(iCounter).strFieldName)
-                        GoTo sjmpNoMatchInboxDate
+                        Continue For
                     End If
 
                     ' Operands other than these four leave the mail not excluded by this rule.
