@@ -42,18 +42,17 @@ Partial Module EmailIntegrationModule
                     If IsDate(Get_Outlook_Standard_Field(Current_Database_Settings.Sent_Items_Exclusion_Array(i).strFieldName, RDOMyEmailItem)) Then
                         dEmailValue = Get_Outlook_Standard_Field(Current_Database_Settings.Sent_Items_Exclusion_Array(i).strFieldName, RDOMyEmailItem)
                     Else
-                        ' A field that holds no date ends the whole check with False, so rules
-                        ' after this one are never evaluated for this email.
-                        Exit Function
+                        ' A field that holds no date skips this rule; the rules after it are
+                        ' still checked.
+                        Continue For
                     End If
 
                     If IsDate(Current_Database_Settings.Sent_Items_Exclusion_Array(i).strFieldValue) Then
                         datCompareDate = Current_Database_Settings.Sent_Items_Exclusion_Array(i).strFieldValue
                     Else
                         PCRM_Status_Handling_Module("Invalid Exclusion Date: " & Current_Database_Settings.Sent_Items_Exclusion_Array(i).strFieldValue & " on Sent Items Exclusion of field: " & Current_Database_Settings.Sent_Items_Exclusion_Array(i).strFieldName)
-                        ' An unreadable stored date is logged, then the check ends with False; the
-                        ' remaining rules are skipped.
-                        Exit Function
+                        ' An unreadable stored date is logged and this rule is skipped.
+                        Continue For
                     End If
 
                     Select Case Current_Database_Settings.Sent_Items_Exclusion_Array(i).iOperand
@@ -406,7 +405,9 @@ Partial Module EmailIntegrationModule
                 For Count = 0 To UBound(User_Database_Settings(iUserIndex).EmailIntegration.Opportunity_New_Contact_Fields)
                     'If error then not a field type that we can check on
                     On Error Resume Next
-                    If User_Database_Settings(iUserIndex).EmailIntegration.Opportunity_New_Contact_Fields(Count).strField_ID = Field.ColumnName Then
+                    Dim bColumnMatches As Boolean = False
+                    bColumnMatches = (User_Database_Settings(iUserIndex).EmailIntegration.Opportunity_New_Contact_Fields(Count).strField_ID = Field.ColumnName)
+                    If bColumnMatches Then
                         User_Database_Settings(iUserIndex).EmailIntegration.Opportunity_New_Contact_Fields(Count).Opp_Field_Descriptor = Field
                         Exit For
                     End If
