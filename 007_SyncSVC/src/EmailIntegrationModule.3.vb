@@ -343,6 +343,7 @@ Partial Module EmailIntegrationModule
                         If RDO_Inbox_Email IsNot Nothing Then
                             Release_Com_Object(RDO_Inbox_Email)
                         End If
+                        RDO_Inbox_Email = Nothing
                         If Current_Database_Settings.bolDebugUsernameEmail Then
                             PCRM_Status_Handling_Module("Integrate Inbox Folder. 6f")
                         End If
@@ -614,8 +615,6 @@ Partial Module EmailIntegrationModule
 
 Exit_Tagged_Parse:
 
-                GlobalVariables.User_Database_Settings(iUserIndex).Statistics.iNumberOfInboxEmailsAnalyzed += 1
-
                 If Current_Database_Settings.bolDebugUsernameEmail Then
                     PCRM_Status_Handling_Module("Integrate Inbox Folder. 9")
                 End If
@@ -843,7 +842,7 @@ Exit_Tagged_Parse:
                                 aszEmailContacts(UBound(aszEmailContacts)) = (newContact.ID)
                                 bolEmailAddressFound = True
                                 strContactOrAccountName = Contact_Or_Company(newContact)
-                                strEMailAddressFound = aszEmailArray(lngInnerLoop) & strEMailAddressFound
+                                If InStr(", " & strEMailAddressFound & ", ", ", " & aszEmailArray(lngInnerLoop) & ", ") = 0 Then strEMailAddressFound = If(strEMailAddressFound.Length = 0, aszEmailArray(lngInnerLoop), strEMailAddressFound & ", " & aszEmailArray(lngInnerLoop))
 DoNotAppendThisContact:
                                 lngContactsLoop = lngContactsLoop + 1
                                 newContact = Nothing
@@ -1081,7 +1080,7 @@ SKIP_EMAIL_ADDRESS:
                                         If GlobalVariables.User_Database_Settings(iUserIndex).EmailIntegration.bolCategoriesEmailAddressMatch Then
                                             If strNewCategoriesExistingContacts.Length > 0 Then
 
-                                                If strNewCategoriesExistingContacts.IndexOf(GlobalVariables.User_Database_Settings(iUserIndex).EmailIntegration.strUnmatchedCategory) <> -1 Then
+                                                If Len(GlobalVariables.User_Database_Settings(iUserIndex).EmailIntegration.strUnmatchedCategory) > 0 AndAlso strNewCategoriesExistingContacts.IndexOf(GlobalVariables.User_Database_Settings(iUserIndex).EmailIntegration.strUnmatchedCategory) <> -1 Then
                                                     strNewCategoriesExistingContacts = Replace(strNewCategoriesExistingContacts, GlobalVariables.User_Database_Settings(iUserIndex).EmailIntegration.strUnmatchedCategory, GlobalVariables.User_Database_Settings(iUserIndex).EmailIntegration.strCategoriesEmailAddressMatch & ", " & GlobalVariables.User_Database_Settings(iUserIndex).EmailIntegration.strCategoriesSubjectLineMatch)
                                                     RDO_Inbox_Email.Categories = strNewCategoriesExistingContacts
                                                 Else
@@ -1142,7 +1141,7 @@ SKIP_EMAIL_ADDRESS:
                                 Else
                                     If GlobalVariables.User_Database_Settings(iUserIndex).EmailIntegration.bolCategoriesEmailAddressMatch Then
                                         If strNewCategoriesExistingContacts.Length > 0 Then
-                                            If strNewCategoriesExistingContacts.IndexOf(GlobalVariables.User_Database_Settings(iUserIndex).EmailIntegration.strUnmatchedCategory) <> -1 Then
+                                            If Len(GlobalVariables.User_Database_Settings(iUserIndex).EmailIntegration.strUnmatchedCategory) > 0 AndAlso strNewCategoriesExistingContacts.IndexOf(GlobalVariables.User_Database_Settings(iUserIndex).EmailIntegration.strUnmatchedCategory) <> -1 Then
                                                 strNewCategoriesExistingContacts = Replace(strNewCategoriesExistingContacts, GlobalVariables.User_Database_Settings(iUserIndex).EmailIntegration.strUnmatchedCategory, GlobalVariables.User_Database_Settings(iUserIndex).EmailIntegration.strCategoriesEmailAddressMatch)
                                                 RDO_Inbox_Email.Categories = strNewCategoriesExistingContacts
                                             Else
