@@ -323,6 +323,7 @@ Partial Module EmailIntegrationModule
 						If RDOMail IsNot Nothing Then
 							Release_Com_Object(RDOMail)
 						End If
+						RDOMail = Nothing
 
 						If Current_Database_Settings.bolDebugUsernameEmail Then PCRM_Status_Handling_Module("Integrate Inbox Folder. 6f")
 
@@ -480,8 +481,6 @@ FoundEmailAlready:
 ' This is reached directly when the subject delimiters are empty, with the lookup list holding the
 ' sender and any recipients.
 EmailIntegrateComboBoxInboxParseMatchName:
-
-				User_Database_Settings(iUserIndex).Statistics.iNumberOfInboxEmailsAnalyzed += 1
 
 				If Current_Database_Settings.bolDebugUsernameEmail Then PCRM_Status_Handling_Module("Integrate Inbox Folder. 9")
 
@@ -724,11 +723,17 @@ EmailIntegrateComboBoxInboxParseMatchName:
 										guidEmailContacts(UBound(guidEmailContacts)) = _Contact.ID		'ID is Guid in ACT 2008 and forward
 										bolFound_Matching_Name = True
 										strAccountNumberList = Contact_Or_Company(_Contact)
-										' Each matched contact prepends its lookup address with no
-										' separator. Matches on addresses A and then B give "BA",
-										' and an address that matches two contacts appears twice.
+										' Each matched contact prepends its lookup address, separated
+										' by ", ", unless it is already listed. Matches on addresses A
+										' and then B give "B, A".
 										' The result is what the Integrated log entry records.
-										strNameCollector = strEmailAddressesToMatchOnForInbox(iToEmailGuidBufferIndex) & strNameCollector
+										If InStr(", " & strNameCollector & ", ", ", " & strEmailAddressesToMatchOnForInbox(iToEmailGuidBufferIndex) & ", ") = 0 Then
+											If Len(strNameCollector) = 0 Then
+												strNameCollector = strEmailAddressesToMatchOnForInbox(iToEmailGuidBufferIndex)
+											Else
+												strNameCollector = strEmailAddressesToMatchOnForInbox(iToEmailGuidBufferIndex) & ", " & strNameCollector
+											End If
+										End If
 NoMoreCheck:
 										lngContactMatchIndex += 1
 
@@ -949,7 +954,7 @@ SearchinNext:
 
 											If strEmailSubjectLine.Length > 0 Then
 
-												If strEmailSubjectLine.IndexOf(User_Database_Settings(iUserIndex).EmailIntegration.strUnmatchedCategory) <> -1 Then
+												If Len(User_Database_Settings(iUserIndex).EmailIntegration.strUnmatchedCategory) > 0 AndAlso strEmailSubjectLine.IndexOf(User_Database_Settings(iUserIndex).EmailIntegration.strUnmatchedCategory) <> -1 Then
 													' With a subject prematch, the unmatched category is
 													' replaced by both the address-match and
 													' subject-match categories.
@@ -1024,7 +1029,7 @@ SearchinNext:
 								Else
 									If User_Database_Settings(iUserIndex).EmailIntegration.bolCategoriesEmailAddressMatch Then
 										If strEmailSubjectLine.Length > 0 Then
-											If strEmailSubjectLine.IndexOf(User_Database_Settings(iUserIndex).EmailIntegration.strUnmatchedCategory) <> -1 Then
+											If Len(User_Database_Settings(iUserIndex).EmailIntegration.strUnmatchedCategory) > 0 AndAlso strEmailSubjectLine.IndexOf(User_Database_Settings(iUserIndex).EmailIntegration.strUnmatchedCategory) <> -1 Then
 												strEmailSubjectLine = Replace(strEmailSubjectLine, User_Database_Settings(iUserIndex).EmailIntegration.strUnmatchedCategory, User_Database_Settings(iUserIndex).EmailIntegration.strCategoriesEmailAddressMatch)
 												RDOMail.Categories = strEmailSubjectLine
 											Else
