@@ -87,7 +87,7 @@ Partial Module EmailIntegrationModule
             If Len(ACT_Contact.FullName) = 0 Then
                 ' Example: "Ann", "", "Lee" joins to "Ann  Lee", and the Replace gives "Ann Lee".
                 ' Three parts put at most two spaces together, so one pass is enough.
-                strAppendName = Replace(Trim(strFirstName & " " & strMiddleName & " " & strLastName), "  ", " ")
+                strAppendName = Replace(Trim(If(strFirstName = "[DNIT]", "", strFirstName) & " " & If(strMiddleName = "[DNIT]", "", strMiddleName) & " " & If(strLastName = "[DNIT]", "", strLastName)), "  ", " ")
                 If bolParseTestEmail Then
                     PCRM_Status_Handling_Module("Setting The Contact Fullname To: " & strAppendName)
                 End If
@@ -183,12 +183,14 @@ Out:
                 Continue For
             End If
 
+            On Error Resume Next
             c_ContactRecords = c_Lookup.GetContacts(Nothing)
             If Err.Number Then
                 Err.Clear()
                 On Error GoTo Out
                 Continue For
             End If
+            On Error GoTo Out
             If c_ContactRecords Is Nothing Then
                 Continue For
             End If
@@ -240,7 +242,7 @@ Out:
                     If User_Database_Settings(iUserIndex).EmailIntegration.bolEmailExcludeIntegration Or User_Database_Settings(iUserIndex).EmailIntegration.bolEmailIncludeIntegration Then
                         'We need to determine if the contact record passes auditing of the additional custom fields.
                         If Check_Email_Integration_Exclusions_For_This_Contact(aContact, iUserIndex) = False Then
-                            Exit While
+                            GoTo NextContact
                         End If
                     End If
                     If ACT_Contact_Array Is Nothing Then
