@@ -16,7 +16,7 @@ Partial Module EmailIntegrationModule
 
         If User_Database_Settings(iUserIndex).EmailIntegration.bolEmailMatchupDatabase = False Then Exit Sub
 
-        ' Any error ends the whole pass without logging, but the recordset is still closed.
+        ' Any error is logged and ends the whole pass, but the recordset is still closed.
         On Error GoTo Err_Trap
 
         rstNonMatchedEmails = New ADODB.Recordset
@@ -94,6 +94,7 @@ Exit_Function:
         Exit Sub
 
 Err_Trap:
+        PCRM_Status_Handling_Module("Reintegration error: " & Err.Description)
         Resume Exit_Function
 
     End Sub
@@ -162,6 +163,7 @@ Trap_Error:  'There was an error opening the database, so reset the option.
             Dim ACTAttachment As Act.Framework.SupplementalFiles.Attachment
             Dim dEmailSendDateAndTime As Date
             Dim ACTHistoryItem As Act.Framework.Histories.History
+            Dim bolMailOpenedHere As Boolean = False
 
             Try
                 ' A lookup failure returns Contacts_Not_In_Array before the mail is opened.
@@ -184,6 +186,7 @@ Trap_Error:  'There was an error opening the database, so reset the option.
             If RDOMailItem Is Nothing Then
                 Try
                     RDOMailItem = RDOSession.GetMessageFromID(strEntryID, strStoreID)
+                    bolMailOpenedHere = True
                 Catch ex As Exception
                     Err.Clear()
                     Integrate_This_Email_Into_ACT = Sync_SVC.GlobalVariables.Email_Action_Taken.Email_Not_Found
@@ -210,7 +213,7 @@ Trap_Error:  'There was an error opening the database, so reset the option.
             If Is_There_Is_A_Duplicate_Email_Type_Already_For_These_Contacts(ACTContactList,
                                                                             RDOMailItem,
                                                                             iUserIndex,
-                                                                            True) Then
+                                                                            bolInbox) Then
 
                 ' A duplicate is still tagged and categorised so it looks handled in Outlook. It
                 ' reports Integrated without creating a history.
@@ -284,7 +287,7 @@ Trap_Error:  'There was an error opening the database, so reset the option.
                 End If
 
                 ' RDOMailItem is ByRef, so releasing and clearing it here also leaves the caller's
-                ' variable set to Nothing. Only the duplicate path does this.
+                ' variable set to Nothing. The other path does this only for an item it opened.
                 Release_Com_Object(RDOMailItem)
                 RDOMailItem = Nothing
 
@@ -434,7 +437,7 @@ Trap_Error:  'There was an error opening the database, so reset the option.
                 If User_Database_Settings(iUserIndex).EmailIntegration.bolCategoriesEmailAddressMatch Then
                     Dim strTempCategory As String = RDOMailItem.Categories
                     strTempCategory = Check_For_Null_String(strTempCategory)
-                    If strTempCategory.IndexOf(
+                    If Len(User_Database_Settings(iUserIndex).EmailIntegration.strUnmatchedCategory) > 0 AndAlso strTempCategory.IndexOf(
                         User_Database_Settings(iUserIndex).EmailIntegration.strUnmatchedCategory
                     ) <> -1 Then
                         strTempCategory = Replace(strTempCategory,
@@ -466,8 +469,12 @@ Trap_Error:  'There was an error opening the database, so reset the option.
 
                 If Current_Database_Settings.bolDebugUsernameEmail Then PCRM_Status_Handling_Module("Integrate_This_Email_Into_ACT. 20")
 
-                ' Unlike the duplicate path, RDOMailItem is not released here and stays set for
-                ' the caller.
+                ' A mail item passed in by the caller is not released here and stays set for
+                ' the caller; one opened here is released.
+                If bolMailOpenedHere Then
+                    Release_Com_Object(RDOMailItem)
+                    RDOMailItem = Nothing
+                End If
                 Integrate_This_Email_Into_ACT = Sync_SVC.GlobalVariables.Email_Action_Taken.Integrated
             End If
         End If
