@@ -101,7 +101,7 @@ Get_Email_History_Type_From_Email_Parameters_Error:
 
         bolResolved = False
 
-        If User_Database_Settings(iUserIndex).EmailIntegration.bolIntegratedEmailsTagEnabled = True Then
+        If User_Database_Settings(iUserIndex).EmailIntegration.bolIntegratedEmailsTagEnabled = True AndAlso Len(User_Database_Settings(iUserIndex).EmailIntegration.strIntegratedEmailsTag) > 0 Then
             ' Looping strips repeated tags, and the Trim after each cut brings the next tag to the
             ' edge. For example, with tag "[T]" at the start, "[T] [T] Hi" becomes "Hi". The match
             ' ignores case because both sides go through UCase. The loop ends once the edge no
