@@ -65,8 +65,7 @@ Partial Module EmailIntegrationModule
         Number_Of_Sent_Emails = SentItemsEmailList.Count
         Database_Access_Routines.PCRM_Status_Handling_Module("Integrate Sent Items: Done Retrieving Items. Total Filtered Items: " & Number_Of_Sent_Emails & ", from Folder: " & RDOItemsFolder.Items.Count)
 
-        ' The filtered count is added here, and each e-mail that passes the privacy checks adds
-        ' one more further down.
+        ' The filtered count is the analyzed count, as for the Inbox.
         User_Database_Settings(iUserIndex).Statistics.iNumberOfSentEMailsAnalyzed = User_Database_Settings(iUserIndex).Statistics.iNumberOfSentEMailsAnalyzed + Number_Of_Sent_Emails
 
         ' From here on, any error not trapped locally jumps to Error_Block, which ends the whole
@@ -294,8 +293,6 @@ Partial Module EmailIntegrationModule
                     Database_Access_Routines.PCRM_Status_Handling_Module("Integrate Sent Items: After Privacy Integration Check: 000-28")
                 End If
 
-
-                User_Database_Settings(iUserIndex).Statistics.iNumberOfSentEMailsAnalyzed += 1
 
                 ' Start each e-mail with a single unused slot. Approved contacts are appended from
                 ' both the recipient and the subject-line search.
@@ -1151,6 +1148,10 @@ Search_On_For_Next_Attachment:
                                     Database_Access_Routines.PCRM_Status_Handling_Module("Error on Integrate Sent Items Folder. Error at adding to Act! History Item 1-aa0: Err: " & Err.Description &
                                             ", Subject Line: " & HistoryDescription & vbCrLf & ", Sent on: " & Roundoff_Sent_On_Time.ToString & ", File Path: " & EmailAddressString & ", " & ParsedContactNameString2)
 
+                                    If Current_Database_Settings.iEmailIntegrationStrategy = 0 AndAlso File.Exists(EmailAddressString) Then
+                                        File.Delete(EmailAddressString)
+                                    End If
+
                                     Err.Clear()
                                     On Error GoTo Error_Block
 
@@ -1189,6 +1190,9 @@ Search_On_For_Next_Attachment:
 
                                     Database_Access_Routines.PCRM_Status_Handling_Module("Error on Integrate Sent Items Folder. Error at adding to Act! History Item 2: Err: " & Err.Description &
                                             ", Subject Line: " & HistoryDescription & vbCrLf & ", Sent on: " & Roundoff_Sent_On_Time.ToString & ", File Path: " & EmailAddressString & ", " & ParsedContactNameString2)
+                                    If Current_Database_Settings.iEmailIntegrationStrategy = 0 AndAlso File.Exists(EmailAddressString) Then
+                                        File.Delete(EmailAddressString)
+                                    End If
                                     Err.Clear()
 
                                     On Error GoTo Error_Block
