@@ -71,7 +71,7 @@ Partial Module EmailIntegrationModule
         If Len(strSettingsError) > 0 Then
             Call PCRM_Status_Handling_Module("Error on Email Integration Settings. Error: " & strSettingsError & vbCrLf & _
                 "Email integration Cancelled for user: " & User_Database_Settings(iUserIndex).strACTUsername)
-            Exit Sub
+            GoTo ProcExit
         End If
 
         strError = "Integrate Emails 3"
@@ -112,8 +112,8 @@ Partial Module EmailIntegrationModule
         If Current_Database_Settings.bolDebugUsernameEmail Then Call PCRM_Status_Handling_Module("Integrate Emails. 06")
 
         If User_Database_Settings(iUserIndex).EmailIntegration.bolEmailExcludeIntegration Then
-            ' From here on, errors in this procedure resume at the next line instead of jumping to
-            ' ErrorHandler, because no later On Error statement restores the handler.
+            ' While the filter field is read, errors resume at the next line instead of jumping to
+            ' ErrorHandler; the handler is restored at the end of this block.
             On Error Resume Next
 
             User_Database_Settings(iUserIndex).EmailIntegration.fd_ACT_Exclusion_Field_Descriptor = ACTFM.Contacts.GetFieldDescriptor(User_Database_Settings(iUserIndex).EmailIntegration.strEmailActExcludeFieldID)
@@ -135,6 +135,7 @@ Partial Module EmailIntegrationModule
                     End If
                 End If
             End If
+            On Error GoTo ErrorHandler
         End If
 
         If Current_Database_Settings.bolDebugUsernameEmail Then Call PCRM_Status_Handling_Module("Integrate Emails. 07")
@@ -159,6 +160,7 @@ Partial Module EmailIntegrationModule
                     End If
                 End If
             End If
+            On Error GoTo ErrorHandler
         End If
 
         strError = "Integrate Emails 7"
@@ -231,6 +233,7 @@ Partial Module EmailIntegrationModule
         If Current_Database_Settings.bolDebugUsernameEmail Then Call PCRM_Status_Handling_Module("Integrate Emails. 14")
 
 ProcExit:
+        Call Close_Records(rstEmailMatchupDB)
         If Current_Database_Settings.bolDebugUsernameEmail Then Call PCRM_Status_Handling_Module("Integrate Emails. 15")
 
         Exit Sub
