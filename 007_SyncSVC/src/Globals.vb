@@ -154,7 +154,7 @@ Public Class ContactEmailSearch
             Case 1
                 ' Single quotes in the e-mail are doubled so the value stays inside its SQL
                 ' literal.
-                SQLClause = "'" & strField1 & "' = '" & Replace(strEmailValue, "'", "''") & "'"
+                SQLClause = strField1 & " = '" & Replace(strEmailValue, "'", "''") & "'"
         End Select
     End Sub
 
