@@ -569,17 +569,21 @@ Err_Handler:
                         End If
 
                     Case "-M"
-                        strParseTestEmailEntryID = My.Application.CommandLineArgs.Item(x + 1)
-                        x = x + 1
-                        bolParseTestEmail = True
+                        If x + 1 <= My.Application.CommandLineArgs.Count - 1 Then
+                            strParseTestEmailEntryID = My.Application.CommandLineArgs.Item(x + 1)
+                            x = x + 1
+                            bolParseTestEmail = True
+                        End If
 
                     Case "-R"
-                        bolRenameProcess = True
-                        strRenameProcessDestinationName = My.Application.CommandLineArgs.Item(x + 1)
-                        x = x + 1
-                        ' -R puts the process name into the log file name. Messages written before
-                        ' this option was read went to the unprefixed file.
-                        Log_Filename = Working_Directory & "pcrmlog\" & This_Process_Name() & "-" & Today.Year & "-" & Today.Month & "-" & Today.Day & "-log.txt"
+                        If x + 1 <= My.Application.CommandLineArgs.Count - 1 Then
+                            bolRenameProcess = True
+                            strRenameProcessDestinationName = My.Application.CommandLineArgs.Item(x + 1)
+                            x = x + 1
+                            ' -R puts the process name into the log file name. Messages written before
+                            ' this option was read went to the unprefixed file.
+                            Log_Filename = Working_Directory & "pcrmlog\" & This_Process_Name() & "-" & Today.Year & "-" & Today.Month & "-" & Today.Day & "-log.txt"
+                        End If
 
                     Case Else
                         RunSyncEnabled()
