@@ -219,7 +219,7 @@ Exit_Function:
 
         If Err.Number <> 0 Then
             Err.Clear()
-            Return False
+            GoTo Exit_Function
         End If
 
         On Error GoTo Error_Handler
@@ -344,6 +344,7 @@ Error_Handler:
             Update_Contacts_Sync_Data(oContact.LastModified, oOutlookItem.EntryID, Get_Outlook_Date_Field("LastModificationTime", oOutlookItem), oContact.ID.ToString, oOutlookItem.FileAs, 0, True, oOutlookItem, oContact.Created, Get_Outlook_Date_Field("CreationTime", oOutlookItem), Get_Changed_Check(oOutlookItem))
         End If
 Exit_Function:
+        If Not oOutlookItem Is Nothing Then Release_Com_Object(oOutlookItem)
         oOutlookItem = Nothing
 
         Exit Sub
