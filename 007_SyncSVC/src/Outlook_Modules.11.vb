@@ -155,7 +155,7 @@ Partial Module Outlook_Modules
                         If Current_Database_Settings.bolOnlyBringOutlookActivitiesWhenUserIsOwner = True Then
                             If strMyID <> User_Database_Settings(iUserIndex).strACTUniqueID Then
                                 PCRM_Status_Handling_Module("Activity " & rCalendarOutlookObject.Subject & " not added. User is not the organizer.")
-                                Exit Sub
+                                GoTo CLOSING_ROUTINE
                             End If
                         End If
                     Else
@@ -248,7 +248,7 @@ Partial Module Outlook_Modules
         oActivityForAppt = Get_Activity_Instance_By_ExternalID(iUserIndex, strExternalID)
         If oActivityForAppt Is Nothing = True Then
             PCRM_Status_Handling_Module("AOMTAD: Warning: NEW Created appointment Retrieval. Subject: " & rCalendarOutlookObject.Subject & ", External ID: " & strExternalID)
-            Exit Sub
+            GoTo CLOSING_ROUTINE
         End If
         strActivityID = oActivityForAppt.ActivityId.ToString
         oActivityList = Get_ActivityList_For_All_Users(strActivityID, iUserIndex)
