@@ -190,8 +190,9 @@ Partial Module Outlook_Modules
 Add_Outlook_Task_To_ACT_Database_Exit:
         Exit Sub
 
-' Any error ends the procedure here without a status message.
+' Any error ends the procedure here after a status message.
 Add_Outlook_Task_To_ACT_Database_Error:
+        PCRM_Status_Handling_Module("AOTTAD Error: " & Err.Description & ", Outlook EntryID: " & strOutlookEntryID)
         Resume Add_Outlook_Task_To_ACT_Database_Exit
 
     End Sub
@@ -245,7 +246,7 @@ Add_Outlook_Task_To_ACT_Database_Error:
 
                     PCRM_Status_Handling_Module("UAMFO 2 Warning: Failed to retrieve ACT! appointment to update. ActivityID: " & strACTID &
                                                 ", Subject: " & oOutlookAppointment.Subject & ", Start Time: " &
-                                                oOutlookAppointment.Start & ", Recurrence: " & bolRecurrence.ToString) : Exit Sub
+                                                oOutlookAppointment.Start & ", Recurrence: " & bolRecurrence.ToString) : GoTo Clean_Up_And_Exit_Sub
 
                 End If
 
@@ -412,9 +413,9 @@ Add_Outlook_Task_To_ACT_Database_Error:
                 ' holds the text in square brackets after it.
                 objCleanText_And_CommandType2 = Get_Command_And_Clean_Text_From_Body(.Body, False, Current_Database_Settings.strCreateNoteKeyword)
 
-                ' From here to the end of the procedure errors are skipped rather than sent to the
-                ' handler, because no later On Error GoTo restores it. A failed note, contact
-                ' lookup or save then carries on to the sync-record update.
+                ' Errors in the contact lookup below are skipped rather than sent to the handler.
+                ' The handler is restored before the note is written, so a failed note exits
+                ' through the cleanup without changing the body or the sync record.
                 On Error Resume Next
 
                 ReDim aryDelegates(0)
@@ -439,25 +440,29 @@ Add_Outlook_Task_To_ACT_Database_Error:
 
                 End If
 
+                On Error GoTo Update_ACT_Meeting_From_Outlook_Error
+
                 objContactList = ACTFM.Contacts.GetContactsByID(DirectCast(Nothing, Act.Shared.Collections.SortCriteria()), aryDelegates)
                 objACTNoteType = New Act.Framework.Notes.NoteType(CType(100, Act.Framework.Notes.SystemNoteType))
-                objACTNote = ACTFM.Notes.CreateNote(objACTNoteType, objCleanText_And_CommandType2.strCommandType, DateTime.Now, False, objContactList)
-                objACTNote.Update()
+                ' A keyword without bracketed text makes no note.
+                If Len(objCleanText_And_CommandType2.strCommandType) > 0 Then
+                    objACTNote = ACTFM.Notes.CreateNote(objACTNoteType, objCleanText_And_CommandType2.strCommandType, DateTime.Now, False, objContactList)
+                    objACTNote.Update()
 
-                ' This removes the keyword with its bracketed text. For example, with the keyword
-                ' "NOTE", "NOTE[call back]" is removed. The body is only stored by the appointment
-                ' save further down, and it is replaced there when body text is enabled.
-                oOutlookAppointment.Body = Replace(oOutlookAppointment.Body, Current_Database_Settings.strCreateNoteKeyword & "[" & objCleanText_And_CommandType2.strCommandType & "]", "")
+                    ' This removes the keyword with its bracketed text. For example, with the keyword
+                    ' "NOTE", "NOTE[call back]" is removed. The body is only stored by the appointment
+                    ' save further down, and it is replaced there when body text is enabled.
+                    oOutlookAppointment.Body = Replace(oOutlookAppointment.Body, Current_Database_Settings.strCreateNoteKeyword & "[" & objCleanText_And_CommandType2.strCommandType & "]", "")
+                End If
 
                 '--------------------------------------------------------------------------------------------------------
 
             End If
 
-            ' The first contact of the activity is used. With no contacts, Item(0) raises an
-            ' error, which ends the procedure through the handler unless Resume Next is in effect.
-            ' If the contact cannot be found, the user's configured My Record is used, then the
-            ' database's own My Record.
-            objACTContact = Get_Contact_By_ACT_ID_From_ACTFM(objACTActivity.ActivityContacts.Item(0).Key.ToString())
+            ' The first contact of the activity is used. With no contacts, or if the contact
+            ' cannot be found, the user's configured My Record is used, then the database's own
+            ' My Record.
+            If objACTActivity.ActivityContacts.Count > 0 Then objACTContact = Get_Contact_By_ACT_ID_From_ACTFM(objACTActivity.ActivityContacts.Item(0).Key.ToString())
 
             If objACTContact Is Nothing Then
 
@@ -492,7 +497,7 @@ Add_Outlook_Task_To_ACT_Database_Error:
             If objUpdatedActivity Is Nothing Then
 
                 PCRM_Status_Handling_Module("UAMFO 2 Warning: Failed to retrieve appointment to update. ActivityID: " & strACTID)
-                Exit Sub
+                GoTo Clean_Up_And_Exit_Sub
 
             End If
 
@@ -695,7 +700,7 @@ Update_ACT_Meeting_From_Outlook_Error:
 
         'OK. Now lets save the outlook appointment at this point, as some of the information in it can be used to create
         'binary history, attachments etc.....
-        Save_Appointment_Information(gOutlookAppointment, User_Database_Settings(iUserIndex).strMeetingsCallsFolderStoreID)
+        If Not Save_Appointment_Information(gOutlookAppointment, User_Database_Settings(iUserIndex).strMeetingsCallsFolderStoreID) Then GoTo Update_ACT_Meeting_Links_From_Outlook_Exit
 
         Dim dtEditDate As DateTime
 
@@ -705,8 +710,8 @@ Update_ACT_Meeting_From_Outlook_Error:
             dtEditDate = objACTActivity.EditDate
         End If
 
-        ' The save result above is not checked, so the sync record is written even when the save
-        ' reports failure.
+        ' The sync record is only written when the save above succeeds, so a failed save is
+        ' retried on a later pass.
         Update_Activities_Sync_Data(dtEditDate,
                                     gOutlookAppointment.EntryID,
                                     Get_Outlook_Date_Field("LastModificationTime", gOutlookAppointment),
