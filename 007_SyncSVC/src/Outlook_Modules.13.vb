@@ -235,6 +235,7 @@ Partial Module Outlook_Modules
                     End If
 
                     ACTFM.Activities.DeleteActivity(MyActivity, ACT_User_Accessor)
+                    User_Database_Settings(iUserIndex).Statistics.iACTCalendarRemoved += 1
                 End If
             Else
                 bolReturnValue = True
@@ -331,7 +332,6 @@ Repair_And_Continue:
                     MyActivity.Regarding = strExceptionSubject
                     MyActivity.Details = UCBT.strCleanText
                     MyActivity.Update()
-                    User_Database_Settings(iUserIndex).Statistics.iOutlookCalendarRemoved += 1
                 End If
             End If
         Next
@@ -352,8 +352,8 @@ Err_Handler:
     ''' <summary>
     ''' Finds the Act! occurrence of a series for a given date. It searches a window around the date
     ''' whose size depends on the recur period. It returns the first activity of the series, owned
-    ''' by the user, whose OccurTime, StartTime or OriginalTime has the same day of month. Failing
-    ''' that, it returns the candidate with the smallest day-of-year delta. It returns Nothing when
+    ''' by the user, whose OccurTime, StartTime or OriginalTime falls on the same calendar day. Failing
+    ''' that, it returns the candidate with the smallest delta in days. It returns Nothing when
     ''' there is no candidate or when an error reaches Err_Handler.
     ''' </summary>
     Public Function Get_Recurring_Activity_Instance_By_MasterActivityID_And_Date(dActivityInstanceDate As Date, strMasterActivityID As String, iUserIndex As Integer, ACT_Activity_Type As Integer, Optional ByRef strActivity_ID As String = "") As Act.Framework.Activities.Activity
@@ -419,9 +419,9 @@ Err_Handler:
 
         Dim oActivity As Act.Framework.Activities.Activity
         Dim i As Integer
-        ' 100 in matchIndex means no candidate was kept. Match_Delta starts at 100, so only a
+        ' -1 in matchIndex means no candidate was kept. Match_Delta starts at 100, so only a
         ' delta below 100 days replaces it.
-        Dim matchIndex As Integer = 100
+        Dim matchIndex As Integer = -1
         Dim Match_Delta As Integer = 100
 
         'LOOP THROUGH THE LIST OF ACTIVITIES TO FIND ATTACH THE RIGHT ACTIVITY TO THE RIGHT APPOINTMENT BY USER:ID AND THE DAY OF THE MONTH THAT THE APPOINTMENT TAKES PLACE.
@@ -466,19 +466,18 @@ Err_Handler:
             End If
 
             'Gather the day of the month that the occurance instance uses.
-            'SKIP AN ACTIVITY THAT DOES NOT OCCUR ON THE SAME DAY OF MONTH
-            If DatePart(DateInterval.Day, oActivity.OccurTime) = DatePart(DateInterval.Day, dActivityInstanceDate) Then
+            'SKIP AN ACTIVITY THAT DOES NOT OCCUR ON THE SAME DAY
+            If oActivity.OccurTime.Date = dActivityInstanceDate.Date Then
                 'TEST THE OCCURANCE TIME  
                 If DB_Level.iDB_Activities_Outlook_To_ACT Then
-                    ' Only the day of the month is compared, so in a monthly or yearly window an
-                    ' occurrence in another month on the same day also matches. The first such
+                    ' The whole calendar date is compared. The first such
                     ' activity in list order is returned.
                     PCRM_Status_Handling_Module("GRAIBMAD  4: " & oActivity.ActivityId.ToString)
                 End If
                 Get_Recurring_Activity_Instance_By_MasterActivityID_And_Date = oActivity
                 Exit Function
             Else
-                If DatePart(DateInterval.Day, oActivity.StartTime) = DatePart(DateInterval.Day, dActivityInstanceDate) Then
+                If oActivity.StartTime.Date = dActivityInstanceDate.Date Then
                     'TEST THE START TIME
                     If DB_Level.iDB_Activities_Outlook_To_ACT Then
                         PCRM_Status_Handling_Module("GRAIBMAD  4: " & oActivity.ActivityId.ToString)
@@ -486,7 +485,7 @@ Err_Handler:
                     Get_Recurring_Activity_Instance_By_MasterActivityID_And_Date = oActivity
                     Exit Function
                 Else
-                    If DatePart(DateInterval.Day, oActivity.OriginalTime) = DatePart(DateInterval.Day, dActivityInstanceDate) Then
+                    If oActivity.OriginalTime.Date = dActivityInstanceDate.Date Then
                         'THEN TEST THE ORIGINAL TIME
                         If DB_Level.iDB_Activities_Outlook_To_ACT Then
                             PCRM_Status_Handling_Module("GRAIBMAD  4: " & oActivity.ActivityId.ToString)
@@ -500,23 +499,22 @@ Err_Handler:
             'KEEP THE ACTIVITY THAT IS THE CLOSEST IN DELTA.
             If oActivity.OccurTime.Year > dActivityInstanceDate.Year Then
                 ' Adds 365 when the occurrence falls in a later year. Example: instance on day
-                ' 364, occurrence on day 2 of the next year gives 2 + 365 - 364 = 3. An occurrence
-                ' earlier in the same year gives a negative delta, which is always smaller and so
-                ' preferred.
+                ' 364, occurrence on day 2 of the next year gives 2 + 365 - 364 = 3. Otherwise the
+                ' delta is the number of days between the two dates, in either direction.
                 If Match_Delta > (DatePart(DateInterval.DayOfYear, oActivity.OccurTime) + 365 - DatePart(DateInterval.DayOfYear, dActivityInstanceDate)) Then
                     matchIndex = i
                     Match_Delta = DatePart(DateInterval.DayOfYear, oActivity.OccurTime) + 365 - DatePart(DateInterval.DayOfYear, dActivityInstanceDate)
                 End If
             Else
-                If Match_Delta > (DatePart(DateInterval.DayOfYear, oActivity.OccurTime) - DatePart(DateInterval.DayOfYear, dActivityInstanceDate)) Then
+                If Match_Delta > Math.Abs(DateDiff(DateInterval.Day, dActivityInstanceDate.Date, oActivity.OccurTime.Date)) Then
                     matchIndex = i
-                    Match_Delta = DatePart(DateInterval.DayOfYear, oActivity.OccurTime) - DatePart(DateInterval.DayOfYear, dActivityInstanceDate)
+                    Match_Delta = CInt(Math.Abs(DateDiff(DateInterval.Day, dActivityInstanceDate.Date, oActivity.OccurTime.Date)))
                 End If
             End If
 Next_Record:
         Next
 
-        If matchIndex = 100 Then
+        If matchIndex = -1 Then
             Get_Recurring_Activity_Instance_By_MasterActivityID_And_Date = Nothing
             Exit Function
         Else
