@@ -5,8 +5,8 @@ Imports Act.Framework.ActivityAccessors
 Partial Module Outlook_Modules
     ''' <summary>
     ''' Returns False when a same-day recurring instance of the master exists for this user, when an
-    ''' activity's RecurSourceActivityId equals the master id, or when setup fails. Otherwise it
-    ''' returns True.
+    ''' activity's RecurSourceActivityId equals the master id, or when setup or the activity list
+    ''' query fails. Otherwise it returns True.
     ''' </summary>
     Public Function Is_This_Recurring_Activity_Instance_Deleted(ByVal dActivityInstanceDate As Date, ByVal strMasterActivityID As String, ByVal iUserIndex As Integer) As Boolean
         Dim MyActivity As Activity
@@ -36,13 +36,15 @@ Partial Module Outlook_Modules
         ' instance at 10:00 on day 10 searches day 9 10:00 to day 12 10:00.
         DateStart = DateAdd(DateInterval.Day, -1, dActivityInstanceDate)
         DateEnd = DateAdd(DateInterval.Day, 2, dActivityInstanceDate)
-        ' From here On Error Resume Next replaces MyErrorHandler, so later failures skip a
-        ' statement instead of returning False. Only errors in the setup above reach the handler.
+        ' From here On Error Resume Next replaces MyErrorHandler, so later failures other than a
+        ' failed list query skip a statement instead of returning False. Only errors in the setup
+        ' above reach the handler.
         On Error Resume Next
         MyActivityList = ACTFM.Activities.GetActivityList(Nothing, Nothing, DateStart, DateEnd)
         If Err.Number <> 0 Then
             Err.Clear()
             If DB_Level.iDB_Activities_Outlook_To_ACT Then PCRM_Status_Handling_Module("GRAIBMAD  1-100-1")
+            Return False
         End If
 
         If DB_Level.iDB_Activities_Outlook_To_ACT Then PCRM_Status_Handling_Module("GRAIBMAD  2: MyActivityList.count: " & MyActivityList.Count)
@@ -718,6 +720,7 @@ AttemptBasicConnection:
                                             New ActivityFieldDescriptor(ActivityField.AccessorId), MyAccessorIDArray)
 
         MyArrayList.Add(IsEqualToSource)
+        MyArrayList.Add(IsEqualToAccessor)
         ReDim myFilters(MyArrayList.Count - 1)
         MyArrayList.CopyTo(myFilters)
 
