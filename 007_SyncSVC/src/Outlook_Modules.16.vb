@@ -51,17 +51,19 @@ Partial Module Outlook_Modules
         Dim oContact As Act.Framework.Contacts.Contact = Nothing
         Dim oRegardingContacts As Act.Framework.Contacts.ContactList
         Dim strACTContactID As String
-        strACTContactID = oACTActivity.ActivityContacts.Item(0).Key.ToString
-        aRegardingContact(0) = New Guid(strACTContactID)
-        oRegardingContacts = GlobalVariables.ACTFM.Contacts.GetContactsByID(Nothing, aRegardingContact)
-        Dim iLoop As Integer
-        For iLoop = 0 To oRegardingContacts.Count - 1
-            ' There is no Exit For, so if IDs repeat, the last match wins. If none match, oContact
-            ' stays Nothing.
-            If oRegardingContacts(iLoop).ID.ToString = strACTContactID Then
-                oContact = oRegardingContacts(iLoop)
-            End If
-        Next
+        If oACTActivity.ActivityContacts.Count > 0 Then
+            strACTContactID = oACTActivity.ActivityContacts.Item(0).Key.ToString
+            aRegardingContact(0) = New Guid(strACTContactID)
+            oRegardingContacts = GlobalVariables.ACTFM.Contacts.GetContactsByID(Nothing, aRegardingContact)
+            Dim iLoop As Integer
+            For iLoop = 0 To oRegardingContacts.Count - 1
+                ' There is no Exit For, so if IDs repeat, the last match wins. If none match, oContact
+                ' stays Nothing.
+                If oRegardingContacts(iLoop).ID.ToString = strACTContactID Then
+                    oContact = oRegardingContacts(iLoop)
+                End If
+            Next
+        End If
 
         ' The keyword match here is case-sensitive, while the parsers search with text comparison.
         ' If this block is entered, it logs history, clears or tags the Outlook task, drops the
@@ -107,7 +109,7 @@ Partial Module Outlook_Modules
                 Dim guidContactID As Guid
 
                 For x = 0 To oACTActivity.ActivityContacts.Count - 1
-                    guidContactID = oACTActivity.ActivityContacts.Item(iCountContacts).Key
+                    guidContactID = oACTActivity.ActivityContacts.Item(x).Key
                     ' A contact whose key cannot be read is left out, and the count does not
                     ' advance.
                     If Err.Number <> 0 Then
@@ -191,7 +193,7 @@ Partial Module Outlook_Modules
 
                 For x = 0 To oACTActivity.ActivityContacts.Count - 1
                     On Error Resume Next
-                    guidContactID = oACTActivity.ActivityContacts.Item(iCountContacts).Key
+                    guidContactID = oACTActivity.ActivityContacts.Item(x).Key
                     If Err.Number <> 0 Then
                         Err.Clear()
                     Else
@@ -207,17 +209,19 @@ Partial Module Outlook_Modules
             Dim aContacts As Act.Framework.Contacts.ContactList
             aContacts = GlobalVariables.ACTFM.Contacts.GetContactsByID(Nothing, aContact)
             Dim oNoteType As New Act.Framework.Notes.NoteType(CType(100, Act.Framework.Notes.SystemNoteType))
-            oACTNote = GlobalVariables.ACTFM.Notes.CreateNote(oNoteType, oCleanTextData.strCommandType, DateTime.Now, False, aContacts)
-            oACTNote.Update()
-            ' This body change is stored only by Save_Task_Information further down. When activity
-            ' body text is enabled, the body is rebuilt at that point anyway, so the marker is
-            ' gone either way.
-            oRDOItem.Body = Replace(oRDOItem.Body, GlobalVariables.Current_Database_Settings.strCreateNoteKeyword & "[" & oCleanTextData.strCommandType & "]", "") 'delete the [createaction] marker and trigger now that we've created the action. MUST do this to prevent a loop
+            If Len(oCleanTextData.strCommandType) > 0 Then
+                oACTNote = GlobalVariables.ACTFM.Notes.CreateNote(oNoteType, oCleanTextData.strCommandType, DateTime.Now, False, aContacts)
+                oACTNote.Update()
+                ' This body change is stored only by Save_Task_Information further down. When activity
+                ' body text is enabled, the body is rebuilt at that point anyway, so the marker is
+                ' gone either way.
+                oRDOItem.Body = Replace(oRDOItem.Body, GlobalVariables.Current_Database_Settings.strCreateNoteKeyword & "[" & oCleanTextData.strCommandType & "]", "") 'delete the [createaction] marker and trigger now that we've created the action. MUST do this to prevent a loop
+            End If
         End If
 
 
         '########  Now set the Regarding field to the same as the contact (1st contact only, for the moment)
-        oContact = Get_Contact_By_ACT_ID_From_ACTFM(oACTActivity.ActivityContacts.Item(0).Key.ToString)
+        If oACTActivity.ActivityContacts.Count > 0 Then oContact = Get_Contact_By_ACT_ID_From_ACTFM(oACTActivity.ActivityContacts.Item(0).Key.ToString)
 
         If oContact Is Nothing Then
             'could be the user!?
@@ -485,9 +489,9 @@ ErrorHandler:
                     Dim strCmdType As String = Mid(strCleanText, lCmdTypeStartPos, lCmdTypeEndPos - lCmdTypeStartPos)
                     oReturnObject.strCommandType = strCmdType
                     oReturnObject.strCleanText = Trim(Replace(strCleanText, Current_Database_Settings.strReverseSyncCalTasksKeyword, "", , , CompareMethod.Binary))
-                    ' Both results are built from strCleanText, so this assignment replaces the
-                    ' one above it.
-                    oReturnObject.strCleanText = Trim(Replace(strCleanText, "[" & oReturnObject.strCommandType & "]", "", , , CompareMethod.Binary))
+                    ' This assignment removes the bracketed type from the result of the one
+                    ' above it.
+                    oReturnObject.strCleanText = Trim(Replace(oReturnObject.strCleanText, "[" & oReturnObject.strCommandType & "]", "", , , CompareMethod.Binary))
                 Else
                     'no command type defined for this command, so default one
                     If bolIsTask = True Then
@@ -543,14 +547,14 @@ ErrorHandler:
 
         'find the position of any ACT! notes links within a task
 
-        Dim lPosition As Integer = InStr(strText, Current_Database_Settings.strNotesMarker, CompareMethod.Text)
-        ' With an empty notes marker, InStr returns 1 here, so this function returns the empty
-        ' result. Get_Clean_Text_From_Body checks for an empty marker before this point.
+        Dim lPosition As Integer = 0
+        ' With an empty notes marker, no marker search is made, so the whole text is examined.
+        If Len(Current_Database_Settings.strNotesMarker) > 0 Then lPosition = InStr(strText, Current_Database_Settings.strNotesMarker, CompareMethod.Text)
         If lPosition = 1 Then
             Get_Command_And_Clean_Text_From_Body = oReturnObject
             Exit Function
         Else 'check if its missing the first note marker character
-            If lPosition = 0 Then
+            If lPosition = 0 And Len(Current_Database_Settings.strNotesMarker) > 0 Then
                 lPosition = InStr(strText, Left(Current_Database_Settings.strNotesMarker, 5), CompareMethod.Text)
             End If
             If lPosition = 1 Then
