@@ -35,7 +35,7 @@ Partial Module Outlook_Modules
 
             If DB_Level.iDB_Contacts_ACT_To_Outlook Then Call PCRM_Status_Handling_Module("Save Contact Information. Second Save: 2")
 
-            ContactItem2 = ContactItem
+            ContactItem.CopyTo(ContactItem2)
             Try
                 If DB_Level.iDB_Contacts_ACT_To_Outlook Then Call PCRM_Status_Handling_Module("Save Contact Information. Second Save: 3")
 
@@ -55,6 +55,9 @@ Partial Module Outlook_Modules
                 Save_Contact_Information = True
             Catch exx As Exception
                 If DB_Level.iDB_Contacts_ACT_To_Outlook Then Call PCRM_Status_Handling_Module("Save Contact Information. Third Save: Error: " & Err.Description)
+                If Not ContactItem2 Is Nothing Then
+                    Release_Com_Object(ContactItem2)
+                End If
                 Save_Contact_Information = False
             End Try
         End Try

@@ -707,7 +707,14 @@ Namespace Redemption
             Return Me
         End Function
 
+        ''' <summary>Copies the message into a folder, or onto another message (its properties but the EntryID).</summary>
         Public Function CopyTo(ByVal DestFolder As Object) As RDOMail
+            If TypeOf DestFolder Is RDOMail Then
+                For Each p As System.Reflection.PropertyInfo In LocalStore.PlainProperties(DestFolder.GetType).Where(Function(q) q.Name <> "EntryID" AndAlso q.DeclaringType.IsInstanceOfType(Me))
+                    p.SetValue(DestFolder, p.GetValue(Me, Nothing), Nothing)
+                Next
+                Return CType(DestFolder, RDOMail)
+            End If
             Dim m As RDOMail = LocalStore.ReadItem(LocalStore.ItemFile(Me))
             m.EntryID = ""
             m.Folder = DestFolder
