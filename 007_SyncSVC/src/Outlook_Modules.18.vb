@@ -54,8 +54,8 @@ Partial Module Outlook_Modules
 
         ' Only the text between the first "(" and the first ")" is parsed, e.g. "Sales (Ann Lee,
         ' Bob)" gives "Ann Lee, Bob". When the first "(" comes after the first ")", or only "(" is
-        ' present, the whole string is used with every "(" removed.
-        If iStart > iEnd Then
+        ' present, or neither is, the whole string is used with every "(" removed.
+        If iStart > iEnd Or iEnd = 0 Then
             'does not find distribution beginning parenthesis
             strIndividual = Replace(strStringOfIndividuals, "(", "")
 
@@ -90,6 +90,7 @@ Partial Module Outlook_Modules
                 bolFound = True
 
                 ' Cleared on each pass so a field left blank in the settings is passed as Nothing.
+                TotalEmailDescriptors = 0
                 ActLeadEmailField1 = Nothing
                 ActLeadEmailField2 = Nothing
                 ActLeadEmailField3 = Nothing
@@ -271,10 +272,9 @@ err_CatchSchedulerAppointment:
 
                 strNames(iCount - 1) = Parse_Contact_Name(strThisName)
 
-                ' Expects each comma to be followed by exactly one space, since the comma and the
-                ' next character are both removed. Example: in "Ann Lee, Bob" the comma is at 8 of
-                ' 12 characters, so Right keeps 12 - 8 - 1 = 3, "Bob".
-                strContactNames = Trim(Right(strContactNames, Len(strContactNames) - i - 1))
+                ' The comma is removed and Trim drops any space after it. Example: in "Ann Lee, Bob"
+                ' the comma is at 8 of 12 characters, so Right keeps 12 - 8 = 4, " Bob", giving "Bob".
+                strContactNames = Trim(Right(strContactNames, Len(strContactNames) - i))
 
                 i = InStr(strContactNames, ",")
             Loop
@@ -528,12 +528,12 @@ err_CatchSchedulerAppointment:
             End If
 
             'This is email sent items
+            On Error Resume Next
+
             strWhereIsError = "SOQE: 0016"
 
-            ' No On Error Resume Next comes before this lookup, so the error mode is whatever the
-            ' Inbox block left. If the Inbox lookup succeeded, err_catch is armed and a bad Sent
-            ' Items ID ends the whole sync. If it failed, Resume Next is still active and only
-            ' this folder is skipped. The same holds for the two destination folders below.
+            ' Resume Next is set again before this lookup, so a bad Sent Items ID skips only
+            ' this folder. The same holds for the two destination folders below.
             objTemp = RDOSession.GetFolderFromID(User_Database_Settings(iUserIndex).EmailIntegration.strEmailSentItemsEntryID, User_Database_Settings(iUserIndex).EmailIntegration.strEmailSentItemsStoreID)
 
             If Err.Number <> 0 Then
@@ -561,6 +561,8 @@ err_CatchSchedulerAppointment:
             End If
 
             If User_Database_Settings(iUserIndex).EmailIntegration.iInboxActionsAfterIntegration = 2 Then
+
+                On Error Resume Next
 
                 strWhereIsError = "SOQE: 0020"
 
@@ -593,6 +595,8 @@ err_CatchSchedulerAppointment:
             End If
 
             If User_Database_Settings(iUserIndex).EmailIntegration.iSentItemsActionsAfterIntegration = 2 Then
+
+                On Error Resume Next
 
                 strWhereIsError = "SOQE: 0024"
 
