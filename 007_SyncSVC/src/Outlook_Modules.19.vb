@@ -85,7 +85,13 @@ Partial Module Outlook_Modules
                 ' Items are taken by position from the last to the first, so deleting one does not
                 ' shift the positions still to be visited.
                 errorString = "NOC 014"
-                Meeting_Item = Meeting_Folder.Items.Item(Counter)
+                Try
+                    Meeting_Item = Meeting_Folder.Items.Item(Counter)
+                Catch ex As System.Exception
+                    strTrappedError = ex.Message
+                    Err.Clear()
+                    GoTo Next_Meeting
+                End Try
 
                 If Err.Number <> 0 Then
                     strTrappedError = Err.Description
