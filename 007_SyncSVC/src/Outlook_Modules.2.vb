@@ -186,7 +186,7 @@ Partial Module Outlook_Modules
                 OutlookContactItem.Home2TelephoneNumber = strFieldValue
 
             Case "HomeAddress"
-                OutlookContactItem.HomeAddressStreet = strFieldValue
+                OutlookContactItem.HomeAddress = strFieldValue
 
             Case "HomeAddressCity"
                 OutlookContactItem.HomeAddressCity = strFieldValue
