@@ -142,11 +142,20 @@ Partial Module Outlook_Modules
             Case "Email1Address"
                 return_object = OutlookItem.Email1Address
 
+            Case "Email1AddressType"
+                return_object = OutlookItem.Email1AddressType
+
             Case "Email2Address"
                 return_object = OutlookItem.Email2Address
 
+            Case "Email2AddressType"
+                return_object = OutlookItem.Email2AddressType
+
             Case "Email3Address"
                 return_object = OutlookItem.Email3Address
+
+            Case "Email3AddressType"
+                return_object = OutlookItem.Email3AddressType
 
             Case "ExpiryTime"
                 return_object = OutlookItem.ExpiryTime
@@ -187,7 +196,7 @@ Partial Module Outlook_Modules
                 return_object = OutlookItem.Home2TelephoneNumber
 
             Case "HomeAddress"
-                return_object = OutlookItem.HomeAddressStreet
+                return_object = OutlookItem.HomeAddress
 
             Case "HomeAddressCity"
                 return_object = OutlookItem.HomeAddressCity
@@ -244,7 +253,7 @@ Partial Module Outlook_Modules
                 return_object = OutlookItem.LastName
 
             Case "LastModificationDate"
-                return_object = OutlookItem.LastModificationDate
+                return_object = OutlookItem.LastModificationTime
 
             Case "MailingAddress"
                 return_object = OutlookItem.MailingAddress
@@ -343,7 +352,7 @@ Partial Module Outlook_Modules
                 return_object = OutlookItem.RadioTelephoneNumber
 
             Case "ReadReceptionRequested"
-                return_object = OutlookItem.ReadReceptionRequested
+                return_object = OutlookItem.ReadReceiptRequested
 
             Case "ReceivedByName"
                 return_object = OutlookItem.ReceivedByName
@@ -358,7 +367,7 @@ Partial Module Outlook_Modules
                 return_object = OutlookItem.ReferredBy
 
             Case "ReminderOverideDefault"
-                return_object = OutlookItem.ReminderOverideDefault
+                return_object = OutlookItem.ReminderOverrideDefault
 
             Case "ReminderPlaySound"
                 return_object = OutlookItem.ReminderPlaySound

@@ -640,6 +640,8 @@ Namespace Redemption
         Public Property DeleteAfterSubmit As Boolean
         Public Property AlternateRecipientAllowed As Boolean = True
         Public Property ReminderPlaySound As Boolean
+        Public Property ReminderOverrideDefault As Boolean
+        Public Property ReadReceiptRequested As Boolean
         Public ReadOnly Property Recipients As New RDORecipients
         Public ReadOnly Property UserProperties As New RDOUserProperties
         Public ReadOnly Property Attachments As New RDOAttachments
