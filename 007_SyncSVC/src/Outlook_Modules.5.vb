@@ -302,20 +302,19 @@ GODF_Error:
                 .strCategory = CStr(rst.Fields("User_Category").Value)
                 .bolMultiUserCategory = CBool(rst.Fields("bolMultiUserEnabled").Value)
 
-                ' The user-level multi-user flag and colour are overwritten on every row, so the
-                ' last enabled row read decides them for the whole user.
+                ' The user-level multi-user flag and colour are reset on the first row and set by
+                ' any enabled row with multi-user on; the last such row decides the colour.
                 If rst.Fields("bolMultiUserEnabled").Value = True Then
                     User_Database_Settings(iUserIndex).bolCalendarMashupMultipleContactEnabled = True
                     User_Database_Settings(iUserIndex).strCalendarMashupMultipleContactColor = Check_For_DBNull_String_With_Value(rst.Fields("User_Category").Value)
-                Else
+                ElseIf x = 0 Then
                     User_Database_Settings(iUserIndex).bolCalendarMashupMultipleContactEnabled = False
                     User_Database_Settings(iUserIndex).strCalendarMashupMultipleContactColor = ""
                 End If
 
                 .strUserID = iUserID
-                ' ACT_Item_ID must be GUID text. If it is not, the handler logs and exits, and
-                ' later entries stay default although iTotalCalendarMashupRecords already counts
-                ' them.
+                ' ACT_Item_ID must be GUID text. If it is not, the handler logs and limits
+                ' iTotalCalendarMashupRecords to the entries already filled.
                 User_Database_Settings(iUserIndex).Calendar_Mashup_AssessorID_List(x) = New Guid(.ACT_ID)
             End With
 
@@ -332,6 +331,7 @@ CCMFU_Exit:
 
 CCMFU_Error:
         PCRM_Status_Handling_Module("Error on Copy Calendar MashupOptions To User Record. Err: " & Err.Description)
+        User_Database_Settings(iUserIndex).iTotalCalendarMashupRecords = x
         Resume CCMFU_Exit
     End Sub
 
