@@ -26,19 +26,20 @@ Partial Module Outlook_Modules
 
 				Do While Not .EOF
 					User_Database_Settings(iUserIndex).EmailIntegration.Parsing_Fields(iCount).strACTFieldID = Check_For_DBNull_String_With_Value(.Fields("strACTFieldID").Value)
-					' From here on On Error Resume Next stays in effect for the rest of the sub.
-					' Any later failure, including in the opportunity loop, continues at the next
-					' line instead of jumping to Error_Handler.
+					' On Error Resume Next is in effect only for the descriptor lookup below.
+					' Later failures jump to Error_Handler again.
 					On Error Resume Next
 					User_Database_Settings(iUserIndex).EmailIntegration.Parsing_Fields(iCount).fdACTFieldDescriptor = ACTFM.Contacts.GetFieldDescriptor(User_Database_Settings(iUserIndex).EmailIntegration.Parsing_Fields(iCount).strACTFieldID)
 					If Err.Number <> 0 Then
 						PCRM_Status_Handling_Module("Error on Act! Field Descriptor " & Check_For_DBNull_String_With_Value(.Fields("strACTFieldID").Value) & ": Copy Parsing Fields. Err: " & Err.Description)
 						Err.Clear()
-						' One unresolved Act! field drops the whole email rule list. The jump to
-						' the exit also skips the search-field check and the opportunity rules.
-						User_Database_Settings(iUserIndex).EmailIntegration.Parsing_Fields = Nothing
-						GoTo Exit_Create_Parsing_Fields
+						' A rule whose Act! field cannot be resolved is left out. The other rules
+						' are kept.
+						On Error GoTo Error_Handler
+						.MoveNext()
+						Continue Do
 					End If
+					On Error GoTo Error_Handler
 
 					User_Database_Settings(iUserIndex).EmailIntegration.Parsing_Fields(iCount).strSearchLabel = Check_For_DBNull_String_With_Value(.Fields("strLabel").Value)
 					User_Database_Settings(iUserIndex).EmailIntegration.Parsing_Fields(iCount).strEndLabel = Check_For_DBNull_String_With_Value(.Fields("strEndLabel").Value)
@@ -50,6 +51,11 @@ Partial Module Outlook_Modules
 					.MoveNext()
 					iCount = iCount + 1
 				Loop
+				If iCount > 0 Then
+					ReDim Preserve User_Database_Settings(iUserIndex).EmailIntegration.Parsing_Fields(iCount - 1)
+				Else
+					User_Database_Settings(iUserIndex).EmailIntegration.Parsing_Fields = Nothing
+				End If
 			End With
 		End If
 		Call Close_Records(rstData)
@@ -99,7 +105,11 @@ Partial Module Outlook_Modules
 
 				Do While Not .EOF
 					User_Database_Settings(iUserIndex).EmailIntegration.Parsing_Fields_Opportunity_From_Form(iCount).strACTFieldID = Check_For_DBNull_String_With_Value(.Fields("strACTFieldID").Value)
+					' The opportunity rules read no descriptor later, so a failed lookup only leaves it
+					' empty.
+					On Error Resume Next
 					User_Database_Settings(iUserIndex).EmailIntegration.Parsing_Fields_Opportunity_From_Form(iCount).fdACTFieldDescriptor = ACTFM.Contacts.GetFieldDescriptor(User_Database_Settings(iUserIndex).EmailIntegration.Parsing_Fields_Opportunity_From_Form(iCount).strACTFieldID)
+					On Error GoTo Error_Handler
 
 					User_Database_Settings(iUserIndex).EmailIntegration.Parsing_Fields_Opportunity_From_Form(iCount).strSearchLabel = Check_For_DBNull_String_With_Value(.Fields("strLabel").Value)
 					User_Database_Settings(iUserIndex).EmailIntegration.Parsing_Fields_Opportunity_From_Form(iCount).strEndLabel = Check_For_DBNull_String_With_Value(.Fields("strEndLabel").Value)
