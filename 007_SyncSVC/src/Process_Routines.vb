@@ -85,6 +85,7 @@ Module Process_Routines
             ' The stop flag is per user. Clearing it here keeps a stop raised for the previous
             ' user from skipping this one.
             Set_Stop_Processing_This_User(False)
+            bolProcessedInteractiveSync = False
             'Debug user selective process. Will update all data on this user regardless of any other date settings.
             If Current_Database_Settings.strDebugUsername = User_Database_Settings(A).strACTUsername Then
                 PCRM_Status_Handling_Module("User " & Current_Database_Settings.strDebugUsername & " scheduled for synchronization.")
@@ -168,12 +169,13 @@ Module Process_Routines
                 Else 'Continue to convert the databases for each user.
 
                     strErrorString = "M-999-0111"
-                    ' End stops the whole service process at once. No remaining user is processed,
-                    ' CLOSE_ROUTINE does not run and the RDO session is not released.
+                    ' A failure here stops this user only. The run moves on to the next user and
+                    ' the RDO session is still released.
                     If Create_RDO_Mapi_Utils(User_Database_Settings(A).iOutlookOrExchange, RDOMapiUtils) = False Then
                         PCRM_Status_Handling_Module("Failed Start of RDO Mapi Utils in Process User Contacts.")
                         Set_Stop_Processing_This_User(True)
-                        End
+                        User_Database_Settings(A).bolThisUserHasBeenProcessed = True
+                        GoTo Move_Onto_The_Next_User
 
                     End If
 
@@ -509,6 +511,7 @@ Exit_Folder_Detection:
                                             If DB_Level.iDB_Contacts_ACT_To_Outlook = True Then PCRM_Status_Handling_Module("Process_User_Contacts 20107: Getting the whole contact list")
                                             ACT_Contact_List = ACTFM.Contacts.GetContacts(Nothing)
                                         End If
+                                        On Error GoTo PROC_ERR
                                         If ACT_Contact_List.Count > 0 Then
                                             PCRM_Status_Handling_Module("Processing User Contacts: Total: " & ACT_Contact_List.Count)
                                         End If
@@ -1252,7 +1255,7 @@ Exit_Folder_Detection:
 
                             If User_Database_Settings(A).bolCalendarActivitiesEnabled = False Then
                                 PCRM_Status_Handling_Module("Warning on Processing Calendar Mashup. Calendar Folder Disabled. Exiting")
-                                Stop_Processing_This_User()
+                                Set_Stop_Processing_This_User(True)
                                 GoTo Move_Onto_The_Next_User
                             End If
 
