@@ -142,9 +142,11 @@ Public Declare Function SetWindowPos Lib "user32" ( _
 
         Try
 
-            ' OpenSubKey returns Nothing for a missing key, so the chained GetValue throws and the
-            ' Catch shows a message. A missing value alone returns "" without any message.
-            objResults = hRregKey.OpenSubKey(strRegKeyPath).GetValue(strRegSubKey)
+            ' OpenSubKey returns Nothing for a missing key, so GetValue throws and the Catch shows
+            ' a message. A missing value alone returns "" without any message.
+            hRregKey = hRregKey.OpenSubKey(strRegKeyPath)
+            objResults = hRregKey.GetValue(strRegSubKey)
+            hRregKey.Close()
 
             If objResults Is Nothing Then
                 regQuery_A_Key = ""
@@ -252,7 +254,9 @@ Public Declare Function SetWindowPos Lib "user32" ( _
         Try
             ' A missing key makes OpenSubKey return Nothing, so GetValue throws and the result
             ' becomes "-1".
-            objResults = hRregKey.OpenSubKey(strRegKeyPath).GetValue("LastAppliedUpdateVersion")
+            hRregKey = hRregKey.OpenSubKey(strRegKeyPath)
+            objResults = hRregKey.GetValue("LastAppliedUpdateVersion")
+            hRregKey.Close()
 
             If objResults Is Nothing Then
                 Get_ACT_Version_Number = "0"
