@@ -147,6 +147,9 @@ Public Class SyncProcessorTests
     Public Sub Tick_does_nothing_while_the_interval_is_Off()
         Set_Due(SyncServiceTimeIntervalTypes.Off, Now.AddMinutes(-1))
         Assert.False(Tick_Started_Sync())
+        ' Timing settings saved with no interval selected store -1.
+        Set_Registry_Data(SystemRegistryTypes.SyncServiceSyncTimeIntervalTypeID, -1)
+        Assert.False(Tick_Started_Sync())
     End Sub
 
     <Theory>
