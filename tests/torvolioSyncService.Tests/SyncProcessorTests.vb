@@ -152,6 +152,12 @@ Public Class SyncProcessorTests
         Assert.False(Tick_Started_Sync())
     End Sub
 
+    <Fact>
+    Public Sub Logging_gives_up_when_the_log_folder_is_missing()
+        Log_Filename = Path.Combine(Folder, "missing", "pcrmlog.txt")
+        Assert.True(Threading.Tasks.Task.Run(Sub() PCRM_Status_Handling_Module("Time Tick 0")).Wait(5000))
+    End Sub
+
     <Theory>
     <InlineData(7, False)>
     <InlineData(8, True)>
