@@ -73,6 +73,17 @@ Public Class BackgroundManagerTests
     End Sub
 
     <Fact>
+    Public Sub KeepsTheTimerRunningAfterAnErrorInATick()
+        Dim Manager = Start()
+        RegistryRoutines.Set_Registry_Data(3, "")
+
+        Tick(Manager)
+
+        Assert.StartsWith("Error on Timer in torvolio Sync Processing.", Messages.Single())
+        Assert.True(Manager.TimerSync.Enabled)
+    End Sub
+
+    <Fact>
     Public Sub KeepsOffWeekendsAndNightsWhenAskedTo()
         Dim Manager = Start()
         RegistryRoutines.Set_Registry_Data(3, True)
