@@ -102,6 +102,22 @@ Public Class OutlookFolderToolsTests
     End Sub
 
     <Fact>
+    Public Sub List_Outlook_Contacts_Shows_A_Column_Of_Email_Address_Types()
+        Dim oContact = DirectCast(Add_Outlook_Item(rdoDefaultFolders.olFolderContacts, "Maria Lopez"), RDOContactItem)
+        oContact.Email1AddressType = "SMTP"
+        oContact.Save()
+        ' The Outlook fields list, as the main window's start fills it.
+        Initialize_Outlook_Fields()
+        Click(frmMainInterface.MenuItem53)
+        Dim frmTool = Opened(Of frmListOutlookContacts)()
+        frmTool.ListOutlookFields.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = "Email1AddressType").Selected = True
+        Click(frmTool.AddToOutlookFields)
+        Run(Sub() Click(frmTool.AllContacts))
+        Assert.Empty(colMessages)
+        Assert.Equal("SMTP", frmTool.ListContacts.Items(0).SubItems(4).Text)
+    End Sub
+
+    <Fact>
     Public Sub List_Calendar_Lists_The_Appointments_And_The_Recipients_Of_One()
         Dim oMeeting = DirectCast(Outlook_Folder(rdoDefaultFolders.olFolderCalendar).Items.Add(rdoItemType.olAppointmentItem), RDOAppointmentItem)
         oMeeting.Subject = "Meeting with John Baker"
