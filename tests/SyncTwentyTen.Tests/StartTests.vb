@@ -75,4 +75,12 @@ Public Class StartTests
 
         Assert.Equal(strDatabase, MainSyncDBPath)
     End Sub
+
+    <Fact>
+    Public Sub TheFirstStartShowsTheEmailTimeOffsetsItStores()
+        Dim oMainWindow As frmMain = Start()
+
+        Assert.Equal({"12", "2"}, {Get_Application_Registry_Data(540), Get_Application_Registry_Data(541)})
+        Assert.Equal({"Email Inbox Time Offset (In Hours): -12", "Email Sent Items Time Offset (In Hours): -2"}, {oMainWindow.MenuItem233.Text, oMainWindow.MenuItem234.Text})
+    End Sub
 End Class
