@@ -18,6 +18,24 @@ Public Class SettingsToolsTests
     End Sub
 
     <Fact>
+    Public Sub Field_Map_Saves_Every_Field_To_The_Csv_File()
+        Dim strFile As String = Path.Combine(strWork, "fieldmap.csv")
+        strAnswer = "No"
+        ' The field map, then its file dialog, answered as a user types the file name and presses its button.
+        Run(Sub() Click(frmMainInterface.ShowFieldMap),
+            Sub(frmForm As Form)
+                If TypeOf frmForm Is frmFieldMap Then
+                    Click(DirectCast(frmForm, frmFieldMap).SaveAsCSV)
+                Else
+                    frmForm.Controls.OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = strFile
+                    frmForm.Controls.OfType(Of Button).First(Function(b) b.Text = "Save").PerformClick()
+                End If
+            End Sub)
+        Assert.Equal({"Done writing field mapping file. Do you want to open it?"}, colMessages)
+        Assert.Equal(50, File.ReadAllLines(strFile).Length)
+    End Sub
+
+    <Fact>
     Public Sub Build_File_As_Puts_The_Chosen_Fields_In_The_Main_Window()
         Run(Sub() Click(frmMainInterface.BuildFileSaveAs),
             Sub(frmTool As frmBuildFileAs)
