@@ -58,6 +58,22 @@ Public Class EmailToolsTests
     End Sub
 
     <Fact>
+    Public Sub Email_Integration_Report_After_Clearing_The_Log_Lists_New_Mails_In_Its_Columns()
+        Create_Index_Tablename("EmailMatch_User1", IndexTableType.iEmailMatchList)
+        frmMainInterface.txtEmailMatchupDatabase.Text = "EmailMatch_User1"
+        Run(Sub() Click(frmMainInterface.Button59),
+            Sub(frmTool As frmEmailIntegrationReport)
+                Click(frmTool.Button1)
+                Execute("INSERT INTO EmailMatch_User1 (Date_Record_Created, Email_Address, iActionTaken, InboxItem, Date_Received, Date_Senton, Subject) VALUES (#12/1/2026 10:00:00#, 'maria@lopez.example', 0, True, #12/1/2026 9:00:00#, #12/1/2026 9:00:00#, 'Delivery')")
+                frmTool.dEmailIngrationStartFilter.Value = #11/1/2026#
+                Click(frmTool.btnCreateReport)
+                Assert.Equal(7, frmTool.ListEmailIntegration.Columns.Count)
+                Assert.Equal(1, frmTool.ListEmailIntegration.Items.Count)
+            End Sub)
+        Assert.Equal({"Do you want to clear the integration report?", "Email Integration Log Cleared"}, colMessages)
+    End Sub
+
+    <Fact>
     Public Sub Parsing_Strategy_Test_Parses_The_Sample_Mail_By_The_Labels()
         Dim oField As ListViewItem = frmMainInterface.ListACTFieldMatch.Items.Add("Company")
         oField.Tag = "TBL_CONTACT.COMPANYNAME"
