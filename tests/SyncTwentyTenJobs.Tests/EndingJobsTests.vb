@@ -99,6 +99,21 @@ Public Class EndingJobsTests
         Assert.Equal({"Alex Admin", "Chris Sales", "Sam Support"}, Rows(strWorld, "SELECT UserName FROM Users ORDER BY UserName"))
     End Sub
 
+    ' The administrator's name typed in another case than the ACT! logon: he is still the user shown at the next start (setting 10).
+    <Fact>
+    Public Sub Browse_Takes_The_Administrators_Name_In_Any_Case()
+        Set_Registry_Data(10, "")
+        Dim strWorld As String = Run_Ending(Sub() Run(Sub() Click(frmMainInterface.BrowseForDatabase), Sub(frmForm As Form)
+                                                                                                           If TypeOf frmForm Is frmValidateUser Then
+                                                                                                               CType(frmForm, frmValidateUser).txtUsername.Text = "alex admin"
+                                                                                                               CType(frmForm, frmValidateUser).txtPassword.Text = "admin"
+                                                                                                           ElseIf frmForm.GetType().Namespace <> GetType(frmMain).Namespace Then
+                                                                                                               Pick_File(frmForm, Path.Combine(strInstall, "ActSample", "Sample.pad"))
+                                                                                                           End If
+                                                                                                       End Sub))
+        Assert.Equal(Rows(strWorld, "SELECT ID FROM Users WHERE UserName = 'Alex Admin'"), {CStr(Get_Application_Registry_Data(10))})
+    End Sub
+
     <Fact>
     Public Sub Enable_All_Users_Enables_Every_User()
         Dim strWorld As String = Run_Ending(Sub()
