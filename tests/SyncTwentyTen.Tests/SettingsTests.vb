@@ -32,6 +32,8 @@ Public Class SettingsTests
     Public Sub BouncedEmailMarkersAndInboxExclusionsAreSavedAndReadBack()
         Dim oMainWindow As frmMain = Start_With_Sample_Database()
         Show_Page(oMainWindow.ListBouncedEmailsMarkers)
+        ' The Add button lies on the page, where the user reaches it.
+        Assert.True(oMainWindow.TabPage34.ClientRectangle.Contains(oMainWindow.Button34.Bounds))
         Click(oMainWindow.Button5)
         Dim iMarkers As Integer = oMainWindow.ListBouncedEmailsMarkers.Items.Count
         Assert.True(iMarkers > 40)
