@@ -60,6 +60,16 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
+    Public Sub AnEmailActivityWithoutHistoryTypesLeavesTheHistoryTypeEmpty()
+        Dim oMainWindow As frmMain = Start_With_Sample_Database()
+        oMainWindow.ComboDefaultInboxActivity.SelectedItem = "Personal Activity"
+        oMainWindow.ComboDefaultSentItemsActivity.SelectedItem = "Personal Activity"
+
+        Assert.Empty(oMainWindow.ComboInboxHistoryType.Items)
+        Assert.Empty(oMainWindow.ComboSentItemsHistoryType.Items)
+    End Sub
+
+    <Fact>
     Public Sub SettingsMenuTogglesAndValuesAreKeptInTheRegistry()
         Dim oMainWindow As frmMain = Start()
         Assert.True(oMainWindow.MenuItem146.Checked)
