@@ -239,10 +239,14 @@ Public Class ActActivityToolsTests
 
     <Fact>
     Public Sub Remove_Activities_After_Date_Previews_The_Activities()
+        ' The sample's activities were last edited on 11/12/2026 at 9:00; this one is edited now.
+        Act_Database().Activities.GetActivityList(Nothing, Nothing, #1/1/2026#, #1/1/2027#).Cast(Of Act.Framework.Activities.Activity).First(Function(a) a.Regarding = "Meeting with John Baker").Update()
         Run(Sub() Click(frmMainInterface.MenuItem174),
             Sub(frmTool As frmRemoveACTActivitiesAfterDate)
+                frmTool.dDateToCut.Value = #11/12/2026#
+                frmTool.dTimeToCut.Value = #11/12/2026 9:01:00 AM#
                 Click(frmTool.Button3)
-                Assert.Contains("Meeting with John Baker", frmTool.listActivities.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
+                Assert.Equal({"Meeting with John Baker"}, frmTool.listActivities.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
                 Assert.Equal("Total Contacts: " & frmTool.listActivities.Items.Count, frmTool.ToolStripStatusLabel1.Text)
             End Sub)
         Assert.Empty(colMessages)
