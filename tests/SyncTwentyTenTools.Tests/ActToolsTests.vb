@@ -141,6 +141,9 @@ Public Class ActActivityToolsTests
 
     <Fact>
     Public Sub List_Activities_Shows_The_Users_Activities()
+        Dim oProposal = Act_Database().Activities.GetActivityList(Nothing, Nothing, #1/1/2026#, #1/1/2027#).Cast(Of Act.Framework.Activities.Activity).First(Function(a) a.Regarding = "Send proposal to Priya")
+        oProposal.Regarding = Nothing
+        oProposal.Update()
         Click(frmMainInterface.MenuItem58)
         Dim frmTool = Opened(Of frmListACTActivityDetails)()
         frmTool.dStartDate.Value = #1/1/2026#
@@ -149,6 +152,7 @@ Public Class ActActivityToolsTests
         Assert.Empty(colMessages)
         Dim colRegarding = frmTool.ListActActivities.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToList()
         Assert.Contains("Meeting with John Baker", colRegarding)
+        Assert.Contains("", colRegarding)
         Assert.Equal("Total Calendar Items: " & colRegarding.Count, frmTool.ToolStripStatusLabel1.Text)
     End Sub
 
