@@ -80,12 +80,17 @@ Public Class EmailToolsTests
         For Each strValue As String In {"Company:", "EOL", "", "", "No"}
             oField.SubItems.Add(strValue)
         Next
-        frmMainInterface.txtTestEmailText.Text = "Name: Maria Lopez" & vbCrLf & "Company: Lopez Logistics" & vbCrLf & "Phone: 555"
+        ' The new contact's activity starts on the date after a label on the mail's last line.
+        frmMainInterface.chkFormScheduleAnActivity.Checked = True
+        frmMainInterface.ComboFormParseActivityStartDateNewOptions.SelectedIndex = 4
+        frmMainInterface.txtParseActivityNewOffset.Text = "Due:"
+        frmMainInterface.txtTestEmailText.Text = "Name: Maria Lopez" & vbCrLf & "Company: Lopez Logistics" & vbCrLf & "Phone: 555" & vbCrLf & "Due: 12/15/2026"
         Click(frmMainInterface.Button60)
         Dim frmTool = Opened(Of frmTestEmailParsingStrategy)()
         Run(Sub() Click(frmTool.Button1))
         Assert.Empty(colMessages)
         Assert.Contains("Company = Lopez Logistics" & vbCrLf, frmTool.txtParseResult.Text)
+        Assert.Contains("Start Date: 12/15/2026" & vbCrLf, frmTool.txtParseResult.Text)
     End Sub
 
     <Fact>
