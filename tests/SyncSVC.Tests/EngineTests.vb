@@ -237,6 +237,30 @@ Public Class EngineTests
     End Sub
 
     <Fact>
+    Public Sub Occurrence_Deleted_In_Outlook_Leaves_The_Other_Months_Of_A_Monthly_Series_In_ACT()
+        Dim oChris As New Act.Framework.ActFramework
+        oChris.LogOn(Path.Combine(strWork, "Sample.pad"), "Chris Sales", "chris")
+        ' A monthly meeting on the 1st from next February: its March occurrence is 28 or 29 days later.
+        Dim dFebruary As Date = New Date(Today.Year + 1, 2, 1, 9, 0, 0)
+        Dim oSeries As Act.Framework.Activities.ActivityTemplate = oChris.Activities.CreateActivity(2)
+        oSeries.Regarding = "Monthly review"
+        oSeries.StartTime = dFebruary
+        oSeries.EndTime = dFebruary.AddHours(1)
+        oSeries.RecurSpec.Period = Act.Framework.Activities.ActivityRecurPeriod.Monthly
+        oSeries.RecurSpec.Frequency = 1
+        oSeries.RecurSpec.IsEndless = True
+        oSeries.Update()
+        Run_Engine("-N 1 ""Chris Sales""")
+        Threading.Thread.Sleep(2000)
+        Outlook_Folder(Redemption.rdoDefaultFolders.olFolderCalendar).Items.Cast(Of Object).Single(Function(o) CStr(o.Subject).Contains("Monthly review")).GetRecurrencePattern().GetOccurence(dFebruary.AddMonths(1)).Delete()
+
+        Run_Engine("-N 1 ""Chris Sales""")
+
+        Dim colACT As List(Of Act.Framework.Activities.Activity) = ACT_Database().Activities.GetActivityList(Nothing, Nothing, dFebruary.Date, dFebruary.AddMonths(1).AddDays(1)).Cast(Of Act.Framework.Activities.Activity).Where(Function(a) a.Regarding = "Monthly review").ToList()
+        Assert.Equal({dFebruary}, colACT.Select(Function(a) a.OccurTime))
+    End Sub
+
+    <Fact>
     Public Sub Preview_Lists_The_Pending_Actions_And_Synchronize_Applies_Them()
         Dim oNew As Object = Outlook_Folder(Redemption.rdoDefaultFolders.olFolderContacts).Items.Add()
         oNew.FirstName = "Nora"
