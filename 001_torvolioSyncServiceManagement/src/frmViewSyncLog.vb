@@ -27,15 +27,16 @@ Public Class frmViewSyncLog
     End Sub
 
     Public Sub Display_Log()
+        Dim objSR As StreamReader = Nothing
         On Error GoTo L1
 
         If File.Exists(txtLogPath.Text) Then
-            Dim objSR As New StreamReader(txtLogPath.Text, Encoding.ASCII)
+            objSR = New StreamReader(txtLogPath.Text, Encoding.ASCII)
             RichTextBox1.Text = objSR.ReadToEnd
             objSR.Close()
             RichTextBox1.Focus()
             ' Selecting the last character brings the end of the log into view.
-            RichTextBox1.SelectionStart = RichTextBox1.TextLength - 1
+            RichTextBox1.SelectionStart = Math.Max(0, RichTextBox1.TextLength - 1)
             RichTextBox1.SelectionLength = 1
         Else
             RichTextBox1.Text = "Log File has not yet been created."
@@ -45,6 +46,7 @@ L0:
         Exit Sub
 L1:
         txtTimeUntilRefresh.Text = "Error " & Err.Description & " on reading log file."
+        If objSR IsNot Nothing Then objSR.Close()
         Resume L0
     End Sub
 
