@@ -147,7 +147,8 @@ ExitThisFunction:
     Private Sub MakeThisMultiUserCategoryToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MakeThisMultiUserCategoryToolStripMenuItem.Click
         Dim item As ListViewItem
         ' At most one row may carry "Y" in column 3. All rows are cleared first and then the
-        ' current row is marked, so Current_Calendar_Mashup_User must be set before this runs.
+        ' current row is marked; with no row picked since the list was filled, nothing changes.
+        If Current_Calendar_Mashup_User Is Nothing OrElse Current_Calendar_Mashup_User.ListView Is Nothing Then Exit Sub
         For Each item In ListCalendarMashup.Items
             item.SubItems(3).Text = ""
         Next
