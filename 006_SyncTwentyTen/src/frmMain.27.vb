@@ -470,8 +470,8 @@ Partial Friend Class frmMain
             End If
         End If
 		tmpCurrentPosition = "CTFLD 003"
-		' From here to the end of the procedure, errors no longer jump to PROC_ERR. Each later
-		' step carries on past a failure, so only the Err.Number tests below catch problems.
+		' The picker's own failure is caught by the Err.Number test below; after it, errors jump
+		' to PROC_ERR again.
 		On Error Resume Next
         If Not tempInbox Is Nothing Then
             tempInbox = GlobalVariables.RDOSession.PickFolder(tempInbox, "Select the Inbox Folder", Me, , )
@@ -484,6 +484,7 @@ Partial Friend Class frmMain
 			Err.Clear()
 			Exit Sub
 		End If
+		On Error GoTo PROC_ERR
 		tmpCurrentPosition = "SCNT 1"
 		' This brings the main window back to the front once the picker closes.
 		GlobalVariables.frmMainInterface.Activate()
