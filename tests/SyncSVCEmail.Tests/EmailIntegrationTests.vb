@@ -149,6 +149,16 @@ Public Class EmailIntegrationTests
     End Sub
 
     <Fact>
+    Public Sub Tagging_Checked_Without_A_Tag_Still_Files_The_Mails()
+        frmWindow.chkIntegratedEmailsTagEnabled.Checked = True
+        frmWindow.txtIntegratedEmailsTag.Text = ""
+
+        Run_Engine()
+
+        Assert.Contains("John Baker: Order for next week .msg", Histories())
+    End Sub
+
+    <Fact>
     Public Sub A_Code_In_The_Subject_Line_Files_The_Mail_On_That_Contact()
         Add_Mail("Inbox", "Your order {kenji@sato-trading.example}", "shop@webshop.example", "Order received.")
         frmWindow.ComboEmailMatchingStrategy.SelectedIndex = 1
