@@ -259,6 +259,31 @@ Public Class EmailIntegrationTests
     End Sub
 
     <Fact>
+    Public Sub A_Mail_Filed_When_Tried_Again_Gets_The_Match_Category()
+        ' The matchup row that an earlier engine run left yesterday, Maria Lopez's mail not matched then.
+        Dim rstRow As New ADODB.Recordset
+        rstRow.Open("EmailMatchup1", "Provider=Microsoft.ACE.OLEDB.15.0;Data Source=" & strDatabase, ADODB.CursorTypeEnum.adOpenKeyset, ADODB.LockTypeEnum.adLockOptimistic, ADODB.CommandTypeEnum.adCmdTableDirect)
+        rstRow.AddNew()
+        rstRow.Fields("Date_Record_Created").Value = Now.AddDays(-1)
+        rstRow.Fields("Email_Address").Value = "maria@lopez-logistics.example"
+        rstRow.Fields("iActionTaken").Value = 4
+        rstRow.Fields("InboxItem").Value = True
+        rstRow.Fields("Entry_ID").Value = "08DF59E827A8FB820A8E5710F8924C3B"
+        rstRow.Fields("Store_ID").Value = Store_ID
+        rstRow.Update()
+        rstRow.Close()
+        frmWindow.dEmailIntegrationStartDate.Value = #12/20/2026#
+        frmWindow.chkSetEmailCategoryField.Checked = True
+        frmWindow.txtEmailCategory.Text = "In ACT"
+        ' No category for unmatched mails: its box, unchecked, is cleared.
+        frmWindow.txtUnmatchedEmailCategory.Text = ""
+
+        Run_Engine()
+
+        Assert.Equal("In ACT", Store_Item("Inbox", "Delivery schedule").<Categories>.Value)
+    End Sub
+
+    <Fact>
     Public Sub A_Bounced_Mail_Is_Filed_On_The_Contact_It_Bounced_From_And_Marks_It()
         ' "Undeliverable" added as a marker at the start of the subject, in the dialog of the markers' Add button.
         oMainWindow.Answer(Of frmAddBouncedEmailMarker)(Sub(f)
