@@ -85,20 +85,18 @@ L1:
             ' now find the end label
             Dim oStr As String = ""
             oStr = strTextToParse
-            ' Mid is 1-based and rejects a start of 0, so a label at the very start of the text is
-            ' read from position 1.
-            If iPos = 0 Then
-                iPos = 1
-            End If
+            ' IndexOf is 0-based but Mid is 1-based and rejects a start of 0, so iPos is turned into
+            ' the 1-based position of the label.
+            iPos = iPos + 1
             ' The search starts at the label, so the line feed found is the one ending the label's
             ' own line.
             kPos = oStr.IndexOf(vbLf, iPos)
 
             If kPos > iPos Then
-                oStr = Mid(oStr, iPos, kPos - iPos)
+                oStr = Mid(oStr, iPos, kPos - iPos + 1)
             Else
                 ' Without a line feed after the label, the slice runs to the end of the text.
-                oStr = Mid(oStr, iPos, strTextToParse.Length - iPos)
+                oStr = Mid(oStr, iPos, strTextToParse.Length - iPos + 1)
             End If
 
             ' first remove the label
