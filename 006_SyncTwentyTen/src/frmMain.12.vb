@@ -1342,7 +1342,7 @@ TryAgainPointError:
         ' call.
         MsgBox("Error at " & ssd & " on Retrieve Overall Database Settings. Error: " & Err.Description, MsgBoxStyle.OkOnly, "torvolio Sync")
         If cnIndexDatabase.State <> ADODB.ObjectStateEnum.adStateClosed Then cnIndexDatabase.Close()
-        If rstDatabaseSettings.State <> ADODB.ObjectStateEnum.adStateClosed Then Close_Records(rstDatabaseSettings)
+        Close_Records(rstDatabaseSettings)
         Resume ExitPoint
     End Function
 

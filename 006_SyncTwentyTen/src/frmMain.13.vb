@@ -82,9 +82,7 @@ Error_Routine:
 
 		MsgBox("Error on Update_Database_Settings. Error: " & Err.Description, MsgBoxStyle.OkOnly, "torvolio Sync")
 
-		If GlobalVariables.rstDatabaseSettings.State = ADODB.ObjectStateEnum.adStateOpen Then
-			Close_Records(GlobalVariables.rstDatabaseSettings)
-		End If
+		Close_Records(GlobalVariables.rstDatabaseSettings)
 
 		Resume Exit_Sub
 
@@ -321,9 +319,7 @@ Error_Routine:
 
 		MsgBox("Error on Update_ALL_Database_Settings. Error: " & Err.Description, MsgBoxStyle.OkOnly, "torvolio Sync")
 
-		If GlobalVariables.rstDatabaseSettings.State = ADODB.ObjectStateEnum.adStateOpen Then
-			Close_Records(GlobalVariables.rstDatabaseSettings)
-		End If
+		Close_Records(GlobalVariables.rstDatabaseSettings)
 
 		Resume Exit_Sub
 	End Sub
@@ -534,9 +530,7 @@ Error_Routine:
 		MsgBox("Error on Update_ALL_User_Settings. Error: " & Err.Description & " from " & strFromPoint, MsgBoxStyle.OkOnly, _
 			   "torvolio Sync")
 
-		If rstUserSettings IsNot Nothing AndAlso rstUserSettings.State = ADODB.ObjectStateEnum.adStateOpen Then
-			Close_Records(rstUserSettings)
-		End If
+		Close_Records(rstUserSettings)
 
 		Resume Exit_Sub
 	End Sub

@@ -96,10 +96,7 @@ Proc_Exit:
         ' This runs after a successful save and after an error alike. A failed save also clears
         ' the changed flag, so it is not saved again automatically.
         On Error Resume Next
-        If Not rst_Prefs Is Nothing AndAlso rst_Prefs.State <> ADODB.ObjectStateEnum.adStateClosed Then
-            If rst_Prefs.EditMode <> ADODB.EditModeEnum.adEditNone Then rst_Prefs.CancelUpdate()
-            Close_Records(rst_Prefs)
-        End If
+        Close_Records(rst_Prefs)
         bolAccessingUsersDatabase = False
         bolUserSettingBodyTextChanged = False
 
@@ -188,10 +185,7 @@ Proc_Error:
 
 Proc_Exit:
         On Error Resume Next
-        If Not rst_Prefs Is Nothing AndAlso rst_Prefs.State <> ADODB.ObjectStateEnum.adStateClosed Then
-            If rst_Prefs.EditMode <> ADODB.EditModeEnum.adEditNone Then rst_Prefs.CancelUpdate()
-            Close_Records(rst_Prefs)
-        End If
+        Close_Records(rst_Prefs)
         bolAccessingUsersDatabase = False
         bolUserSettingSyncChanged = False
 

@@ -793,7 +793,7 @@ FuncExit:
 ' On any error, the description is shown and the method leaves through FuncExit.
 Error_Routine:
         MsgBox("Error on Update History Types. Error: " & Err.Description, MsgBoxStyle.OkOnly, "torvolio Sync")
-        If rsHTypes.State <> ObjectStateEnum.adStateClosed Then Close_Records(rsHTypes)
+        Close_Records(rsHTypes)
         Resume FuncExit
 
     End Sub

@@ -127,10 +127,7 @@ ProgramExit:
 
 HandleErrors:
         MsgBox("Error on Update Act! Field Map. Error: " & Err.Description)
-        If actFieldMatch.State <> ADODB.ObjectStateEnum.adStateClosed Then
-            If actFieldMatch.EditMode <> ADODB.EditModeEnum.adEditNone Then actFieldMatch.CancelUpdate()
-            Call Close_Records(actFieldMatch)
-        End If
+        Call Close_Records(actFieldMatch)
         Resume ProgramExit
 
     End Sub
@@ -191,10 +188,7 @@ ProgramExit:
 
 HandleErrors:
         MsgBox("Error on Update the Whole Act! Field Map. Error: " & Err.Description)
-        If actFieldMatch.State <> ADODB.ObjectStateEnum.adStateClosed Then
-            If actFieldMatch.EditMode <> ADODB.EditModeEnum.adEditNone Then actFieldMatch.CancelUpdate()
-            Call Close_Records(actFieldMatch)
-        End If
+        Call Close_Records(actFieldMatch)
         Resume ProgramExit
 
     End Sub

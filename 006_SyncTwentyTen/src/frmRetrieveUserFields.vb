@@ -315,7 +315,7 @@ Finished_New_Field:
 
 RetrieveUserFields_Error:
         MsgBox("Error: " & Current_String & " on Item click. Error: " & Err.Description)
-        If adoOutlookFields.State <> ADODB.ObjectStateEnum.adStateClosed Then Close_Records(adoOutlookFields)
+        Close_Records(adoOutlookFields)
 
     End Sub
 

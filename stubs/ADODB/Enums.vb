@@ -25,12 +25,6 @@ Namespace ADODB
         adLockOptimistic = 3
     End Enum
 
-    Public Enum EditModeEnum
-        adEditNone = 0
-        adEditInProgress = 1
-        adEditAdd = 2
-    End Enum
-
     Public Enum CommandTypeEnum
         adCmdTable = 2
         adCmdTableDirect = 512

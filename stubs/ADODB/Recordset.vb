@@ -59,13 +59,6 @@ Namespace ADODB
             End Get
         End Property
 
-        ' Whether an edit or a new row waits for its Update.
-        Public ReadOnly Property EditMode As EditModeEnum
-            Get
-                Return If(mOriginal Is Nothing, EditModeEnum.adEditNone, If(mAdding, EditModeEnum.adEditAdd, EditModeEnum.adEditInProgress))
-            End Get
-        End Property
-
         Public ReadOnly Property Fields As Fields
             Get
                 Return mFields
