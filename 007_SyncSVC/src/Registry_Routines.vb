@@ -205,8 +205,8 @@ End Function
     Private Const REG_OPTION_VOLATILE = 1
 
     ''' <summary>
-    ''' Returns True as soon as the key path can be opened. GetValue returns Nothing rather than
-    ''' throwing for an absent name, so the named value's presence is never tested.
+    ''' Returns True when the key path can be opened and the named value is present. GetValue
+    ''' returns Nothing rather than throwing for an absent name.
     ''' </summary>
     Private Function regDoes_Key_Exist(ByVal strRegKeyPath As String, ByVal strRegSubKey As String, ByVal UserKey As Microsoft.Win32.RegistryKey) As Boolean
 
@@ -219,10 +219,10 @@ End Function
                 Return False
             Else
                 Try
-                    ' The result is discarded; only an exception from the read would change the
-                    ' outcome.
+                    ' An absent name reads back as Nothing and counts as not present.
                     Dim RegKeyExist = RegKey.GetValue(strRegSubKey)
-                    Return True
+                    RegKey.Close()
+                    Return RegKeyExist IsNot Nothing
                 Catch exSubKeyNotThere As Exception
                     Return False
                 End Try
@@ -257,6 +257,7 @@ End Function
                     ' only seeds the path and an empty value so that later calls find them.
                     UserKey = UserKey.CreateSubKey(strRegKeyPath)
                     UserKey.SetValue(strRegSubKey, "")
+                    UserKey.Close()
                 Catch errCreate As Exception
                     PCRM_Status_Handling_Module("Error on Create_Key_Value: " & errCreate.Message & " on register: " & strRegSubKey)
                 End Try
@@ -684,36 +685,36 @@ End Function
             Case 78 'This key stores the location of the directory for LOG files (usually ..\DATA)
                 regCreate_Key_Value(PersonalCRM1, LogLocation, (strData), UserKey:=Registry.CurrentUser)
             Case 80 'Set up the Email addresses
-                regCreate_Key_Value(PersonalCRM1, LogLocation, (BusAdd1), UserKey:=Registry.CurrentUser)
+                regCreate_Key_Value(PersonalCRM1, BusAdd1, (strData), UserKey:=Registry.CurrentUser)
             Case 81
-                regCreate_Key_Value(PersonalCRM1, LogLocation, (BusAdd2), UserKey:=Registry.CurrentUser)
+                regCreate_Key_Value(PersonalCRM1, BusAdd2, (strData), UserKey:=Registry.CurrentUser)
             Case 82
-                regCreate_Key_Value(PersonalCRM1, LogLocation, (BusAdd3), UserKey:=Registry.CurrentUser)
+                regCreate_Key_Value(PersonalCRM1, BusAdd3, (strData), UserKey:=Registry.CurrentUser)
             Case 83
-                regCreate_Key_Value(PersonalCRM1, LogLocation, (HomeAdd1), UserKey:=Registry.CurrentUser)
+                regCreate_Key_Value(PersonalCRM1, HomeAdd1, (strData), UserKey:=Registry.CurrentUser)
             Case 84
-                regCreate_Key_Value(PersonalCRM1, LogLocation, (HomeAdd2), UserKey:=Registry.CurrentUser)
+                regCreate_Key_Value(PersonalCRM1, HomeAdd2, (strData), UserKey:=Registry.CurrentUser)
             Case 85
-                regCreate_Key_Value(PersonalCRM1, LogLocation, (HomeAdd3), UserKey:=Registry.CurrentUser)
+                regCreate_Key_Value(PersonalCRM1, HomeAdd3, (strData), UserKey:=Registry.CurrentUser)
             Case 86
-                regCreate_Key_Value(PersonalCRM1, LogLocation, (MailAdd1), UserKey:=Registry.CurrentUser)
+                regCreate_Key_Value(PersonalCRM1, MailAdd1, (strData), UserKey:=Registry.CurrentUser)
             Case 87
-                regCreate_Key_Value(PersonalCRM1, LogLocation, (MailAdd2), UserKey:=Registry.CurrentUser)
+                regCreate_Key_Value(PersonalCRM1, MailAdd2, (strData), UserKey:=Registry.CurrentUser)
             Case 88
-                regCreate_Key_Value(PersonalCRM1, LogLocation, (MailAdd3), UserKey:=Registry.CurrentUser)
+                regCreate_Key_Value(PersonalCRM1, MailAdd3, (strData), UserKey:=Registry.CurrentUser)
             Case 89
-                regCreate_Key_Value(PersonalCRM1, LogLocation, (OtherAdd1), UserKey:=Registry.CurrentUser)
+                regCreate_Key_Value(PersonalCRM1, OtherAdd1, (strData), UserKey:=Registry.CurrentUser)
             Case 90
-                regCreate_Key_Value(PersonalCRM1, LogLocation, (OtherAdd2), UserKey:=Registry.CurrentUser)
+                regCreate_Key_Value(PersonalCRM1, OtherAdd2, (strData), UserKey:=Registry.CurrentUser)
             Case 91
-                regCreate_Key_Value(PersonalCRM1, LogLocation, (OtherAdd3), UserKey:=Registry.CurrentUser)
+                regCreate_Key_Value(PersonalCRM1, OtherAdd3, (strData), UserKey:=Registry.CurrentUser)
 
             Case 92    'Debug for Performance Monitoring and System Testing
-                regCreate_Key_Value(PersonalCRM1, LogLocation, (Debug_Performance), UserKey:=Registry.CurrentUser)
+                regCreate_Key_Value(PersonalCRM1, Debug_Performance, (strData), UserKey:=Registry.CurrentUser)
 
 #End Region
             Case 100        'Active (Setting to enable the performance tracker tool)
-                regCreate_Key_Value(PersonalCRM1, LogLocation, (PerfomranceTracker), UserKey:=Registry.CurrentUser)
+                regCreate_Key_Value(PersonalCRM1, PerfomranceTracker, (strData), UserKey:=Registry.CurrentUser)
             'Time offset between Exchange and ACT dbs in hours
             Case 101
                 regCreate_Key_Value(PersonalCRM1, TimeOffsetExchange, (strData), UserKey:=Registry.CurrentUser)
@@ -804,7 +805,7 @@ End Function
 
     ''' <summary>
     ''' Reads the Act! updater's last applied version from the local-machine hive and returns only
-    ''' its first character as a number.
+    ''' its major version (the part before the first dot) as a number.
     ''' </summary>
     Public Function Get_ACT_Version_Number() As Int16
 
@@ -822,11 +823,12 @@ End Function
         Try
             Dim RegKey2 As RegistryKey = RegKey.OpenSubKey(strKeyPath)
             Version = RegKey2.GetValue("LastAppliedUpdateVersion")
+            RegKey2.Close()
             If Version Is Nothing Then
                 Get_ACT_Version_Number = 0
             Else
-                ' Left takes only the first character, so a stored version of "9.1" yields 9.
-                VersionNum = CInt(Microsoft.VisualBasic.Left(Version, 1))
+                ' Only the part before the first dot is used, so a stored version of "9.1" yields 9.
+                VersionNum = CInt(Split(CStr(Version), ".")(0))
                 Get_ACT_Version_Number = VersionNum 'Version number is last updated (3/22/2010)
             End If
 
