@@ -306,6 +306,11 @@ PROC_ERR2:
 
 PROC_ERR:
         Call PCRM_Status_Handling_Module("Error: " & strCurrentProcess & " on Process Enabled Users. " & "Error: " & Err.Description)
+        Call Close_Records(rstUsers)
+        Call Close_Records(rstUserSyncOptions)
+        Call Close_Records(rstBodyText)
+        Call Close_Records(rstEmailIntegration)
+        Call Close_Records(rstActivityIntegration)
         Resume PROC_ERR2
 
     End Sub
