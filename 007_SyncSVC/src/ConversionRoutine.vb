@@ -1114,7 +1114,7 @@ Read_Index_Rows_Error:
             PCRM_Status_Handling_Module("   ACT! contacts added: " & .iACTContactsAdded & ", updated: " & .iACTContactsUpdated & ", removed: " & .iACTContactsRemoved)
             PCRM_Status_Handling_Module("   Activities checked: " & .iTotalActivitiesAnalyzed & ", Outlook calendar added: " & .iOutlookCalendarAdded & ", updated: " & .iOutlookCalendarUpdated & ", removed: " & .iOutlookCalendarRemoved)
             PCRM_Status_Handling_Module("   ACT! calendar added: " & .iACTCalendarAdded & ", updated: " & .iACTCalendarUpdated & ", removed: " & .iACTCalendarRemoved)
-            PCRM_Status_Handling_Module("   Outlook tasks added: " & .iOutlookTasksAdded & ", updated: " & .iOutlookTasksUpdated & ", removed: " & .iOutlookTasksRemoved & ", ACT! to-dos added: " & .iACTTasksAdded & ", updated: " & .iACTTasksUpdated)
+            PCRM_Status_Handling_Module("   Outlook tasks added: " & .iOutlookTasksAdded & ", updated: " & .iOutlookTasksUpdated & ", removed: " & .iOutlookTasksRemoved & ", ACT! to-dos added: " & .iACTTasksAdded & ", updated: " & .iACTTasksUpdated & ", removed: " & .iACTTasksRemoved)
             PCRM_Status_Handling_Module("   Sync began " & .dContactConversionBegin & ", ended " & Now())
         End With
     End Sub

@@ -46,7 +46,7 @@ Module Synchronize_Routines
         Select Case iAction
 
             Case Is = 6
-                If GlobalVariables.User_Database_Settings(iUserIndex).Sync_Settings.bolSyncContactsRemoveOutlookWhenRemovedInACT = True Then
+                If GlobalVariables.User_Database_Settings(iUserIndex).Sync_Settings.bolSyncContactsRemoveACTWhenRemovedInOutlook = True Then
                     ACTContactGuids(0) = New Guid(strACTID)
                     ACTContacts = GlobalVariables.ACTFM.Contacts.GetContactsByID(Nothing, ACTContactGuids)
                     If ACTContacts.Count > 0 Then
@@ -216,8 +216,8 @@ Module Synchronize_Routines
                     'Remove record from Outlook database
                     Delete_Record_From_Tasks_Database_Using_ACTID(strACTID) 'Make sure that the Master ACT Task ID is deleted
 
-                    'Increment the number of deleted ACT! calendars entries that have been pushed to Outlook
-                    GlobalVariables.User_Database_Settings(iUserIndex).Statistics.iACTCalendarRemoved += 1
+                    'Increment the number of deleted ACT! tasks that have been pushed to Outlook
+                    GlobalVariables.User_Database_Settings(iUserIndex).Statistics.iACTTasksRemoved += 1
 
                 End If
 
@@ -245,11 +245,11 @@ Module Synchronize_Routines
                             ' delete below.
                             With OutlookMeeting
                                 .MeetingStatus = Redemption.rdoMeetingStatus.olMeetingCanceled
-                                For Each Recipient As Redemption.RDORecipient In .Recipients
+                                For iRecipient As Integer = .Recipients.Count To 1 Step -1
                                     ' Recipients with an empty address are removed before the
                                     ' cancellation is sent. Only addressed recipients receive it.
-                                    If Len(Recipient.Address) = 0 Then
-                                        Recipient.Delete()
+                                    If Len(.Recipients.Item(iRecipient).Address) = 0 Then
+                                        .Recipients.Item(iRecipient).Delete()
                                     End If
                                 Next
 
@@ -468,6 +468,10 @@ Module Synchronize_Routines
                         'Don't do anything here, change nothing
                         Exit Select
                     Else
+                        If Err.Number <> 0 Then
+                            Err.Clear()
+                            Exit Select
+                        End If
                         If strCustomOptions = "I" Then 'I am on the inclusion list for a recurring activity
                             'Provision for a master meeting ID that is not linked to another ID
                             MyACTActivity = Get_Activity_Instance_By_ActivityID(strACTID, iUserIndex, True)
