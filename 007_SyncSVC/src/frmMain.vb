@@ -4,11 +4,11 @@ Public Class frmMain
         Call Is_Outlook_Running()
         bolInteractive = True
         Me.RunSyncEnabledFromMain()
-        bolInteractive = False
 
         If bolInteractive = True Then
             MsgBox("Sync Done.")
         End If
+        bolInteractive = False
 
     End Sub
 
