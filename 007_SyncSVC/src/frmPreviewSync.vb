@@ -53,8 +53,8 @@ Public Class frmPreviewSync
 
         Dim strSource_Array(1) As Guid
 
-        ' Any runtime error from here on resumes at Finish_Synchronization, so the remaining items
-        ' are skipped.
+        ' Any runtime error from here on is reported and ends the run, so the remaining items
+        ' are skipped and stay listed.
         On Error GoTo Stop_Processing_This_Item
         iStatus = MsgBox("Do you want to Synchronize all the listed items?", vbYesNoCancel)
 
@@ -242,7 +242,7 @@ Finish_Synchronization:
 
         End If
 
-        ' Set even when the loops ended early through a stop or an error.
+        ' Set even when the loops ended early through a stop.
         ConversionRoutine.bolProcessedInteractiveSync = True
 
         ' Close raises FormClosing, which writes to the registry. Without this, an error there
@@ -255,7 +255,9 @@ Finish_Synchronization:
         Exit Sub
 
 Stop_Processing_This_Item:
-        Resume Finish_Synchronization
+        PCRM_Status_Handling_Module("Synchronization stopped by an error: " & Err.Description)
+        ConversionRoutine.bolProcessedInteractiveSync = False
+        Exit Sub
 
     End Sub
 
