@@ -61,6 +61,9 @@ Public Class EngineTests
         Assert.Contains("PROCESSING USER: CHRIS SALES", strLog)
         Assert.DoesNotContain("PROCESSING USER: SAM SUPPORT", strLog)
         Assert.Contains("--- SYNCHRONIZATION COMPLETED --- ", strLog)
+        ' The start seeds the performance flag (setting 92) and leaves the log folder (setting 78) unset.
+        Assert.Equal("False", Get_Application_Registry_Data(92))
+        Assert.Equal("", Get_Application_Registry_Data(78))
     End Sub
 
     ''' <summary>The Outlook store the engine works on, opened here as the engine opens it.</summary>
