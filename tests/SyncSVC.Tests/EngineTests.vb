@@ -114,6 +114,21 @@ Public Class EngineTests
     End Sub
 
     <Fact>
+    Public Sub Contact_Deleted_In_Outlook_Leaves_ACT_When_Only_That_Removal_Is_Checked()
+        oMainWindow.Window.ListUsers.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = "Alex Admin").Selected = True
+        Application.DoEvents()
+        oMainWindow.Window.chkRemoveACTWhenDelInOutlook.Checked = True
+        oMainWindow.Window.chkRemoveOutlookWhenDelInACT.Checked = False
+        Run_Engine("-N 1 ""Alex Admin""")
+        Outlook_Folder(Redemption.rdoDefaultFolders.olFolderContacts).Items.Cast(Of Object).Single(Function(o) o.LastName = "Baker").Delete()
+
+        Dim strLog As String = Run_Engine("-N 1 ""Alex Admin""")
+
+        Assert.DoesNotContain(ACT_Database().Contacts.GetContacts(Nothing).Cast(Of Act.Framework.Contacts.Contact), Function(c) c.LastName = "Baker")
+        Assert.Contains("ACT! contacts added: 0, updated: 0, removed: 1", strLog)
+    End Sub
+
+    <Fact>
     Public Sub Expired_Licence_Stops_The_Sync()
         Dim oHidden As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Microsoft\Active Setup\Installed Components\{MSFT09ASD20KLJ-DSAFLOEI9309-EIJ90948IJIODL}", True)
         Dim dicSaved As Dictionary(Of String, Object) = oHidden.GetValueNames().ToDictionary(Function(n) n, Function(n) oHidden.GetValue(n))
