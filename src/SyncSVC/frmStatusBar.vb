@@ -30,28 +30,28 @@ Public Class frmStatusBar
     End Sub
 
     Private Sub frmStatusBar_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        Dim lyn As Object
+        Dim savedValue As Object
 
         'Status Window position information
-        lyn = Get_Application_Registry_Data(INI_SY.SIZE)
+        savedValue = Get_Application_Registry_Data(INI_SY.SIZE)
         ' An empty value means nothing has been saved yet, so the designer size and CenterScreen
         ' placement stay.
-        If Len(lyn) > 0 Then
+        If Len(savedValue) > 0 Then
             Height = Get_Application_Registry_Data(INI_SY.SIZE)
         End If
 
-        lyn = Get_Application_Registry_Data(INI_SY.WIDTH)
-        If Len(lyn) > 0 Then
+        savedValue = Get_Application_Registry_Data(INI_SY.WIDTH)
+        If Len(savedValue) > 0 Then
             Width = Get_Application_Registry_Data(INI_SY.WIDTH)
         End If
 
-        lyn = Get_Application_Registry_Data(INI_SY.POSY)
-        If Len(lyn) > 0 Then
+        savedValue = Get_Application_Registry_Data(INI_SY.POSY)
+        If Len(savedValue) > 0 Then
             Top = Get_Application_Registry_Data(INI_SY.POSY)
         End If
 
-        lyn = Get_Application_Registry_Data(INI_SY.POSX)
-        If Len(lyn) > 0 Then
+        savedValue = Get_Application_Registry_Data(INI_SY.POSX)
+        If Len(savedValue) > 0 Then
             Left = Get_Application_Registry_Data(INI_SY.POSX)
         End If
 
