@@ -16,9 +16,9 @@ Module Process_Routines
         '*                                                                                                                *
         '* Prepare the contact databases for synchronization.                                                             *
         '******************************************************************************************************************
-        Dim A As Integer = 0
+        Dim iUserIndex As Integer = 0
         Dim bolNoRecords As Boolean = False
-        Dim LR As GlobalVariables.Login_Record
+        Dim oLoginRecord As GlobalVariables.Login_Record
         Dim strErrorString As String = ""
         Dim strProcessingInfo As String = ""
         Dim iCounter As Integer = 0
@@ -77,9 +77,9 @@ Module Process_Routines
 
         bolNoRecords = False
         'Create the User Contacts lists.
-        For A = 0 To UBound(User_Database_Settings)
+        For iUserIndex = 0 To UBound(User_Database_Settings)
             PCRM_Status_Handling_Module("----------------------------------------------------------------------------")
-            PCRM_Status_Handling_Module("PROCESSING USER: " & UCase(User_Database_Settings(A).strACTUsername))
+            PCRM_Status_Handling_Module("PROCESSING USER: " & UCase(User_Database_Settings(iUserIndex).strACTUsername))
             PCRM_Status_Handling_Module("----------------------------------------------------------------------------")
 
             ' The stop flag is per user. Clearing it here keeps a stop raised for the previous
@@ -87,7 +87,7 @@ Module Process_Routines
             Set_Stop_Processing_This_User(False)
             bolProcessedInteractiveSync = False
             'Debug user selective process. Will update all data on this user regardless of any other date settings.
-            If Current_Database_Settings.strDebugUsername = User_Database_Settings(A).strACTUsername Then
+            If Current_Database_Settings.strDebugUsername = User_Database_Settings(iUserIndex).strACTUsername Then
                 PCRM_Status_Handling_Module("User " & Current_Database_Settings.strDebugUsername & " scheduled for synchronization.")
                 DB_Level.iDB_Contacts_ACT_To_Outlook = False
                 DB_Level.iDB_Contacts_Outlook_To_ACT = False
@@ -121,21 +121,21 @@ Module Process_Routines
             End If
 
 
-            User_Database_Settings(A).Statistics.dContactConversionBegin = Now()
-            User_Database_Settings(A).Statistics.dSyncBeginSetup = Now()
+            User_Database_Settings(iUserIndex).Statistics.dContactConversionBegin = Now()
+            User_Database_Settings(iUserIndex).Statistics.dSyncBeginSetup = Now()
             ' The deletion list is per user and is reset before each login.
             Total_Records_To_Be_Deleted = 0
             ReDim Records_To_Be_Deleted(0)
 
             strErrorString = "9912"
-            PCRM_Status_Handling_Module("Opening ACT! Database for User: " & User_Database_Settings(A).strACTUsername)
+            PCRM_Status_Handling_Module("Opening ACT! Database for User: " & User_Database_Settings(iUserIndex).strACTUsername)
 
             ' When timeouts are enabled, the alarm bounds only the login call.
             If Current_Database_Settings.bolActTimeoutEnabled = True Then
                 Set_Act_Login_Alarm()
             End If
 
-            LR = ACT_Login_With_Username_And_Password(User_Database_Settings(A).strACTUsername, User_Database_Settings(A).strACTUsernameLogin, User_Database_Settings(A).strACTUserPassword, Current_Database_Settings.strDatabasePath, False)
+            oLoginRecord = ACT_Login_With_Username_And_Password(User_Database_Settings(iUserIndex).strACTUsername, User_Database_Settings(iUserIndex).strACTUsernameLogin, User_Database_Settings(iUserIndex).strACTUserPassword, Current_Database_Settings.strDatabasePath, False)
 
             'Cancel the timeout alarm regardless if the login
             'succeeded or failed.
@@ -143,9 +143,9 @@ Module Process_Routines
 
             ' A failed login still passes through Move_Onto_The_Next_User and the RDO cleanup
             ' below.
-            If LR.bolLoginSuccess = False Then 'Failed to setup login process.
-                PCRM_Status_Handling_Module("Failed to login to Database for user: " & User_Database_Settings(A).strACTUsername & ". Test login and check. Skipped User.")
-                User_Database_Settings(A).bolThisUserHasBeenProcessed = True
+            If oLoginRecord.bolLoginSuccess = False Then 'Failed to setup login process.
+                PCRM_Status_Handling_Module("Failed to login to Database for user: " & User_Database_Settings(iUserIndex).strACTUsername & ". Test login and check. Skipped User.")
+                User_Database_Settings(iUserIndex).bolThisUserHasBeenProcessed = True
                 'Skip this user. 
             Else 'Login has succeeded. Now we open the OUTLOOK RDO connection.
                 PCRM_Status_Handling_Module("Activity Types Setup")
@@ -158,11 +158,11 @@ Module Process_Routines
                 'We start the outlook / RDO or exchange session here.
 
                 strErrorString = "M-992"
-                PCRM_Status_Handling_Module("Starting RDO Session for User: " & User_Database_Settings(A).strACTUsername)
-                If Start_RDO_Session(User_Database_Settings(A).strProfileName, User_Database_Settings(A).strProfilePassword, User_Database_Settings(A).strExchangeUserName, User_Database_Settings(A).strExchangeServerName, User_Database_Settings(A).strExchangePassword, User_Database_Settings(A).iOutlookOrExchange) = False Then
+                PCRM_Status_Handling_Module("Starting RDO Session for User: " & User_Database_Settings(iUserIndex).strACTUsername)
+                If Start_RDO_Session(User_Database_Settings(iUserIndex).strProfileName, User_Database_Settings(iUserIndex).strProfilePassword, User_Database_Settings(iUserIndex).strExchangeUserName, User_Database_Settings(iUserIndex).strExchangeServerName, User_Database_Settings(iUserIndex).strExchangePassword, User_Database_Settings(iUserIndex).iOutlookOrExchange) = False Then
                     'If we cannot start RDO we cannot convert linked folders.
-                    PCRM_Status_Handling_Module("Failed to Start RDO Sesssion for user: " & User_Database_Settings(A).strACTUsername)
-                    User_Database_Settings(A).bolThisUserHasBeenProcessed = True
+                    PCRM_Status_Handling_Module("Failed to Start RDO Sesssion for user: " & User_Database_Settings(iUserIndex).strACTUsername)
+                    User_Database_Settings(iUserIndex).bolThisUserHasBeenProcessed = True
                     ' An RDO start failure skips all conversion, the sync actions and the date
                     ' update. The Outlook to Exchange option and the session cleanup still run.
                     GoTo OutlookExchangeSyncOptions
@@ -171,72 +171,72 @@ Module Process_Routines
                     strErrorString = "M-999-0111"
                     ' A failure here stops this user only. The run moves on to the next user and
                     ' the RDO session is still released.
-                    If Create_RDO_Mapi_Utils(User_Database_Settings(A).iOutlookOrExchange, RDOMapiUtils) = False Then
+                    If Create_RDO_Mapi_Utils(User_Database_Settings(iUserIndex).iOutlookOrExchange, RDOMapiUtils) = False Then
                         PCRM_Status_Handling_Module("Failed Start of RDO Mapi Utils in Process User Contacts.")
                         Set_Stop_Processing_This_User(True)
-                        User_Database_Settings(A).bolThisUserHasBeenProcessed = True
+                        User_Database_Settings(iUserIndex).bolThisUserHasBeenProcessed = True
                         GoTo Move_Onto_The_Next_User
 
                     End If
 
                     strErrorString = "M-999-121"
-                    Email_Field_Decriptors_Setup(A)
+                    Email_Field_Decriptors_Setup(iUserIndex)
 
                     strErrorString = "M-999-122"
 
                     'Was added for pc_convert 2898 on July 27 2010
 
-                    If User_Database_Settings(A).EmailIntegration.bolEmailIntegrationEnabled Then
-                        User_Database_Settings(A).EmailIntegration.actInboxHistoryType = ACTFM.Histories.GetHistoryType(User_Database_Settings(A).EmailIntegration.strInboxHistoryType)
-                        User_Database_Settings(A).EmailIntegration.actSentItemsHistoryType = ACTFM.Histories.GetHistoryType(User_Database_Settings(A).EmailIntegration.strSentItemsHistoryType)
+                    If User_Database_Settings(iUserIndex).EmailIntegration.bolEmailIntegrationEnabled Then
+                        User_Database_Settings(iUserIndex).EmailIntegration.actInboxHistoryType = ACTFM.Histories.GetHistoryType(User_Database_Settings(iUserIndex).EmailIntegration.strInboxHistoryType)
+                        User_Database_Settings(iUserIndex).EmailIntegration.actSentItemsHistoryType = ACTFM.Histories.GetHistoryType(User_Database_Settings(iUserIndex).EmailIntegration.strSentItemsHistoryType)
                     End If
 
                     'Setting fields for checking duplicate emails from Email Integration
                     strErrorString = "M-999-torvolio"
 
-                    Dim MRACT As Act.Framework.Contacts.Contact
-                    Dim CFDSPCRM As Act.Framework.Contacts.ContactFieldDescriptor
+                    Dim oMyRecord As Act.Framework.Contacts.Contact
+                    Dim oEmailFieldDescriptor As Act.Framework.Contacts.ContactFieldDescriptor
 
                     ' GetMyRecord returns the logged-in user's own contact record. The two
                     ' integration fields are read from it. A blank field name leaves the matching
                     ' address as it was.
-                    MRACT = ACTFM.Contacts.GetMyRecord
+                    oMyRecord = ACTFM.Contacts.GetMyRecord
 
 
-                    If Len(User_Database_Settings(A).EmailIntegration.strEmailIntegrationField1) > 0 Then
-                        CFDSPCRM = ACTFM.Contacts.GetContactFieldDescriptor(User_Database_Settings(A).EmailIntegration.strEmailIntegrationField1)
-                        User_Database_Settings(A).strEmailAddressPrimary = Check_For_Null_String(CFDSPCRM.GetValue(MRACT))
+                    If Len(User_Database_Settings(iUserIndex).EmailIntegration.strEmailIntegrationField1) > 0 Then
+                        oEmailFieldDescriptor = ACTFM.Contacts.GetContactFieldDescriptor(User_Database_Settings(iUserIndex).EmailIntegration.strEmailIntegrationField1)
+                        User_Database_Settings(iUserIndex).strEmailAddressPrimary = Check_For_Null_String(oEmailFieldDescriptor.GetValue(oMyRecord))
                     End If
 
-                    If Len(User_Database_Settings(A).EmailIntegration.strEmailIntegrationField2) > 0 Then
-                        CFDSPCRM = ACTFM.Contacts.GetContactFieldDescriptor(User_Database_Settings(A).EmailIntegration.strEmailIntegrationField2)
-                        User_Database_Settings(A).strEmailAddressSecondary = Check_For_Null_String(CFDSPCRM.GetValue(MRACT))
+                    If Len(User_Database_Settings(iUserIndex).EmailIntegration.strEmailIntegrationField2) > 0 Then
+                        oEmailFieldDescriptor = ACTFM.Contacts.GetContactFieldDescriptor(User_Database_Settings(iUserIndex).EmailIntegration.strEmailIntegrationField2)
+                        User_Database_Settings(iUserIndex).strEmailAddressSecondary = Check_For_Null_String(oEmailFieldDescriptor.GetValue(oMyRecord))
                     End If
 
                     strErrorString = "M-999-124"
 
                     ' Strategy 2 needs parsing fields. When none are found, integration is turned
                     ' off for this user in memory, and no ownership array is built.
-                    If User_Database_Settings(A).EmailIntegration.iComboInboxMatchStrategy = 2 Then
+                    If User_Database_Settings(iUserIndex).EmailIntegration.iComboInboxMatchStrategy = 2 Then
                         strErrorString = "M-999-126"
 
-                        Create_Email_Parsing_Fields(A)
+                        Create_Email_Parsing_Fields(iUserIndex)
 
-                        If User_Database_Settings(A).EmailIntegration.Parsing_Fields Is Nothing Then   'No email parsing fields found.
-                            User_Database_Settings(A).EmailIntegration.bolEmailIntegrationEnabled = False
+                        If User_Database_Settings(iUserIndex).EmailIntegration.Parsing_Fields Is Nothing Then   'No email parsing fields found.
+                            User_Database_Settings(iUserIndex).EmailIntegration.bolEmailIntegrationEnabled = False
                         Else
                             strErrorString = "M-999-127"
                             'Segment which will setup ownership.
-                            Select Case User_Database_Settings(A).EmailIntegration.iComboFormParseOwnershipStrategy
+                            Select Case User_Database_Settings(iUserIndex).EmailIntegration.iComboFormParseOwnershipStrategy
                                 ' Case 0 builds no ownership array.
                                 Case 0
                                 Case 1 'Round Robin.
                                     strErrorString = "M-999-128"
 
-                                    Create_Round_Robin_Array(A)
+                                    Create_Round_Robin_Array(iUserIndex)
                                 Case 2 'Contact Owner.
                                     strErrorString = "M-999-129"
-                                    Create_Ownerhship_By_Contact_Field_Array(A)
+                                    Create_Ownerhship_By_Contact_Field_Array(iUserIndex)
                             End Select
                         End If
                     End If
@@ -253,45 +253,45 @@ Module Process_Routines
 
                     ' Email-only users skip folder mounting, file-as setup, the body-text arrays
                     ' and folder detection.
-                    If User_Database_Settings(A).iFilteringType = ContactFilterType.Process_Only_Email Then 'No folders need to be mounted for email only.
+                    If User_Database_Settings(iUserIndex).iFilteringType = ContactFilterType.Process_Only_Email Then 'No folders need to be mounted for email only.
                     Else
                         strErrorString = "M-999-131"
                         'Mount all folders and indexes for a selected user.
-                        PCRM_Status_Handling_Module("Mounting Folders for User: " & User_Database_Settings(A).strACTUsername)
+                        PCRM_Status_Handling_Module("Mounting Folders for User: " & User_Database_Settings(iUserIndex).strACTUsername)
 
                         strErrorString = "M-999-132"
-                        Mount_All_Folders_And_Indexes_For_User(A)
+                        Mount_All_Folders_And_Indexes_For_User(iUserIndex)
 
                         strErrorString = "M-999-133"
-                        PCRM_Status_Handling_Module("Settign Up FileAs String for User: " & User_Database_Settings(A).strACTUsername)
+                        PCRM_Status_Handling_Module("Settign Up FileAs String for User: " & User_Database_Settings(iUserIndex).strACTUsername)
 
                         strErrorString = "M-999-B"
-                        If User_Database_Settings(A).iUserFileAsCustomSetting = 0 Then 'No custom fileas setting has been selected. Set up fileas.
+                        If User_Database_Settings(iUserIndex).iUserFileAsCustomSetting = 0 Then 'No custom fileas setting has been selected. Set up fileas.
                             strErrorString = "M-999-135"
-                            If Construct_FileAS_Structure(User_Database_Settings(A).strUserFileasBuildString) = False Then
-                                User_Database_Settings(A).iUserFileAsCustomSetting = 6 'Disable fileas if the fields do not correspond to existing ACT fields.
+                            If Construct_FileAS_Structure(User_Database_Settings(iUserIndex).strUserFileasBuildString) = False Then
+                                User_Database_Settings(iUserIndex).iUserFileAsCustomSetting = 6 'Disable fileas if the fields do not correspond to existing ACT fields.
                             End If
                         End If
 
                         strErrorString = "M-999-134"
-                        User_Database_Settings(A).Statistics.dSYncEndSetup = Now()
+                        User_Database_Settings(iUserIndex).Statistics.dSYncEndSetup = Now()
 
                         strErrorString = "M-999-C"
 
                         'Construct arrays for body text. Contacts.
-                        If User_Database_Settings(A).Body_Text_Settings.bolContactBodyTextFieldsList = True Then
-                            Construct_Build_Structure(User_Database_Settings(A).Body_Text_Settings.strContactUserFieldsConstruct, _
-                                                      User_Database_Settings(A).Body_Text_Settings.Contact_Fields_Array, _
-                                                      User_Database_Settings(A).Body_Text_Settings.Total_Fields_In_Contact_Array)
+                        If User_Database_Settings(iUserIndex).Body_Text_Settings.bolContactBodyTextFieldsList = True Then
+                            Construct_Build_Structure(User_Database_Settings(iUserIndex).Body_Text_Settings.strContactUserFieldsConstruct, _
+                                                      User_Database_Settings(iUserIndex).Body_Text_Settings.Contact_Fields_Array, _
+                                                      User_Database_Settings(iUserIndex).Body_Text_Settings.Total_Fields_In_Contact_Array)
                         End If
                         'Constuct arrays for body text. Activities.
 
                         strErrorString = "M-999-D"
 
-                        If User_Database_Settings(A).Body_Text_Settings.bolActivitiesBodyTextFieldsList = True Then
-                            Construct_Build_Structure(User_Database_Settings(A).Body_Text_Settings.strActivitiesUserFieldsConstruct, _
-                                                      User_Database_Settings(A).Body_Text_Settings.Activities_Fields_Array, _
-                                                      User_Database_Settings(A).Body_Text_Settings.Total_Fields_In_Activities_Array)
+                        If User_Database_Settings(iUserIndex).Body_Text_Settings.bolActivitiesBodyTextFieldsList = True Then
+                            Construct_Build_Structure(User_Database_Settings(iUserIndex).Body_Text_Settings.strActivitiesUserFieldsConstruct, _
+                                                      User_Database_Settings(iUserIndex).Body_Text_Settings.Activities_Fields_Array, _
+                                                      User_Database_Settings(iUserIndex).Body_Text_Settings.Total_Fields_In_Activities_Array)
                         End If
 
                         strErrorString = "M-999-E"
@@ -306,8 +306,8 @@ Module Process_Routines
                         If Current_Database_Settings.bolIgnoreUpdateDates = False Then 'Overwrite should normally be false. 
                             If Current_Database_Settings.bolFolderDetectionEnabled = True Then 'Folder introspection is enabled in the settings.
                                 strErrorString = "M-999-A1"
-                                If (User_Database_Settings(A).iFilteringType <> ContactFilterType.ConvertOnlyCalendarAndTodos) And _
-                                    (User_Database_Settings(A).iFilteringType <> ContactFilterType.PrivateCalendarFolderSync) Then  'Do not check this if we synchronize private items.
+                                If (User_Database_Settings(iUserIndex).iFilteringType <> ContactFilterType.ConvertOnlyCalendarAndTodos) And _
+                                    (User_Database_Settings(iUserIndex).iFilteringType <> ContactFilterType.PrivateCalendarFolderSync) Then  'Do not check this if we synchronize private items.
                                     'Test one. Check to see if there is a significant difference between the counts of records in the ACT Table
                                     'And the counts of items in the Outlook folder.
                                     If Not RDOContactFolder Is Nothing Then 'Only if the Contact Default Folder is mounted as there will be nothing to test against if it is not.
@@ -340,7 +340,7 @@ Module Process_Routines
                                     End If
                                 End If
                                 strErrorString = "M-999-A2"
-                                If User_Database_Settings(A).bolCalendarActivitiesEnabled = True Then
+                                If User_Database_Settings(iUserIndex).bolCalendarActivitiesEnabled = True Then
                                     If Not RDOAppointmentsFolder Is Nothing Then
                                         If Not rstActivitiesSyncDB Is Nothing Then
                                             ' Unlike the contact test, the calendar ratio test
@@ -370,7 +370,7 @@ Module Process_Routines
                                 End If
 
                                 strErrorString = "M-999-A3"
-                                If User_Database_Settings(A).bolTodosActivitiesEnabled = True Then
+                                If User_Database_Settings(iUserIndex).bolTodosActivitiesEnabled = True Then
                                     strErrorString = "M-999-A3-1"
                                     If Not RDOTaskFolder Is Nothing Then
                                         strErrorString = "M-999-A3-2"
@@ -424,38 +424,38 @@ Exit_Folder_Detection:
 
                     'Setup the owner for new contact creation in ACT.
                     
-                    If User_Database_Settings(A).Sync_Settings.iSyncContactNewACTPrivacy = 2 Then
+                    If User_Database_Settings(iUserIndex).Sync_Settings.iSyncContactNewACTPrivacy = 2 Then
                         For Each ThisAccessSubject As Act.Framework.MutableEntities.Accessor In ACTFM.Contacts.GetAccessors()
-                            Select Case User_Database_Settings(A).Sync_Settings.iSyncContactNewACTLimitedIndividualOrTeam
+                            Select Case User_Database_Settings(iUserIndex).Sync_Settings.iSyncContactNewACTLimitedIndividualOrTeam
                                 Case 0 'Individual
                                     If ThisAccessSubject.AccessorType = Act.Framework.MutableEntities.AccessorType.User Then
-                                        If ThisAccessSubject.Name = User_Database_Settings(A).Sync_Settings.strSyncContactNewAccessorName Then 'Exact Match user.
-                                            User_Database_Settings(A).Sync_Settings.acSyncNewContactAccessorObject(0) = ThisAccessSubject
+                                        If ThisAccessSubject.Name = User_Database_Settings(iUserIndex).Sync_Settings.strSyncContactNewAccessorName Then 'Exact Match user.
+                                            User_Database_Settings(iUserIndex).Sync_Settings.acSyncNewContactAccessorObject(0) = ThisAccessSubject
                                         End If
                                     End If
 
                                 Case 1 'Team
                                     If ThisAccessSubject.AccessorType = Act.Framework.MutableEntities.AccessorType.Team Then
-                                        If ThisAccessSubject.Name = User_Database_Settings(A).Sync_Settings.strSyncContactNewAccessorName Then 'Exact Match team.
-                                            User_Database_Settings(A).Sync_Settings.acSyncNewContactAccessorObject(0) = ThisAccessSubject
+                                        If ThisAccessSubject.Name = User_Database_Settings(iUserIndex).Sync_Settings.strSyncContactNewAccessorName Then 'Exact Match team.
+                                            User_Database_Settings(iUserIndex).Sync_Settings.acSyncNewContactAccessorObject(0) = ThisAccessSubject
                                         End If
                                     End If
                             End Select
 
                         Next
 
-                        If User_Database_Settings(A).Sync_Settings.acSyncNewContactAccessorObject(0) Is Nothing Then
+                        If User_Database_Settings(iUserIndex).Sync_Settings.acSyncNewContactAccessorObject(0) Is Nothing Then
                             'Handle error condition. Reset ownership and warn administrator.
-                            User_Database_Settings(A).Sync_Settings.iSyncContactNewACTPrivacy = 0
+                            User_Database_Settings(iUserIndex).Sync_Settings.iSyncContactNewACTPrivacy = 0
                             PCRM_Status_Handling_Module("WARNING: Limited Access New Contact Creation. Accessor not found. New contacts will be public.")
                         End If
                     End If
 
-                    Select Case User_Database_Settings(A).iFilteringType
+                    Select Case User_Database_Settings(iUserIndex).iFilteringType
                         Case ContactFilterType.ConvertAllContacts
                             'Getting ALL Contacts. This will transfer all contacts in the Act! database into the corresponding
                             'Outlook Contact folder. 
-                            User_Database_Settings(A).Sync_Settings.dIntelligent_Updater_Contacts_Sync_Begin = Now()
+                            User_Database_Settings(iUserIndex).Sync_Settings.dIntelligent_Updater_Contacts_Sync_Begin = Now()
 
                             bolPrivateOnly = False
 
@@ -463,17 +463,17 @@ Exit_Folder_Detection:
 
                             bolPrivateOnly = False
 
-                            If User_Database_Settings(A).bolContactsValidFolder = False Then
+                            If User_Database_Settings(iUserIndex).bolContactsValidFolder = False Then
                                 PCRM_Status_Handling_Module("Error on Processing ALL Contacts. The Outlook Contact folder is either invalid or has not been set. Aborting. ")
                                 Set_Stop_Processing_This_User(True)
-                                User_Database_Settings(A).bolThisUserHasBeenProcessed = True
+                                User_Database_Settings(iUserIndex).bolThisUserHasBeenProcessed = True
                                 GoTo Move_Onto_The_Next_User
                             End If
 
-                            If User_Database_Settings(A).bolCalendarActivitiesEnabled = False Then
+                            If User_Database_Settings(iUserIndex).bolCalendarActivitiesEnabled = False Then
                                 PCRM_Status_Handling_Module("Warning on Processing ALL Contacts. Calendar Sync Disabled.")
                             End If
-                            If User_Database_Settings(A).bolTodosActivitiesEnabled = False Then
+                            If User_Database_Settings(iUserIndex).bolTodosActivitiesEnabled = False Then
                                 PCRM_Status_Handling_Module("Warning on Processing ALL Contacts. Tasks Sync Disabled.")
                             End If
 
@@ -489,10 +489,10 @@ Exit_Folder_Detection:
                                 ' filter is set. When CompareFullDate does not match it, only
                                 ' contacts edited since the stored date are fetched. Otherwise
                                 ' every contact is loaded.
-                                If CompareFullDate(#1/1/1754 12:00:00 PM#, User_Database_Settings(A).Sync_Settings.dIntelligent_Updater_Contact_Date) = False Then
+                                If CompareFullDate(#1/1/1754 12:00:00 PM#, User_Database_Settings(iUserIndex).Sync_Settings.dIntelligent_Updater_Contact_Date) = False Then
                                     If DB_Level.iDB_Contacts_ACT_To_Outlook = True Then PCRM_Status_Handling_Module("Process_User_Contacts: 20102 Entering Create_Contact_Last_Edit_Array.")
-                                    PCRM_Status_Handling_Module("Getting Contacts Updated since: " & User_Database_Settings(A).Sync_Settings.dIntelligent_Updater_Contact_Date)
-                                    Create_Contact_Last_Edit_Array(A)
+                                    PCRM_Status_Handling_Module("Getting Contacts Updated since: " & User_Database_Settings(iUserIndex).Sync_Settings.dIntelligent_Updater_Contact_Date)
+                                    Create_Contact_Last_Edit_Array(iUserIndex)
                                     PCRM_Status_Handling_Module("Found " & Total_Group_Contacts & " contacts need updating.")
                                     If DB_Level.iDB_Contacts_ACT_To_Outlook = True Then PCRM_Status_Handling_Module("Process_User_Contacts 20103: After Create_Contact_Last_Edit_Array. Total_Group_Contacts: " & CStr(Total_Group_Contacts))
                                     ' With no edited contacts, contact conversion is skipped, but
@@ -517,10 +517,10 @@ Exit_Folder_Detection:
                                         End If
                                         'Assign all contacts with data in the Group_Contacts array by ID.
 
-                                        Convert_ALL_Database_Contacts(A, False, Nothing)
+                                        Convert_ALL_Database_Contacts(iUserIndex, False, Nothing)
                                     End If
                                     'Run all activities in the Intelligent Updater.
-                                    Convert_ALL_Activities(A, User_Database_Settings(A).strACTUniqueID) '7/1/2009.
+                                    Convert_ALL_Activities(iUserIndex, User_Database_Settings(iUserIndex).strACTUniqueID) '7/1/2009.
 
                                     If bolEmptySyncFolderGroup = True Then
                                         Current_Database_Settings.bolIgnoreUpdateDates = False
@@ -535,9 +535,9 @@ Exit_Folder_Detection:
                                     If ACT_Contact_List.Count > 0 Then
                                         PCRM_Status_Handling_Module("2:Processing User Contacts: Total: " & ACT_Contact_List.Count)
                                     End If
-                                    Convert_ALL_Database_Contacts(A, False, Nothing)
+                                    Convert_ALL_Database_Contacts(iUserIndex, False, Nothing)
                                     'Run all activities in Intelligent Updater.
-                                    Convert_ALL_Activities(A, User_Database_Settings(A).strACTUniqueID)
+                                    Convert_ALL_Activities(iUserIndex, User_Database_Settings(iUserIndex).strACTUniqueID)
 
 
                                     If bolEmptySyncFolderGroup = True Then
@@ -552,7 +552,7 @@ Exit_Folder_Detection:
                                 ' marked processed and jumps to Move_Onto_The_Next_User, where its
                                 ' Intelligent Updater date is not advanced.
                                 If Stop_Processing_This_User() = True Then
-                                    User_Database_Settings(A).bolThisUserHasBeenProcessed = True
+                                    User_Database_Settings(iUserIndex).bolThisUserHasBeenProcessed = True
                                     GoTo Move_Onto_The_Next_User
                                 End If
 
@@ -560,121 +560,121 @@ Exit_Folder_Detection:
                                 PCRM_Status_Handling_Module("Done Processing User Contacts.")
 
                                 'Do some house keeping. Delete any records in ACT which have been deleted from Outlook.
-                                If User_Database_Settings(A).Sync_Settings.bolSyncContactsRemoveACTWhenRemovedInOutlook = True Then
-                                    Check_Which_Outlook_Contacts_Have_Been_Deleted(A) '78
+                                If User_Database_Settings(iUserIndex).Sync_Settings.bolSyncContactsRemoveACTWhenRemovedInOutlook = True Then
+                                    Check_Which_Outlook_Contacts_Have_Been_Deleted(iUserIndex) '78
                                 End If
 
                                 'Checking for contacts that have been deleted in ACT, but not Outlook.
 
                                 If Stop_Processing_This_User() = True Then
-                                    User_Database_Settings(A).bolThisUserHasBeenProcessed = True
+                                    User_Database_Settings(iUserIndex).bolThisUserHasBeenProcessed = True
                                     GoTo Move_Onto_The_Next_User
                                 End If
 
                                 strErrorString = "9913-6-2"
-                                If User_Database_Settings(A).Sync_Settings.bolSyncContactsRemoveOutlookWhenRemovedInACT = True Then
+                                If User_Database_Settings(iUserIndex).Sync_Settings.bolSyncContactsRemoveOutlookWhenRemovedInACT = True Then
                                     ' At this point ACT_Contact_List may hold only the edited
                                     ' contacts, so the full list is fetched first and the deletion
                                     ' check sees every contact.
                                     ACT_Contact_List = ACTFM.Contacts.GetContacts(Nothing)
-                                    Check_Which_ACT_Contacts_Have_Been_Deleted_From_Contactlist(A, ACT_Contact_List) '106, 176
+                                    Check_Which_ACT_Contacts_Have_Been_Deleted_From_Contactlist(iUserIndex, ACT_Contact_List) '106, 176
                                 End If
 
                                 If Stop_Processing_This_User() = True Then
-                                    User_Database_Settings(A).bolThisUserHasBeenProcessed = True
+                                    User_Database_Settings(iUserIndex).bolThisUserHasBeenProcessed = True
                                     GoTo Move_Onto_The_Next_User
                                 End If
                             Else 'Force update. Process the complete contact list.
-                                User_Database_Settings(A).Statistics.dSyncContactsACT2OutlookBegin = Now()
+                                User_Database_Settings(iUserIndex).Statistics.dSyncContactsACT2OutlookBegin = Now()
                                 ACT_Contact_List = ACTFM.Contacts.GetContacts(Nothing)
                                 If ACT_Contact_List.Count > 0 Then
                                     PCRM_Status_Handling_Module("3:Processing User Contacts: Total: " & ACT_Contact_List.Count)
                                 End If
-                                Convert_ALL_Database_Contacts(A, False, Nothing)
-                                Convert_ALL_Activities(A, User_Database_Settings(A).strACTUniqueID)
-                                User_Database_Settings(A).Statistics.dSyncContactsACT2OutlookEnd = Now()
+                                Convert_ALL_Database_Contacts(iUserIndex, False, Nothing)
+                                Convert_ALL_Activities(iUserIndex, User_Database_Settings(iUserIndex).strACTUniqueID)
+                                User_Database_Settings(iUserIndex).Statistics.dSyncContactsACT2OutlookEnd = Now()
                             End If
                             PCRM_Status_Handling_Module("Done Processing User Contacts")
                             strErrorString = "9913-6-3"
 
                             If Stop_Processing_This_User() = True Then
-                                User_Database_Settings(A).bolThisUserHasBeenProcessed = True
+                                User_Database_Settings(iUserIndex).bolThisUserHasBeenProcessed = True
                                 GoTo Move_Onto_The_Next_User
                             End If
 
                             'Check the Outlook Calendar to see if any appointments have been deleted from the outlook appointments folder that
                             'still exist in the ACT! table.
 
-                            Check_Which_Outlook_Calendar_Have_Been_Deleted(A)
+                            Check_Which_Outlook_Calendar_Have_Been_Deleted(iUserIndex)
 
                             strErrorString = "PCON-2944"
 
                             If Stop_Processing_This_User() = True Then
-                                User_Database_Settings(A).bolThisUserHasBeenProcessed = True
+                                User_Database_Settings(iUserIndex).bolThisUserHasBeenProcessed = True
                                 GoTo Move_Onto_The_Next_User
                             End If
 
-                            Check_Which_Outlook_Tasks_Have_Been_Deleted(A)
+                            Check_Which_Outlook_Tasks_Have_Been_Deleted(iUserIndex)
 
                             strErrorString = "PCON-83982"
 
                             If Stop_Processing_This_User() = True Then
-                                User_Database_Settings(A).bolThisUserHasBeenProcessed = True
+                                User_Database_Settings(iUserIndex).bolThisUserHasBeenProcessed = True
                                 GoTo Move_Onto_The_Next_User
                             End If
 
 
-                            Check_Which_ACT_Calendar_Items_Have_Been_Removed(A, False) '78
+                            Check_Which_ACT_Calendar_Items_Have_Been_Removed(iUserIndex, False) '78
 
                             If Stop_Processing_This_User() = True Then
-                                User_Database_Settings(A).bolThisUserHasBeenProcessed = True
+                                User_Database_Settings(iUserIndex).bolThisUserHasBeenProcessed = True
                                 GoTo Move_Onto_The_Next_User
                             End If
 
                             PCRM_Status_Handling_Module("Checking ACT! Todo's for deleted items.")
-                            Check_Which_ACT_Task_Items_Have_Been_Removed(A)
+                            Check_Which_ACT_Task_Items_Have_Been_Removed(iUserIndex)
                             ' 1477.
 
                             If Stop_Processing_This_User() = True Then
-                                User_Database_Settings(A).bolThisUserHasBeenProcessed = True
+                                User_Database_Settings(iUserIndex).bolThisUserHasBeenProcessed = True
                                 GoTo Move_Onto_The_Next_User
                             End If
 
 
                             'The email integration check list is only mounted if integration is enabled for sent and inbox emails.
-                            If User_Database_Settings(A).EmailIntegration.bolEmailIntegrationEnabled = True Then
-                                Integrate_Emails(A)
+                            If User_Database_Settings(iUserIndex).EmailIntegration.bolEmailIntegrationEnabled = True Then
+                                Integrate_Emails(iUserIndex)
                             Else
                                 'Skip. Email integration set to off.
                             End If
                         Case ContactFilterType.ConvertCalendarOnly
                             strErrorString = "9914"
                             'As we skip the sections which iterate the contacts we want to reset the date of contact conversion.
-                            User_Database_Settings(A).Sync_Settings.dIntelligent_Updater_Contacts_Sync_Begin = Now()
-                            User_Database_Settings(A).Sync_Settings.dIntelligent_Updater_Calendar_Sync_Begin = Now()
-                            User_Database_Settings(A).Statistics.dSyncContactsACT2OutlookBegin = Now()
+                            User_Database_Settings(iUserIndex).Sync_Settings.dIntelligent_Updater_Contacts_Sync_Begin = Now()
+                            User_Database_Settings(iUserIndex).Sync_Settings.dIntelligent_Updater_Calendar_Sync_Begin = Now()
+                            User_Database_Settings(iUserIndex).Statistics.dSyncContactsACT2OutlookBegin = Now()
 
                             'Only convert contacts with appointment attached.
-                            If User_Database_Settings(A).bolContactsValidFolder = False Then
+                            If User_Database_Settings(iUserIndex).bolContactsValidFolder = False Then
                                 PCRM_Status_Handling_Module("Error on Processing Contacts With Calendar Items. The Outlook Contact folder is either invalid or has not been set. Aborting. ")
                                 Set_Stop_Processing_This_User(True)
-                                User_Database_Settings(A).bolThisUserHasBeenProcessed = True
+                                User_Database_Settings(iUserIndex).bolThisUserHasBeenProcessed = True
                                 GoTo Move_Onto_The_Next_User
                             End If
 
-                            If User_Database_Settings(A).bolCalendarActivitiesEnabled = False Then
+                            If User_Database_Settings(iUserIndex).bolCalendarActivitiesEnabled = False Then
                                 PCRM_Status_Handling_Module("Warning on Processing Contacts With Calendar Items: Calendar Folder Disabled.")
                             End If
-                            If User_Database_Settings(A).bolTodosActivitiesEnabled = False Then
+                            If User_Database_Settings(iUserIndex).bolTodosActivitiesEnabled = False Then
                                 PCRM_Status_Handling_Module("Warning on Processing Contacts With Calendar Items: Tasks Folder Disabled")
                             End If
                             ' With both calendar and tasks off, this mode has nothing to sync, so
                             ' the user is stopped.
-                            If User_Database_Settings(A).bolCalendarActivitiesEnabled = False And User_Database_Settings(A).bolTodosActivitiesEnabled = False Then
+                            If User_Database_Settings(iUserIndex).bolCalendarActivitiesEnabled = False And User_Database_Settings(iUserIndex).bolTodosActivitiesEnabled = False Then
                                 'We are syncing no items in this case and need to abort.
                                 PCRM_Status_Handling_Module("Error on Processing Contacts With Calendar. Both Calendar and Tasks folder have been disabled.")
                                 Set_Stop_Processing_This_User(True)
-                                User_Database_Settings(A).bolThisUserHasBeenProcessed = True
+                                User_Database_Settings(iUserIndex).bolThisUserHasBeenProcessed = True
 
                                 GoTo Move_Onto_The_Next_User
                             End If
@@ -682,8 +682,8 @@ Exit_Folder_Detection:
 
                             PCRM_Status_Handling_Module("Getting contacts with Calendar Items.")
                             Dim dStartDateCalendar As Date
-                            If User_Database_Settings(A).iDateFilterSelection > 0 Then 'Date Limiting filter is enabled.
-                                dStartDateCalendar = User_Database_Settings(A).dActivityDateFilter 'Start converting calendar and todo entries from this date onward.
+                            If User_Database_Settings(iUserIndex).iDateFilterSelection > 0 Then 'Date Limiting filter is enabled.
+                                dStartDateCalendar = User_Database_Settings(iUserIndex).dActivityDateFilter 'Start converting calendar and todo entries from this date onward.
                             Else
                                 'Use the normal sync date.
                                 dStartDateCalendar = #1/1/1754 12:00:00 PM#
@@ -691,14 +691,14 @@ Exit_Folder_Detection:
 
                             'This proc is activated only if options to create new contacts in outlook are turned on.
 
-                            If User_Database_Settings(A).Sync_Settings.bolSyncCalendarAddNewOutlookToACT = True Or User_Database_Settings(A).Sync_Settings.bolSyncContactsAddNewOutlookToACT = True Then
+                            If User_Database_Settings(iUserIndex).Sync_Settings.bolSyncCalendarAddNewOutlookToACT = True Or User_Database_Settings(iUserIndex).Sync_Settings.bolSyncContactsAddNewOutlookToACT = True Then
 
                                 'It is at this point that we create the ID array only for the calendar option.
-                                Create_ACT_Calendar_Conversion_Array(A, True, True, True, True, Total_Group_Contacts, Group_Contacts)
+                                Create_ACT_Calendar_Conversion_Array(iUserIndex, True, True, True, True, Total_Group_Contacts, Group_Contacts)
 
-                                Create_Outlook_Calendar_Modification_Array_For_User(A, Nothing) 'This routine creates an EntryID array for calendar entries in the user's outlook folder.
+                                Create_Outlook_Calendar_Modification_Array_For_User(iUserIndex, Nothing) 'This routine creates an EntryID array for calendar entries in the user's outlook folder.
                             Else
-                                Create_ACT_Calendar_Conversion_Array(A, True, True, False, False, Total_Group_Contacts, Group_Contacts)
+                                Create_ACT_Calendar_Conversion_Array(iUserIndex, True, True, False, False, Total_Group_Contacts, Group_Contacts)
                             End If
                             'In this case for any activity which links to a contact with outlook links process the appointment normally.
 
@@ -706,32 +706,32 @@ Exit_Folder_Detection:
                             bolPrivateOnly = False
 
                             If ACT_Contact_List.Count > 0 Then
-                                Convert_ALL_Database_Contacts(A, False, Nothing)
-                                Convert_ALL_Activities(A, User_Database_Settings(A).strACTUniqueID)
+                                Convert_ALL_Database_Contacts(iUserIndex, False, Nothing)
+                                Convert_ALL_Activities(iUserIndex, User_Database_Settings(iUserIndex).strACTUniqueID)
                             End If
 
-                            User_Database_Settings(A).Statistics.dSyncContactsACT2OutlookEnd = Now()
+                            User_Database_Settings(iUserIndex).Statistics.dSyncContactsACT2OutlookEnd = Now()
 
                             '08/03/2009
                             'Added code to check for deleted items from Outlook at this time if we add only appointments.
 
                             If Stop_Processing_This_User() = True Then
-                                User_Database_Settings(A).bolThisUserHasBeenProcessed = True
+                                User_Database_Settings(iUserIndex).bolThisUserHasBeenProcessed = True
                                 GoTo Move_Onto_The_Next_User
                             End If
 
                             If Stop_Processing_This_User() = True Then
-                                User_Database_Settings(A).bolThisUserHasBeenProcessed = True
+                                User_Database_Settings(iUserIndex).bolThisUserHasBeenProcessed = True
                                 GoTo Move_Onto_The_Next_User
                             End If
 
                             'Do some house keeping. Delete any records in ACT which have been deleted from Outlook.
-                            If User_Database_Settings(A).Sync_Settings.bolSyncContactsRemoveACTWhenRemovedInOutlook = True Then
-                                Check_Which_Outlook_Contacts_Have_Been_Deleted(A) '78
+                            If User_Database_Settings(iUserIndex).Sync_Settings.bolSyncContactsRemoveACTWhenRemovedInOutlook = True Then
+                                Check_Which_Outlook_Contacts_Have_Been_Deleted(iUserIndex) '78
                             End If
 
                             If Stop_Processing_This_User() = True Then
-                                User_Database_Settings(A).bolThisUserHasBeenProcessed = True
+                                User_Database_Settings(iUserIndex).bolThisUserHasBeenProcessed = True
                                 GoTo Move_Onto_The_Next_User
                             End If
 
@@ -739,90 +739,90 @@ Exit_Folder_Detection:
                             'Checking for contacts that have been deleted in ACT, but not Outlook.
 
                             strErrorString = "9913-6-2"
-                            If User_Database_Settings(A).Sync_Settings.bolSyncContactsRemoveOutlookWhenRemovedInACT = True Then
+                            If User_Database_Settings(iUserIndex).Sync_Settings.bolSyncContactsRemoveOutlookWhenRemovedInACT = True Then
                                 ' Before the ACT-side deletion check, the ID array is rebuilt with
                                 ' different flags. From here on, Group_Contacts no longer holds
                                 ' the list used for conversion.
-                                Create_ACT_Calendar_Conversion_Array(A, True, False, False, True, Total_Group_Contacts, Group_Contacts) 'This changed and may or may not have unwanted consequences. 02/19/2014.
+                                Create_ACT_Calendar_Conversion_Array(iUserIndex, True, False, False, True, Total_Group_Contacts, Group_Contacts) 'This changed and may or may not have unwanted consequences. 02/19/2014.
                                 ACT_Contact_List = ACTFM.Contacts.GetContactsByID(Nothing, Group_Contacts) 'Only grab the contacts with appointments.
-                                Check_Which_ACT_Contacts_Have_Been_Deleted_From_Contactlist(A, ACT_Contact_List) 'Only delete contacts in the ID array and linked to any appointment in the filter.
+                                Check_Which_ACT_Contacts_Have_Been_Deleted_From_Contactlist(iUserIndex, ACT_Contact_List) 'Only delete contacts in the ID array and linked to any appointment in the filter.
                             End If
 
                             If Stop_Processing_This_User() = True Then
-                                User_Database_Settings(A).bolThisUserHasBeenProcessed = True
+                                User_Database_Settings(iUserIndex).bolThisUserHasBeenProcessed = True
                                 GoTo Move_Onto_The_Next_User
                             End If
 
                             'Check the Outlook Calendar to see if any appointments have been deleted from the outlook appointments folder.
 
-                            Check_Which_Outlook_Calendar_Have_Been_Deleted(A)
+                            Check_Which_Outlook_Calendar_Have_Been_Deleted(iUserIndex)
 
                             strErrorString = "PCON-2944"
 
                             If Stop_Processing_This_User() = True Then
-                                User_Database_Settings(A).bolThisUserHasBeenProcessed = True
+                                User_Database_Settings(iUserIndex).bolThisUserHasBeenProcessed = True
                                 GoTo Move_Onto_The_Next_User
                             End If
 
-                            Check_Which_Outlook_Tasks_Have_Been_Deleted(A)
+                            Check_Which_Outlook_Tasks_Have_Been_Deleted(iUserIndex)
 
                             strErrorString = "PCON-83982"
 
                             If Stop_Processing_This_User() = True Then
-                                User_Database_Settings(A).bolThisUserHasBeenProcessed = True
+                                User_Database_Settings(iUserIndex).bolThisUserHasBeenProcessed = True
                                 GoTo Move_Onto_The_Next_User
                             End If
 
 
-                            Check_Which_ACT_Calendar_Items_Have_Been_Removed(A, False) '78
+                            Check_Which_ACT_Calendar_Items_Have_Been_Removed(iUserIndex, False) '78
 
                             If Stop_Processing_This_User() = True Then
-                                User_Database_Settings(A).bolThisUserHasBeenProcessed = True
+                                User_Database_Settings(iUserIndex).bolThisUserHasBeenProcessed = True
                                 GoTo Move_Onto_The_Next_User
                             End If
 
-                            Check_Which_ACT_Task_Items_Have_Been_Removed(A)
+                            Check_Which_ACT_Task_Items_Have_Been_Removed(iUserIndex)
                             ' 1477.
 
                             If Stop_Processing_This_User() = True Then
-                                User_Database_Settings(A).bolThisUserHasBeenProcessed = True
+                                User_Database_Settings(iUserIndex).bolThisUserHasBeenProcessed = True
                                 GoTo Move_Onto_The_Next_User
                             End If
 
                             'The email integration check list is only mounted if integration is enabled for sent and inbox emails.
-                            If User_Database_Settings(A).EmailIntegration.bolEmailIntegrationEnabled = True Then
-                                Integrate_Emails(A)
+                            If User_Database_Settings(iUserIndex).EmailIntegration.bolEmailIntegrationEnabled = True Then
+                                Integrate_Emails(iUserIndex)
                             Else
                                 'Skip. Email integration set to off.
                             End If
                         Case ContactFilterType.ConvertGroupsOnly
                             'Only convert a group of contacts so they can be synchronized with ACT.
 
-                            Dim RGUID(1) As Guid
-                            User_Database_Settings(A).Statistics.dSyncContactsGroupBegin = Now()
-                            User_Database_Settings(A).Sync_Settings.dIntelligent_Updater_Contacts_Sync_Begin = Now() 'To avoi nasty subscript error. Can possibly later be changed to include everything.
-                            User_Database_Settings(A).Sync_Settings.dIntelligent_Updater_Calendar_Sync_Begin = Now() 'To avoi nasty subscript error. Can possibly later be changed to include everything.
+                            Dim guidGroupIDs(1) As Guid
+                            User_Database_Settings(iUserIndex).Statistics.dSyncContactsGroupBegin = Now()
+                            User_Database_Settings(iUserIndex).Sync_Settings.dIntelligent_Updater_Contacts_Sync_Begin = Now() 'To avoi nasty subscript error. Can possibly later be changed to include everything.
+                            User_Database_Settings(iUserIndex).Sync_Settings.dIntelligent_Updater_Calendar_Sync_Begin = Now() 'To avoi nasty subscript error. Can possibly later be changed to include everything.
                             bolPrivateOnly = False
-                            If Len(User_Database_Settings(A).strGroupID) = 0 Then
-                                PCRM_Status_Handling_Module("Error on Processing Groups. Group is not defined for user: " & User_Database_Settings(A).strACTUsername)
+                            If Len(User_Database_Settings(iUserIndex).strGroupID) = 0 Then
+                                PCRM_Status_Handling_Module("Error on Processing Groups. Group is not defined for user: " & User_Database_Settings(iUserIndex).strACTUsername)
                                 Set_Stop_Processing_This_User(True)
-                                User_Database_Settings(A).bolThisUserHasBeenProcessed = True
+                                User_Database_Settings(iUserIndex).bolThisUserHasBeenProcessed = True
                                 GoTo Move_Onto_The_Next_User
                             End If
 
                             strErrorString = "9945-d5"
 
-                            If User_Database_Settings(A).bolContactsValidFolder = False Then
-                                User_Database_Settings(A).bolThisUserHasBeenProcessed = True
+                            If User_Database_Settings(iUserIndex).bolContactsValidFolder = False Then
+                                User_Database_Settings(iUserIndex).bolThisUserHasBeenProcessed = True
                                 'Rewrite. Recrod version causes a crash at PCON-214 9/23/2015.
-                                PCRM_Status_Handling_Module("Error on Processing Contact Group. The Outlook Contact folder for user: " & User_Database_Settings(A).strACTUsername & ". Skipping this user. ")
+                                PCRM_Status_Handling_Module("Error on Processing Contact Group. The Outlook Contact folder for user: " & User_Database_Settings(iUserIndex).strACTUsername & ". Skipping this user. ")
                                 GoTo Move_Onto_The_Next_User
                             End If
 
-                            If User_Database_Settings(A).bolCalendarActivitiesEnabled = False Then
+                            If User_Database_Settings(iUserIndex).bolCalendarActivitiesEnabled = False Then
                                 PCRM_Status_Handling_Module("Warning on Processing Contacts Group: Calendar Folder Disabled.")
                             End If
-                            If User_Database_Settings(A).bolTodosActivitiesEnabled = False Then
+                            If User_Database_Settings(iUserIndex).bolTodosActivitiesEnabled = False Then
                                 PCRM_Status_Handling_Module("Warning on Processing Contacts Group: Tasks Folder Disabled")
                             End If
 
@@ -832,44 +832,44 @@ Exit_Folder_Detection:
 
                             strErrorString = "9919-101"
 
-                            If Len(User_Database_Settings(A).strGroupID) = 0 Then
-                                PCRM_Status_Handling_Module("Converting a group with an empty Group ID for user: " & User_Database_Settings(A).strACTUsernameLogin & ". Select the group id.")
-                                User_Database_Settings(A).bolThisUserHasBeenProcessed = True
+                            If Len(User_Database_Settings(iUserIndex).strGroupID) = 0 Then
+                                PCRM_Status_Handling_Module("Converting a group with an empty Group ID for user: " & User_Database_Settings(iUserIndex).strACTUsernameLogin & ". Select the group id.")
+                                User_Database_Settings(iUserIndex).bolThisUserHasBeenProcessed = True
                                 GoTo Move_Onto_The_Next_User
                             End If
 
                             ' New Guid throws on text that is not a GUID. That error goes to
                             ' PROC_ERR and ends the run for all remaining users.
-                            RGUID(0) = New Guid(User_Database_Settings(A).strGroupID)
+                            guidGroupIDs(0) = New Guid(User_Database_Settings(iUserIndex).strGroupID)
 
                             strErrorString = "9919-102"
 
-                            Dim GLACT As Act.Framework.Groups.GroupList = Nothing
+                            Dim oGroupList As Act.Framework.Groups.GroupList = Nothing
                             Dim AGROUP As Act.Framework.Groups.Group = Nothing
 
                             strErrorString = "9919-103"
-                            GLACT = ACTFM.Groups.GetGroupsByID(Nothing, RGUID)
+                            oGroupList = ACTFM.Groups.GetGroupsByID(Nothing, guidGroupIDs)
                             strErrorString = "99290109"
-                            If GLACT.Count > 0 Then
+                            If oGroupList.Count > 0 Then
                                 If DB_Level.iDB_Contacts_ACT_To_Outlook = True Then
-                                    PCRM_Status_Handling_Module("Converting a group. Group Count: " & GLACT.Count)
+                                    PCRM_Status_Handling_Module("Converting a group. Group Count: " & oGroupList.Count)
                                 End If
-                                If GLACT.Count > 1 Then 'More then one group. Find the correct one.
-                                    For iCounter = 0 To GLACT.Count - 1
+                                If oGroupList.Count > 1 Then 'More then one group. Find the correct one.
+                                    For iCounter = 0 To oGroupList.Count - 1
                                         ' Guid.ToString gives lowercase hyphenated text, so this
                                         ' match succeeds only when strGroupID is stored in that
                                         ' form.
-                                        If GLACT.Item(iCounter).ID.ToString = User_Database_Settings(A).strGroupID Then
-                                            AGROUP = GLACT.Item(iCounter)
+                                        If oGroupList.Item(iCounter).ID.ToString = User_Database_Settings(iUserIndex).strGroupID Then
+                                            AGROUP = oGroupList.Item(iCounter)
                                             Exit For
                                         End If
                                     Next
                                     If AGROUP Is Nothing Then
-                                        PCRM_Status_Handling_Module("Converting a group. Grouplist not found for user: " & User_Database_Settings(A).strACTUsername)
+                                        PCRM_Status_Handling_Module("Converting a group. Grouplist not found for user: " & User_Database_Settings(iUserIndex).strACTUsername)
                                         GoTo Move_Onto_The_Next_User
                                     End If
                                 Else
-                                    AGROUP = GLACT.Item(0)
+                                    AGROUP = oGroupList.Item(0)
                                     strErrorString = "9921"
                                 End If
                                 'Get the group contacts which are active.
@@ -877,30 +877,30 @@ Exit_Folder_Detection:
                             Else 'Group not found.
                                 ' Fallback when the ID lookup returns nothing: scan all groups by
                                 ' ID, then by trimmed name.
-                                GLACT = ACTFM.Groups.GetGroups(Nothing)
+                                oGroupList = ACTFM.Groups.GetGroups(Nothing)
                                 'Get all the groups but cycle through each group until the correct group ID is selected.
 
-                                If GLACT.Count > 0 Then
-                                    For iCounter = 0 To GLACT.Count - 1
-                                        If GLACT.Item(iCounter).ID.ToString = User_Database_Settings(A).strGroupID Then
-                                            AGROUP = GLACT.Item(iCounter)
+                                If oGroupList.Count > 0 Then
+                                    For iCounter = 0 To oGroupList.Count - 1
+                                        If oGroupList.Item(iCounter).ID.ToString = User_Database_Settings(iUserIndex).strGroupID Then
+                                            AGROUP = oGroupList.Item(iCounter)
                                             Exit For
                                         End If
                                     Next
                                 End If
                                 If AGROUP Is Nothing Then
                                     'In this case look by name.
-                                    If GLACT.Count > 0 Then
-                                        For iCounter = 0 To GLACT.Count - 1
-                                            If Trim(GLACT.Item(iCounter).Name) = Trim(User_Database_Settings(A).strGroupName) Then
-                                                AGROUP = GLACT.Item(iCounter)
+                                    If oGroupList.Count > 0 Then
+                                        For iCounter = 0 To oGroupList.Count - 1
+                                            If Trim(oGroupList.Item(iCounter).Name) = Trim(User_Database_Settings(iUserIndex).strGroupName) Then
+                                                AGROUP = oGroupList.Item(iCounter)
                                                 Exit For
                                             End If
                                         Next
                                     End If
                                     If AGROUP Is Nothing Then
                                         PCRM_Status_Handling_Module("Process User Contacts. Group list returned 0 Groups. Group sync cancelled.")
-                                        User_Database_Settings(A).Statistics.dSyncContactsGroupEnd = Now()
+                                        User_Database_Settings(iUserIndex).Statistics.dSyncContactsGroupEnd = Now()
                                         GoTo Move_Onto_The_Next_User
                                     End If
                                     'Get the contacts of the group found by name.
@@ -920,38 +920,38 @@ Exit_Folder_Detection:
                             End If
 
                             If Stop_Processing_This_User() = True Then
-                                User_Database_Settings(A).bolThisUserHasBeenProcessed = True
+                                User_Database_Settings(iUserIndex).bolThisUserHasBeenProcessed = True
                                 GoTo Move_Onto_The_Next_User
                             End If
 
-                            User_Database_Settings(A).Statistics.dSyncContactsACT2OutlookBegin = Now()
+                            User_Database_Settings(iUserIndex).Statistics.dSyncContactsACT2OutlookBegin = Now()
 
                             PCRM_Status_Handling_Module("Process User Contacts for Group: Total Contacts: " & ACT_Contact_List.Count)
-                            User_Database_Settings(A).Statistics.dGroupsContactSyncBegin = Now()
+                            User_Database_Settings(iUserIndex).Statistics.dGroupsContactSyncBegin = Now()
 
                             ' The whole group list is kept only when the contact folder is empty
                             ' and force update is on. In every other case, and whenever activity
                             ' contacts are included, the list is replaced by the contacts from the
                             ' last-edit array.
                             If bolEmptyContactFolder = False Or Current_Database_Settings.bolIgnoreUpdateDates = False Then
-                                Create_Contact_Last_Edit_Date_Array_From_Group_Contactlist(ACT_Contact_List, A, User_Database_Settings(A).bolGroupSyncActivityContacts)
+                                Create_Contact_Last_Edit_Date_Array_From_Group_Contactlist(ACT_Contact_List, iUserIndex, User_Database_Settings(iUserIndex).bolGroupSyncActivityContacts)
                                 ACT_Contact_List = ACTFM.Contacts.GetContactsByID(Nothing, Group_Contacts)
                             Else
-                                If User_Database_Settings(A).bolGroupSyncActivityContacts = True Then
-                                    Create_Contact_Last_Edit_Date_Array_From_Group_Contactlist(ACT_Contact_List, A, User_Database_Settings(A).bolGroupSyncActivityContacts)
+                                If User_Database_Settings(iUserIndex).bolGroupSyncActivityContacts = True Then
+                                    Create_Contact_Last_Edit_Date_Array_From_Group_Contactlist(ACT_Contact_List, iUserIndex, User_Database_Settings(iUserIndex).bolGroupSyncActivityContacts)
                                     ACT_Contact_List = ACTFM.Contacts.GetContactsByID(Nothing, Group_Contacts)
                                 End If
                             End If
 
                             If ACT_Contact_List.Count > 0 Then
-                                Convert_ALL_Database_Contacts(A, False, Nothing)
+                                Convert_ALL_Database_Contacts(iUserIndex, False, Nothing)
                             End If
 
-                            User_Database_Settings(A).Statistics.dGroupsContactSyncEnd = Now()
+                            User_Database_Settings(iUserIndex).Statistics.dGroupsContactSyncEnd = Now()
                             PCRM_Status_Handling_Module("Finished Processing User Contacts for Group: Total Contacts: " & ACT_Contact_List.Count)
 
                             If Stop_Processing_This_User() = True Then
-                                User_Database_Settings(A).bolThisUserHasBeenProcessed = True
+                                User_Database_Settings(iUserIndex).bolThisUserHasBeenProcessed = True
                                 GoTo Move_Onto_The_Next_User
                             End If
 
@@ -959,100 +959,100 @@ Exit_Folder_Detection:
 
                             'This code will convert all activities from linked contact via the master contact ID routine during
                             'the synchronization run. PCON-7088.
-                            If User_Database_Settings(A).bolGroupSyncActivityContacts = True Then
-                                If User_Database_Settings(A).bolCalendarActivitiesEnabled = True Then
+                            If User_Database_Settings(iUserIndex).bolGroupSyncActivityContacts = True Then
+                                If User_Database_Settings(iUserIndex).bolCalendarActivitiesEnabled = True Then
                                     'If user is synchronizing for calendar only or both then run the code below. If user does not select the calendar,
                                     'then calendar entries are skipped.
-                                    Convert_ALL_Activities(A, User_Database_Settings(A).strACTUniqueID)
+                                    Convert_ALL_Activities(iUserIndex, User_Database_Settings(iUserIndex).strACTUniqueID)
                                 End If
                             End If
 
                             If Stop_Processing_This_User() = True Then
-                                User_Database_Settings(A).bolThisUserHasBeenProcessed = True
+                                User_Database_Settings(iUserIndex).bolThisUserHasBeenProcessed = True
                                 GoTo Move_Onto_The_Next_User
                             End If
 
-                            User_Database_Settings(A).Statistics.dSyncContactsACT2OutlookEnd = Now()
+                            User_Database_Settings(iUserIndex).Statistics.dSyncContactsACT2OutlookEnd = Now()
 
                             strErrorString = "9913-6-1"
-                            If User_Database_Settings(A).Sync_Settings.bolSyncContactsRemoveACTWhenRemovedInOutlook = True Then
-                                Check_Which_Outlook_Contacts_Have_Been_Deleted(A) '78
+                            If User_Database_Settings(iUserIndex).Sync_Settings.bolSyncContactsRemoveACTWhenRemovedInOutlook = True Then
+                                Check_Which_Outlook_Contacts_Have_Been_Deleted(iUserIndex) '78
                             End If
 
                             If Stop_Processing_This_User() = True Then
-                                User_Database_Settings(A).bolThisUserHasBeenProcessed = True
+                                User_Database_Settings(iUserIndex).bolThisUserHasBeenProcessed = True
                                 GoTo Move_Onto_The_Next_User
                             End If
 
                             'Checking for contacts that have been deleted in ACT, but not Outlook.
 
                             strErrorString = "9913-6-2"
-                            If User_Database_Settings(A).Sync_Settings.bolSyncContactsRemoveOutlookWhenRemovedInACT = True Then
-                                If User_Database_Settings(A).bolGroupSyncActivityContacts = False Then
+                            If User_Database_Settings(iUserIndex).Sync_Settings.bolSyncContactsRemoveOutlookWhenRemovedInACT = True Then
+                                If User_Database_Settings(iUserIndex).bolGroupSyncActivityContacts = False Then
                                     ACT_Contact_List = AGROUP.GetContacts(Nothing)
-                                    Check_Which_ACT_Contacts_Have_Been_Deleted_From_Contactlist(A, ACT_Contact_List) '106, 176
+                                    Check_Which_ACT_Contacts_Have_Been_Deleted_From_Contactlist(iUserIndex, ACT_Contact_List) '106, 176
                                 Else
                                     ACT_Contact_List = AGROUP.GetContacts(Nothing)
                                     ' An empty group result skips the removal check entirely.
                                     If ACT_Contact_List.Count = 0 Then
                                         PCRM_Status_Handling_Module("Group retrieval resulted on 0 contacts. Skipping contact removal.")
                                     Else
-                                        If User_Database_Settings(A).bolCalendarActivitiesEnabled = True Then
-                                            Create_Calendar_Array_For_Group_And_Activities_Matching(A, False, False)
+                                        If User_Database_Settings(iUserIndex).bolCalendarActivitiesEnabled = True Then
+                                            Create_Calendar_Array_For_Group_And_Activities_Matching(iUserIndex, False, False)
                                         End If
-                                        Check_Which_ACT_Contacts_Have_Been_Deleted_From_Group_And_Contact_Activity_List(A, ACT_Contact_List)
+                                        Check_Which_ACT_Contacts_Have_Been_Deleted_From_Group_And_Contact_Activity_List(iUserIndex, ACT_Contact_List)
                                     End If
                                 End If
                             End If
 
                             If Stop_Processing_This_User() = True Then
-                                User_Database_Settings(A).bolThisUserHasBeenProcessed = True
+                                User_Database_Settings(iUserIndex).bolThisUserHasBeenProcessed = True
                                 GoTo Move_Onto_The_Next_User
                             End If
 
-                            Check_Which_Outlook_Calendar_Have_Been_Deleted(A)
+                            Check_Which_Outlook_Calendar_Have_Been_Deleted(iUserIndex)
 
                             strErrorString = "PCON-2944"
 
                             If Stop_Processing_This_User() = True Then
-                                User_Database_Settings(A).bolThisUserHasBeenProcessed = True
+                                User_Database_Settings(iUserIndex).bolThisUserHasBeenProcessed = True
                                 GoTo Move_Onto_The_Next_User
                             End If
 
-                            Check_Which_Outlook_Tasks_Have_Been_Deleted(A)
+                            Check_Which_Outlook_Tasks_Have_Been_Deleted(iUserIndex)
 
                             strErrorString = "PCON-83982"
 
                             If Stop_Processing_This_User() = True Then
-                                User_Database_Settings(A).bolThisUserHasBeenProcessed = True
+                                User_Database_Settings(iUserIndex).bolThisUserHasBeenProcessed = True
                                 GoTo Move_Onto_The_Next_User
                             End If
 
                             ' Without activity contacts, removed calendar items and tasks are
                             ' checked against the group only. With them, the full checks run.
-                            If User_Database_Settings(A).bolGroupSyncActivityContacts = False Then
-                                Check_Which_ACT_Calendar_Items_Have_Been_Removed_From_Group(A, AGROUP) '78
+                            If User_Database_Settings(iUserIndex).bolGroupSyncActivityContacts = False Then
+                                Check_Which_ACT_Calendar_Items_Have_Been_Removed_From_Group(iUserIndex, AGROUP) '78
                             Else
-                                Check_Which_ACT_Calendar_Items_Have_Been_Removed(A, True)
+                                Check_Which_ACT_Calendar_Items_Have_Been_Removed(iUserIndex, True)
                             End If
 
                             'End of code for the Group List.
 
                             If Stop_Processing_This_User() = True Then
-                                User_Database_Settings(A).bolThisUserHasBeenProcessed = True
+                                User_Database_Settings(iUserIndex).bolThisUserHasBeenProcessed = True
                                 GoTo Move_Onto_The_Next_User
                             End If
 
-                            If User_Database_Settings(A).bolGroupSyncActivityContacts = False Then
-                                Check_Which_ACT_Task_Items_Have_Been_Removed_From_Group(A, AGROUP) '78
+                            If User_Database_Settings(iUserIndex).bolGroupSyncActivityContacts = False Then
+                                Check_Which_ACT_Task_Items_Have_Been_Removed_From_Group(iUserIndex, AGROUP) '78
                             Else
-                                Check_Which_ACT_Task_Items_Have_Been_Removed(A)
+                                Check_Which_ACT_Task_Items_Have_Been_Removed(iUserIndex)
                             End If
 
-                            User_Database_Settings(A).Statistics.dSyncContactsGroupEnd = Now()
+                            User_Database_Settings(iUserIndex).Statistics.dSyncContactsGroupEnd = Now()
 
                             If Stop_Processing_This_User() = True Then
-                                User_Database_Settings(A).bolThisUserHasBeenProcessed = True
+                                User_Database_Settings(iUserIndex).bolThisUserHasBeenProcessed = True
                                 GoTo Move_Onto_The_Next_User
                             End If
 
@@ -1068,17 +1068,17 @@ Exit_Folder_Detection:
                             If Stop_Processing_This_User() = True Then
                                 GoTo Skip_Sync_Options_Setup
                             Else
-                                User_Database_Settings(A).bolThisUserHasBeenProcessed = True
+                                User_Database_Settings(iUserIndex).bolThisUserHasBeenProcessed = True
                             End If
 
                             If Stop_Processing_This_User() = True Then
-                                User_Database_Settings(A).bolThisUserHasBeenProcessed = True
+                                User_Database_Settings(iUserIndex).bolThisUserHasBeenProcessed = True
                                 GoTo Move_Onto_The_Next_User
                             End If
 
                             'The email integration check list is only mounted if integration is enabled for sent and inbox emails.
-                            If User_Database_Settings(A).EmailIntegration.bolEmailIntegrationEnabled = True Then
-                                Integrate_Emails(A)
+                            If User_Database_Settings(iUserIndex).EmailIntegration.bolEmailIntegrationEnabled = True Then
+                                Integrate_Emails(iUserIndex)
                             Else
                                 'Skip. Email integration set to off.
                             End If
@@ -1086,70 +1086,70 @@ Exit_Folder_Detection:
                             'Do not update contact entries as deemed by the interated updater. Only create calendar entries.
 
                             'Activities from contacts which have been updated in ACT but which have not been updated recently should still be removed.
-                            User_Database_Settings(A).Sync_Settings.dIntelligent_Updater_Calendar_Sync_Begin = Now()
-                            User_Database_Settings(A).Statistics.dSyncAllActivitiesBegin = Now()
-                            Mount_All_Folders_And_Indexes_For_User(A)
+                            User_Database_Settings(iUserIndex).Sync_Settings.dIntelligent_Updater_Calendar_Sync_Begin = Now()
+                            User_Database_Settings(iUserIndex).Statistics.dSyncAllActivitiesBegin = Now()
+                            Mount_All_Folders_And_Indexes_For_User(iUserIndex)
                             If Stop_Processing_This_User() = True Then
-                                User_Database_Settings(A).bolThisUserHasBeenProcessed = True
+                                User_Database_Settings(iUserIndex).bolThisUserHasBeenProcessed = True
                                 GoTo Move_Onto_The_Next_User
                             End If
 
                             'Version 1.305 addition. Non-baseline.
-                            If User_Database_Settings(A).bolCalendarActivitiesEnabled = False Then
+                            If User_Database_Settings(iUserIndex).bolCalendarActivitiesEnabled = False Then
                                 PCRM_Status_Handling_Module("Warning on Processing Only Calendar and Tasks: Calendar Folder Disabled.")
                             End If
-                            If User_Database_Settings(A).bolTodosActivitiesEnabled = False Then
+                            If User_Database_Settings(iUserIndex).bolTodosActivitiesEnabled = False Then
                                 PCRM_Status_Handling_Module("Warning on Processing Only Calendar and Tasks: Tasks Folder Disabled")
                             End If
                             'Converting all activities since user only wants to convert appointments.
 
-                            Convert_ALL_Activities(A, User_Database_Settings(A).strACTUniqueID)
+                            Convert_ALL_Activities(iUserIndex, User_Database_Settings(iUserIndex).strACTUniqueID)
 
                             'Checking for appointments in Outlook which have been deleted from ACT.
-                            User_Database_Settings(A).Statistics.dSyncAllActivitiesEnd = Now()
+                            User_Database_Settings(iUserIndex).Statistics.dSyncAllActivitiesEnd = Now()
                             If Stop_Processing_This_User() = True Then
-                                User_Database_Settings(A).bolThisUserHasBeenProcessed = True
+                                User_Database_Settings(iUserIndex).bolThisUserHasBeenProcessed = True
                                 GoTo Move_Onto_The_Next_User
                             End If
-                            Check_Which_Outlook_Calendar_Have_Been_Deleted(A) '78 
+                            Check_Which_Outlook_Calendar_Have_Been_Deleted(iUserIndex) '78 
 
                             strErrorString = "PCON-2944"
                             If Stop_Processing_This_User() = True Then
-                                User_Database_Settings(A).bolThisUserHasBeenProcessed = True
+                                User_Database_Settings(iUserIndex).bolThisUserHasBeenProcessed = True
                                 GoTo Move_Onto_The_Next_User
                             End If
 
                             strErrorString = "PCON-83982"
 
-                            Check_Which_Outlook_Tasks_Have_Been_Deleted(A)
+                            Check_Which_Outlook_Tasks_Have_Been_Deleted(iUserIndex)
                             strErrorString = "PCON-83982-A"
                             If Stop_Processing_This_User() = True Then
-                                User_Database_Settings(A).bolThisUserHasBeenProcessed = True
+                                User_Database_Settings(iUserIndex).bolThisUserHasBeenProcessed = True
                                 GoTo Move_Onto_The_Next_User
                             End If
 
                             strErrorString = "PCON-83982-B"
-                            Check_Which_ACT_Calendar_Items_Have_Been_Removed(A, False)
+                            Check_Which_ACT_Calendar_Items_Have_Been_Removed(iUserIndex, False)
 
                             If Stop_Processing_This_User() = True Then
-                                User_Database_Settings(A).bolThisUserHasBeenProcessed = True
+                                User_Database_Settings(iUserIndex).bolThisUserHasBeenProcessed = True
                                 GoTo Move_Onto_The_Next_User
                             End If
 
                             strErrorString = "PCON-83982-C"
-                            Check_Which_ACT_Task_Items_Have_Been_Removed(A)
+                            Check_Which_ACT_Task_Items_Have_Been_Removed(iUserIndex)
                             'End of Processing.
 
                             If Stop_Processing_This_User() = True Then
-                                User_Database_Settings(A).bolThisUserHasBeenProcessed = True
+                                User_Database_Settings(iUserIndex).bolThisUserHasBeenProcessed = True
                                 GoTo Move_Onto_The_Next_User
                             End If
 
                             strErrorString = "PCON-83982-D"
 
                             'The email integration check list is only mounted if integration is enabled for sent and inbox emails.
-                            If User_Database_Settings(A).EmailIntegration.bolEmailIntegrationEnabled = True Then
-                                Integrate_Emails(A)
+                            If User_Database_Settings(iUserIndex).EmailIntegration.bolEmailIntegrationEnabled = True Then
+                                Integrate_Emails(iUserIndex)
                             End If
 
                             strErrorString = "PCON-83982-E"
@@ -1157,63 +1157,63 @@ Exit_Folder_Detection:
                             'Do not update contact entries as deemed by the interated updater. Only create calendar entries.
 
                             'Activities from contacts which have been updated in ACT but which have not been updated recently should still be removed.
-                            User_Database_Settings(A).Sync_Settings.dIntelligent_Updater_Calendar_Sync_Begin = Now()
-                            User_Database_Settings(A).Statistics.dSyncAllActivitiesBegin = Now()
-                            Mount_All_Folders_And_Indexes_For_User(A)
+                            User_Database_Settings(iUserIndex).Sync_Settings.dIntelligent_Updater_Calendar_Sync_Begin = Now()
+                            User_Database_Settings(iUserIndex).Statistics.dSyncAllActivitiesBegin = Now()
+                            Mount_All_Folders_And_Indexes_For_User(iUserIndex)
                             If Stop_Processing_This_User() = True Then
-                                User_Database_Settings(A).bolThisUserHasBeenProcessed = True
+                                User_Database_Settings(iUserIndex).bolThisUserHasBeenProcessed = True
                                 GoTo Move_Onto_The_Next_User
                             End If
 
-                            If User_Database_Settings(A).bolCalendarActivitiesEnabled = False Then
+                            If User_Database_Settings(iUserIndex).bolCalendarActivitiesEnabled = False Then
                                 PCRM_Status_Handling_Module("Warning on Processing Private Calendar Folder: Calendar Folder Disabled.")
                             End If
-                            If User_Database_Settings(A).bolTodosActivitiesEnabled = False Then
+                            If User_Database_Settings(iUserIndex).bolTodosActivitiesEnabled = False Then
                                 PCRM_Status_Handling_Module("Warning on Processing Private Tasks: Tasks Folder Disabled")
                             End If
 
-                            Convert_ALL_Activities(A, User_Database_Settings(A).strACTUniqueID)
+                            Convert_ALL_Activities(iUserIndex, User_Database_Settings(iUserIndex).strACTUniqueID)
 
                             'Checking for appointments in Outlook which have been deleted from ACT.
-                            User_Database_Settings(A).Statistics.dSyncAllActivitiesEnd = Now()
+                            User_Database_Settings(iUserIndex).Statistics.dSyncAllActivitiesEnd = Now()
 
                             If Stop_Processing_This_User() = True Then
-                                User_Database_Settings(A).bolThisUserHasBeenProcessed = True
+                                User_Database_Settings(iUserIndex).bolThisUserHasBeenProcessed = True
                                 GoTo Move_Onto_The_Next_User
                             End If
 
-                            Check_Which_Outlook_Calendar_Have_Been_Deleted(A) '78
+                            Check_Which_Outlook_Calendar_Have_Been_Deleted(iUserIndex) '78
 
                             strErrorString = "PCON-2944"
                             If Stop_Processing_This_User() = True Then
-                                User_Database_Settings(A).bolThisUserHasBeenProcessed = True
+                                User_Database_Settings(iUserIndex).bolThisUserHasBeenProcessed = True
                                 GoTo Move_Onto_The_Next_User
                             End If
 
-                            Check_Which_Outlook_Tasks_Have_Been_Deleted(A) '1476
+                            Check_Which_Outlook_Tasks_Have_Been_Deleted(iUserIndex) '1476
                             strErrorString = "PCON-83982"
                             If Stop_Processing_This_User() = True Then
-                                User_Database_Settings(A).bolThisUserHasBeenProcessed = True
+                                User_Database_Settings(iUserIndex).bolThisUserHasBeenProcessed = True
                                 GoTo Move_Onto_The_Next_User
                             End If
 
-                            Check_Which_ACT_Calendar_Items_Have_Been_Removed(A, False)
+                            Check_Which_ACT_Calendar_Items_Have_Been_Removed(iUserIndex, False)
 
                             If Stop_Processing_This_User() = True Then
-                                User_Database_Settings(A).bolThisUserHasBeenProcessed = True
+                                User_Database_Settings(iUserIndex).bolThisUserHasBeenProcessed = True
                                 GoTo Move_Onto_The_Next_User
                             End If
 
-                            Check_Which_ACT_Task_Items_Have_Been_Removed(A)
+                            Check_Which_ACT_Task_Items_Have_Been_Removed(iUserIndex)
 
                             If Stop_Processing_This_User() = True Then
-                                User_Database_Settings(A).bolThisUserHasBeenProcessed = True
+                                User_Database_Settings(iUserIndex).bolThisUserHasBeenProcessed = True
                                 GoTo Move_Onto_The_Next_User
                             End If
 
                             'The email integration check list is only mounted if integration is enabled for sent and inbox emails.
-                            If User_Database_Settings(A).EmailIntegration.bolEmailIntegrationEnabled = True Then 'The email integration check list is only mounted if integration is enabled for sent and inbox emails.
-                                Integrate_Emails(A)
+                            If User_Database_Settings(iUserIndex).EmailIntegration.bolEmailIntegrationEnabled = True Then 'The email integration check list is only mounted if integration is enabled for sent and inbox emails.
+                                Integrate_Emails(iUserIndex)
                             Else
                                 'Skip. Email integration set to off.
                             End If
@@ -1223,15 +1223,15 @@ Exit_Folder_Detection:
                         Case ContactFilterType.Process_Only_Email
                             strErrorString = "M-999-A3-9-1"
                             If Stop_Processing_This_User() = True Then
-                                User_Database_Settings(A).bolThisUserHasBeenProcessed = True
+                                User_Database_Settings(iUserIndex).bolThisUserHasBeenProcessed = True
                                 GoTo Move_Onto_The_Next_User
                             End If
 
 
                             strErrorString = "M-999-A3-9-2"
-                            If User_Database_Settings(A).EmailIntegration.bolEmailIntegrationEnabled = True Then 'The email integration check list is only mounted if integration is enabled for sent and inbox emails.
+                            If User_Database_Settings(iUserIndex).EmailIntegration.bolEmailIntegrationEnabled = True Then 'The email integration check list is only mounted if integration is enabled for sent and inbox emails.
                                 PCRM_Status_Handling_Module("Email Integration Enabled and Filter only. Integrating Emails...")
-                                Integrate_Emails(A)
+                                Integrate_Emails(iUserIndex)
                                 GoTo Skip_Sync_Options_Setup
                             Else
                                 'Skip. Email integration set to off.
@@ -1245,101 +1245,101 @@ Exit_Folder_Detection:
                             'Do not update contact entries as deemed by the interated updater. Only create calendar entries.
 
                             'Activities from contacts which have been updated in ACT but which have not been updated recently should still be removed.
-                            User_Database_Settings(A).Sync_Settings.dIntelligent_Updater_Calendar_Sync_Begin = Now()
-                            User_Database_Settings(A).Statistics.dSyncAllActivitiesBegin = Now()
-                            Mount_All_Folders_And_Indexes_For_User(A)
+                            User_Database_Settings(iUserIndex).Sync_Settings.dIntelligent_Updater_Calendar_Sync_Begin = Now()
+                            User_Database_Settings(iUserIndex).Statistics.dSyncAllActivitiesBegin = Now()
+                            Mount_All_Folders_And_Indexes_For_User(iUserIndex)
                             If Stop_Processing_This_User() = True Then
-                                User_Database_Settings(A).bolThisUserHasBeenProcessed = True
+                                User_Database_Settings(iUserIndex).bolThisUserHasBeenProcessed = True
                                 GoTo Move_Onto_The_Next_User
                             End If
 
-                            If User_Database_Settings(A).bolCalendarActivitiesEnabled = False Then
+                            If User_Database_Settings(iUserIndex).bolCalendarActivitiesEnabled = False Then
                                 PCRM_Status_Handling_Module("Warning on Processing Calendar Mashup. Calendar Folder Disabled. Exiting")
                                 Set_Stop_Processing_This_User(True)
                                 GoTo Move_Onto_The_Next_User
                             End If
 
-                            Convert_ALL_Activities(A, User_Database_Settings(A).strACTUniqueID)
+                            Convert_ALL_Activities(iUserIndex, User_Database_Settings(iUserIndex).strACTUniqueID)
 
                             'Checking for appointments in Outlook which have been deleted from ACT.
-                            User_Database_Settings(A).Statistics.dSyncAllActivitiesEnd = Now()
+                            User_Database_Settings(iUserIndex).Statistics.dSyncAllActivitiesEnd = Now()
                             If Stop_Processing_This_User() = True Then
-                                User_Database_Settings(A).bolThisUserHasBeenProcessed = True
+                                User_Database_Settings(iUserIndex).bolThisUserHasBeenProcessed = True
                                 GoTo Move_Onto_The_Next_User
                             End If
 
 
-                            Check_Which_ACT_Calendar_Items_Have_Been_Removed(A, False)
+                            Check_Which_ACT_Calendar_Items_Have_Been_Removed(iUserIndex, False)
 
                             'End of Processing.
 
                             If Stop_Processing_This_User() = True Then
-                                User_Database_Settings(A).bolThisUserHasBeenProcessed = True
+                                User_Database_Settings(iUserIndex).bolThisUserHasBeenProcessed = True
                                 GoTo Move_Onto_The_Next_User
                             End If
                     End Select
 
-                    User_Database_Settings(A).Statistics.dContactConversionEnd = Now()
+                    User_Database_Settings(iUserIndex).Statistics.dContactConversionEnd = Now()
 
                     'Must be at this point as sections that are skipped do not gather the ACT ID by ID. Thus the entry for ACT_ID is not caught.
                     If Stop_Processing_This_User() = True Then
-                        User_Database_Settings(A).bolThisUserHasBeenProcessed = True
+                        User_Database_Settings(iUserIndex).bolThisUserHasBeenProcessed = True
                         GoTo Move_Onto_The_Next_User
                     End If
 
                     System.GC.Collect()
 
                     strErrorString = "9913-6-4"
-                    Check_Which_Outlook_Contacts_Have_Been_Added(A)
+                    Check_Which_Outlook_Contacts_Have_Been_Added(iUserIndex)
                     strErrorString = "PCON-2941"
 
                     If Stop_Processing_This_User() = True Then
-                        User_Database_Settings(A).bolThisUserHasBeenProcessed = True
+                        User_Database_Settings(iUserIndex).bolThisUserHasBeenProcessed = True
                         GoTo Move_Onto_The_Next_User
                     End If
 
                     ' Outlook tasks are imported only when some activity type maps to the task
                     ' folder.
-                    If Check_If_Any_Activity_Goes_To_Task_Folder(A) = True Then
+                    If Check_If_Any_Activity_Goes_To_Task_Folder(iUserIndex) = True Then
                         PCRM_Status_Handling_Module("Synchronizing Tasks.")
-                        Check_Which_Outlook_Tasks_Have_Been_Added(A) 'Cycle through the incomplete Outlook tasks to ACT.
+                        Check_Which_Outlook_Tasks_Have_Been_Added(iUserIndex) 'Cycle through the incomplete Outlook tasks to ACT.
                     End If
 
                     strErrorString = "PCON-2942"
 
                     If Stop_Processing_This_User() = True Then
-                        User_Database_Settings(A).bolThisUserHasBeenProcessed = True
+                        User_Database_Settings(iUserIndex).bolThisUserHasBeenProcessed = True
                         GoTo Move_Onto_The_Next_User
                     End If
 
                     'Import Calendar Items only Sync for the User.
 
                     System.GC.Collect()
-                    If User_Database_Settings(A).bolCalendarActivitiesEnabled = True Then
+                    If User_Database_Settings(iUserIndex).bolCalendarActivitiesEnabled = True Then
                         'If user is importing only contacts,
                         'then skip past all calendar entries.
-                        Check_Which_Outlook_Calendar_Have_Been_Added(A)
+                        Check_Which_Outlook_Calendar_Have_Been_Added(iUserIndex)
                     End If
 
                     strErrorString = "PCON-2943"
 
 Skip_Sync_Options_Setup:
                     strErrorString = "PCON-2947"
-                    User_Database_Settings(A).Statistics.dSyncProcessingSyncOptionsBegin = Now()
+                    User_Database_Settings(iUserIndex).Statistics.dSyncProcessingSyncOptionsBegin = Now()
 
                     If Stop_Processing_This_User() = False Then
-                        bolProcessedInteractiveSync = Process_Or_Display_Synchronization_Actions(A)
+                        bolProcessedInteractiveSync = Process_Or_Display_Synchronization_Actions(iUserIndex)
                     End If
                    
-                    User_Database_Settings(A).Statistics.dSyncProcessingSYncOptionsEnd = Now()
-                    User_Database_Settings(A).Statistics.dContactConversionEnd = Now()
+                    User_Database_Settings(iUserIndex).Statistics.dSyncProcessingSYncOptionsEnd = Now()
+                    User_Database_Settings(iUserIndex).Statistics.dContactConversionEnd = Now()
                     If Stop_Processing_This_User() = True Then
-                        User_Database_Settings(A).bolThisUserHasBeenProcessed = True
+                        User_Database_Settings(iUserIndex).bolThisUserHasBeenProcessed = True
                     Else
                         strErrorString = "PCON-2948"
                         ' Statistics are shown only for users that were not stopped.
-                        Display_User_Statistics(A)
-                        User_Database_Settings(A).bolThisUserHasBeenProcessed = True
+                        Display_User_Statistics(iUserIndex)
+                        User_Database_Settings(iUserIndex).bolThisUserHasBeenProcessed = True
                         strErrorString = "PCON-2949"
                     End If
                 End If
@@ -1360,20 +1360,20 @@ Move_Onto_The_Next_User:
                     ' stores 10:00, so an edit made at 10:05 is fetched again on the next run.
                     ' Calendar-only and private calendar modes update only the calendar date.
                     ' Every other mode writes the contacts begin date to all fields.
-                    Select Case User_Database_Settings(A).iFilteringType
+                    Select Case User_Database_Settings(iUserIndex).iFilteringType
                         Case ContactFilterType.ConvertOnlyCalendarAndTodos
-                            If User_Database_Settings(A).bolCalendarActivitiesEnabled = True Or User_Database_Settings(A).bolTodosActivitiesEnabled = True Then
+                            If User_Database_Settings(iUserIndex).bolCalendarActivitiesEnabled = True Or User_Database_Settings(iUserIndex).bolTodosActivitiesEnabled = True Then
                                 'Only proceed if the user has Calendar and Todo processing enabled.
-                                Update_Conversion_Date_And_Counter_For_User(A, User_Database_Settings(A).Sync_Settings.dIntelligent_Updater_Calendar_Sync_Begin, 0, Which_Intelligent_Updater_Field_To_Update.Calendar)
+                                Update_Conversion_Date_And_Counter_For_User(iUserIndex, User_Database_Settings(iUserIndex).Sync_Settings.dIntelligent_Updater_Calendar_Sync_Begin, 0, Which_Intelligent_Updater_Field_To_Update.Calendar)
                             End If
                         Case ContactFilterType.PrivateCalendarFolderSync
-                            If User_Database_Settings(A).bolCalendarActivitiesEnabled = True Or User_Database_Settings(A).bolTodosActivitiesEnabled = True Then
+                            If User_Database_Settings(iUserIndex).bolCalendarActivitiesEnabled = True Or User_Database_Settings(iUserIndex).bolTodosActivitiesEnabled = True Then
                                 'Update only the calendar date in this case.
-                                Update_Conversion_Date_And_Counter_For_User(A, User_Database_Settings(A).Sync_Settings.dIntelligent_Updater_Calendar_Sync_Begin, 0, Which_Intelligent_Updater_Field_To_Update.Calendar)
+                                Update_Conversion_Date_And_Counter_For_User(iUserIndex, User_Database_Settings(iUserIndex).Sync_Settings.dIntelligent_Updater_Calendar_Sync_Begin, 0, Which_Intelligent_Updater_Field_To_Update.Calendar)
                             End If
                         Case Else
                             'Update the entire date portion.
-                            Update_Conversion_Date_And_Counter_For_User(A, User_Database_Settings(A).Sync_Settings.dIntelligent_Updater_Contacts_Sync_Begin, 0, Which_Intelligent_Updater_Field_To_Update.All)
+                            Update_Conversion_Date_And_Counter_For_User(iUserIndex, User_Database_Settings(iUserIndex).Sync_Settings.dIntelligent_Updater_Contacts_Sync_Begin, 0, Which_Intelligent_Updater_Field_To_Update.All)
                     End Select
 
                 End If
@@ -1383,9 +1383,9 @@ OutlookExchangeSyncOptions:
             PCRM_Status_Handling_Module("Checking Outlook Exchange Sync Options.")
             ' Outlook to Exchange sync runs only for the Outlook transport and when the option is
             ' enabled. It also runs after an RDO start failure.
-            If User_Database_Settings(A).iOutlookOrExchange = Transport_Options.Outlook Then
+            If User_Database_Settings(iUserIndex).iOutlookOrExchange = Transport_Options.Outlook Then
                 If Current_Database_Settings.bolSyncOutlookToExchange = True Then
-                    Synchronize_Outlook_With_Exchange(A)
+                    Synchronize_Outlook_With_Exchange(iUserIndex)
                 End If
             End If
 
@@ -1420,18 +1420,18 @@ OutlookExchangeSyncOptions:
 
                 PCRM_Status_Handling_Module("Resetting RDO Session to Nothing.")
                 RDOSession = Nothing
-                Dim MAPIUCLOSE As Redemption.MAPIUtils = Nothing
+                Dim oMapiUtils As Redemption.MAPIUtils = Nothing
 
                 strErrorString = "PCUON-1006"
                 PCRM_Status_Handling_Module("Creating RDO Cleanup.")
                 ' MAPIUtils Cleanup runs once per user, with its errors ignored. If the MAPIUtils
                 ' object cannot be created, cleanup is skipped without a log entry.
-                If Create_RDO_Mapi_Utils(User_Database_Settings(A).iOutlookOrExchange, MAPIUCLOSE) = True Then
+                If Create_RDO_Mapi_Utils(User_Database_Settings(iUserIndex).iOutlookOrExchange, oMapiUtils) = True Then
                     strErrorString = "PCUON-1007"
 
                     On Error Resume Next
                     'Once per user. Per cycle being called once per iteration of the sync.
-                    MAPIUCLOSE.Cleanup()
+                    oMapiUtils.Cleanup()
 
                     If Err.Number <> 0 Then
                         Err.Clear()
@@ -1440,7 +1440,7 @@ OutlookExchangeSyncOptions:
                     On Error GoTo PROC_ERR
                     strErrorString = "PCUON-1008"
 
-                    MAPIUCLOSE = Nothing
+                    oMapiUtils = Nothing
                 End If
             End If
 
@@ -1457,7 +1457,7 @@ OutlookExchangeSyncOptions:
 
 
             strErrorString = "PCUON-1011"
-            User_Database_Settings(A).bolThisUserHasBeenProcessed = True
+            User_Database_Settings(iUserIndex).bolThisUserHasBeenProcessed = True
 
             ' Undo a force update that folder detection turned on, so the next user is processed
             ' from its own dates.
