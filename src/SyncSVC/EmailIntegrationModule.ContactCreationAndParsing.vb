@@ -134,7 +134,7 @@ L1:
         Dim strFirstName As String
         Dim strLastName As String
         Dim i As Integer
-        Dim lc As Act.Framework.Contacts.ContactList
+        Dim oFoundContacts As Act.Framework.Contacts.ContactList
         Dim oFilter() As Act.Framework.IFilterCriteria
         Dim oSortCriteria() As Act.Shared.Collections.SortCriteria
         Try
@@ -174,18 +174,18 @@ L1:
             Else
                 oFilter = {New ContactSearchCriteria(oLastNameFieldDesc.ColumnName, strLastName)}
             End If
-            lc = ACTFM.Contacts.GetContacts(oSortCriteria, oFilter)
-            If lc.Count = 0 Then Exit Sub
+            oFoundContacts = ACTFM.Contacts.GetContacts(oSortCriteria, oFilter)
+            If oFoundContacts.Count = 0 Then Exit Sub
             Dim sFirstName As String
             Dim sLastname As String
-            For i = 0 To lc.Count - 1
-                sFirstName = lc(i).FirstName
-                sLastname = lc(i).LastName
+            For i = 0 To oFoundContacts.Count - 1
+                sFirstName = oFoundContacts(i).FirstName
+                sLastname = oFoundContacts(i).LastName
                 ' Names are compared in upper case, so the match ignores case; the first match in
                 ' ascending last-name order wins.
                 If UCase(Check_For_Null_String(sLastname)) = strLastName And UCase(Check_For_Null_String(sFirstName)) = strFirstName Then
                     ReDim sidMyContactsID(0)
-                    sidMyContactsID(0) = lc(i).ID
+                    sidMyContactsID(0) = oFoundContacts(i).ID
                     Exit Sub
                 End If
             Next

@@ -265,9 +265,9 @@ Partial Module Outlook_Modules
                 strExceptionSubject = Remove_Sync_Tags_From_Subject_Line(strExceptionSubject, iUserIndex)
 
                 'GET THE CLEARED CLEANED NOTE BODY TEXT (NOT MIME ENCODED)
-                Dim UCBT As Clean_Body_Text
+                Dim oExceptionCleanText As Clean_Body_Text
 
-                UCBT = Get_Clean_Text_From_Body(strExceptionBody, False)
+                oExceptionCleanText = Get_Clean_Text_From_Body(strExceptionBody, False)
 
 
                 'CHECK TO SEE IF THE START TIMES ARE DIFFERENT
@@ -290,7 +290,7 @@ Partial Module Outlook_Modules
                 End If
 
                 'CHECK TO SEE IF THE DETAILS ARE DIFFERENT
-                If UCase(UCBT.strCleanText) = UCase(Remove_RTF_From_String(MyActivity.Details)) Then
+                If UCase(oExceptionCleanText.strCleanText) = UCase(Remove_RTF_From_String(MyActivity.Details)) Then
                 Else
                     GoTo Repair_And_Continue
                 End If
@@ -330,7 +330,7 @@ Repair_And_Continue:
                     MyActivity.RecurChangeOption = RecurringChangeOption.SingleOccurance
 
                     MyActivity.Regarding = strExceptionSubject
-                    MyActivity.Details = UCBT.strCleanText
+                    MyActivity.Details = oExceptionCleanText.strCleanText
                     MyActivity.Update()
                 End If
             End If

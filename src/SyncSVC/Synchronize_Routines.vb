@@ -570,14 +570,14 @@ Module Synchronize_Routines
                         End If
 
                     Else
-                        Dim osTmp, osTmp2 As Date
+                        Dim dOutlookCreateDate, dOutlookModDate As Date
                         ' The match exists in ACT but not for this user. Billing is marked as
                         ' processed first, and then this user is added to the matched meeting.
-                        ' osTmp and osTmp2 are handed straight from the billing call to
+                        ' dOutlookCreateDate and dOutlookModDate are handed straight from the billing call to
                         ' Add_ACT_UserID_To_Meeting.
-                        Outlook_Modules.Set_Billing_Information_In_Outlook_Calendar_To_Already_Processed(strOutlookEntry, iUserIndex, MatchingResultStructure, osTmp, osTmp2)
+                        Outlook_Modules.Set_Billing_Information_In_Outlook_Calendar_To_Already_Processed(strOutlookEntry, iUserIndex, MatchingResultStructure, dOutlookCreateDate, dOutlookModDate)
 
-                        Add_ACT_UserID_To_Meeting(MatchingResultStructure.strMatchedACTID, iUserIndex, MatchingResultStructure.bolRecurring, strOutlookEntry, osTmp, osTmp2)
+                        Add_ACT_UserID_To_Meeting(MatchingResultStructure.strMatchedACTID, iUserIndex, MatchingResultStructure.bolRecurring, strOutlookEntry, dOutlookCreateDate, dOutlookModDate)
                     End If
                 End If
 
