@@ -2283,7 +2283,7 @@ Clean_RDO_and_Skip_Email:
             'OK, the user decided to use round robin, so let's save it
             Dim strSQL_ASD As String = "Select * from RoundRobinUserList Where ((Form_User_Index) = " & GlobalVariables.User_Database_Settings(iUserIndex).iIndexID & ");"
             Dim rst_ASD As New Recordset
-            Open_Records(strSQL_ASD, 2, "Integrate Inbox Folder 34", rst_ASD)
+            Open_Records(strSQL_ASD, adUseServer, "Integrate Inbox Folder 34", rst_ASD)
 
             If rst_ASD.EOF Then
                 Close_Records(rst_ASD)
