@@ -131,7 +131,7 @@ Partial Module Outlook_Modules
         strEntryID = ""
         strStoreID = ""
 
-        Dim AC As Object = RDOContactFolder.Items
+        Dim oContactItems As Object = RDOContactFolder.Items
         Add_Outlook_Contact = Nothing
 
         If DB_Level.iDB_Contacts_ACT_To_Outlook Then Call PCRM_Status_Handling_Module("AOC: 001")
@@ -141,7 +141,7 @@ Partial Module Outlook_Modules
         Try
             ' Add is late bound through an Object. A bad or missing form name throws here and is
             ' caught, leaving ContactItem2 as Nothing so the default form is tried next.
-            ContactItem2 = AC.Add(User_Database_Settings(iUserIndex).strContactFormToUse)
+            ContactItem2 = oContactItems.Add(User_Database_Settings(iUserIndex).strContactFormToUse)
         Catch ex As Exception
             PCRM_Status_Handling_Module("Warning: Failed to Create contact with form: " & User_Database_Settings(iUserIndex).strContactFormToUse & ", attempting default. Error Number: " & Err.Number & ", Desc: " & Err.Description)
             Err.Clear()
@@ -248,15 +248,15 @@ Partial Module Outlook_Modules
 
             '   Add the specific deatils for this appointment
             Dim strBillingInfo As String = ""
-            Dim DBS, DBE As Date
+            Dim dStart, dEnd As Date
 
             If Not ACT_Activities_Record Is Nothing Then
 
-                ' DBS and DBE come from Get_Legal_Appointment_Start_Date and
+                ' dStart and dEnd come from Get_Legal_Appointment_Start_Date and
                 ' Get_Legal_Appointment_End_Date, not straight from the Act! times. When the
                 ' record is Nothing, both stay at the Date default and the tag stays empty.
-                DBS = CType(Get_Legal_Appointment_Start_Date(CType(ACT_Activities_Record.StartTime, Date), CType(ACT_Activities_Record.EndTime, Date)), Date)
-                DBE = CType(Get_Legal_Appointment_End_Date(CType(ACT_Activities_Record.StartTime, Date), CType(ACT_Activities_Record.EndTime, Date)), Date)
+                dStart = CType(Get_Legal_Appointment_Start_Date(CType(ACT_Activities_Record.StartTime, Date), CType(ACT_Activities_Record.EndTime, Date)), Date)
+                dEnd = CType(Get_Legal_Appointment_End_Date(CType(ACT_Activities_Record.StartTime, Date), CType(ACT_Activities_Record.EndTime, Date)), Date)
 
                 If Is_This_Activity_Recurring(ACT_Activities_Record) = False Then
                     ' Return none recurring info from ACT! Activity item
@@ -267,8 +267,8 @@ Partial Module Outlook_Modules
                 End If
             End If
 
-            AppointmentItem2.Start = DBS
-            AppointmentItem2.End = DBE
+            AppointmentItem2.Start = dStart
+            AppointmentItem2.End = dEnd
             ' BillingInformation carries the Act! activity ID, or the master activity ID for a
             ' recurring activity. This tag ties the Outlook item to its source record.
             AppointmentItem2.BillingInformation = strBillingInfo
@@ -377,12 +377,12 @@ Partial Module Outlook_Modules
             '------------------------------------------------------
             ' First set the default values
             Dim strBillingInfo As String = ""
-            Dim DBS, DBE As Date
+            Dim dStart, dEnd As Date
             If Not ACT_Activities_Record Is Nothing Then
                 ' The same rules apply as for meetings. A Nothing record leaves the start and due
                 ' dates at the Date default and the tag empty.
-                DBS = CType(Get_Legal_Appointment_Start_Date(CType(ACT_Activities_Record.StartTime, Date), CType(ACT_Activities_Record.EndTime, Date)), Date)
-                DBE = CType(Get_Legal_Appointment_End_Date(CType(ACT_Activities_Record.StartTime, Date), CType(ACT_Activities_Record.EndTime, Date)), Date)
+                dStart = CType(Get_Legal_Appointment_Start_Date(CType(ACT_Activities_Record.StartTime, Date), CType(ACT_Activities_Record.EndTime, Date)), Date)
+                dEnd = CType(Get_Legal_Appointment_End_Date(CType(ACT_Activities_Record.StartTime, Date), CType(ACT_Activities_Record.EndTime, Date)), Date)
 
                 If Is_This_Activity_Recurring(ACT_Activities_Record) = False Then
                     ' Return none recurring info from ACT! Activity item
@@ -393,8 +393,8 @@ Partial Module Outlook_Modules
                 End If
             End If
 
-            TaskItem2.StartDate = DBS
-            TaskItem2.DueDate = DBE
+            TaskItem2.StartDate = dStart
+            TaskItem2.DueDate = dEnd
             TaskItem2.BillingInformation = strBillingInfo
 
             ' Under the Outlook transport the unsaved task is returned for the caller to fill and

@@ -24,7 +24,7 @@ Partial Module Outlook_Modules
         Dim ACT_Activity_Type_With_Private_Flag As GlobalVariables.ACT_Activity_Type_With_Private_Flag
         Dim udtReturnedOutlookID As GlobalVariables.Outlook_ID_Record
         Dim bolExit As Boolean = False
-        Dim iTEC As Integer
+        Dim iContactCount As Integer
 
         ' The optional Resume Next covers only the item lookup. When it is off, a lookup failure
         ' is raised to the caller. When it is on, a failed lookup exits silently and the handler
@@ -309,7 +309,7 @@ Add_Outlook_Task_To_ACT_Database_Error:
                 Dim strRegarding As String = Get_Regarding_From_Subject_Line(oOutlookAppointment.Subject)
                 Dim iContact As Integer
                 Dim aryDelegates() As Guid
-                Dim iTEC As Integer
+                Dim iContactCount As Integer
                 Dim objCleanText As Clean_Body_Text = Get_Clean_Text_From_Body(oOutlookAppointment.Body, False)
 
                 ' Resume Next here lets a failed type lookup leave objHistoryType as Nothing, so
@@ -333,9 +333,9 @@ Add_Outlook_Task_To_ACT_Database_Error:
 
                 ' The array always has one more slot than the IDs copied into it, and the last
                 ' slot keeps its default value. Three contacts give four slots, with indexes 0 to
-                ' 2 filled. Item(iTEC - 1) always equals Item(iContact).
+                ' 2 filled. Item(iContactCount - 1) always equals Item(iContact).
                 ReDim aryDelegates(0)
-                iTEC = 0
+                iContactCount = 0
 
                 If objACTActivity.ActivityContacts.Count = 0 Then
 
@@ -349,9 +349,9 @@ Add_Outlook_Task_To_ACT_Database_Error:
 
                     For iContact = 0 To objACTActivity.ActivityContacts.Count - 1
                         'Lets add the contact to the activity regarding array.
-                        iTEC = iTEC + 1
-                        ReDim Preserve aryDelegates(iTEC)
-                        aryDelegates(iTEC - 1) = objACTActivity.ActivityContacts.Item(iTEC - 1).Key
+                        iContactCount = iContactCount + 1
+                        ReDim Preserve aryDelegates(iContactCount)
+                        aryDelegates(iContactCount - 1) = objACTActivity.ActivityContacts.Item(iContactCount - 1).Key
                     Next
 
                 End If
@@ -406,7 +406,7 @@ Add_Outlook_Task_To_ACT_Database_Error:
                 Dim strOutlookID As String = Nothing
                 Dim strRegarding As String = Get_Regarding_From_Subject_Line(oOutlookAppointment.Subject)
                 Dim iContact As Integer
-                Dim iTEC As Integer
+                Dim iContactCount As Integer
                 Dim aryDelegates() As Guid
 
                 ' The body is parsed a second time with the note keyword so that strCommandType
@@ -419,7 +419,7 @@ Add_Outlook_Task_To_ACT_Database_Error:
                 On Error Resume Next
 
                 ReDim aryDelegates(0)
-                iTEC = 0
+                iContactCount = 0
 
                 If objACTActivity.ActivityContacts.Count = 0 Then
 
@@ -433,9 +433,9 @@ Add_Outlook_Task_To_ACT_Database_Error:
 
                     For iContact = 0 To objACTActivity.ActivityContacts.Count - 1
                         'Lets add the contact to the activity regarding array.
-                        iTEC = iTEC + 1
-                        ReDim Preserve aryDelegates(iTEC)
-                        aryDelegates(iTEC - 1) = objACTActivity.ActivityContacts.Item(iTEC - 1).Key
+                        iContactCount = iContactCount + 1
+                        ReDim Preserve aryDelegates(iContactCount)
+                        aryDelegates(iContactCount - 1) = objACTActivity.ActivityContacts.Item(iContactCount - 1).Key
                     Next
 
                 End If

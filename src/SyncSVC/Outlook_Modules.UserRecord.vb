@@ -48,7 +48,7 @@ GODF_Error:
         ' Errors do not stop execution, so Err must be checked after each call that can fail.
         On Error Resume Next
 
-        Dim UP As Redemption.RDOUserProperties = myContact.UserProperties
+        Dim oUserProperties As Redemption.RDOUserProperties = myContact.UserProperties
         ' Every failure path returns "", so callers cannot tell a missing property from an empty
         ' one.
         If Err.Number <> 0 Then
@@ -61,16 +61,16 @@ GODF_Error:
             Return ""
         End If
 
-        If UP Is Nothing Then
+        If oUserProperties Is Nothing Then
             If DB_Level.iDB_Contacts_Outlook_To_ACT Then
                 PCRM_Status_Handling_Module("GOUF 0001. User Properties is Nothing.")
             End If
             Return ""
         End If
 
-        Dim UProp As Redemption.RDOUserProperty = UP.Find(strUserFieldName)
+        Dim oUserProperty As Redemption.RDOUserProperty = oUserProperties.Find(strUserFieldName)
 
-        If UProp Is Nothing Then
+        If oUserProperty Is Nothing Then
             If DB_Level.iDB_Contacts_Outlook_To_ACT Then
                 PCRM_Status_Handling_Module("GOUF 0002. Did not find user property: " & strUserFieldName)
             End If
@@ -81,7 +81,7 @@ GODF_Error:
             PCRM_Status_Handling_Module("GOUF 0003")
         End If
 
-        Dim ObjReturn As Object = UProp.Value
+        Dim ObjReturn As Object = oUserProperty.Value
 
         If DB_Level.iDB_Contacts_Outlook_To_ACT Then
             PCRM_Status_Handling_Module("GOUF 0004: User Field " & strUserFieldName & "=" & ObjReturn.ToString)
