@@ -255,8 +255,8 @@ Partial Module Outlook_Modules
                 ' dStart and dEnd come from Get_Legal_Appointment_Start_Date and
                 ' Get_Legal_Appointment_End_Date, not straight from the Act! times. When the
                 ' record is Nothing, both stay at the Date default and the tag stays empty.
-                dStart = CType(Get_Legal_Appointment_Start_Date(CType(ACT_Activities_Record.StartTime, Date), CType(ACT_Activities_Record.EndTime, Date)), Date)
-                dEnd = CType(Get_Legal_Appointment_End_Date(CType(ACT_Activities_Record.StartTime, Date), CType(ACT_Activities_Record.EndTime, Date)), Date)
+                dStart = Get_Legal_Appointment_Start_Date(ACT_Activities_Record.StartTime, ACT_Activities_Record.EndTime)
+                dEnd = Get_Legal_Appointment_End_Date(ACT_Activities_Record.StartTime, ACT_Activities_Record.EndTime)
 
                 If Is_This_Activity_Recurring(ACT_Activities_Record) = False Then
                     ' Return none recurring info from ACT! Activity item
@@ -381,8 +381,8 @@ Partial Module Outlook_Modules
             If Not ACT_Activities_Record Is Nothing Then
                 ' The same rules apply as for meetings. A Nothing record leaves the start and due
                 ' dates at the Date default and the tag empty.
-                dStart = CType(Get_Legal_Appointment_Start_Date(CType(ACT_Activities_Record.StartTime, Date), CType(ACT_Activities_Record.EndTime, Date)), Date)
-                dEnd = CType(Get_Legal_Appointment_End_Date(CType(ACT_Activities_Record.StartTime, Date), CType(ACT_Activities_Record.EndTime, Date)), Date)
+                dStart = Get_Legal_Appointment_Start_Date(ACT_Activities_Record.StartTime, ACT_Activities_Record.EndTime)
+                dEnd = Get_Legal_Appointment_End_Date(ACT_Activities_Record.StartTime, ACT_Activities_Record.EndTime)
 
                 If Is_This_Activity_Recurring(ACT_Activities_Record) = False Then
                     ' Return none recurring info from ACT! Activity item
