@@ -814,7 +814,6 @@ Exit_Folder_Detection:
 
                             If User_Database_Settings(iUserIndex).bolContactsValidFolder = False Then
                                 User_Database_Settings(iUserIndex).bolThisUserHasBeenProcessed = True
-                                'Rewrite. Recrod version causes a crash at PCON-214 9/23/2015.
                                 PCRM_Status_Handling_Module("Error on Processing Contact Group. The Outlook Contact folder for user: " & User_Database_Settings(iUserIndex).strACTUsername & ". Skipping this user. ")
                                 GoTo Move_Onto_The_Next_User
                             End If
@@ -958,7 +957,7 @@ Exit_Folder_Detection:
                             'Run all activities in the Intelligent Updater.
 
                             'This code will convert all activities from linked contact via the master contact ID routine during
-                            'the synchronization run. PCON-7088.
+                            'the synchronization run.
                             If User_Database_Settings(iUserIndex).bolGroupSyncActivityContacts = True Then
                                 If User_Database_Settings(iUserIndex).bolCalendarActivitiesEnabled = True Then
                                     'If user is synchronizing for calendar only or both then run the code below. If user does not select the calendar,
