@@ -847,14 +847,12 @@ End Function
     ''' </summary>
     Public Function Stop_Processing_Users() As Boolean
         'The first risk variable that will stop processing all users
-        Dim m_Var As Object
         Stop_Processing_Users = False
 
         Try
-            m_Var = 200
             ' The String returned here is converted to Boolean implicitly. That conversion, not
             ' the registry read, is what throws on "".
-            If Get_Application_Registry_Data(m_Var) Then
+            If Get_Application_Registry_Data(200) Then
                 Stop_Processing_Users = True
                 Exit Function
             End If
@@ -882,12 +880,10 @@ End Function
         'New version of this registry does NOT MANAGE information as a user
         'but we will create a mechanism to read a true (1) value to turn off processing for a specific user.
 
-        Dim m_Var As Object
         Stop_Processing_This_User = False
 
         Try
-            m_Var = 201
-            If Get_Application_Registry_Data(m_Var) Then
+            If Get_Application_Registry_Data(201) Then
                 Stop_Processing_This_User = True
                 Exit Function
             End If
