@@ -64,7 +64,7 @@ Partial Module EmailIntegrationModule
 
 		Dim _Contact_List As Contacts.ContactList
 		Dim _History_Contact As Contacts.Contact
-		Dim tmpLK As Lookups.ContactLookup
+		Dim oEmailLookup As Lookups.ContactLookup
 		Dim bolContactEmailMatchExists As Boolean = False
 		Dim bolPrematchFound As Boolean = False
 		Dim bolFoundAccountData As Boolean = False
@@ -527,9 +527,9 @@ EmailIntegrateComboBoxInboxParseMatchName:
 						' is enabled, where it stops a new contact being created for an address
 						' that already matches some column.
 						If User_Database_Settings(iUserIndex).EmailIntegration.bolEmailContactCreateIfNotFound = True Then
-							tmpLK = ACTFM.Lookups.LookupContactsReplace(Lookup_Email_General_Criteria, True, True)
+							oEmailLookup = ACTFM.Lookups.LookupContactsReplace(Lookup_Email_General_Criteria, True, True)
 
-							_Contact_List = tmpLK.GetContacts(Nothing)
+							_Contact_List = oEmailLookup.GetContacts(Nothing)
 							If Err.Number <> 0 Then
 								Err.Clear()
 								On Error GoTo exitModule
@@ -544,9 +544,9 @@ EmailIntegrateComboBoxInboxParseMatchName:
 
 						' if we can't find one, let's back off the name verification and try again, to see if we can find anyway
 						If User_Database_Settings(iUserIndex).EmailIntegration.iIntegreateUserOption = 1 Then
-							tmpLK = ACTFM.Lookups.LookupContactsReplace(Lookup_Email_General_Criteria, True, False)
+							oEmailLookup = ACTFM.Lookups.LookupContactsReplace(Lookup_Email_General_Criteria, True, False)
 						Else
-							tmpLK = ACTFM.Lookups.LookupContactsReplace(Lookup_Email_General_Criteria, True, True)
+							oEmailLookup = ACTFM.Lookups.LookupContactsReplace(Lookup_Email_General_Criteria, True, True)
 						End If
 
 						If Err.Number <> 0 Then
@@ -556,7 +556,7 @@ EmailIntegrateComboBoxInboxParseMatchName:
 							If Current_Database_Settings.bolDebugUsernameEmail Then PCRM_Status_Handling_Module("Integrate Inbox Folder. 9c")
 							On Error GoTo exitModule
 
-							_Contact_List = tmpLK.GetContacts(Nothing)
+							_Contact_List = oEmailLookup.GetContacts(Nothing)
 
 							If Err.Number <> 0 Then
 								Err.Clear()
@@ -583,19 +583,19 @@ EmailIntegrateComboBoxInboxParseMatchName:
 
 										On Error Resume Next
 										If User_Database_Settings(iUserIndex).EmailIntegration.iIntegreateUserOption = 1 Then
-											tmpLK = ACTFM.Lookups.LookupContactsReplace(Lookup_Email_General_Criteria, True, False)
+											oEmailLookup = ACTFM.Lookups.LookupContactsReplace(Lookup_Email_General_Criteria, True, False)
 										Else
-											tmpLK = ACTFM.Lookups.LookupContactsReplace(Lookup_Email_General_Criteria, True, True)
+											oEmailLookup = ACTFM.Lookups.LookupContactsReplace(Lookup_Email_General_Criteria, True, True)
 										End If
 										If Err.Number <> 0 Then
 											Err.Clear()
 											On Error GoTo exitModule
 											Continue For
 										End If
-										If tmpLK Is Nothing Then
+										If oEmailLookup Is Nothing Then
 											Continue For
 										End If
-										_Contact_List = tmpLK.GetContacts(Nothing)
+										_Contact_List = oEmailLookup.GetContacts(Nothing)
 										If Err.Number <> 0 Then
 											Err.Clear()
 											On Error GoTo exitModule
@@ -1748,7 +1748,7 @@ BailOutOnExclusion1:
 					' set the email field in ACT! so these contacts will not be reprocessed.
 					If Len(User_Database_Settings(iUserIndex).EmailIntegration.strEmailFieldToSetID) > 0 Then
 						On Error Resume Next
-						Dim trynameDesc As Contacts.ContactFieldDescriptor = ACTFM.Contacts.GetFieldDescriptor(User_Database_Settings(iUserIndex).EmailIntegration.strEmailFieldToSetID)
+						Dim oFieldToSetDescriptor As Contacts.ContactFieldDescriptor = ACTFM.Contacts.GetFieldDescriptor(User_Database_Settings(iUserIndex).EmailIntegration.strEmailFieldToSetID)
 						' If the field descriptor cannot be found, the email is skipped after its
 						' history has already been written, and no contact field is set.
 						If Err.Number <> 0 Then
@@ -1760,11 +1760,11 @@ BailOutOnExclusion1:
 							For iCount = 0 To _Contact_List.Count - 1
 								' Every matched contact gets the configured value and is saved, so
 								' that these contacts are not processed again.
-								Set_ACT_Field_With_Parsed_Data(trynameDesc, User_Database_Settings(iUserIndex).EmailIntegration.strEmailFieldToSetValue, _Contact_List(iCount), iUserIndex, trynameDesc.Name)
+								Set_ACT_Field_With_Parsed_Data(oFieldToSetDescriptor, User_Database_Settings(iUserIndex).EmailIntegration.strEmailFieldToSetValue, _Contact_List(iCount), iUserIndex, oFieldToSetDescriptor.Name)
 								_Contact_List(iCount).Update()
 							Next
 						Else
-							Set_ACT_Field_With_Parsed_Data(trynameDesc, User_Database_Settings(iUserIndex).EmailIntegration.strEmailFieldToSetValue, _History_Contact, iUserIndex, trynameDesc.Name)
+							Set_ACT_Field_With_Parsed_Data(oFieldToSetDescriptor, User_Database_Settings(iUserIndex).EmailIntegration.strEmailFieldToSetValue, _History_Contact, iUserIndex, oFieldToSetDescriptor.Name)
 							_History_Contact.Update()
 						End If
 					End If

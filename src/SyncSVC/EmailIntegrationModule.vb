@@ -83,10 +83,10 @@ Partial Module EmailIntegrationModule
         ' With no manager configured, the ID of the logged-in user's My Record becomes the manager
         ' ID.
         If Len(User_Database_Settings(iUserIndex).EmailIntegration.strManagerID) = 0 Then
-            Dim mrUser As Act.Framework.Contacts.Contact = Nothing
-            If mrUser Is Nothing Then mrUser = ACTFM.Contacts.GetMyRecord
+            Dim oMyRecord As Act.Framework.Contacts.Contact = Nothing
+            If oMyRecord Is Nothing Then oMyRecord = ACTFM.Contacts.GetMyRecord
 
-            User_Database_Settings(iUserIndex).EmailIntegration.strManagerID = mrUser.ID.ToString
+            User_Database_Settings(iUserIndex).EmailIntegration.strManagerID = oMyRecord.ID.ToString
         End If
 
         If Current_Database_Settings.bolDebugUsernameEmail Then Call PCRM_Status_Handling_Module("Integrate Emails. 05")

@@ -175,17 +175,17 @@ Partial Module Outlook_Modules
             strMyID = User_Database_Settings(iUserIndex).strACTUniqueID
             strMyEmailAddress = User_Database_Settings(iUserIndex).strEmailAddressPrimary
         End If
-        Dim oCDOldg As CalendarDelegates.CalendarDelegateGrantor = ACTFM.CalendarDelegates.UserAsDelegationGrantor
+        Dim oDelegateGrantor As CalendarDelegates.CalendarDelegateGrantor = ACTFM.CalendarDelegates.UserAsDelegationGrantor
         If DB_Level.iDB_Activities_Outlook_To_ACT = True Then
             PCRM_Status_Handling_Module("AOMTAD 012: 14")
         End If
         ' strMyID must be a GUID string here. Otherwise New Guid throws, the error goes to
         ' ERROR_HANDLER, and no activity is created.
-        oCDOldg = ACTFM.CalendarDelegates.GetCalendarDelegateGrantorByAccessorId(New Guid(strMyID))
+        oDelegateGrantor = ACTFM.CalendarDelegates.GetCalendarDelegateGrantorByAccessorId(New Guid(strMyID))
         If DB_Level.iDB_Activities_Outlook_To_ACT = True Then
             PCRM_Status_Handling_Module("AOMTAD 012: 15")
         End If
-        oActivityTemplate.Organizer = oCDOldg
+        oActivityTemplate.Organizer = oDelegateGrantor
         If DB_Level.iDB_Activities_Outlook_To_ACT = True Then
             PCRM_Status_Handling_Module("AOMTAD 012: 16")
         End If

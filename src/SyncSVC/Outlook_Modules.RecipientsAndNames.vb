@@ -15,7 +15,7 @@ Partial Module Outlook_Modules
 
         Dim strlastname As CriteriaColumn = Nothing
         Dim cCriteria() As Criteria
-        Dim clModified As ContactList
+        Dim oMatchedContacts As ContactList
         Dim lkContactLookup As ContactLookup
         Dim strIndividual As String
         Dim i As Integer
@@ -173,7 +173,7 @@ Partial Module Outlook_Modules
                 GoTo nextindex
             End If
 
-            clModified = lkContactLookup.GetContacts(Nothing)
+            oMatchedContacts = lkContactLookup.GetContacts(Nothing)
             If Err.Number <> 0 Then
 
                 Err.Clear()
@@ -185,7 +185,7 @@ Partial Module Outlook_Modules
 
             'OK, so this is a little tricky because there are 2 different types of queries hidden here:
             'one type is for the contact name, and the other is for the contact email
-            For j = 0 To clModified.Count - 1
+            For j = 0 To oMatchedContacts.Count - 1
 
                 ' With a first name, only contacts whose trimmed first name equals it, ignoring
                 ' case, are added. For "Ann Marie Lee" that means first name "Ann" and last name
@@ -202,7 +202,7 @@ Partial Module Outlook_Modules
                     ' for a contact already in the list.
                     ReDim Preserve List_Of_Recipients(iTotalRecipients)
 
-                    List_Of_Recipients(iTotalRecipients - 1).ACT_ID = clModified.Item(j).ID
+                    List_Of_Recipients(iTotalRecipients - 1).ACT_ID = oMatchedContacts.Item(j).ID
                     List_Of_Recipients(iTotalRecipients - 1).EntryID = ""
 
                 Else
@@ -211,13 +211,13 @@ Partial Module Outlook_Modules
 
                     'now check for firstname
                     'if last name is a match, then compare first name
-                    If UCase(Trim(clModified.Item(j).FirstName)) = UCase(Contact_Name_Parse_Array(i).strContactFirstname) Then
+                    If UCase(Trim(oMatchedContacts.Item(j).FirstName)) = UCase(Contact_Name_Parse_Array(i).strContactFirstname) Then
 
                         'last name and first name matchup
                         iTotalRecipients = iTotalRecipients + 1
                         ReDim Preserve List_Of_Recipients(iTotalRecipients)
 
-                        List_Of_Recipients(iTotalRecipients - 1).ACT_ID = clModified.Item(j).ID
+                        List_Of_Recipients(iTotalRecipients - 1).ACT_ID = oMatchedContacts.Item(j).ID
                         List_Of_Recipients(iTotalRecipients - 1).EntryID = ""
 
                     End If
