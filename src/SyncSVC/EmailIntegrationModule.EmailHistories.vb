@@ -145,17 +145,17 @@ Trap_Error:  'There was an error opening the database, so reset the option.
                                             ByVal strEntryID As String, ByVal strStoreID As String,
                                             Optional ByRef RDOMailItem As Redemption.RDOMail = Nothing
                                             ) As GlobalVariables.Email_Action_Taken
-        ' ihuge is -1 for a Nothing array so the check below rejects it, while any non-empty array
+        ' iContactsUpperBound is -1 for a Nothing array so the check below rejects it, while any non-empty array
         ' passes.
-        Dim ihuge As Integer = 0
+        Dim iContactsUpperBound As Integer = 0
         If guid_Contacts Is Nothing Then
-            ihuge = -1
+            iContactsUpperBound = -1
         Else
-            ihuge = UBound(guid_Contacts)
+            iContactsUpperBound = UBound(guid_Contacts)
         End If
 
         If Len(strEmailAddress) = 0 Then
-        ElseIf ihuge >= 0 Then
+        ElseIf iContactsUpperBound >= 0 Then
             Dim ACTContactList As ContactList
             Dim strEmailSubject As String
             Dim hisType As Object

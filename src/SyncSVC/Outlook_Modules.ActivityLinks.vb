@@ -370,7 +370,7 @@ PROC_ERR:
 
         If User_Database_Settings(iUserIndex).iFilteringType = ContactFilterType.ConvertOnlyCalendarAndTodos Or User_Database_Settings(iUserIndex).iFilteringType = ContactFilterType.PrivateCalendarFolderSync Then GoTo PROC_EXIT
 
-        Dim OLF_Links As Redemption.RDOLinks
+        Dim oTaskLinks As Redemption.RDOLinks
 
         Dim bolHasContact As Boolean = False
 
@@ -498,27 +498,27 @@ EXIT_FOR_CONTACT_FOUND:
         On Error Resume Next
         ' This is the reverse direction: links from the array that the task item does not already
         ' have are added to it.
-        OLF_Links = OutlookTaskItem.Links
+        oTaskLinks = OutlookTaskItem.Links
         If Err.Number <> 0 Then
             Err.Clear()
         Else
             For iLoop15 = 0 To iResultsArraySize - 1
                 ' RDOLinks is indexed from 1.
-                For iLoop3 = 1 To OLF_Links.Count
-                    If OLF_Links.Item(iLoop3).EntryID = Outlook_Links_Array(iLoop15).EntryID Then GoTo EXIT_FOR_LINK_FOUND2
+                For iLoop3 = 1 To oTaskLinks.Count
+                    If oTaskLinks.Item(iLoop3).EntryID = Outlook_Links_Array(iLoop15).EntryID Then GoTo EXIT_FOR_LINK_FOUND2
                 Next iLoop3
 
                 '  Link not found.  Apply the link to the new location
-                Dim OLF_Contact As Redemption.RDOContactItem
+                Dim oLinkedContact As Redemption.RDOContactItem
 
                 On Error Resume Next
                 ' The contact is opened from the user's contact folder store. If it cannot be
                 ' opened, that link is skipped.
-                OLF_Contact = RDOSession.GetMessageFromID(Outlook_Links_Array(iLoop15).EntryID, User_Database_Settings(iUserIndex).strContactFolderStoreID)
+                oLinkedContact = RDOSession.GetMessageFromID(Outlook_Links_Array(iLoop15).EntryID, User_Database_Settings(iUserIndex).strContactFolderStoreID)
                 If Err.Number <> 0 Then
                     Err.Clear()
                 Else
-                    OutlookTaskItem.Links.Add(OLF_Contact)
+                    OutlookTaskItem.Links.Add(oLinkedContact)
                 End If
 EXIT_FOR_LINK_FOUND2:
             Next iLoop15
