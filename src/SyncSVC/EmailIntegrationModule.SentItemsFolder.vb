@@ -174,13 +174,13 @@ Partial Module EmailIntegrationModule
             On Error GoTo Error_Block
 
 
-            Dim s1 As String
+            Dim strUpperSubject As String
             ' The privacy string is matched anywhere in the subject, ignoring case, because both
             ' sides are upper-cased. An empty setting disables the check.
             If User_Database_Settings(iUserIndex).EmailIntegration.strPrivacyString.Length > 0 Then
-                s1 = UCase(RDOEmailItem.Subject)
+                strUpperSubject = UCase(RDOEmailItem.Subject)
 
-                If s1.IndexOf(UCase(User_Database_Settings(iUserIndex).EmailIntegration.strPrivacyString)) <> -1 Then
+                If strUpperSubject.IndexOf(UCase(User_Database_Settings(iUserIndex).EmailIntegration.strPrivacyString)) <> -1 Then
                     Add_Email_Action_To_Log(iUserIndex, "", Email_Action_Taken.Exclude_By_Private_Tag_On_Email_Subject, False, "", RDOEmailItem.ReceivedTime, RDOEmailItem.SentOn, RDOEmailItem.Subject, RDOEmailItem.EntryID, "")
 
 
@@ -252,7 +252,7 @@ Partial Module EmailIntegrationModule
                 If Current_Database_Settings.bolDebugUsernameEmail Then
                     Database_Access_Routines.PCRM_Status_Handling_Module("Integrate Sent Items: After Email Exclusion Check: 000-27")
                 End If
-                Dim s3 As String
+                Dim strEmailCategories As String
 
                 ' A Sensitivity of 2 is Private in the Outlook model. With the private-e-mail
                 ' setting at 2 the e-mail is dropped here, before any lookup, and the rest of
@@ -267,13 +267,13 @@ Partial Module EmailIntegrationModule
                         Add_Email_Action_To_Log(iUserIndex, "", Email_Action_Taken.Exclude_By_Privacy_Setting_To_Not_Integrate, False, "", RDOEmailItem.ReceivedTime, RDOEmailItem.SentOn, RDOEmailItem.Subject, RDOEmailItem.EntryID, "")
                         If User_Database_Settings(iUserIndex).EmailIntegration.bolExceptionCategoriesEnabled Then
 
-                            s3 = RDOEmailItem.Categories
-                            s3 = Database_Access_Routines.Check_For_Null_String(s3)
+                            strEmailCategories = RDOEmailItem.Categories
+                            strEmailCategories = Database_Access_Routines.Check_For_Null_String(strEmailCategories)
 
 
-                            If s3.IndexOf(User_Database_Settings(iUserIndex).EmailIntegration.strExcludeUserPrivacyCategory) = -1 Then
-                                If Len(s3) > 0 Then
-                                    RDOEmailItem.Categories = User_Database_Settings(iUserIndex).EmailIntegration.strExcludeUserPrivacyCategory & ", " & s3
+                            If strEmailCategories.IndexOf(User_Database_Settings(iUserIndex).EmailIntegration.strExcludeUserPrivacyCategory) = -1 Then
+                                If Len(strEmailCategories) > 0 Then
+                                    RDOEmailItem.Categories = User_Database_Settings(iUserIndex).EmailIntegration.strExcludeUserPrivacyCategory & ", " & strEmailCategories
                                 Else
                                     RDOEmailItem.Categories = User_Database_Settings(iUserIndex).EmailIntegration.strExcludeUserPrivacyCategory
                                 End If
