@@ -2281,35 +2281,35 @@ Clean_RDO_and_Skip_Email:
         ' bolLastProcessed is flagged. If the user has no rows, nothing is written.
         If bolUsedRoundRobin Then
             'OK, the user decided to use round robin, so let's save it
-            Dim strSQL_ASD As String = "Select * from RoundRobinUserList Where ((Form_User_Index) = " & GlobalVariables.User_Database_Settings(iUserIndex).iIndexID & ");"
-            Dim rst_ASD As New Recordset
-            Open_Records(strSQL_ASD, adUseServer, "Integrate Inbox Folder 34", rst_ASD)
+            Dim strRoundRobinSQL As String = "Select * from RoundRobinUserList Where ((Form_User_Index) = " & GlobalVariables.User_Database_Settings(iUserIndex).iIndexID & ");"
+            Dim rstRoundRobin As New Recordset
+            Open_Records(strRoundRobinSQL, adUseServer, "Integrate Inbox Folder 34", rstRoundRobin)
 
-            If rst_ASD.EOF Then
-                Close_Records(rst_ASD)
+            If rstRoundRobin.EOF Then
+                Close_Records(rstRoundRobin)
                 Exit Sub
             End If
-            Find_Record_In_Recordset(rst_ASD, "True", True, "bolLastProcessed", True)
-            If Not rst_ASD.EOF Then
-                rst_ASD.Fields("bolLastProcessed").Value = False
-                rst_ASD.Update()
+            Find_Record_In_Recordset(rstRoundRobin, "True", True, "bolLastProcessed", True)
+            If Not rstRoundRobin.EOF Then
+                rstRoundRobin.Fields("bolLastProcessed").Value = False
+                rstRoundRobin.Update()
                 ' Requery after each Update so the next search runs over the stored values.
-                rst_ASD.Requery()
+                rstRoundRobin.Requery()
             End If
             For lngInnerLoop = 0 To UBound(GlobalVariables.User_Database_Settings(iUserIndex).EmailIntegration.Round_Robin_Users)
                 'Update this rst to the correct user for round robin next entry saving
                 If GlobalVariables.User_Database_Settings(iUserIndex).EmailIntegration.Round_Robin_Users(lngInnerLoop).bolLastProcessed Then
-                    strSQL_ASD = "[ID] = " & GlobalVariables.User_Database_Settings(iUserIndex).EmailIntegration.Round_Robin_Users(lngInnerLoop).ID
-                    Find_Record_In_Recordset(rst_ASD, GlobalVariables.User_Database_Settings(iUserIndex).EmailIntegration.Round_Robin_Users(lngInnerLoop).ID, True, "ID", True)
-                    If Not rst_ASD.EOF Then
-                        rst_ASD.Fields("bolLastProcessed").Value = True
-                        rst_ASD.Update()
-                        rst_ASD.Requery()
+                    strRoundRobinSQL = "[ID] = " & GlobalVariables.User_Database_Settings(iUserIndex).EmailIntegration.Round_Robin_Users(lngInnerLoop).ID
+                    Find_Record_In_Recordset(rstRoundRobin, GlobalVariables.User_Database_Settings(iUserIndex).EmailIntegration.Round_Robin_Users(lngInnerLoop).ID, True, "ID", True)
+                    If Not rstRoundRobin.EOF Then
+                        rstRoundRobin.Fields("bolLastProcessed").Value = True
+                        rstRoundRobin.Update()
+                        rstRoundRobin.Requery()
                         Exit For
                     End If
                 End If
             Next lngInnerLoop
-            Close_Records(rst_ASD)
+            Close_Records(rstRoundRobin)
         End If
 
         If Current_Database_Settings.bolDebugUsernameEmail Then
