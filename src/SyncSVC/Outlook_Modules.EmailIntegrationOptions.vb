@@ -69,8 +69,6 @@ Partial Module Outlook_Modules
                 User_Database_Settings(iUserIndex).EmailIntegration.bolBouncedDetectiveScanEnabled = .Fields("bolBouncedEmailCheckEnabled").Value
 
                 '****************************************************************
-                'PCR 265 8/20/07
-                'PCR 288 Start
                 If User_Database_Settings(iUserIndex).EmailIntegration.iComboInboxMatchStrategy = 2 Then
                     'Subject Line Match Parse
                     User_Database_Settings(iUserIndex).EmailIntegration.iEmail_Parse_Identification_Field = Check_For_DBNull_Number(.Fields("iParseFieldIDSelection"))
@@ -84,8 +82,6 @@ Partial Module Outlook_Modules
                     User_Database_Settings(iUserIndex).EmailIntegration.iEmailParseMatchingStrategy = Check_For_DBNull_Number_No_Value(.Fields("iSubjectLineMatchStrategy"))
                     User_Database_Settings(iUserIndex).EmailIntegration.iDuplicateOptions = Check_For_DBNull_Number_No_Value(.Fields("iParsingDuplicateAction"))
                 End If
-                'PCR 288 End
-                'PCR 265 END
                 '****************************************************************
 
                 User_Database_Settings(iUserIndex).EmailIntegration.bolInboxIntegrateRecipients = .Fields("bolInboxUseRecipients").Value
@@ -110,7 +106,6 @@ Partial Module Outlook_Modules
                 User_Database_Settings(iUserIndex).EmailIntegration.strExcludeUserExclusionCategory = Check_For_DBNull_String_With_Value(.Fields("strExcludeUserExclusionCategory").Value)
                 User_Database_Settings(iUserIndex).EmailIntegration.strExcludeGeneralExclusion = Check_For_DBNull_String_With_Value(.Fields("strExcludeGeneralExclusion").Value)
 
-                'PCR 318
                 User_Database_Settings(iUserIndex).EmailIntegration.bolFormNewContactScheduleActivity = .Fields("bolFormNewContactScheduleActivity").Value
                 User_Database_Settings(iUserIndex).EmailIntegration.strFormNewContactScheduleActivityType = Check_For_DBNull_String_With_Value(.Fields("strFormNewContactActivityType").Value)
                 User_Database_Settings(iUserIndex).EmailIntegration.iFormNewContactActivityStartDateOption = Check_For_DBNull_Number(.Fields("iParseActivityNewContactStartDate"))
@@ -137,7 +132,6 @@ Partial Module Outlook_Modules
                 User_Database_Settings(iUserIndex).EmailIntegration.strFormNewContactScheduleActivityDetails = Check_For_DBNull_String_With_Value(.Fields("strParseActivityDetails_New").Value)
                 User_Database_Settings(iUserIndex).EmailIntegration.iFormNewContactScheduleActivityPriority = Check_For_DBNull_Number(.Fields("iParseActivityPriority_New"))
                 User_Database_Settings(iUserIndex).EmailIntegration.bolFormNewContactScheduleActivityAlarm = .Fields("bolParseActivityAlarm_New").Value
-                'PCR 311
                 User_Database_Settings(iUserIndex).EmailIntegration.bolFormNewContactScheduleOpp = .Fields("bolFormNewContactOpp").Value
                 User_Database_Settings(iUserIndex).EmailIntegration.strFormNewContactScheduleOppName = Check_For_DBNull_String_With_Value(.Fields("strformNewContactOppName").Value)
                 User_Database_Settings(iUserIndex).EmailIntegration.iFormNewContactScheduleOppStartDateOption = Check_For_DBNull_Number(.Fields("iParseOpportunityNewContactStartDate"))
@@ -175,8 +169,6 @@ Partial Module Outlook_Modules
                         User_Database_Settings(iUserIndex).EmailIntegration.Opportunity_New_Contact_Fields(UBound(User_Database_Settings(iUserIndex).EmailIntegration.Opportunity_New_Contact_Fields)).strFields_Value = .Fields("strOpportunityField" & CStr(lCounter) & "_New_Value").Value
                     End If
                 Next
-                'END PCR 311
-                'END PCR 318
                 User_Database_Settings(iUserIndex).EmailIntegration.bolFormContactUpdateActivity = .Fields("bolFormUpdateActivity").Value
                 User_Database_Settings(iUserIndex).EmailIntegration.strFormContactUpdateActivityType = Check_For_DBNull_String_With_Value(.Fields("strFormUpdateActivityType").Value)
                 User_Database_Settings(iUserIndex).EmailIntegration.iFormUpdateContactActivityStartDateOption = Check_For_DBNull_Number(.Fields("iParseActivityUpdateContactStartDate"))
@@ -199,15 +191,12 @@ Partial Module Outlook_Modules
                 User_Database_Settings(iUserIndex).EmailIntegration.strFormContactUpdateScheduleActivityDetails = Check_For_DBNull_String_With_Value(.Fields("strParseActivityDetails_Update").Value)
                 User_Database_Settings(iUserIndex).EmailIntegration.iFormContactUpdateScheduleActivityPriority = Check_For_DBNull_Number(.Fields("iParseActivityPriority_Update"))
                 User_Database_Settings(iUserIndex).EmailIntegration.bolFormContactUpdateScheduleActivityAlarm = .Fields("bolParseActivityAlarm_Update").Value
-                'PCR  309
                 User_Database_Settings(iUserIndex).EmailIntegration.iComboFormParseOwnershipStrategy = Check_For_DBNull_Number_No_Value(.Fields("iComboFormParseOwnershipStrategy"))
                 User_Database_Settings(iUserIndex).EmailIntegration.strFormParseOwnershipFieldName = Check_For_DBNull_String_With_Value(.Fields("strFormParseOwnershipFieldName").Value)
                 User_Database_Settings(iUserIndex).EmailIntegration.strFormParseOwnershipFieldID = Check_For_DBNull_String_With_Value(.Fields("strFormParseOwnershipFieldID").Value)
-                'END PCR 309
                 User_Database_Settings(iUserIndex).EmailIntegration.bolCategoriesEmailAddressMatch = .Fields("bolCategoriesAddByEmailAddress").Value
                 User_Database_Settings(iUserIndex).EmailIntegration.strCategoriesEmailAddressMatch = Check_For_DBNull_String_With_Value(.Fields("strCategoriesAddByEmailAddress").Value)
                 '********************************************************************************
-                'PCR 372
                 If User_Database_Settings(iUserIndex).EmailIntegration.bolCategoriesEmailAddressMatch = True Then
                     ' A category option that is switched on but has no category text would have
                     ' nothing to tag with. It is switched off here and the change is written to
@@ -243,13 +232,10 @@ Partial Module Outlook_Modules
                 User_Database_Settings(iUserIndex).EmailIntegration.strCategoriesFormParseUpdateContact = Check_For_DBNull_String_With_Value(.Fields("strCategoriesFormParseUpdateContact").Value)
                 User_Database_Settings(iUserIndex).EmailIntegration.strCategoriesFormParseDoNothing = Check_For_DBNull_String_With_Value(.Fields("strCategoriesFormParseDoNothing").Value)
                 User_Database_Settings(iUserIndex).EmailIntegration.strCategoriesFormParseScheActivity = Check_For_DBNull_String_With_Value(.Fields("strCategoriesFormParseScheduleActivity").Value)
-                'PCR318
                 User_Database_Settings(iUserIndex).EmailIntegration.strCategoriesFormParseScheOpportunity = Check_For_DBNull_String_With_Value(.Fields("strCategoriesFormParseScheduleOpportunity").Value)
-                'END PCR318
                 User_Database_Settings(iUserIndex).EmailIntegration.bolCategoriesExcludeFromIntegration = .Fields("bolCategoriesExcludeEnabled").Value
                 User_Database_Settings(iUserIndex).EmailIntegration.strCategoriesExcludeFromIntegrationValue = Check_For_DBNull_String_With_Value(.Fields("strCategoriesExcludeValue").Value)
                 '********************************************************************************
-                'PCR 386
                 User_Database_Settings(iUserIndex).EmailIntegration.iInboxHistoryType = Check_For_DBNull_Number(.Fields("Inbox_History_Type"))
                 ' A stored type of 0 counts as unset. The number and its display name are both
                 ' replaced by the defaults together, so the pair stays consistent. Any other
@@ -269,7 +255,6 @@ Partial Module Outlook_Modules
                     User_Database_Settings(iUserIndex).EmailIntegration.strSentItemsHistoryType = Check_For_DBNull_String_With_Value(.Fields("SentItems_History_Type_Name").Value)
                 End If
                 User_Database_Settings(iUserIndex).EmailIntegration.bolParseCategoriesForHistoryType = .Fields("bolScanEmailCategoryForHistoryType").Value
-                'PCR 386
                 User_Database_Settings(iUserIndex).EmailIntegration.bolDoNotIntegrateIfCategoriesEmpty = .Fields("bolDoNotIntegrateIfCategoriesEmpty").Value
             End With
         End If
