@@ -210,9 +210,9 @@ Add_Outlook_Task_To_ACT_Database_Error:
         Dim oOutlookAppointment As Redemption.RDOAppointmentItem
         Dim objACTActivity As Act.Framework.Activities.Activity = Nothing
         Dim bolRecurrence As Boolean
-        Dim sUtility As New Act.Framework.Activities.ActivityFieldDescriptor(CType(46, Act.Framework.Activities.ActivityField))
+        Dim oSortField As New Act.Framework.Activities.ActivityFieldDescriptor(CType(46, Act.Framework.Activities.ActivityField))
         Dim aryDelegateIDs(1) As Guid
-        Dim sortCriteria As New Act.Framework.Activities.ActivitySortCriteria(sUtility, ListSortDirection.Ascending)
+        Dim sortCriteria As New Act.Framework.Activities.ActivitySortCriteria(oSortField, ListSortDirection.Ascending)
         Dim objACTContact As Act.Framework.Contacts.Contact = Nothing
 
         If bolOnErrorResumeNext Then On Error Resume Next
@@ -623,9 +623,9 @@ Update_ACT_Meeting_From_Outlook_Error:
 
         Dim objACTActivity As Act.Framework.Activities.Activity
         Dim bolRecurrence As Boolean
-        Dim sUtility As New Act.Framework.Activities.ActivityFieldDescriptor(CType(46, Act.Framework.Activities.ActivityField))
+        Dim oSortField As New Act.Framework.Activities.ActivityFieldDescriptor(CType(46, Act.Framework.Activities.ActivityField))
         Dim aryDelegateIDs(1) As Guid
-        Dim sortCriteria As New Act.Framework.Activities.ActivitySortCriteria(sUtility, ListSortDirection.Ascending)
+        Dim sortCriteria As New Act.Framework.Activities.ActivitySortCriteria(oSortField, ListSortDirection.Ascending)
         Dim objACTContact As Act.Framework.Contacts.Contact = Nothing
 
         If bolOnErrorResumeNext Then On Error Resume Next
