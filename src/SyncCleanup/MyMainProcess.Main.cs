@@ -35,7 +35,7 @@ namespace SyncCleanup
 
             iMaxTime = 25;
 
-            strProcessToKill = My.MyProject.Application.CommandLineArgs[0].ToString();
+            strProcessToKill = My.MyProject.Application.CommandLineArgs[0];
             // This removes every ".exe" in the name, not only a trailing one, and the match is
             // case-sensitive, so "App.exe" becomes "App" but "App.EXE" is kept as is.
             strProcessToKill = strProcessToKill.Replace(".exe", "");
@@ -69,9 +69,7 @@ namespace SyncCleanup
             string workPath = Registry_Routines.Get_Application_Registry_Data(ref dataNumber);
 
             if (Directory.Exists(workPath)) {
-                var _with2 = new DirectoryInfo(workPath);
-
-                FileInfo[] files = _with2.GetFiles("*.msg");
+                FileInfo[] files = new DirectoryInfo(workPath).GetFiles("*.msg");
 
                 // UBound of an empty array is -1, so no files means no deletes.
                 int i = Information.UBound(files, 1);
@@ -90,8 +88,7 @@ namespace SyncCleanup
             workPath = Registry_Routines.Get_Application_Registry_Data(ref dataNumber);
 
             if (Directory.Exists(workPath)) {
-                var _with3 = new DirectoryInfo(workPath);
-                FileInfo[] drs = _with3.GetFiles("*.txt");
+                FileInfo[] drs = new DirectoryInfo(workPath).GetFiles("*.txt");
 
                 int j = Information.UBound(drs, 1);
                 if (j >= 0) {
@@ -121,21 +118,16 @@ namespace SyncCleanup
                     // equal to the one that was added.
                     _timesupHandler = new ElapsedEventHandler((source, e) => Timesup());
                 }
-                ElapsedEventHandler eventHandler = _timesupHandler;
-
-                var oldTimer = _MyTimer;
-
-                if (oldTimer != null)
+                if (_MyTimer != null)
                 {
-                    oldTimer.Elapsed -= eventHandler;
+                    _MyTimer.Elapsed -= _timesupHandler;
                 }
 
                 _MyTimer = value;
 
-                var newTimer = _MyTimer;
-                if (newTimer != null)
+                if (_MyTimer != null)
                 {
-                    newTimer.Elapsed += eventHandler;
+                    _MyTimer.Elapsed += _timesupHandler;
                 }
             }
 
