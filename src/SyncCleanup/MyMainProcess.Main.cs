@@ -88,13 +88,13 @@ namespace SyncCleanup
             workPath = Registry_Routines.Get_Application_Registry_Data(ref dataNumber);
 
             if (Directory.Exists(workPath)) {
-                FileInfo[] drs = new DirectoryInfo(workPath).GetFiles("*.txt");
+                FileInfo[] textFiles = new DirectoryInfo(workPath).GetFiles("*.txt");
 
-                int j = Information.UBound(drs, 1);
+                int j = Information.UBound(textFiles, 1);
                 if (j >= 0) {
-                    for (j = Information.UBound(drs, 1); j >= 0; j += -1)
+                    for (j = Information.UBound(textFiles, 1); j >= 0; j += -1)
                     {
-                        File.Delete(drs[j].FullName);
+                        File.Delete(textFiles[j].FullName);
                     }
                 }
             }
