@@ -181,15 +181,15 @@ Public Class frmAdvancedSettings
     End Sub
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
-        Dim fie As New FolderBrowserDialog
+        Dim dlgFolder As New FolderBrowserDialog
         Dim ret As DialogResult
 
-        ret = fie.ShowDialog
+        ret = dlgFolder.ShowDialog
         If ret = Windows.Forms.DialogResult.OK Then
             ' A trailing backslash is appended so the stored path always ends with a separator;
             ' the text box shows the same value.
-            Set_Registry_Data(0, fie.SelectedPath.ToString & "\")
-            txtMyHomeDir.Text = fie.SelectedPath.ToString & "\"
+            Set_Registry_Data(0, dlgFolder.SelectedPath.ToString & "\")
+            txtMyHomeDir.Text = dlgFolder.SelectedPath.ToString & "\"
         End If
 
     End Sub
@@ -199,13 +199,13 @@ Public Class frmAdvancedSettings
     ''' visible.
     ''' </summary>
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
-        Dim fie As New FolderBrowserDialog
+        Dim dlgFolder As New FolderBrowserDialog
         Dim ret As DialogResult
 
-        ret = fie.ShowDialog
+        ret = dlgFolder.ShowDialog
         If ret = Windows.Forms.DialogResult.OK Then
-            Set_Registry_Data(11, fie.SelectedPath.ToString & "\")
-            txtMyWorkDir.Text = fie.SelectedPath.ToString & "\"
+            Set_Registry_Data(11, dlgFolder.SelectedPath.ToString & "\")
+            txtMyWorkDir.Text = dlgFolder.SelectedPath.ToString & "\"
         End If
 
     End Sub

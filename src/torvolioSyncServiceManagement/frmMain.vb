@@ -106,7 +106,7 @@ ErrSub:
 
         On Error GoTo ErrSub
 
-        Dim intByMinutes As Integer
+        Dim intFrequencyOption As Integer
         Dim intHour As Integer
         Dim intMinutes As Integer
 
@@ -114,9 +114,9 @@ ErrSub:
 
         ' Slot 2 holds the ComboBox1 index, so these case numbers must follow the order of its
         ' items in the designer.
-        intByMinutes = Get_Application_Registry_Data(2)
+        intFrequencyOption = Get_Application_Registry_Data(2)
 
-        Select Case intByMinutes
+        Select Case intFrequencyOption
 
             ' With "None" selected, slot 6 is not written and keeps its previous next-run time.
             Case 0 'none do nothing
@@ -242,7 +242,7 @@ ErrSub:
         End If
 
 
-        Dim ServicePath As String
+        Dim ServiceCreate As String
 
         Dim intReply As MsgBoxResult = MsgBox("FOR YOUR INFORMATION: " & vbCrLf & _
             "The Sync Service only works if you are DIRECTLY connected to Exchange via the Mapi interface. " & vbCrLf & _
@@ -256,9 +256,9 @@ ErrSub:
         ' Slot 0 is joined directly to the exe name, so it must end with a separator.
         If My.Computer.FileSystem.FileExists(path & "torvolio.Sync.Service.exe") Then
 
-            ServicePath = "create torvolio.Sync.SVC." & Get_Application_Registry_Data(116) & " binPath= " & Chr(34) & path & "torvolio.Sync.Service.exe" & Chr(34)
+            ServiceCreate = "create torvolio.Sync.SVC." & Get_Application_Registry_Data(116) & " binPath= " & Chr(34) & path & "torvolio.Sync.Service.exe" & Chr(34)
             ' sc's exit code tells whether the service was created.
-            Dim scProcess As Process = Process.Start("sc", ServicePath)
+            Dim scProcess As Process = Process.Start("sc", ServiceCreate)
             scProcess.WaitForExit()
             If scProcess.ExitCode <> 0 Then
                 MsgBox("Error on installing torvolio Sync Service. sc exit code: " & scProcess.ExitCode)
@@ -310,17 +310,17 @@ ErrSub:
 
         Dim path As String = Get_Application_Registry_Data(0)
 
-        Dim PDFName As String
+        Dim ManualName As String
 
-        PDFName = path & "torvolio-sync-service-2013.chm"
+        ManualName = path & "torvolio-sync-service-2013.chm"
 
         Try
 
-            Process.Start(PDFName)
+            Process.Start(ManualName)
 
         Catch ex As Exception
 
-            MsgBox("Error Opening Manual " & PDFName & ". Open file using Windows Explorer. Err: " & Err.Description)
+            MsgBox("Error Opening Manual " & ManualName & ". Open file using Windows Explorer. Err: " & Err.Description)
             Err.Clear()
 
         End Try

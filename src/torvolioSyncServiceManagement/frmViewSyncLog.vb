@@ -5,7 +5,7 @@ Public Class frmViewSyncLog
 
     Dim iSecondsLeft As Integer
 
-    Private Sub Timer1_Tick(sender As Object, e As System.EventArgs) Handles LogTimer.Tick
+    Private Sub LogTimer_Tick(sender As Object, e As System.EventArgs) Handles LogTimer.Tick
         ' At zero the log reloads and the count resets to 15, so a cycle is 16 ticks of 1000 ms:
         ' 15 countdown ticks, then the reload tick.
         If iSecondsLeft <= 0 Then
