@@ -188,8 +188,8 @@ Public Class frmAdvancedSettings
         If ret = Windows.Forms.DialogResult.OK Then
             ' A trailing backslash is appended so the stored path always ends with a separator;
             ' the text box shows the same value.
-            Set_Registry_Data(0, dlgFolder.SelectedPath.ToString & "\")
-            txtMyHomeDir.Text = dlgFolder.SelectedPath.ToString & "\"
+            Set_Registry_Data(0, dlgFolder.SelectedPath & "\")
+            txtMyHomeDir.Text = dlgFolder.SelectedPath & "\"
         End If
 
     End Sub
@@ -204,8 +204,8 @@ Public Class frmAdvancedSettings
 
         ret = dlgFolder.ShowDialog
         If ret = Windows.Forms.DialogResult.OK Then
-            Set_Registry_Data(11, dlgFolder.SelectedPath.ToString & "\")
-            txtMyWorkDir.Text = dlgFolder.SelectedPath.ToString & "\"
+            Set_Registry_Data(11, dlgFolder.SelectedPath & "\")
+            txtMyWorkDir.Text = dlgFolder.SelectedPath & "\"
         End If
 
     End Sub
