@@ -135,10 +135,10 @@ Public NotInheritable Class frmBackgroundManager
     Private Function Retrieve_The_Correct_Executable_To_Run() As Boolean
         Dim strACTVersion As String
         Dim strPath As String
-        Dim strLookUp As String
+        Dim strWorkDirectory As String
 
         strACTVersion = RegistryRoutines.Get_Application_Registry_Data(116)
-        strLookUp = RegistryRoutines.Get_Application_Registry_Data(11)
+        strWorkDirectory = RegistryRoutines.Get_Application_Registry_Data(11)
 
         strPath = RegistryRoutines.Get_Application_Registry_Data(0)
 
@@ -244,16 +244,16 @@ Public NotInheritable Class frmBackgroundManager
 
     Private Sub Open_The_Sync_Log(ByVal Sender As Object, ByVal e As System.EventArgs) Handles menuItem6.Click
         Dim objfrmOpenSyncLog As frmOpenSyncLog
-        Dim strLookUp As String
+        Dim strWorkDirectory As String
         Dim strLogPath As String
-        strLookUp = RegistryRoutines.Get_Application_Registry_Data(11)
-        If Microsoft.VisualBasic.Right(strLookUp, 1) = "\" Then
+        strWorkDirectory = RegistryRoutines.Get_Application_Registry_Data(11)
+        If Microsoft.VisualBasic.Right(strWorkDirectory, 1) = "\" Then
             ' Setting 11 may or may not end in a backslash; both branches give one separator.
             ' Month and day are not zero-padded, so the fifth of March gives a name ending
             ' -3-5-log.txt.
-            strLogPath = strLookUp & "pcrmlog\" & Today.Year & "-" & Today.Month & "-" & Today.Day & "-log.txt"
+            strLogPath = strWorkDirectory & "pcrmlog\" & Today.Year & "-" & Today.Month & "-" & Today.Day & "-log.txt"
         Else
-            strLogPath = strLookUp & "\pcrmlog\" & Today.Year & "-" & Today.Month & "-" & Today.Day & "-log.txt"
+            strLogPath = strWorkDirectory & "\pcrmlog\" & Today.Year & "-" & Today.Month & "-" & Today.Day & "-log.txt"
         End If
 
         objfrmOpenSyncLog = New frmOpenSyncLog
@@ -345,19 +345,19 @@ Public NotInheritable Class frmBackgroundManager
         On Error GoTo L2
         'disable the timer so as to avoid further events when processing
         Me.TimerSync.Enabled = False
-        Dim bolStopOngoingSync As Boolean
+        Dim bolRunFromSystemTray As Boolean
         Dim dDateTimeOnWakeUp As Date
         Dim dDateTime As Date
-        Dim bolFridays As Boolean
+        Dim bolExcludeNights As Boolean
         Dim bolWeekends As Boolean
         Dim lngDay As Integer
 
         ' Setting 202 is the same value the constructor stores as
         ' bolRun_123Sync_from_Background_Manager. When False, this form only reports the service
         ' state every 5 seconds and schedules nothing.
-        bolStopOngoingSync = RegistryRoutines.Get_Application_Registry_Data(202)
+        bolRunFromSystemTray = RegistryRoutines.Get_Application_Registry_Data(202)
 
-        If bolStopOngoingSync = False Then
+        If bolRunFromSystemTray = False Then
             menuItem12.Enabled = True
             menuItem13.Enabled = True
             menuItem8.Enabled = True
@@ -386,7 +386,7 @@ Public NotInheritable Class frmBackgroundManager
             End If
 
             bolWeekends = RegistryRoutines.Get_Application_Registry_Data(3)
-            bolFridays = RegistryRoutines.Get_Application_Registry_Data(4)
+            bolExcludeNights = RegistryRoutines.Get_Application_Registry_Data(4)
 
             If bolWeekends Then
                 ' Weekday with the default first day counts Sunday as 1 and Saturday as 7.
@@ -395,7 +395,7 @@ Public NotInheritable Class frmBackgroundManager
                     GoTo SkipSection
                 End If
             End If
-            If bolFridays Then
+            If bolExcludeNights Then
                 ' Setting 4 limits runs to 08:00 through 17:59 by the wake-up hour.
                 If DatePart("h", dDateTimeOnWakeUp) >= 18 OrElse DatePart("h", dDateTimeOnWakeUp) < 8 Then
                     GoTo SkipSection

@@ -7,7 +7,7 @@ Public Class frmOpenSyncLog
     ''' After a reload the count restarts at 15, so ticks show 14 down to 0 and the next reload
     ''' falls on the 16th tick.
     ''' </summary>
-    Private Sub Timer1_Tick(sender As System.Object, e As System.EventArgs) Handles LogTimer.Tick
+    Private Sub LogTimer_Tick(sender As System.Object, e As System.EventArgs) Handles LogTimer.Tick
         If iSecondsLeft <= 0 Then
             ' Restarting the timer after the read makes the next tick come a full second after the
             ' reload.
@@ -21,7 +21,7 @@ Public Class frmOpenSyncLog
             txtTimeUntilRefresh.Text = "Seconds Left Until Refresh: " & iSecondsLeft
         End If
     End Sub
-    Private Sub frmViewSyncLog_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmOpenSyncLog_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
         iSecondsLeft = 0
     End Sub
     Public Sub Display_Log()
