@@ -185,8 +185,6 @@ Public NotInheritable Class frmBackgroundManager
             Get_Minor_Release = 0
             Exit Function
         End If
-        Dim TempValue As String
-        TempValue = Microsoft.VisualBasic.Mid(strACTReleaseNumber, intLocation + 1, (intLocation1 - intLocation - 1))
         intReturnVaule = CType(Microsoft.VisualBasic.Mid(strACTReleaseNumber, intLocation + 1, intLocation1 - intLocation - 1), Integer)
         Get_Minor_Release = intReturnVaule
     End Function
@@ -195,14 +193,14 @@ Public NotInheritable Class frmBackgroundManager
 
         intReturnVaule = 0
         Dim intLocation, intLocation1 As Integer
-        intLocation = InStr(CType(strACTReleaseNumber, String), ".")
-        intLocation = InStr(intLocation, CType(strACTReleaseNumber, String), ".")
-        intLocation1 = InStr(intLocation, CType(strACTReleaseNumber, String), ".")
+        intLocation = InStr(strACTReleaseNumber, ".")
+        intLocation = InStr(intLocation, strACTReleaseNumber, ".")
+        intLocation1 = InStr(intLocation, strACTReleaseNumber, ".")
         If intLocation = 0 Then
             Get_Build_Number = 0
             Exit Function
         End If
-        intReturnVaule = Microsoft.VisualBasic.Mid(CType(strACTReleaseNumber, String), intLocation, intLocation1 - intLocation)
+        intReturnVaule = Microsoft.VisualBasic.Mid(strACTReleaseNumber, intLocation, intLocation1 - intLocation)
         Get_Build_Number = intReturnVaule
     End Function
 
