@@ -272,9 +272,6 @@ Module EasyStartMain
         If iPos = 0 Then
             Get_Minor_Release = 0
         Else
-            Dim strValue As String
-            strValue = Mid(strACTReleaseNumber, iPos + 1, iPos2 - iPos - 1)
-
             lRet = Mid(strACTReleaseNumber, iPos + 1, iPos2 - iPos - 1)
         End If
         Get_Minor_Release = lRet
