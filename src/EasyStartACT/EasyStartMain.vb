@@ -67,10 +67,10 @@ Module EasyStartMain
         If Len(strVersion) = 0 Then
             strVersion = RegistryRoutines.Get_ACT_Version_Number()
 
-            Dim strTemp As String
-            strTemp = Left(strVersion, 2)
+            Dim strMajorVersion As String
+            strMajorVersion = Left(strVersion, 2)
 
-            Select Case strTemp
+            Select Case strMajorVersion
                 Case "21"
                     Dim strSubVersion As String
                     ' Position 4 is the digit after "NN.", so "21.2.x" maps to "21.2". A missing
