@@ -47,7 +47,6 @@ Module SyncProcessor
         Dim dDueDate As Date
         Dim iDayOfWeek As Integer
         Dim sProcessStepID As String
-        Dim profile_value As Object
         Dim sFilename As String
         Dim ex As Exception
         Dim dEmailStatusDueDate As Date
@@ -56,15 +55,13 @@ Module SyncProcessor
         Dim ex2 As Exception
         Dim ex3 As Exception
 
-        profile_value = SystemRegistryTypes.TimeStatusDebugEnabledFlagID
 
         ' The flag is read only when the registry value is non-empty. A value that cannot convert
         ' to Boolean falls back to False.
-        If Len(Get_Application_Registry_Data(profile_value)) > 0 Then
+        If Len(Get_Application_Registry_Data(SystemRegistryTypes.TimeStatusDebugEnabledFlagID)) > 0 Then
 
             Try
-                profile_value = SystemRegistryTypes.TimeStatusDebugEnabledFlagID
-                bolTimerDebug = Get_Application_Registry_Data(profile_value)
+                bolTimerDebug = Get_Application_Registry_Data(SystemRegistryTypes.TimeStatusDebugEnabledFlagID)
 
                 If bolTimerDebug = True Then PCRM_Status_Handling_Module("Timer Debugging Enabled")
 
@@ -78,11 +75,10 @@ Module SyncProcessor
         If bolTimerDebug = True Then PCRM_Status_Handling_Module("Time Tick 0")
 
         sProcessStepID = "T000"
-        profile_value = SystemRegistryTypes.SyncServiceSyncTimeIntervalTypeID
         ' When the sync interval is Off, or -1 because none was selected, the tick ends here and the
         ' notifier is not checked either. The timer was never disabled on this path, so polling
         ' carries on.
-        If CInt(Get_Application_Registry_Data(profile_value)) <= SyncServiceTimeIntervalTypes.Off Then Exit Sub
+        If CInt(Get_Application_Registry_Data(SystemRegistryTypes.SyncServiceSyncTimeIntervalTypeID)) <= SyncServiceTimeIntervalTypes.Off Then Exit Sub
 
         sProcessStepID = "T0001"
         If bolTimerDebug = True Then PCRM_Status_Handling_Module("Time Tick 1")
@@ -91,19 +87,15 @@ Module SyncProcessor
         dNowDate = Now
         If bolTimerDebug = True Then PCRM_Status_Handling_Module("Time Tick 3: DNowDate: " & dNowDate)
 
-        profile_value = SystemRegistryTypes.SyncServiceNextRunTimeID
-        If IsDate(Get_Application_Registry_Data(profile_value)) = True Then
-            profile_value = SystemRegistryTypes.SyncServiceNextRunTimeID
-            dDueDate = Get_Application_Registry_Data(profile_value)
+        If IsDate(Get_Application_Registry_Data(SystemRegistryTypes.SyncServiceNextRunTimeID)) = True Then
+            dDueDate = Get_Application_Registry_Data(SystemRegistryTypes.SyncServiceNextRunTimeID)
         Else
             dDueDate = Now
         End If
         If bolTimerDebug = True Then PCRM_Status_Handling_Module("Time Tick 4: dDueDate: " & dDueDate)
 
-        profile_value = SystemRegistryTypes.SyncServiceSkipWeekendFlagID
-        bolSyncOnLocal = Get_Application_Registry_Data(profile_value)
-        profile_value = SystemRegistryTypes.SyncServiceLimitTimePeriodFlagID
-        bolLimitSyncTime = Get_Application_Registry_Data(profile_value)
+        bolSyncOnLocal = Get_Application_Registry_Data(SystemRegistryTypes.SyncServiceSkipWeekendFlagID)
+        bolLimitSyncTime = Get_Application_Registry_Data(SystemRegistryTypes.SyncServiceLimitTimePeriodFlagID)
 
         sProcessStepID = "T0003"
         If bolSyncOnLocal = True Then
@@ -185,9 +177,8 @@ Module SyncProcessor
         If bolTimerDebug = True Then PCRM_Status_Handling_Module("Time Tick 10")
 
         Try
-            profile_value = SystemRegistryTypes.SyncServiceEmailStatusNotificationTimeIntervalTypeID
             ' A failed read disables the notifier for this tick only.
-            iAutoECN_EnableFlag = Get_Application_Registry_Data(profile_value)
+            iAutoECN_EnableFlag = Get_Application_Registry_Data(SystemRegistryTypes.SyncServiceEmailStatusNotificationTimeIntervalTypeID)
         Catch ex2
             Err.Clear()
             iAutoECN_EnableFlag = EmailStatusNotifierTimeIntervalTypes.Off
@@ -200,12 +191,10 @@ Module SyncProcessor
 
             MySyncTimer.Enabled = False
 
-            profile_value = SystemRegistryTypes.SyncServiceEmailStatusNotificationNextRunTimeID
             ' If the value is missing or not a date, dEmailStatusDueDate keeps the Date default of
             ' 1 Jan 0001. The notifier then runs on this tick and gets a fresh schedule.
-            If IsDate(Get_Application_Registry_Data(profile_value)) = True Then
-                profile_value = SystemRegistryTypes.SyncServiceEmailStatusNotificationNextRunTimeID
-                dEmailStatusDueDate = Get_Application_Registry_Data(profile_value)
+            If IsDate(Get_Application_Registry_Data(SystemRegistryTypes.SyncServiceEmailStatusNotificationNextRunTimeID)) = True Then
+                dEmailStatusDueDate = Get_Application_Registry_Data(SystemRegistryTypes.SyncServiceEmailStatusNotificationNextRunTimeID)
             End If
 
             If bolTimerDebug = True Then PCRM_Status_Handling_Module("Time Tick 11. Comparing Dates for Email Status Processor: dEmailStatusDueDate: " & dEmailStatusDueDate & ", dNowDate: " & dNowDate)
@@ -281,10 +270,8 @@ Check_Email_Status:
         Dim SyncWindowsServiceTimeIntervalType As Integer
         Dim iStartOfDayHourValue As Integer
         Dim iStartOfDayMinuteValue As Integer
-        Dim profile_Value As Object
 
-        profile_Value = SystemRegistryTypes.SyncServiceSyncTimeIntervalTypeID
-        SyncWindowsServiceTimeIntervalType = Get_Application_Registry_Data(profile_Value)
+        SyncWindowsServiceTimeIntervalType = Get_Application_Registry_Data(SystemRegistryTypes.SyncServiceSyncTimeIntervalTypeID)
 
         Select Case SyncWindowsServiceTimeIntervalType
             Case SyncServiceTimeIntervalTypes.Off
@@ -301,10 +288,8 @@ Check_Email_Status:
             Case SyncServiceTimeIntervalTypes.Every_Four_Hours
                 dNow = DateAdd(DateInterval.Hour, 4, dDateToUse)
             Case SyncServiceTimeIntervalTypes.At_Start_of_Day
-                profile_Value = SystemRegistryTypes.SyncServiceSyncTimeIntervalTimeHourID
-                iStartOfDayHourValue = Get_Application_Registry_Data(profile_Value)
-                profile_Value = SystemRegistryTypes.SyncServiceSyncTimeIntervalTimeMinuteID
-                iStartOfDayMinuteValue = Get_Application_Registry_Data(profile_Value)
+                iStartOfDayHourValue = Get_Application_Registry_Data(SystemRegistryTypes.SyncServiceSyncTimeIntervalTimeHourID)
+                iStartOfDayMinuteValue = Get_Application_Registry_Data(SystemRegistryTypes.SyncServiceSyncTimeIntervalTimeMinuteID)
                 Dim dNowDate As Date = Now
                 ' This uses today's date from Now, not the date of dDateToUse. The joined string
                 ' is parsed back to a Date under the current culture.
@@ -323,9 +308,7 @@ Check_Email_Status:
                 End If
         End Select
 
-        profile_Value = dNow
-        Set_Registry_Data(SystemRegistryTypes.SyncServiceNextRunTimeID, profile_Value)
-        dNow = profile_Value
+        Set_Registry_Data(SystemRegistryTypes.SyncServiceNextRunTimeID, dNow)
 
         PCRM_Status_Handling_Module("--------------------------------------------------------------------------------------------------------------")
         PCRM_Status_Handling_Module("--------------------------------------------------------------------------------------------------------------")
@@ -350,10 +333,8 @@ PROC_ERR:
 
         Dim dNow As Date = Now
         Dim EmailStatusNotifierWindowsServiceTimeIntervalType As Integer
-        Dim profile_Value As Object
 
-        profile_Value = SystemRegistryTypes.SyncServiceEmailStatusNotificationTimeIntervalTypeID
-        EmailStatusNotifierWindowsServiceTimeIntervalType = Get_Application_Registry_Data(profile_Value)
+        EmailStatusNotifierWindowsServiceTimeIntervalType = Get_Application_Registry_Data(SystemRegistryTypes.SyncServiceEmailStatusNotificationTimeIntervalTypeID)
 
         Select Case EmailStatusNotifierWindowsServiceTimeIntervalType
             Case EmailStatusNotifierTimeIntervalTypes.Off
@@ -369,9 +350,7 @@ PROC_ERR:
                 dNow = DateAdd(DateInterval.Hour, 12, dDateToUse)
         End Select
 
-        profile_Value = dNow
-        Set_Registry_Data(SystemRegistryTypes.SyncServiceEmailStatusNotificationNextRunTimeID, profile_Value)
-        dNow = profile_Value
+        Set_Registry_Data(SystemRegistryTypes.SyncServiceEmailStatusNotificationNextRunTimeID, dNow)
 
         PCRM_Status_Handling_Module("--------------------------------------------------------------------------------------------------------------")
         PCRM_Status_Handling_Module("--------------------------------------------------------------------------------------------------------------")
