@@ -42,7 +42,7 @@ Module SyncProcessor
     Private Sub TimerSync_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles MySyncTimer.Elapsed
 
         Dim dNowDate As Date
-        Dim bolSyncOnLocal As Boolean
+        Dim bolSkipWeekends As Boolean
         Dim bolLimitSyncTime As Boolean
         Dim dDueDate As Date
         Dim iDayOfWeek As Integer
@@ -94,11 +94,11 @@ Module SyncProcessor
         End If
         If bolTimerDebug = True Then PCRM_Status_Handling_Module("Time Tick 4: dDueDate: " & dDueDate)
 
-        bolSyncOnLocal = Get_Application_Registry_Data(SystemRegistryTypes.SyncServiceSkipWeekendFlagID)
+        bolSkipWeekends = Get_Application_Registry_Data(SystemRegistryTypes.SyncServiceSkipWeekendFlagID)
         bolLimitSyncTime = Get_Application_Registry_Data(SystemRegistryTypes.SyncServiceLimitTimePeriodFlagID)
 
         sProcessStepID = "T0003"
-        If bolSyncOnLocal = True Then
+        If bolSkipWeekends = True Then
             ' With vbSunday as the first day, 1 is Sunday and 7 is Saturday.
             iDayOfWeek = Weekday(dNowDate, vbSunday)
             If iDayOfWeek = 7 Or iDayOfWeek = 1 Then
@@ -257,7 +257,7 @@ Check_Email_Status:
     End Sub
 
     ''' <summary>
-    ''' This writes the next sync time to the registry. Off leaves dNow at Now, so the stored time
+    ''' This writes the next sync time to the registry. Off leaves dNextRunTime at Now, so the stored time
     ''' becomes the current time.
     ''' </summary>
     Public Sub Schedule_Next_Action(ByVal dDateToUse As Date)
@@ -266,7 +266,7 @@ Check_Email_Status:
         ' previous next-run value is kept because the write is never reached.
         On Error GoTo PROC_ERR
 
-        Dim dNow As Date = Now
+        Dim dNextRunTime As Date = Now
         Dim SyncWindowsServiceTimeIntervalType As Integer
         Dim iStartOfDayHourValue As Integer
         Dim iStartOfDayMinuteValue As Integer
@@ -276,43 +276,43 @@ Check_Email_Status:
         Select Case SyncWindowsServiceTimeIntervalType
             Case SyncServiceTimeIntervalTypes.Off
             Case SyncServiceTimeIntervalTypes.Every_Five_Minutes
-                dNow = DateAdd(DateInterval.Minute, 5, dDateToUse)
+                dNextRunTime = DateAdd(DateInterval.Minute, 5, dDateToUse)
             Case SyncServiceTimeIntervalTypes.Every_Fifteen_Minutes
-                dNow = DateAdd(DateInterval.Minute, 15, dDateToUse)
+                dNextRunTime = DateAdd(DateInterval.Minute, 15, dDateToUse)
             Case SyncServiceTimeIntervalTypes.Every_Thirty_Minutes
-                dNow = DateAdd(DateInterval.Minute, 30, dDateToUse)
+                dNextRunTime = DateAdd(DateInterval.Minute, 30, dDateToUse)
             Case SyncServiceTimeIntervalTypes.Every_One_Hour
-                dNow = DateAdd(DateInterval.Hour, 1, dDateToUse)
+                dNextRunTime = DateAdd(DateInterval.Hour, 1, dDateToUse)
             Case SyncServiceTimeIntervalTypes.Every_Two_Hours
-                dNow = DateAdd(DateInterval.Hour, 2, dDateToUse)
+                dNextRunTime = DateAdd(DateInterval.Hour, 2, dDateToUse)
             Case SyncServiceTimeIntervalTypes.Every_Four_Hours
-                dNow = DateAdd(DateInterval.Hour, 4, dDateToUse)
+                dNextRunTime = DateAdd(DateInterval.Hour, 4, dDateToUse)
             Case SyncServiceTimeIntervalTypes.At_Start_of_Day
                 iStartOfDayHourValue = Get_Application_Registry_Data(SystemRegistryTypes.SyncServiceSyncTimeIntervalTimeHourID)
                 iStartOfDayMinuteValue = Get_Application_Registry_Data(SystemRegistryTypes.SyncServiceSyncTimeIntervalTimeMinuteID)
                 Dim dNowDate As Date = Now
                 ' This uses today's date from Now, not the date of dDateToUse. The joined string
                 ' is parsed back to a Date under the current culture.
-                dNow = dNowDate.Date & " " & CDate(Format(iStartOfDayHourValue, "00") & ":" & Format(iStartOfDayMinuteValue, "00"))
+                dNextRunTime = dNowDate.Date & " " & CDate(Format(iStartOfDayHourValue, "00") & ":" & Format(iStartOfDayMinuteValue, "00"))
                 ' This rolls to tomorrow only when the base time is strictly past the set time.
                 ' With a 07:30 setting, a base of 09:40 gives tomorrow 07:30, while a base of
                 ' exactly 07:30 stays today.
                 If DatePart(DateInterval.Hour, dDateToUse, vbSunday, vbFirstJan1) > iStartOfDayHourValue Then
-                    dNow = DateAdd(DateInterval.Day, 1, dNow)
+                    dNextRunTime = DateAdd(DateInterval.Day, 1, dNextRunTime)
                 Else
                     If DatePart(DateInterval.Hour, dDateToUse, vbSunday, vbFirstJan1) = iStartOfDayHourValue Then
                         If DatePart(DateInterval.Minute, dDateToUse, vbSunday, vbFirstJan1) > iStartOfDayMinuteValue Then
-                            dNow = DateAdd(DateInterval.Day, 1, dNow)
+                            dNextRunTime = DateAdd(DateInterval.Day, 1, dNextRunTime)
                         End If
                     End If
                 End If
         End Select
 
-        Set_Registry_Data(SystemRegistryTypes.SyncServiceNextRunTimeID, dNow)
+        Set_Registry_Data(SystemRegistryTypes.SyncServiceNextRunTimeID, dNextRunTime)
 
         PCRM_Status_Handling_Module("--------------------------------------------------------------------------------------------------------------")
         PCRM_Status_Handling_Module("--------------------------------------------------------------------------------------------------------------")
-        PCRM_Status_Handling_Module("torvolio Sync Windows Service: Next Scheduled Sync Date: " & dNow)
+        PCRM_Status_Handling_Module("torvolio Sync Windows Service: Next Scheduled Sync Date: " & dNextRunTime)
         PCRM_Status_Handling_Module("--------------------------------------------------------------------------------------------------------------")
 
 PROC_EXIT:
@@ -331,7 +331,7 @@ PROC_ERR:
 
         On Error GoTo PROC_ERR
 
-        Dim dNow As Date = Now
+        Dim dNextRunTime As Date = Now
         Dim EmailStatusNotifierWindowsServiceTimeIntervalType As Integer
 
         EmailStatusNotifierWindowsServiceTimeIntervalType = Get_Application_Registry_Data(SystemRegistryTypes.SyncServiceEmailStatusNotificationTimeIntervalTypeID)
@@ -339,22 +339,22 @@ PROC_ERR:
         Select Case EmailStatusNotifierWindowsServiceTimeIntervalType
             Case EmailStatusNotifierTimeIntervalTypes.Off
             Case EmailStatusNotifierTimeIntervalTypes.Every_One_Hour
-                dNow = DateAdd(DateInterval.Hour, 1, dDateToUse)
+                dNextRunTime = DateAdd(DateInterval.Hour, 1, dDateToUse)
             Case EmailStatusNotifierTimeIntervalTypes.Every_Two_Hours
-                dNow = DateAdd(DateInterval.Hour, 2, dDateToUse)
+                dNextRunTime = DateAdd(DateInterval.Hour, 2, dDateToUse)
             Case EmailStatusNotifierTimeIntervalTypes.Every_Four_Hours
-                dNow = DateAdd(DateInterval.Hour, 4, dDateToUse)
+                dNextRunTime = DateAdd(DateInterval.Hour, 4, dDateToUse)
             Case EmailStatusNotifierTimeIntervalTypes.Every_Six_Hours
-                dNow = DateAdd(DateInterval.Hour, 6, dDateToUse)
+                dNextRunTime = DateAdd(DateInterval.Hour, 6, dDateToUse)
             Case EmailStatusNotifierTimeIntervalTypes.Every_Twelve_Hours
-                dNow = DateAdd(DateInterval.Hour, 12, dDateToUse)
+                dNextRunTime = DateAdd(DateInterval.Hour, 12, dDateToUse)
         End Select
 
-        Set_Registry_Data(SystemRegistryTypes.SyncServiceEmailStatusNotificationNextRunTimeID, dNow)
+        Set_Registry_Data(SystemRegistryTypes.SyncServiceEmailStatusNotificationNextRunTimeID, dNextRunTime)
 
         PCRM_Status_Handling_Module("--------------------------------------------------------------------------------------------------------------")
         PCRM_Status_Handling_Module("--------------------------------------------------------------------------------------------------------------")
-        PCRM_Status_Handling_Module("torvolio Sync Windows Service: Next Scheduled Email Status Notification Scan: " & dNow)
+        PCRM_Status_Handling_Module("torvolio Sync Windows Service: Next Scheduled Email Status Notification Scan: " & dNextRunTime)
         PCRM_Status_Handling_Module("--------------------------------------------------------------------------------------------------------------")
 
 PROC_EXIT:
