@@ -187,7 +187,7 @@ Public Class EngineTests
     Private Function Add_Todo_For_Chris() As Act.Framework.ActFramework
         Dim oChris As New Act.Framework.ActFramework
         oChris.LogOn(Path.Combine(strWork, "Sample.pad"), "Chris Sales", "chris")
-        Dim oTodo As Act.Framework.Activities.ActivityTemplate = oChris.Activities.CreateActivity(3)
+        Dim oTodo As Act.Framework.Activities.ActivityTemplate = oChris.Activities.CreateActivity(Act.Framework.Activities.StandardActivityType.ToDo)
         oTodo.Regarding = "Order brochures"
         oTodo.StartTime = Today.AddDays(3).AddHours(9)
         oTodo.EndTime = oTodo.StartTime
@@ -199,7 +199,7 @@ Public Class EngineTests
     Public Sub Activities_Changed_Cleared_Deleted_Or_Added_On_One_Side_Reach_The_Other()
         Dim oChris As Act.Framework.ActFramework = Add_Todo_For_Chris()
         For Each strRegarding As String In {"Call Tom about the invoice", "Call Priya about the review"}
-            Dim oCall As Act.Framework.Activities.ActivityTemplate = oChris.Activities.CreateActivity(1)
+            Dim oCall As Act.Framework.Activities.ActivityTemplate = oChris.Activities.CreateActivity(Act.Framework.Activities.StandardActivityType.Call)
             oCall.Regarding = strRegarding
             oCall.StartTime = Today.AddDays(4).AddHours(15)
             oCall.EndTime = oCall.StartTime.AddMinutes(15)
@@ -260,7 +260,7 @@ Public Class EngineTests
         oChris.LogOn(Path.Combine(strWork, "Sample.pad"), "Chris Sales", "chris")
         ' A monthly meeting on the 1st from next February: its March occurrence is 28 or 29 days later.
         Dim dFebruary As Date = New Date(Today.Year + 1, 2, 1, 9, 0, 0)
-        Dim oSeries As Act.Framework.Activities.ActivityTemplate = oChris.Activities.CreateActivity(2)
+        Dim oSeries As Act.Framework.Activities.ActivityTemplate = oChris.Activities.CreateActivity(Act.Framework.Activities.StandardActivityType.Meeting)
         oSeries.Regarding = "Monthly review"
         oSeries.StartTime = dFebruary
         oSeries.EndTime = dFebruary.AddHours(1)
@@ -366,7 +366,7 @@ Public Class EngineTests
                                    {"Sales review", 0, 9, Act.Framework.Activities.ActivityRecurPeriod.Weekly, 9},
                                    {"Sprint review", 1, 11, Act.Framework.Activities.ActivityRecurPeriod.Weekly, 11}}
         For iPair As Integer = 0 To 3
-            Dim oSeries As Act.Framework.Activities.ActivityTemplate = oChris.Activities.CreateActivity(2)
+            Dim oSeries As Act.Framework.Activities.ActivityTemplate = oChris.Activities.CreateActivity(Act.Framework.Activities.StandardActivityType.Meeting)
             oSeries.Regarding = CStr(aPairs(iPair, 0))
             oSeries.StartTime = dMonday.AddHours(CInt(aPairs(iPair, 4)))
             oSeries.EndTime = oSeries.StartTime.AddHours(1)
@@ -428,7 +428,7 @@ Public Class EngineTests
     Public Sub Group_Sync_Brings_The_Contacts_Of_The_Groups_Activities_And_Removes_Them_When_The_Activity_Leaves_The_Group()
         Dim oChris As Act.Framework.ActFramework = Add_Todo_For_Chris()
         Dim colContacts As List(Of Act.Framework.Contacts.Contact) = oChris.Contacts.GetContacts(Nothing).Cast(Of Act.Framework.Contacts.Contact).ToList()
-        Dim oVisit As Act.Framework.Activities.ActivityTemplate = oChris.Activities.CreateActivity(2)
+        Dim oVisit As Act.Framework.Activities.ActivityTemplate = oChris.Activities.CreateActivity(Act.Framework.Activities.StandardActivityType.Meeting)
         oVisit.Regarding = "Visit Maria with Olivia"
         oVisit.StartTime = Today.AddDays(2).AddHours(10)
         oVisit.EndTime = oVisit.StartTime.AddHours(1)
