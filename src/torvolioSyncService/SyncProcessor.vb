@@ -185,7 +185,7 @@ Module SyncProcessor
         End Try
 
         ' Any positive interval type enables the notifier check.
-        If iAutoECN_EnableFlag > 0 Then
+        If iAutoECN_EnableFlag > EmailStatusNotifierTimeIntervalTypes.Off Then
 
             If bolTimerDebug = True Then PCRM_Status_Handling_Module("Time Tick 11-1")
 
