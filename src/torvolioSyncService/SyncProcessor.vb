@@ -42,12 +42,11 @@ Module SyncProcessor
     Private Sub TimerSync_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles MySyncTimer.Elapsed
 
         Dim dNowDate As Date
-        Dim bolSyncOnLocal As Boolean
+        Dim bolSkipWeekends As Boolean
         Dim bolLimitSyncTime As Boolean
         Dim dDueDate As Date
         Dim iDayOfWeek As Integer
         Dim sProcessStepID As String
-        Dim profile_value As Object
         Dim sFilename As String
         Dim ex As Exception
         Dim dEmailStatusDueDate As Date
@@ -56,15 +55,13 @@ Module SyncProcessor
         Dim ex2 As Exception
         Dim ex3 As Exception
 
-        profile_value = SystemRegistryTypes.TimeStatusDebugEnabledFlagID
 
         ' The flag is read only when the registry value is non-empty. A value that cannot convert
         ' to Boolean falls back to False.
-        If Len(Get_Application_Registry_Data(profile_value)) > 0 Then
+        If Len(Get_Application_Registry_Data(SystemRegistryTypes.TimeStatusDebugEnabledFlagID)) > 0 Then
 
             Try
-                profile_value = SystemRegistryTypes.TimeStatusDebugEnabledFlagID
-                bolTimerDebug = Get_Application_Registry_Data(profile_value)
+                bolTimerDebug = Get_Application_Registry_Data(SystemRegistryTypes.TimeStatusDebugEnabledFlagID)
 
                 If bolTimerDebug = True Then PCRM_Status_Handling_Module("Timer Debugging Enabled")
 
@@ -78,11 +75,10 @@ Module SyncProcessor
         If bolTimerDebug = True Then PCRM_Status_Handling_Module("Time Tick 0")
 
         sProcessStepID = "T000"
-        profile_value = SystemRegistryTypes.SyncServiceSyncTimeIntervalTypeID
         ' When the sync interval is Off, or -1 because none was selected, the tick ends here and the
         ' notifier is not checked either. The timer was never disabled on this path, so polling
         ' carries on.
-        If CInt(Get_Application_Registry_Data(profile_value)) <= SyncServiceTimeIntervalTypes.Off Then Exit Sub
+        If CInt(Get_Application_Registry_Data(SystemRegistryTypes.SyncServiceSyncTimeIntervalTypeID)) <= SyncServiceTimeIntervalTypes.Off Then Exit Sub
 
         sProcessStepID = "T0001"
         If bolTimerDebug = True Then PCRM_Status_Handling_Module("Time Tick 1")
@@ -91,22 +87,18 @@ Module SyncProcessor
         dNowDate = Now
         If bolTimerDebug = True Then PCRM_Status_Handling_Module("Time Tick 3: DNowDate: " & dNowDate)
 
-        profile_value = SystemRegistryTypes.SyncServiceNextRunTimeID
-        If IsDate(Get_Application_Registry_Data(profile_value)) = True Then
-            profile_value = SystemRegistryTypes.SyncServiceNextRunTimeID
-            dDueDate = Get_Application_Registry_Data(profile_value)
+        If IsDate(Get_Application_Registry_Data(SystemRegistryTypes.SyncServiceNextRunTimeID)) = True Then
+            dDueDate = Get_Application_Registry_Data(SystemRegistryTypes.SyncServiceNextRunTimeID)
         Else
             dDueDate = Now
         End If
         If bolTimerDebug = True Then PCRM_Status_Handling_Module("Time Tick 4: dDueDate: " & dDueDate)
 
-        profile_value = SystemRegistryTypes.SyncServiceSkipWeekendFlagID
-        bolSyncOnLocal = Get_Application_Registry_Data(profile_value)
-        profile_value = SystemRegistryTypes.SyncServiceLimitTimePeriodFlagID
-        bolLimitSyncTime = Get_Application_Registry_Data(profile_value)
+        bolSkipWeekends = Get_Application_Registry_Data(SystemRegistryTypes.SyncServiceSkipWeekendFlagID)
+        bolLimitSyncTime = Get_Application_Registry_Data(SystemRegistryTypes.SyncServiceLimitTimePeriodFlagID)
 
         sProcessStepID = "T0003"
-        If bolSyncOnLocal = True Then
+        If bolSkipWeekends = True Then
             ' With vbSunday as the first day, 1 is Sunday and 7 is Saturday.
             iDayOfWeek = Weekday(dNowDate, vbSunday)
             If iDayOfWeek = 7 Or iDayOfWeek = 1 Then
@@ -185,27 +177,24 @@ Module SyncProcessor
         If bolTimerDebug = True Then PCRM_Status_Handling_Module("Time Tick 10")
 
         Try
-            profile_value = SystemRegistryTypes.SyncServiceEmailStatusNotificationTimeIntervalTypeID
             ' A failed read disables the notifier for this tick only.
-            iAutoECN_EnableFlag = Get_Application_Registry_Data(profile_value)
+            iAutoECN_EnableFlag = Get_Application_Registry_Data(SystemRegistryTypes.SyncServiceEmailStatusNotificationTimeIntervalTypeID)
         Catch ex2
             Err.Clear()
             iAutoECN_EnableFlag = EmailStatusNotifierTimeIntervalTypes.Off
         End Try
 
         ' Any positive interval type enables the notifier check.
-        If iAutoECN_EnableFlag > 0 Then
+        If iAutoECN_EnableFlag > EmailStatusNotifierTimeIntervalTypes.Off Then
 
             If bolTimerDebug = True Then PCRM_Status_Handling_Module("Time Tick 11-1")
 
             MySyncTimer.Enabled = False
 
-            profile_value = SystemRegistryTypes.SyncServiceEmailStatusNotificationNextRunTimeID
             ' If the value is missing or not a date, dEmailStatusDueDate keeps the Date default of
             ' 1 Jan 0001. The notifier then runs on this tick and gets a fresh schedule.
-            If IsDate(Get_Application_Registry_Data(profile_value)) = True Then
-                profile_value = SystemRegistryTypes.SyncServiceEmailStatusNotificationNextRunTimeID
-                dEmailStatusDueDate = Get_Application_Registry_Data(profile_value)
+            If IsDate(Get_Application_Registry_Data(SystemRegistryTypes.SyncServiceEmailStatusNotificationNextRunTimeID)) = True Then
+                dEmailStatusDueDate = Get_Application_Registry_Data(SystemRegistryTypes.SyncServiceEmailStatusNotificationNextRunTimeID)
             End If
 
             If bolTimerDebug = True Then PCRM_Status_Handling_Module("Time Tick 11. Comparing Dates for Email Status Processor: dEmailStatusDueDate: " & dEmailStatusDueDate & ", dNowDate: " & dNowDate)
@@ -268,7 +257,7 @@ Check_Email_Status:
     End Sub
 
     ''' <summary>
-    ''' This writes the next sync time to the registry. Off leaves dNow at Now, so the stored time
+    ''' This writes the next sync time to the registry. Off leaves dNextRunTime at Now, so the stored time
     ''' becomes the current time.
     ''' </summary>
     Public Sub Schedule_Next_Action(ByVal dDateToUse As Date)
@@ -277,59 +266,53 @@ Check_Email_Status:
         ' previous next-run value is kept because the write is never reached.
         On Error GoTo PROC_ERR
 
-        Dim dNow As Date = Now
+        Dim dNextRunTime As Date = Now
         Dim SyncWindowsServiceTimeIntervalType As Integer
         Dim iStartOfDayHourValue As Integer
         Dim iStartOfDayMinuteValue As Integer
-        Dim profile_Value As Object
 
-        profile_Value = SystemRegistryTypes.SyncServiceSyncTimeIntervalTypeID
-        SyncWindowsServiceTimeIntervalType = Get_Application_Registry_Data(profile_Value)
+        SyncWindowsServiceTimeIntervalType = Get_Application_Registry_Data(SystemRegistryTypes.SyncServiceSyncTimeIntervalTypeID)
 
         Select Case SyncWindowsServiceTimeIntervalType
             Case SyncServiceTimeIntervalTypes.Off
             Case SyncServiceTimeIntervalTypes.Every_Five_Minutes
-                dNow = DateAdd(DateInterval.Minute, 5, dDateToUse)
+                dNextRunTime = DateAdd(DateInterval.Minute, 5, dDateToUse)
             Case SyncServiceTimeIntervalTypes.Every_Fifteen_Minutes
-                dNow = DateAdd(DateInterval.Minute, 15, dDateToUse)
+                dNextRunTime = DateAdd(DateInterval.Minute, 15, dDateToUse)
             Case SyncServiceTimeIntervalTypes.Every_Thirty_Minutes
-                dNow = DateAdd(DateInterval.Minute, 30, dDateToUse)
+                dNextRunTime = DateAdd(DateInterval.Minute, 30, dDateToUse)
             Case SyncServiceTimeIntervalTypes.Every_One_Hour
-                dNow = DateAdd(DateInterval.Hour, 1, dDateToUse)
+                dNextRunTime = DateAdd(DateInterval.Hour, 1, dDateToUse)
             Case SyncServiceTimeIntervalTypes.Every_Two_Hours
-                dNow = DateAdd(DateInterval.Hour, 2, dDateToUse)
+                dNextRunTime = DateAdd(DateInterval.Hour, 2, dDateToUse)
             Case SyncServiceTimeIntervalTypes.Every_Four_Hours
-                dNow = DateAdd(DateInterval.Hour, 4, dDateToUse)
+                dNextRunTime = DateAdd(DateInterval.Hour, 4, dDateToUse)
             Case SyncServiceTimeIntervalTypes.At_Start_of_Day
-                profile_Value = SystemRegistryTypes.SyncServiceSyncTimeIntervalTimeHourID
-                iStartOfDayHourValue = Get_Application_Registry_Data(profile_Value)
-                profile_Value = SystemRegistryTypes.SyncServiceSyncTimeIntervalTimeMinuteID
-                iStartOfDayMinuteValue = Get_Application_Registry_Data(profile_Value)
+                iStartOfDayHourValue = Get_Application_Registry_Data(SystemRegistryTypes.SyncServiceSyncTimeIntervalTimeHourID)
+                iStartOfDayMinuteValue = Get_Application_Registry_Data(SystemRegistryTypes.SyncServiceSyncTimeIntervalTimeMinuteID)
                 Dim dNowDate As Date = Now
                 ' This uses today's date from Now, not the date of dDateToUse. The joined string
                 ' is parsed back to a Date under the current culture.
-                dNow = dNowDate.Date & " " & CDate(Format(iStartOfDayHourValue, "00") & ":" & Format(iStartOfDayMinuteValue, "00"))
+                dNextRunTime = dNowDate.Date & " " & CDate(Format(iStartOfDayHourValue, "00") & ":" & Format(iStartOfDayMinuteValue, "00"))
                 ' This rolls to tomorrow only when the base time is strictly past the set time.
                 ' With a 07:30 setting, a base of 09:40 gives tomorrow 07:30, while a base of
                 ' exactly 07:30 stays today.
                 If DatePart(DateInterval.Hour, dDateToUse, vbSunday, vbFirstJan1) > iStartOfDayHourValue Then
-                    dNow = DateAdd(DateInterval.Day, 1, dNow)
+                    dNextRunTime = DateAdd(DateInterval.Day, 1, dNextRunTime)
                 Else
                     If DatePart(DateInterval.Hour, dDateToUse, vbSunday, vbFirstJan1) = iStartOfDayHourValue Then
                         If DatePart(DateInterval.Minute, dDateToUse, vbSunday, vbFirstJan1) > iStartOfDayMinuteValue Then
-                            dNow = DateAdd(DateInterval.Day, 1, dNow)
+                            dNextRunTime = DateAdd(DateInterval.Day, 1, dNextRunTime)
                         End If
                     End If
                 End If
         End Select
 
-        profile_Value = dNow
-        Set_Registry_Data(SystemRegistryTypes.SyncServiceNextRunTimeID, profile_Value)
-        dNow = profile_Value
+        Set_Registry_Data(SystemRegistryTypes.SyncServiceNextRunTimeID, dNextRunTime)
 
         PCRM_Status_Handling_Module("--------------------------------------------------------------------------------------------------------------")
         PCRM_Status_Handling_Module("--------------------------------------------------------------------------------------------------------------")
-        PCRM_Status_Handling_Module("torvolio Sync Windows Service: Next Scheduled Sync Date: " & dNow)
+        PCRM_Status_Handling_Module("torvolio Sync Windows Service: Next Scheduled Sync Date: " & dNextRunTime)
         PCRM_Status_Handling_Module("--------------------------------------------------------------------------------------------------------------")
 
 PROC_EXIT:
@@ -348,34 +331,30 @@ PROC_ERR:
 
         On Error GoTo PROC_ERR
 
-        Dim dNow As Date = Now
+        Dim dNextRunTime As Date = Now
         Dim EmailStatusNotifierWindowsServiceTimeIntervalType As Integer
-        Dim profile_Value As Object
 
-        profile_Value = SystemRegistryTypes.SyncServiceEmailStatusNotificationTimeIntervalTypeID
-        EmailStatusNotifierWindowsServiceTimeIntervalType = Get_Application_Registry_Data(profile_Value)
+        EmailStatusNotifierWindowsServiceTimeIntervalType = Get_Application_Registry_Data(SystemRegistryTypes.SyncServiceEmailStatusNotificationTimeIntervalTypeID)
 
         Select Case EmailStatusNotifierWindowsServiceTimeIntervalType
             Case EmailStatusNotifierTimeIntervalTypes.Off
             Case EmailStatusNotifierTimeIntervalTypes.Every_One_Hour
-                dNow = DateAdd(DateInterval.Hour, 1, dDateToUse)
+                dNextRunTime = DateAdd(DateInterval.Hour, 1, dDateToUse)
             Case EmailStatusNotifierTimeIntervalTypes.Every_Two_Hours
-                dNow = DateAdd(DateInterval.Hour, 2, dDateToUse)
+                dNextRunTime = DateAdd(DateInterval.Hour, 2, dDateToUse)
             Case EmailStatusNotifierTimeIntervalTypes.Every_Four_Hours
-                dNow = DateAdd(DateInterval.Hour, 4, dDateToUse)
+                dNextRunTime = DateAdd(DateInterval.Hour, 4, dDateToUse)
             Case EmailStatusNotifierTimeIntervalTypes.Every_Six_Hours
-                dNow = DateAdd(DateInterval.Hour, 6, dDateToUse)
+                dNextRunTime = DateAdd(DateInterval.Hour, 6, dDateToUse)
             Case EmailStatusNotifierTimeIntervalTypes.Every_Twelve_Hours
-                dNow = DateAdd(DateInterval.Hour, 12, dDateToUse)
+                dNextRunTime = DateAdd(DateInterval.Hour, 12, dDateToUse)
         End Select
 
-        profile_Value = dNow
-        Set_Registry_Data(SystemRegistryTypes.SyncServiceEmailStatusNotificationNextRunTimeID, profile_Value)
-        dNow = profile_Value
+        Set_Registry_Data(SystemRegistryTypes.SyncServiceEmailStatusNotificationNextRunTimeID, dNextRunTime)
 
         PCRM_Status_Handling_Module("--------------------------------------------------------------------------------------------------------------")
         PCRM_Status_Handling_Module("--------------------------------------------------------------------------------------------------------------")
-        PCRM_Status_Handling_Module("torvolio Sync Windows Service: Next Scheduled Email Status Notification Scan: " & dNow)
+        PCRM_Status_Handling_Module("torvolio Sync Windows Service: Next Scheduled Email Status Notification Scan: " & dNextRunTime)
         PCRM_Status_Handling_Module("--------------------------------------------------------------------------------------------------------------")
 
 PROC_EXIT:
