@@ -153,8 +153,6 @@ Partial Friend Class frmMain
 
         Err.Clear()
 
-        'Bug Fix M1-81:
-
         rstContactSyncDB = New ADODB.Recordset
 
         If Err.Number <> 0 Then
@@ -658,8 +656,6 @@ Partial Friend Class frmMain
         grpParseScheduleActivityStaticNewContact.Enabled = False
         grpParseOpportunityNewContact.Enabled = False
         grpParseActivityUpdate.Enabled = False
-
-        'Bug Fix Major #1-73
 
         sTest = "1000061B-2"
 
