@@ -364,7 +364,7 @@ ExitHandler:
                             .Fields("Tag_Opportunities").Value = False
                             .Fields("Tag_Opportunities_Text").Value = "Opport: "
 
-                            .Fields("ActivitiesDateFilterOption").Value = 0
+                            .Fields("ActivitiesDateFilterOption").Value = ActivitiesFilterSetting.DoNot_Use_Date_Filter
                             .Fields("ActivitiesDateFilter").Value = Now()
                             .Fields("ActivitiesDateFilterMonthsBefore").Value = 6
 
@@ -523,7 +523,7 @@ ExitHandler:
             .Fields("Tag_Opportunities").Value = False
             .Fields("Tag_Opportunities_Text").Value = "Opport: "
 
-            .Fields("ActivitiesDateFilterOption").Value = 0
+            .Fields("ActivitiesDateFilterOption").Value = ActivitiesFilterSetting.DoNot_Use_Date_Filter
             .Fields("ActivitiesDateFilter").Value = Now()
             .Fields("ActivitiesDateFilterMonthsBefore").Value = 6
 

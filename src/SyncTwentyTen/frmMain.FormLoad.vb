@@ -36,12 +36,12 @@ Partial Friend Class frmMain
 
         'Check to see whether advanced security, ie. End User Login and Passwords is enabled
 
-        If Get_Application_Registry_Data(71) = "" Then
-            Set_Registry_Data(71, False)
+        If Get_Application_Registry_Data(Registry_Constants.iDebug1_LoginDatabase) = "" Then
+            Set_Registry_Data(Registry_Constants.iDebug1_LoginDatabase, False)
             DB_Level.iDB_Login_And_Database = False
             MenuItem82.Checked = False
         Else
-            If Not CBool(Get_Application_Registry_Data(71)) Then
+            If Not CBool(Get_Application_Registry_Data(Registry_Constants.iDebug1_LoginDatabase)) Then
                 DB_Level.iDB_Login_And_Database = False
                 MenuItem82.Checked = False
             Else

@@ -199,28 +199,28 @@ ErrorHandler:
         chkIncludePrivate.Enabled = True
 
         Select Case ComboConversionType.SelectedIndex
-            Case 0 'All - Calendar and contact
+            Case ContactFilterType.ConvertAllContacts 'All - Calendar and contact
                 Current_Conversion_Frame = frameConvertAll
-            Case 1 'Calendar converts all calendar events, contact calendar converts contact calendar events
+            Case ContactFilterType.ConvertCalendarOnly 'Calendar converts all calendar events, contact calendar converts contact calendar events
                 Current_Conversion_Frame = frameConvertCalendar
                 StatusBar1.Panels(1).Text = ""
-            Case 2 'Group Convert
+            Case ContactFilterType.ConvertGroupsOnly 'Group Convert
                 Current_Conversion_Frame = frameGroupConvert
                 StatusBar1.Panels(1).Text = ""
-            Case 3 'Activities as Notes
+            Case ContactFilterType.ConvertOnlyCalendarAndTodos 'Activities as Notes
                 Current_Conversion_Frame = frameActivitesNote
                 StatusBar1.Panels(1).Text = ""
-            Case 4 'Private Calendar Items
+            Case ContactFilterType.PrivateCalendarFolderSync 'Private Calendar Items
                 ' Cases 4 and 5 share one frame, so the heading and explanation are rewritten each
                 ' time to tell them apart.
                 Current_Conversion_Frame = frameOnlyPrivateContacts
                 lblPrivateCalendarHeading.Text = "Private Calendar Only"
                 lblPrivateCalendarExplanation.Text = "Only items marked private will be synchronized."
-            Case 5 'Emails only
+            Case ContactFilterType.Process_Only_Email 'Emails only
                 Current_Conversion_Frame = frameOnlyPrivateContacts
                 lblPrivateCalendarHeading.Text = "Only Integrate Emails"
                 lblPrivateCalendarExplanation.Text = "Only Emails will be integrated for this user."
-            Case 6 'Calendar Mashup
+            Case ContactFilterType.Calendar_Export_Mashup 'Calendar Mashup
                 Current_Conversion_Frame = frameCalendarMashup
                 'Open list of users calendar mashup
                 Display_Calendar_Mashup_Users()

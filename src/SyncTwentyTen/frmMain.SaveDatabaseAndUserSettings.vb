@@ -482,7 +482,7 @@ Error_Routine:
 
 						Update_Activities_Enabled_Settings(txtA2OID.Text)
 
-						If ComboConversionType.SelectedIndex = 6 Then
+						If ComboConversionType.SelectedIndex = ContactFilterType.Calendar_Export_Mashup Then
 							Update_Calendar_Mashup_For_User(txtA2OID.Text)
 						End If
 

@@ -188,7 +188,7 @@ NoContactFolderError:
             Else
                 ' When ComboConversionType index is 6 the sharing check is skipped. The user then
                 ' takes over the activity table of the row that already holds this folder.
-                If ComboConversionType.SelectedIndex <> 6 Then
+                If ComboConversionType.SelectedIndex <> ContactFilterType.Calendar_Export_Mashup Then
                     If .Fields("ID").Value <> iUserID Then
                         MsgBox("Sharing of Calendar Folders is not allowed. Contact: " & .Fields("UserName").Value & " is already using that Calendar folder", MsgBoxStyle.OkOnly, "torvolio Sync")
                         .Close()
