@@ -335,9 +335,9 @@ ExitHandler:
 
                             .Fields("strUserMyRecordID").Value = ACTFM.Users.Users.Item(iUserCounter).MyRecord.ToString
 
-                            .Fields("Conversion_Type").Value = 0
+                            .Fields("Conversion_Type").Value = ContactFilterType.ConvertAllContacts
 
-                            .Fields("Outlook_OR_Exchange").Value = 0
+                            .Fields("Outlook_OR_Exchange").Value = Transport_Options.Outlook
                             .Fields("Add_Name_To_Subject_Line").Value = True
                             .Fields("Include_Private_Activities").Value = True
                             .Fields("Add_Phone_Number_To_Activity").Value = True
@@ -488,7 +488,7 @@ ExitHandler:
             .Fields("Enabled").Value = False
             .Fields("ACT_Item_ID").Value = ""
 
-            .Fields("Conversion_Type").Value = 0
+            .Fields("Conversion_Type").Value = ContactFilterType.ConvertAllContacts
 
             .Fields("Contact_Updater_Enabled").Value = False
             .Fields("ActivitiesUpdaterEnabled").Value = False

@@ -313,8 +313,8 @@ Partial Friend Class frmMain
                             .Fields("Contact_Updater_Enabled").Value = True
                             .Fields("ACT_Item_ID").Value = myValue
                             .Fields("strUserMyRecordID").Value = ACTFM.Users.Users(iCounter).MyRecord.ToString
-                            .Fields("Conversion_Type").Value = 0
-                            .Fields("Outlook_OR_Exchange").Value = 0
+                            .Fields("Conversion_Type").Value = ContactFilterType.ConvertAllContacts
+                            .Fields("Outlook_OR_Exchange").Value = Transport_Options.Outlook
                             .Fields("Add_Name_To_Subject_Line").Value = True
                             .Fields("Include_Private_Activities").Value = True
                             .Fields("Add_Phone_Number_To_Activity").Value = True
