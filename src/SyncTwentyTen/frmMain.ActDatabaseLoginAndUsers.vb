@@ -290,7 +290,7 @@ ExitHandler:
         If ACTFM.IsLoggedOn Then
             Dim inum As Integer = ACTFM.Users.Users.Count
             If inum > 0 Then
-                Open_Records("Users", 2, "Add ACT users for user database: 5", rstTemp)
+                Open_Records("Users", ADODB.CursorLocationEnum.adUseServer, "Add ACT users for user database: 5", rstTemp)
                 'Now Enumerate over the users and fill in the user database.
 
                 For iUserCounter = 0 To inum - 1
@@ -457,7 +457,7 @@ ExitHandler:
         On Error GoTo ErrorHandler
 
 
-        Open_Records("Users", 2, "Add ACT users for user database: 5", rstTemp)
+        Open_Records("Users", ADODB.CursorLocationEnum.adUseServer, "Add ACT users for user database: 5", rstTemp)
 
         ' Find searches forward from the current row, so the cursor is moved to the start first.
         ' MoveFirst is skipped on an empty set, where it would raise.

@@ -24,7 +24,7 @@ Partial Friend Class frmMain
         On Error GoTo Form_Parse_Actions_Combo_Lists_Err
         RS = New ADODB.Recordset
 
-        Open_Records("Opportunity_Reasons", 3, "Pop1 Lists", RS)
+        Open_Records("Opportunity_Reasons", ADODB.CursorLocationEnum.adUseClient, "Pop1 Lists", RS)
         Do Until RS.EOF = True
 
             ComboFormOpportunityReason.Items.Add(Check_For_DBNull_String_With_Value(RS.Fields("Reasons_Name").Value))
@@ -40,7 +40,7 @@ Partial Friend Class frmMain
 
         RS = New ADODB.Recordset
 
-        Open_Records("Opportunity_Products", 3, "Pop2 Lists", RS)
+        Open_Records("Opportunity_Products", ADODB.CursorLocationEnum.adUseClient, "Pop2 Lists", RS)
         Do Until RS.EOF = True
 
             ComboFormOpportunityProduct.Items.Add(Check_For_DBNull_String_With_Value(RS.Fields("Product_Name").Value))
@@ -54,7 +54,7 @@ Partial Friend Class frmMain
 
         RS = New ADODB.Recordset
 
-        Open_Records("Opportunity_Process", 3, "Pop3 Lists", RS)
+        Open_Records("Opportunity_Process", ADODB.CursorLocationEnum.adUseClient, "Pop3 Lists", RS)
         Do Until RS.EOF = True
 
             ComboFormOpportunityProcess.Items.Add(Check_For_DBNull_String_With_Value(RS.Fields("Process_Name").Value))
@@ -70,7 +70,7 @@ Partial Friend Class frmMain
         ' "<None>" entry or is sorted here.
         RS = New ADODB.Recordset
 
-        Open_Records("Activities", 3, "Pop4 Lists", RS)
+        Open_Records("Activities", ADODB.CursorLocationEnum.adUseClient, "Pop4 Lists", RS)
         Do Until RS.EOF = True
 
             ComboformUpdateActivityType.Items.Add(Check_For_DBNull_String_With_Value(RS.Fields("Activity_Name").Value))
@@ -104,7 +104,7 @@ Form_Parse_Actions_Combo_Lists_Err:
 
         strSQL = "Select * From User_Sync_Settings Where " & _
                     "(User_IndexID = " & iUserID & ")"
-        Call Open_Records(strSQL, 3, "Display User Sync Settings", RS)
+        Call Open_Records(strSQL, ADODB.CursorLocationEnum.adUseClient, "Display User Sync Settings", RS)
 
         ' EOF straight after opening means the query found no row for this user.
         If RS.EOF = True Then
@@ -266,7 +266,7 @@ Display_User_Sync_Settings_Err:
 
         strSQL = "Select * From User_Body_Text_Settings Where " & _
                     "(User_IndexID = " & iUserID & ")"
-        Call Open_Records(strSQL, 3, "Display User Body Text", RS)
+        Call Open_Records(strSQL, ADODB.CursorLocationEnum.adUseClient, "Display User Body Text", RS)
 
         ' No row for this user, so one is added with the defaults below before anything is
         ' displayed.

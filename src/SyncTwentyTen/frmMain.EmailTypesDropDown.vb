@@ -9,7 +9,7 @@ Partial Friend Class frmMain
 
         Dim RSet As New ADODB.Recordset
 
-        Database_Access_Routines.Open_Records("ActivitiesHistoryType", 3, "Display Email Types Drop Down", RSet)
+        Database_Access_Routines.Open_Records("ActivitiesHistoryType", ADODB.CursorLocationEnum.adUseClient, "Display Email Types Drop Down", RSet)
 
         ' MoveFirst is skipped when BOF is True, as on an empty table, which leaves each list
         ' holding only Other.

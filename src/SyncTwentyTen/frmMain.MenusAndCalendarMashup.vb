@@ -294,18 +294,18 @@ ErrorHandler:
         ' Val keeps the query numeric: "12abc" becomes 12, and empty or non-numeric text becomes
         ' 0. If the open fails, the table and index are created and filled with this user's rows
         ' before trying again.
-        If Open_Records("SELECT * FROM CalendarMashupMainDB Where ((USER_ID) = " & Val(txtA2OID.Text) & ")", 3, "Display Calendar Mashup.", User_List_rs) <> 1 Then
+        If Open_Records("SELECT * FROM CalendarMashupMainDB Where ((USER_ID) = " & Val(txtA2OID.Text) & ")", ADODB.CursorLocationEnum.adUseClient, "Display Calendar Mashup.", User_List_rs) <> 1 Then
             'open again
             Create_Index_Tablename("CalendarMashupMainDB", IndexTableType.iCalendarMashup)
             Add_Users_TO_New_Calendar_Mashup()
-            Open_Records("SELECT * FROM CalendarMashupMainDB Where ((USER_ID) = " & Val(txtA2OID.Text) & ")", 3, "Display Calendar Mashup.3 ", User_List_rs)
+            Open_Records("SELECT * FROM CalendarMashupMainDB Where ((USER_ID) = " & Val(txtA2OID.Text) & ")", ADODB.CursorLocationEnum.adUseClient, "Display Calendar Mashup.3 ", User_List_rs)
         Else
             'Add missing users
             If User_List_rs.RecordCount = 0 Then
                 Close_Records(User_List_rs)
                 Add_Users_TO_New_Calendar_Mashup()
                 User_List_rs = New ADODB.Recordset
-                Open_Records("SELECT * FROM CalendarMashupMainDB Where ((USER_ID) = " & Val(txtA2OID.Text) & ")", 3, "Display Calendar Mashup.", User_List_rs)
+                Open_Records("SELECT * FROM CalendarMashupMainDB Where ((USER_ID) = " & Val(txtA2OID.Text) & ")", ADODB.CursorLocationEnum.adUseClient, "Display Calendar Mashup.", User_List_rs)
             End If
         End If
         If Not User_List_rs.BOF Then User_List_rs.MoveFirst()
@@ -375,7 +375,7 @@ ErrorHandler:
 
         On Error GoTo ErrorHandler
 
-        If Open_Records("CalendarMashupMainDB", 3, "Display Calendar Mashup 2.", Mashup_User_rs) <> 1 Then
+        If Open_Records("CalendarMashupMainDB", ADODB.CursorLocationEnum.adUseClient, "Display Calendar Mashup 2.", Mashup_User_rs) <> 1 Then
             MsgBox("Error on opening Calendar Mashup database. Error: " & Err.Description)
             Exit Sub
         End If
@@ -422,7 +422,7 @@ ErrorHandler:
         Dim Current_List_Item As ListViewItem
 
         'Get list of ACT users and add to list and update
-        If Open_Records("CalendarMashupMainDB", 3, "Update Calendar Mashup for User.", Current_Calendar_Mashup_Users_rs) <> 1 Then Exit Sub
+        If Open_Records("CalendarMashupMainDB", ADODB.CursorLocationEnum.adUseClient, "Update Calendar Mashup for User.", Current_Calendar_Mashup_Users_rs) <> 1 Then Exit Sub
         If Not Current_Calendar_Mashup_Users_rs.BOF Then Current_Calendar_Mashup_Users_rs.MoveFirst()
 
         For Each Current_List_Item In ListCalendarMashup.Items

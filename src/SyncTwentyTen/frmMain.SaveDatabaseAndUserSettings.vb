@@ -45,7 +45,7 @@ Partial Friend Class frmMain
 
 		bolAccessingDatabaseSettings = True
 
-		Open_Records("Database_Setting", 2, "Update Database Settings", GlobalVariables.rstDatabaseSettings)
+		Open_Records("Database_Setting", ADODB.CursorLocationEnum.adUseServer, "Update Database Settings", GlobalVariables.rstDatabaseSettings)
 
 		With GlobalVariables.rstDatabaseSettings
 			If .RecordCount > 0 Then
@@ -113,7 +113,7 @@ Error_Routine:
 
 		bolAccessingDatabaseSettings = True
 
-		Open_Records("Database_Setting", 2, "Update Database Settings", GlobalVariables.rstDatabaseSettings)
+		Open_Records("Database_Setting", ADODB.CursorLocationEnum.adUseServer, "Update Database Settings", GlobalVariables.rstDatabaseSettings)
 
 		With GlobalVariables.rstDatabaseSettings
 			If .RecordCount > 0 Then
@@ -363,7 +363,7 @@ Error_Routine:
 		If bolUserSettingsChanged = True Then
 			rstUserSettings = New ADODB.Recordset ' define recordset
 
-			Open_Records("Users", 2, "Update Users Settings", rstUserSettings)
+			Open_Records("Users", ADODB.CursorLocationEnum.adUseServer, "Update Users Settings", rstUserSettings)
 
 			If rstUserSettings.BOF = False Then
 				rstUserSettings.MoveFirst()

@@ -24,7 +24,7 @@ Partial Friend Class frmMain
 
         Dim rst_Prefs As ADODB.Recordset = New ADODB.Recordset
 
-        Open_Records("User_Body_Text_Settings", 2, "Update User Body Text Settings Settings", rst_Prefs)
+        Open_Records("User_Body_Text_Settings", ADODB.CursorLocationEnum.adUseServer, "Update User Body Text Settings Settings", rst_Prefs)
 
         ' MoveFirst is skipped on an empty recordset. The Find then ends at EOF and a new row is
         ' added for this user.
@@ -115,7 +115,7 @@ Proc_Error:
 
         Dim rst_Prefs As ADODB.Recordset = New ADODB.Recordset
 
-        Open_Records("User_Sync_Settings", 2, "Update User Sync Settings Settings", rst_Prefs)
+        Open_Records("User_Sync_Settings", ADODB.CursorLocationEnum.adUseServer, "Update User Sync Settings Settings", rst_Prefs)
 
         If rst_Prefs.BOF = False Then rst_Prefs.MoveFirst()
         rst_Prefs.Find("User_IndexID = " & strUserID)
