@@ -176,7 +176,7 @@ DisplayUserInRecords:
         ' below jumps back here after altering the table.
         Call Close_Records(rstUsers)
         rstUsers = New ADODB.Recordset
-        Call Open_Records("Users", ADODB.LockTypeEnum.adLockOptimistic, "Display User Information 1", rstUsers)
+        Call Open_Records("Users", ADODB.CursorLocationEnum.adUseClient, "Display User Information 1", rstUsers)
 
         If Len(strID) = 0 Then
             Call Close_Records(rstUsers)

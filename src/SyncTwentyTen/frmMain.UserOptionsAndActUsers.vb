@@ -156,7 +156,7 @@ Partial Friend Class frmMain
 
                         Dim Records As New ADODB.Recordset
 
-                        Open_Records(strRow, ADODB.CursorTypeEnum.adOpenDynamic, "UserItemChecked", Records)
+                        Open_Records(strRow, ADODB.CursorLocationEnum.adUseServer, "UserItemChecked", Records)
 
                         'make sure in run time that there is a value in the recordset
                         If Not Records.EOF Then
