@@ -30,9 +30,9 @@ Partial Friend Class frmMain
 
         On Error GoTo ErrorHandler
 
-        Dim strTest As String
+        Dim strCheckpoint As String
 
-        strTest = "DBG:20000: Open_New_ACT_Database. Filename= " & strNewACTDatabase
+        strCheckpoint = "DBG:20000: Open_New_ACT_Database. Filename= " & strNewACTDatabase
         If DB_Level.iDB_Login_And_Database = True Then
             PCRM_Status_Handling_Module("DBG:20000: Open_New_ACT_Database. Filename= " & strNewACTDatabase, True, 0)
         End If
@@ -40,19 +40,19 @@ Partial Friend Class frmMain
         Dim strAlertActPassword As String = ""
         Dim strAlertActUsername As String = ""
 
-        strTest = "DBG:20000-a: Open_New_ACT_Database. Filename= " & strNewACTDatabase
+        strCheckpoint = "DBG:20000-a: Open_New_ACT_Database. Filename= " & strNewACTDatabase
         If DB_Level.iDB_Login_And_Database = True Then
             PCRM_Status_Handling_Module("DBG:20000-a: Open_New_ACT_Database. Filename= " & strNewACTDatabase, True, 0)
         End If
 
         rstDatabaseSettings = New ADODB.Recordset
 
-        strTest = "DBG:20000-b: Open_New_ACT_Database. Filename= " & strNewACTDatabase
+        strCheckpoint = "DBG:20000-b: Open_New_ACT_Database. Filename= " & strNewACTDatabase
         If DB_Level.iDB_Login_And_Database = True Then
             PCRM_Status_Handling_Module("DBG:20000-b: Open_New_ACT_Database. Filename= " & strNewACTDatabase, True, 0)
         End If
 
-        strTest = "DBG:20001: Open_New_ACT_Database. Filename= " & strNewACTDatabase
+        strCheckpoint = "DBG:20001: Open_New_ACT_Database. Filename= " & strNewACTDatabase
         If DB_Level.iDB_Login_And_Database = True Then
             PCRM_Status_Handling_Module("DBG:20001: Open_New_ACT_Database. Filename= " & strNewACTDatabase, True, 0)
         End If
@@ -64,7 +64,7 @@ Partial Friend Class frmMain
         strActUsername = ""
         strActPassword = ""
 
-        strTest = "DBG:20002: Open_New_ACT_Database: Username: " & strActUsername
+        strCheckpoint = "DBG:20002: Open_New_ACT_Database: Username: " & strActUsername
         If DB_Level.iDB_Login_And_Database = True Then
             PCRM_Status_Handling_Module("DBG:20002: Open_New_ACT_Database: Username: " & strActUsername, True, 0)
         End If
@@ -95,7 +95,7 @@ Partial Friend Class frmMain
             ' being skipped.
             On Error GoTo ErrorHandler
 
-            strTest = "OFL:2004"
+            strCheckpoint = "OFL:2004"
             If tmprecLoginInfo.bolLoginSuccess = True Then 'Login to the Act! database was successful
 
                 ' Returns False before anything stored is changed.
@@ -103,22 +103,22 @@ Partial Friend Class frmMain
                     Exit Function
                 End If
 
-                strTest = "Open_New_ACT_Database 3"
+                strCheckpoint = "Open_New_ACT_Database 3"
                 If DB_Level.iDB_Login_And_Database = True Then
                     PCRM_Status_Handling_Module("Open_New_ACT_Database 3", True, 0)
                 End If
 
                 'ACTFM automatically opens the new database; no need to open it.
 
-                strTest = "Open_New_ACT_Database 6"
+                strCheckpoint = "Open_New_ACT_Database 6"
                 ListUsers.Items.Clear()
 
-                strTest = "Open_New_ACT_Database 7"
+                strCheckpoint = "Open_New_ACT_Database 7"
                 If DB_Level.iDB_Login_And_Database = True Then
                     PCRM_Status_Handling_Module("Open_New_ACT_Database 7", True, 0)
                 End If
                 Open_Records("Database_Setting", ADODB.CursorLocationEnum.adUseServer, "Browse File OK: 2", rstDatabaseSettings)
-                strTest = "Open_New_ACT_Database 8"
+                strCheckpoint = "Open_New_ACT_Database 8"
                 If DB_Level.iDB_Login_And_Database = True Then
                     PCRM_Status_Handling_Module("Open_New_ACT_Database 8", True, 0)
                 End If
@@ -127,17 +127,17 @@ Partial Friend Class frmMain
                 If rstDatabaseSettings.RecordCount = 0 Then
                     rstDatabaseSettings.AddNew()
                 End If
-                strTest = "Open_New_ACT_Database 9"
+                strCheckpoint = "Open_New_ACT_Database 9"
                 rstDatabaseSettings.Fields("Database").Value = strNewACTDatabase
                 rstDatabaseSettings.Fields("Username").Value = tmprecLoginInfo.strUsername
                 ' Only the stored copy is encrypted; the plain password stays in the text box and
                 ' in ACT_Admin_Password.
                 rstDatabaseSettings.Fields("Password").Value = MyEncryptor.EncryptData(tmprecLoginInfo.strPassword)
 
-                strTest = "Open_New_ACT_Database 10"
+                strCheckpoint = "Open_New_ACT_Database 10"
                 rstDatabaseSettings.Update()
 
-                strTest = "Open_New_ACT_Database 11"
+                strCheckpoint = "Open_New_ACT_Database 11"
                 Close_Records(rstDatabaseSettings)
 
                 txtDatabase.Text = strNewACTDatabase
@@ -154,7 +154,7 @@ Partial Friend Class frmMain
 
                 bolFirstTimeUp = False
 
-                strTest = "Open_New_ACT_Database 12"
+                strCheckpoint = "Open_New_ACT_Database 12"
                 If DB_Level.iDB_Login_And_Database = True Then
                     PCRM_Status_Handling_Module("Open_New_ACT_Database 12", True, 0)
                 End If
@@ -177,16 +177,16 @@ Partial Friend Class frmMain
 
                 Database_Access_Routines.Remove_All_Indexes(False, 30)
 
-                strTest = "Open_New_ACT_Database 13"
+                strCheckpoint = "Open_New_ACT_Database 13"
                 If DB_Level.iDB_Login_And_Database = True Then
                     PCRM_Status_Handling_Module("Open_New_ACT_Database 13", True, 0)
                 End If
-                strTest = "Open_New_ACT_Database 14"
+                strCheckpoint = "Open_New_ACT_Database 14"
                 actLOGIN.Delete_All_Records_In_Recordset("Field_Match")
                 If DB_Level.iDB_Login_And_Database = True Then
                     PCRM_Status_Handling_Module("Open_New_ACT_Database 14", True, 0)
                 End If
-                strTest = "Open_New_ACT_Database 15"
+                strCheckpoint = "Open_New_ACT_Database 15"
                 Add_ACT_Users_To_User_Database(bolSetSyncOption)
                 If DB_Level.iDB_Login_And_Database = True Then
                     PCRM_Status_Handling_Module("Open_New_ACT_Database 15", True, 0)
@@ -197,7 +197,7 @@ Partial Friend Class frmMain
                 Refresh_Activities_On_An_Open_ACTFM()
                 List_Activities_List_On_Interface()
 
-                strTest = "Open_New_ACT_Database 17"
+                strCheckpoint = "Open_New_ACT_Database 17"
                 actLOGIN.Initialize_Database_Fields()
 
                 If DB_Level.iDB_Login_And_Database = True Then
@@ -219,7 +219,7 @@ Partial Friend Class frmMain
                 Refresh_Opportunity_Lists()
                 Refresh_Activities_And_History_Types()
 
-                strTest = "Open_New_ACT_Database 18"
+                strCheckpoint = "Open_New_ACT_Database 18"
                 Return True
 
             Else
@@ -235,14 +235,14 @@ Partial Friend Class frmMain
             End If
         Loop
 
-        strTest = "Open_New_ACT_Database 19"
+        strCheckpoint = "Open_New_ACT_Database 19"
         If DB_Level.iDB_Login_And_Database = True Then
             PCRM_Status_Handling_Module("Open_New_ACT_Database 19", True, 0)
         End If
 
 ExitHandler:
 
-        strTest = "Open_New_ACT_Database 20"
+        strCheckpoint = "Open_New_ACT_Database 20"
         ' Reached on the failure and error paths; the success path already closed the recordset
         ' and returned.
         Close_Records(rstDatabaseSettings)
@@ -250,7 +250,7 @@ ExitHandler:
         Exit Function
 
 ErrorHandler:
-        PCRM_Status_Handling_Module("Error " & Err.Number & ", " & strTest & " on Open New ACT Database Login And set all fields. Error: " & Err.Description, True, 0)
+        PCRM_Status_Handling_Module("Error " & Err.Number & ", " & strCheckpoint & " on Open New ACT Database Login And set all fields. Error: " & Err.Description, True, 0)
         Resume ExitHandler
 
     End Function

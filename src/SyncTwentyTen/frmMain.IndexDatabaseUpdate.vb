@@ -33,7 +33,7 @@ Partial Friend Class frmMain
         ''
         ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
 
-        Dim ssd As String
+        Dim strCheckpoint As String
         Dim cnIndexDatabase As New ADODB.Connection, strConnection As String, strSQL As String = ""
         Dim lngCounter As Long
 
@@ -42,15 +42,15 @@ Partial Friend Class frmMain
 TryAgainPoint:
         ' Re-armed on every pass through TryAgainPoint, so a Resume Next left active by the
         ' previous Case does not carry into the next one. Any error not covered by Resume Next
-        ' jumps to the handler, which reports the current ssd tag.
+        ' jumps to the handler, which reports the current strCheckpoint tag.
         On Error GoTo TryAgainPointError
 
         ' A fresh recordset is used on each pass so that, after GoTo TryAgainPoint, the version
         ' read is the one the last Case just wrote and not a cached copy.
         rstDatabaseSettings = New ADODB.Recordset
-        ' ssd names the last step reached, and the error handler shows it. Keep each tag set
+        ' strCheckpoint names the last step reached, and the error handler shows it. Keep each tag set
         ' before the statements it labels.
-        ssd = "CIFU-001"
+        strCheckpoint = "CIFU-001"
 
         ' Only row ID 1 is read. It holds the version and the CRM admin login used by case 13835.
         Open_Records("Select * from Database_Setting Where ((ID) = 1);", ADODB.CursorLocationEnum.adUseClient, "Browse File OK: 2", rstDatabaseSettings)
@@ -60,52 +60,52 @@ TryAgainPoint:
 
         Select Case rstDatabaseSettings.Fields("IndexDatabaseVersion").Value
             Case 13835
-                ssd = "CIFU-003"
+                strCheckpoint = "CIFU-003"
                 cnIndexDatabase.Open(strConnection)
 
-                ssd = "CIFU-004"
+                strCheckpoint = "CIFU-004"
                 ' This runs under the handler set at TryAgainPoint, not under Resume Next. If
                 ' User_Sync_Settings already exists, the upgrade stops here, the message shows
                 ' CIFU-004 and the stored version stays 13835.
                 strSQL = "CREATE TABLE User_Sync_Settings (User_IndexID INT, SyncDominantDatabase INT, SyncContacts BIT, SyncDominantContactsDatabase INT, SyncAddNewOutlookContactsToAct BIT, SynUpdateACTContactsFromOutlook BIT, SyncContactsUpdateOutlookFromACT BIT, SyncRemoveActContactWhenRemovedInOutlook BIT, SyncRemoveOutlookContactWhenRemovedInACT BIT, SyncAddNewACTContactToOutlook BIT, SyncContactsMerge BIT, SyncNewContactSetFieldValue BIT, SyncNewContactSetFieldValue_Field VARCHAR(255) WITH COMPRESSION, SyncNewContactSetFieldValue_Value VARCHAR(255) WITH COMPRESSION, SyncNewContactSetGroup BIT, SyncNewContactSetGroup_Name VARCHAR(255) WITH COMPRESSION, SyncNewContactSetGroup_ID VARCHAR(255) WITH COMPRESSION, SyncAddNewOutlookActivitiesToACT BIT, SyncAddNewActivityContactIfNotFound BIT, ContactsSyncCounter INT, SyncContactAddNewPrivacySettings INT)"
                 cnIndexDatabase.Execute(strSQL)
 
-                ssd = "CIFU-005"
+                strCheckpoint = "CIFU-005"
                 ' The table is built with one CREATE and three ALTERs. Every column added here
                 ' must exist before the copy loop below, which writes each one by name.
                 strSQL = "ALTER TABLE User_Sync_Settings ADD SyncCalendar BIT, SyncCalendarDominantDatabase INT, SynUpdateACTActivitiesFromOutlook BIT, SyncCalendarUpdateOutlookFromACT BIT, SyncRemoveACTActivitiesWhenDelInOutlook BIT, SyncRemoveOutlookActivitiesWhenDeletedInACT BIT, SyncAddNewACTActivityToOutlook BIT, SyncActivitiesIndependentAction INT,SyncActivitiesIndependentContact_Name VARCHAR(255) WITH COMPRESSION, SyncActivitiesIndependentContact_ID VARCHAR(255) WITH COMPRESSION, CalendarSyncCounter INT, SyncCalendarAddNewPrivacySettings INT"
                 cnIndexDatabase.Execute(strSQL)
 
-                ssd = "CIFU-006"
+                strCheckpoint = "CIFU-006"
                 strSQL = "ALTER TABLE User_Sync_Settings ADD SyncTasks BIT, SyncTasksDominantDatabase INT, SyncTasksUpdateACTFromOutlook BIT, SyncAddNewTaskContactIfNotFound BIT, SyncTasksUpdateOutlookFromACT BIT, SyncTasksRemoveInACTWhenRemInOutlook BIT, SyncTasksRemoveInOutlookWhenRemInACT BIT,  SyncTasksAddNewACTTaskToOutlook BIT, SyncTasksAddFromOutlook BIT, TasksSyncCounter INT, SyncTasksAddNewPrivacySettings INT"
                 cnIndexDatabase.Execute(strSQL)
 
-                ssd = "CIFU-007"
+                strCheckpoint = "CIFU-007"
                 strSQL = "ALTER TABLE User_Sync_Settings ADD Intelligent_Updater_Contact_Last_Update DATETIME, Intelligent_Updater_Calendar_Last_Update DATETIME, ContactCreationLimitedName VARCHAR(255) WITH COMPRESSION, ContactCreationLimitedType INT, ContactCreationLimitedID CHAR(36)"
                 cnIndexDatabase.Execute(strSQL)
 
-                ssd = "CIFU-008"
+                strCheckpoint = "CIFU-008"
                 ' WITH PRIMARY makes User_IndexID the primary key, so each user can have only one
                 ' row and the key cannot be null. The copy loop below selects this index by name
                 ' for Seek, so it must be created before that loop runs.
                 strSQL = "CREATE INDEX idxUser_IndexID ON User_Sync_Settings (User_IndexID) WITH PRIMARY"
                 cnIndexDatabase.Execute(strSQL)
 
-                ssd = "CIFU-009"
+                strCheckpoint = "CIFU-009"
                 strSQL = "CREATE TABLE User_Body_Text_Settings (User_IndexID  INT, bolNotesHistoryToBodyText BIT, bolNotesHistoryAddOwnerName BIT, iMaxSizeOfBodyText INT, bolContactBodyTextEnable BIT, bolContactBodyTextSecondary BIT, bolContactBodyTextSales BIT, bolContactBodyTextNotes BIT, bolContactBodyTextHistory BIT,  bolContactBodyTextFieldsList BIT, txtContactsCustomFieldsText LONGTEXT, bolContactBodyTextAddOwner BIT, bolContactBodyTextDataFilter BIT, dContactBodyTextDateFilter DATETIME, iContactBodyTextMax INT, NotesDateFilter BIT, NotesDateFilterDate DATETIME);"
                 cnIndexDatabase.Execute(strSQL)
 
-                ssd = "CIFU-010"
+                strCheckpoint = "CIFU-010"
                 strSQL = "ALTER TABLE User_Body_Text_Settings  ADD bolActivitiesBodyTextEnable BIT, bolActivitiesBodyTextEnableContactDetails BIT, bolActivitiesBodyTextSecondary BIT, bolActivitiesBodyTextSales BIT, bolActivitiesBodyTextNotes BIT, bolActivitiesBodyTextHistory BIT, bolActivitiesBodyTextFieldsList BIT, txtActivitiesCustomFieldsText LONGTEXT, bolActivitiesBodyTextAddOwner BIT, bolActivitiesBodyTextDateFilter BIT, dActivitiesBodyTextDateFilter DATETIME, iActivitiesBodyTextMax INT, bolDisbleContactDetails BIT, bolDisbleCustomFieldsDetails BIT, bolDisbleSalesOppDetails BIT, bolDisbleNotesHistoryDetails BIT, bolDisbleSecondaryContactDetails BIT, bolBodyTextContactIncludePrivateHistories BIT, bolBodyTextActivitiesIncludePrivateHistories BIT;"
                 cnIndexDatabase.Execute(strSQL)
 
-                ssd = "CIFU-011"
+                strCheckpoint = "CIFU-011"
                 ' The same index name is used on this second table. The second copy loop selects
                 ' it by this name.
                 strSQL = "CREATE INDEX idxUser_IndexID ON User_Body_Text_Settings (User_IndexID) WITH PRIMARY"
                 cnIndexDatabase.Execute(strSQL)
 
-                ssd = "CIFU-012"
+                strCheckpoint = "CIFU-012"
                 strSQL = "CREATE TABLE Email_Parsing_Strategy (User_IndexID  INT, strACTFieldName VARCHAR(255) WITH COMPRESSION, strACTFieldID VARCHAR(255) WITH COMPRESSION, strLabel VARCHAR(255) WITH COMPRESSION, strEndLabel VARCHAR(255) WITH COMPRESSION, strStringAction VARCHAR(255) WITH COMPRESSION);"
                 cnIndexDatabase.Execute(strSQL)
 
@@ -117,7 +117,7 @@ TryAgainPoint:
                 strSQL = "ALTER TABLE EmailSettings ADD strParsingSubjectLine CHAR(255) WITH COMPRESSION, iParsingDuplicateAction INT, strParsingTestEmail LONGTEXT"
                 cnIndexDatabase.Execute(strSQL)
 
-                ssd = "CIFU-013"
+                strCheckpoint = "CIFU-013"
                 ' The columns in this list have no copy in the new tables, so their values are
                 ' lost when they are dropped.
                 Dim arrDeleteList() As String = {"AlternativeDatabase", "AlternativeDatabasePath", "AvatarName", "AvatarACTID", "AvatarEnabled", "MasterUser", "Journal_Database", "Convert_Filename_File",
@@ -142,7 +142,7 @@ TryAgainPoint:
 
                 On Error GoTo TryAgainPointError
 
-                ssd = "CIFU-014"
+                strCheckpoint = "CIFU-014"
 
                 ' The DDL connection is closed while the settings are copied through recordsets,
                 ' and reopened for the column drops afterwards.
@@ -164,7 +164,7 @@ TryAgainPoint:
                 ' created it earlier in this Case.
                 rstIndexSettings.Index = "idxUser_IndexID"
 
-                ssd = "CIFU-015"
+                strCheckpoint = "CIFU-015"
 
                 Do Until rstIndexDatabase.EOF
 
@@ -172,7 +172,7 @@ TryAgainPoint:
                     ' error, and the test below relies on that.
                     rstIndexSettings.Seek(rstIndexDatabase.Fields("ID").Value)
 
-                    ssd = "CIFU-016"
+                    strCheckpoint = "CIFU-016"
 
 
                     ' Only users with no row yet are copied. Existing settings rows are never
@@ -258,21 +258,21 @@ TryAgainPoint:
                 ' Closed so that the same variable can be reopened on User_Body_Text_Settings.
                 Close_Records(rstIndexSettings)
 
-                ssd = "CIFU-017"
+                strCheckpoint = "CIFU-017"
 
                 rstIndexSettings = New ADODB.Recordset()
                 ' Rewinds Users so the second loop sees every user again. The client cursor opened
                 ' above allows this.
                 rstIndexDatabase.MoveFirst()
 
-                ssd = "CIFU-018"
+                strCheckpoint = "CIFU-018"
 
                 ' A server cursor again, for Seek on the idxUser_IndexID index created at
                 ' CIFU-011.
                 Open_Records("User_Body_Text_Settings", ADODB.CursorLocationEnum.adUseServer, "Check Index for Update 3", rstIndexSettings)
                 rstIndexSettings.Index = "idxUser_IndexID"
 
-                ssd = "CIFU-019"
+                strCheckpoint = "CIFU-019"
 
                 Do Until rstIndexDatabase.EOF
 
@@ -339,7 +339,7 @@ TryAgainPoint:
 
                 cnIndexDatabase.Open(strConnection)
 
-                ssd = "CIFU-020"
+                strCheckpoint = "CIFU-020"
                 ' These drops must stay after both copy loops. Each name here was read from Users
                 ' by the loops above, and dropping a column first would leave nothing to copy for
                 ' it.
@@ -354,7 +354,7 @@ TryAgainPoint:
                     Err.Clear()
                 Next lngCounter
 
-                ssd = "CIFU-014"
+                strCheckpoint = "CIFU-014"
 
                 Dim arrDeleteList3() As String = {"SyncCalendar", "SyncCalendarDominantDatabase", "SynUpdateACTActivitiesFromOutlook", "SyncCalendarUpdateOutlookFromACT", "SyncRemoveACTActivitiesWhenDelInOutlook", "SyncRemoveOutlookActivitiesWhenDeletedInACT", "SyncAddNewACTActivityToOutlook", "SyncActivitiesIndependentAction", "SyncActivitiesIndependentContact_Name",
                                                   "SyncActivitiesIndependentContact_ID", "CalendarSyncCounter", "SyncCalendarAddNewPrivacySettings"}
@@ -365,7 +365,7 @@ TryAgainPoint:
                     Err.Clear()
                 Next lngCounter
 
-                ssd = "CIFU-022"
+                strCheckpoint = "CIFU-022"
                 ' These task columns were copied into User_Sync_Settings by the first loop.
                 Dim arrDeleteList4() As String = {"SyncTasks", "SyncTasksDominantDatabase", "SyncTasksUpdateACTFromOutlook", "SyncAddNewTaskContactIfNotFound",
                                                   "SyncTasksUpdateOutlookFromACT", "SyncTasksRemoveInACTWhenRemInOutlook", "SyncTasksRemoveInOutlookWhenRemInACT",
@@ -377,7 +377,7 @@ TryAgainPoint:
                     Err.Clear()
                 Next lngCounter
 
-                ssd = "CIFU-023"
+                strCheckpoint = "CIFU-023"
                 Dim arrDeleteList5() As String = {"Intelligent_Updater_Contact_Last_Update", "Intelligent_Updater_Calendar_Last_Update"}
                 For lngCounter = 0 To UBound(arrDeleteList5)
                     On Error Resume Next
@@ -387,7 +387,7 @@ TryAgainPoint:
                     Err.Clear()
                 Next lngCounter
 
-                ssd = "CIFU-024"
+                strCheckpoint = "CIFU-024"
                 ' These are the contact body-text columns copied into User_Body_Text_Settings by
                 ' the second loop.
                 Dim arrDeleteList6() As String = {"bolNotesHistoryToBodyText", "bolNotesHistoryAddOwnerName", "iMaxSizeOfBodyText", "bolContactBodyTextEnable", "bolContactBodyTextSecondary", "bolContactBodyTextSales", "bolContactBodyTextNotes", "bolContactBodyTextHistory",
@@ -400,7 +400,7 @@ TryAgainPoint:
                     Err.Clear()
                 Next lngCounter
 
-                ssd = "CIFU-025"
+                strCheckpoint = "CIFU-025"
                 ' These are the activity body-text columns copied by the second loop, dropped only
                 ' now that they have been moved.
                 Dim arrDeleteList7() As String = {"bolActivitiesBodyTextEnable", "bolActivitiesBodyTextEnableContactDetails", "bolActivitiesBodyTextSecondary", "bolActivitiesBodyTextSales", "bolActivitiesBodyTextNotes", "bolActivitiesBodyTextHistory",
@@ -415,7 +415,7 @@ TryAgainPoint:
                     Err.Clear()
                 Next lngCounter
 
-                ssd = "CIFU-026"
+                strCheckpoint = "CIFU-026"
 
                 ' The five new Users columns are added before the loop below fills them from
                 ' strExtra1, strExtra2, strExtra3, bolExtra1 and bolExtra3.
@@ -425,7 +425,7 @@ TryAgainPoint:
                 cnIndexDatabase.Close()
 
 
-                ssd = "CIFU-027"
+                strCheckpoint = "CIFU-027"
 
                 rstIndexDatabase = New ADODB.Recordset
 
@@ -433,7 +433,7 @@ TryAgainPoint:
                 ' new columns that the loop fills.
                 Open_Records("Users", ADODB.CursorLocationEnum.adUseServer, "Check Indes Update 0028", rstIndexDatabase)
 
-                ssd = "CIFU-028"
+                strCheckpoint = "CIFU-028"
 
                 ' Every user row is rewritten. bolExtra2 has no new column, so its value is
                 ' dropped with the others at CIFU-029.
@@ -454,7 +454,7 @@ TryAgainPoint:
 
                 cnIndexDatabase.Open(strConnection)
 
-                ssd = "CIFU-029"
+                strCheckpoint = "CIFU-029"
 
                 ' Dropped only after the loop above has moved their values. iExtra1, iExtra2 and
                 ' iExtra3 were copied earlier into User_Sync_Settings.
@@ -491,7 +491,7 @@ TryAgainPoint:
                 strSQL = "ALTER TABLE EmailSettings ADD bolFormNewContactScheduleActivity BIT, strFormNewContactActivityType VARCHAR(255) WITH COMPRESSION, iFormNewContactTimeOffset INT, strFormNewContactActivityRegarding VARCHAR(255) WITH COMPRESSION, bolFormNewContactOpp BIT, strformNewContactOppName VARCHAR(255) WITH COMPRESSION, strFormNewContactOppReason VARCHAR(255) WITH COMPRESSION, strFormNewContactOppProcess VARCHAR(255) WITH COMPRESSION, strFormNewContactOppStage VARCHAR(255) WITH COMPRESSION, strFormNewContactOppProduct VARCHAR(255) WITH COMPRESSION, iFormNewContactOppQty INT, iFormNewContactDateOffset INT, bolFormUpdateActivity BIT, strFormUpdateActivityType VARCHAR(255) WITH COMPRESSION, iFormUpdateActivityTimeOffset INT, strFormUpdateActivityRegarding VARCHAR(255) WITH COMPRESSION"
                 cnIndexDatabase.Execute(strSQL)
 
-                ssd = "CIFU-031"
+                strCheckpoint = "CIFU-031"
 
                 cnIndexDatabase.Close()
 
@@ -1340,7 +1340,7 @@ TryAgainPointError:
         ' Resume ExitPoint clears the error and leaves the function. The stored version is
         ' whatever the last completed Update wrote, so the same Case is entered again on the next
         ' call.
-        MsgBox("Error at " & ssd & " on Retrieve Overall Database Settings. Error: " & Err.Description, MsgBoxStyle.OkOnly, "torvolio Sync")
+        MsgBox("Error at " & strCheckpoint & " on Retrieve Overall Database Settings. Error: " & Err.Description, MsgBoxStyle.OkOnly, "torvolio Sync")
         If cnIndexDatabase.State <> ADODB.ObjectStateEnum.adStateClosed Then cnIndexDatabase.Close()
         Close_Records(rstDatabaseSettings)
         Resume ExitPoint

@@ -264,7 +264,7 @@ Partial Friend Class frmMain
         Dim iTotal_Number_Of_Users As Integer
         Dim iCounter As Integer
         Dim myValue As Object
-        Dim strKey As String
+        Dim strCheckpoint As String
 
         Dim Records As New ADODB.Recordset
 
@@ -286,9 +286,9 @@ Partial Friend Class frmMain
         Records.Index = "ACT_Item_ID"
 
         On Error GoTo Check_For_NEW_ACT_Users_Error
-        ' strKey records how far the method got, for the error message. It only changes after the
+        ' strCheckpoint records how far the method got, for the error message. It only changes after the
         ' loop completes.
-        strKey = "chkusers10002"
+        strCheckpoint = "chkusers10002"
         If ACTFM.IsLoggedOn Then
             With ACTFM.Users.Users
                 iTotal_Number_Of_Users = .Count
@@ -375,7 +375,7 @@ Partial Friend Class frmMain
                 Next
             End With
         End If
-        strKey = "chkusers10013"
+        strCheckpoint = "chkusers10013"
 Exit_Check_For_NEW_ACT_Users:
 
         Close_Records(Records)
@@ -386,7 +386,7 @@ Exit_Check_For_NEW_ACT_Users:
 ' Every error resumes at the exit label, so the recordset is always closed and the header is still
 ' updated.
 Check_For_NEW_ACT_Users_Error:
-        MsgBox("Error at: " & strKey & " on Add ACT Users To User Database. Error: " & Err.Description, , "torvolio Sync")
+        MsgBox("Error at: " & strCheckpoint & " on Add ACT Users To User Database. Error: " & Err.Description, , "torvolio Sync")
         Resume Exit_Check_For_NEW_ACT_Users
     End Sub
 
@@ -395,7 +395,7 @@ Check_For_NEW_ACT_Users_Error:
         Dim iTotal_Number_Of_Users As Integer
         Dim iCounter As Integer
         Dim myValue As Object
-        Dim strKey As String
+        Dim strCheckpoint As String
 
         Dim Records As New ADODB.Recordset
 
@@ -439,13 +439,13 @@ Next_Record:
 
             Records.MovePrevious()
         Loop
-        strKey = "chkusers10013"
+        strCheckpoint = "chkusers10013"
 Exit_Remove_Non_Existent_Users:
 
         Close_Records(Records)
         Exit Sub
 Remove_Non_Existent_Users_Error:
-        MsgBox("Error at: " & strKey & " on Remove Non-Existent Users . Error: " & Err.Description, , "torvolio Sync")
+        MsgBox("Error at: " & strCheckpoint & " on Remove Non-Existent Users . Error: " & Err.Description, , "torvolio Sync")
         Resume Exit_Remove_Non_Existent_Users
     End Sub
 
