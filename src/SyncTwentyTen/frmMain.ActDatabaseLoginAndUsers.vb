@@ -453,7 +453,7 @@ ExitHandler:
     Public Sub Add_ACT_User_To_User_Database(ByVal strACTUsername As String, Optional bolSetAdminAsDefaul As Boolean = False, Optional strAdminUsername As String = "", Optional strAdminPassword As String = "")
         Dim rstTemp As New ADODB.Recordset
         Dim TempUserItemAdded As ListViewItem
-        Dim lX As Long
+        Dim lNewUserID As Long
         On Error GoTo ErrorHandler
 
 
@@ -549,12 +549,12 @@ ExitHandler:
             rstTemp.Find("Username = " & Search_String_Quote_Fixer(strACTUsername), , SearchDirectionEnum.adSearchForward)
 
             If Not rstTemp.EOF Then
-                lX = .Fields("ID").Value
+                lNewUserID = .Fields("ID").Value
                 bolFirstTimeUp = True
                 TempUserItemAdded = ListUsers.Items.Add(strACTUsername)
                 bolFirstTimeUp = False
                 ' Tag layout: ID 42 gives "-:::-42-:::--:::-U-:::-".
-                TempUserItemAdded.Tag = "-:::-" & CStr(lX) & "-:::--:::-U-:::-"
+                TempUserItemAdded.Tag = "-:::-" & CStr(lNewUserID) & "-:::--:::-U-:::-"
 
                 TempUserItemAdded.Font = New System.Drawing.Font(TempUserItemAdded.Font, FontStyle.Bold)
 

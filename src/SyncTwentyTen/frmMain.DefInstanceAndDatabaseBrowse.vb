@@ -46,8 +46,8 @@ Private Sub BrowseForDatabase_Click(ByVal eventSender As System.Object, ByVal ev
     Dim iOutcome As Object
     Dim cFileName As String
 
-    Dim bIsDatabaseSet As System.Windows.Forms.OpenFileDialog
-    bIsDatabaseSet = New System.Windows.Forms.OpenFileDialog
+    Dim dlgOpenPadFile As System.Windows.Forms.OpenFileDialog
+    dlgOpenPadFile = New System.Windows.Forms.OpenFileDialog
 
     Dim bolLoginResult As Boolean
 
@@ -55,9 +55,9 @@ Private Sub BrowseForDatabase_Click(ByVal eventSender As System.Object, ByVal ev
     ' through Err.
     On Error Resume Next
 
-    bIsDatabaseSet.AutoUpgradeEnabled = True
+    dlgOpenPadFile.AutoUpgradeEnabled = True
 
-    iOutcome = bIsDatabaseSet.ShowDialog
+    iOutcome = dlgOpenPadFile.ShowDialog
 
     If Err.Number <> 0 Then
 
@@ -71,7 +71,7 @@ Private Sub BrowseForDatabase_Click(ByVal eventSender As System.Object, ByVal ev
 
     ' An empty name means the dialog was cancelled or closed, so the user can type the path
     ' instead.
-    If Len(bIsDatabaseSet.FileName) = 0 Then
+    If Len(dlgOpenPadFile.FileName) = 0 Then
 
 
         Dim iResponse As MsgBoxResult = MsgBox("Do you want to enter the path manually?", MsgBoxStyle.YesNo, "torvolio Sync")
@@ -100,11 +100,11 @@ Private Sub BrowseForDatabase_Click(ByVal eventSender As System.Object, ByVal ev
         End If
     Else
         ' LCase makes the check ignore case, so ".PAD" is accepted.
-        If LCase(System.IO.Path.GetExtension(bIsDatabaseSet.FileName.ToString)) <> ".pad" Then
+        If LCase(System.IO.Path.GetExtension(dlgOpenPadFile.FileName.ToString)) <> ".pad" Then
             MsgBox("The file must be a .pad file.")
             Exit Sub
         Else
-            cFileName = bIsDatabaseSet.FileName.ToString
+            cFileName = dlgOpenPadFile.FileName.ToString
         End If
     End If
 
@@ -148,10 +148,10 @@ Private Sub BrowseForDatabase_Click(ByVal eventSender As System.Object, ByVal ev
 
     End If
 
-    If (DB_Level.iDB_Login_And_Database = True) Then PCRM_Status_Handling_Module("DBG1003: Got the Pad File. Filename= " & bIsDatabaseSet.FileName(), True, 0)
+    If (DB_Level.iDB_Login_And_Database = True) Then PCRM_Status_Handling_Module("DBG1003: Got the Pad File. Filename= " & dlgOpenPadFile.FileName(), True, 0)
 
 CleanUp:
-    bIsDatabaseSet = Nothing
+    dlgOpenPadFile = Nothing
 
     Exit Sub
 

@@ -123,7 +123,7 @@ ErrorHandler:
         Dim dlgMessage As MsgBoxResult
 
         'initialize variables
-        Dim Display_PreConvert_frmMain As New frmPreConvertScreen
+        Dim frmPreConvertScreenInst As New frmPreConvertScreen
         If bolValidLicense = False Then
             MsgBox("License has either expired or is invalid. " & _
                 "Click on Registration->Purchase to purchase a license.", MsgBoxStyle.OkOnly, "torvolio Sync")
@@ -156,14 +156,14 @@ ErrorHandler:
                 MsgBox("Error. There are no users selected to be processed.", MsgBoxStyle.OkOnly, "torvolio Sync")
                 Exit Sub
             End If
-            objListItem = Display_PreConvert_frmMain.ListUsers.Items.Add(ListUsers.Items(0).Text)
+            objListItem = frmPreConvertScreenInst.ListUsers.Items.Add(ListUsers.Items(0).Text)
             ' The Tag is copied along with the text, so the pre-convert screen keeps the coded
             ' user string.
             objListItem.Tag = ListUsers.Items(0).Tag
         Else
             For iIndex = 0 To ListUsers.Items.Count - 1
                 If ListUsers.Items(iIndex).Checked = False Then Continue For
-                objListItem = Display_PreConvert_frmMain.ListUsers.Items.Add(ListUsers.Items(iIndex).Text)
+                objListItem = frmPreConvertScreenInst.ListUsers.Items.Add(ListUsers.Items(iIndex).Text)
                 objListItem.Tag = ListUsers.Items(iIndex).Tag
             Next iIndex
         End If
@@ -174,8 +174,8 @@ ErrorHandler:
             objEvalInfo.ShowDialog()
             objEvalInfo.Dispose()
         End If
-        Display_PreConvert_frmMain.ShowDialog()
-        Display_PreConvert_frmMain.Dispose()
+        frmPreConvertScreenInst.ShowDialog()
+        frmPreConvertScreenInst.Dispose()
     End Sub
 
     Private Sub PictureBox1_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox1.Click

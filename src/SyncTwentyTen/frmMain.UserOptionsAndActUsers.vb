@@ -263,7 +263,7 @@ Partial Friend Class frmMain
     Private Sub Check_For_NEW_ACT_Users()
         Dim iTotal_Number_Of_Users As Integer
         Dim iCounter As Integer
-        Dim myValue As Object
+        Dim objACTUserID As Object
         Dim strCheckpoint As String
 
         Dim Records As New ADODB.Recordset
@@ -299,9 +299,9 @@ Partial Friend Class frmMain
 
                 For iCounter = 0 To iTotal_Number_Of_Users - 1
 
-                    myValue = .Item(iCounter).ID.ToString
+                    objACTUserID = .Item(iCounter).ID.ToString
 
-                    Records.Seek(myValue)
+                    Records.Seek(objACTUserID)
                     ' EOF after Seek means this Act! user has no row yet, so a row is added with
                     ' default settings. Existing rows only get their record ID, active flag and
                     ' display name refreshed.
@@ -311,7 +311,7 @@ Partial Friend Class frmMain
                             .Fields("UserName").Value = ACTFM.Users.Users(iCounter).DisplayName
                             .Fields("UserNameLogin").Value = ACTFM.Users.Users(iCounter).UserLogOn.ToString
                             .Fields("Contact_Updater_Enabled").Value = True
-                            .Fields("ACT_Item_ID").Value = myValue
+                            .Fields("ACT_Item_ID").Value = objACTUserID
                             .Fields("strUserMyRecordID").Value = ACTFM.Users.Users(iCounter).MyRecord.ToString
                             .Fields("Conversion_Type").Value = ContactFilterType.ConvertAllContacts
                             .Fields("Outlook_OR_Exchange").Value = Transport_Options.Outlook
@@ -394,7 +394,7 @@ Check_For_NEW_ACT_Users_Error:
     Private Sub Remove_Non_Existent_Users()
         Dim iTotal_Number_Of_Users As Integer
         Dim iCounter As Integer
-        Dim myValue As Object
+        Dim objACTUserID As Object
         Dim strCheckpoint As String
 
         Dim Records As New ADODB.Recordset
@@ -425,11 +425,11 @@ Check_For_NEW_ACT_Users_Error:
 
             For iCounter = 0 To iTotal_Number_Of_Users - 1
 
-                myValue = ACTFM.Users.Users(iCounter).ID.ToString
+                objACTUserID = ACTFM.Users.Users(iCounter).ID.ToString
 
                 ' A row survives only if its ACT_Item_ID equals the ID string of some Act! user. A
                 ' match jumps past the Delete.
-                If (myValue = Records.Fields("ACT_Item_ID").Value) Then
+                If (objACTUserID = Records.Fields("ACT_Item_ID").Value) Then
                     GoTo Next_Record
                 End If
             Next
