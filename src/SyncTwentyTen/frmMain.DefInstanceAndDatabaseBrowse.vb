@@ -43,7 +43,6 @@ Private Sub BrowseForDatabase_Click(ByVal eventSender As System.Object, ByVal ev
 
     On Error GoTo ErrorHandler
 
-    Dim iOutcome As Object
     Dim cFileName As String
 
     Dim dlgOpenPadFile As System.Windows.Forms.OpenFileDialog
@@ -57,7 +56,7 @@ Private Sub BrowseForDatabase_Click(ByVal eventSender As System.Object, ByVal ev
 
     dlgOpenPadFile.AutoUpgradeEnabled = True
 
-    iOutcome = dlgOpenPadFile.ShowDialog
+    dlgOpenPadFile.ShowDialog()
 
     If Err.Number <> 0 Then
 

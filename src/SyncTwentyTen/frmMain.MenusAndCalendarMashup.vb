@@ -11,8 +11,6 @@ Partial Friend Class frmMain
 	Dim Current_Conversion_Frame As System.Windows.Forms.GroupBox
 
 	Public Sub Check_For_Act_Processes_Running()
-		Dim proc As Process
-		proc = System.Diagnostics.Process.GetCurrentProcess
 		Dim theProcesses() As Process
 		theProcesses = System.Diagnostics.Process.GetProcessesByName("Act.Outlook")
 		' GetProcessesByName returns an empty array when nothing matches, and UBound of an empty

@@ -243,8 +243,6 @@ Proc_Error:
 
     Private Sub txtExtensionPhone_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtExtensionPhone.TextChanged
 
-        Dim msg As String
-        msg = txtExtensionPhone.Text
         Check_If_Database_Can_Be_Updated()
 
     End Sub
