@@ -454,13 +454,13 @@ Proc_Error:
             GoTo Proc_Exit
         Else
 
-            Dim strCheckMessage1 As String
+            Dim strMessageClass As String
 
             ' IndexOf is a substring test, so custom classes derived from IPM.Appointment pass.
             ' The warning does not block saving the selection.
-            strCheckMessage1 = appoint_Folder.DefaultMessageClass
+            strMessageClass = appoint_Folder.DefaultMessageClass
 
-            If strCheckMessage1.IndexOf("IPM.Appointment") < 0 Then MsgBox("The defaul Item Type for the folder you selected is not Appointments and may generate Sync Errors.", MsgBoxStyle.OkOnly, "torvolio Sync")
+            If strMessageClass.IndexOf("IPM.Appointment") < 0 Then MsgBox("The defaul Item Type for the folder you selected is not Appointments and may generate Sync Errors.", MsgBoxStyle.OkOnly, "torvolio Sync")
 
             strFolderName = appoint_Folder.Name
             strFolderID = appoint_Folder.EntryID

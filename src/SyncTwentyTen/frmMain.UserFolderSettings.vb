@@ -23,7 +23,7 @@ Partial Class frmMain
         Dim rstRecUsers As New ADODB.Recordset
         Dim bolAtEnd As Boolean = False
         Dim strContactTable As String
-        Dim iLoop As GlobalVariables.Table_Creation_ID
+        Dim objContactTable As GlobalVariables.Table_Creation_ID
         On Error GoTo NoContactFolderError
         Call Database_Access_Routines.PCRM_Status_Handling_Module("Set Contact Folder Settings For User. 001", True, 0)
         Call Database_Access_Routines.Open_Records("Users", ADODB.CursorLocationEnum.adUseServer, "Select Contact Folder: 2", rstRecUsers)
@@ -65,8 +65,8 @@ Partial Class frmMain
                 .Fields("User_Contacts_Database_Shared").Value = True
                 strContactTable = Database_Access_Routines.Check_For_DBNull_String_With_Value(.Fields("User_Contacts_Database").Value)
                 d_Intelligent_Calendar_Update_Date.Value = d_ACT_BeginDate
-                iLoop.strTableName = strContactTable
-                iLoop.bolNewTable = False
+                objContactTable.strTableName = strContactTable
+                objContactTable.bolNewTable = False
                 ' The other user's row is saved and reloaded before Find moves the cursor to this
                 ' user's row.
                 .Update()
@@ -95,7 +95,7 @@ Partial Class frmMain
                 Call Database_Access_Routines.PCRM_Status_Handling_Module("Set Contact Folder Settings For User. 007", True, 0)
                 ' The name search moves the cursor, so this user's row is found again from the
                 ' first record.
-                iLoop = Retrieve_New_Contact_Table_Name(rstRecUsers)
+                objContactTable = Retrieve_New_Contact_Table_Name(rstRecUsers)
                 Call Database_Access_Routines.PCRM_Status_Handling_Module("Set Contact Folder Settings For User. 008", True, 0)
                 If Not .BOF Then
                     .MoveFirst()
@@ -108,7 +108,7 @@ Partial Class frmMain
                     .Fields("Contact_Folder_EntryID").Value = strFolderEntryID
                     .Fields("Contact_Folder_StoreID").Value = strFolderStoreID
                     .Fields("Contact_Folder_Store_Name").Value = strStoreName
-                    .Fields("User_Contacts_Database").Value = iLoop.strTableName
+                    .Fields("User_Contacts_Database").Value = objContactTable.strTableName
                     .Fields("Convert_Private_Contacts").Value = True
                     .Fields("User_Contacts_Database_Shared").Value = False
                     Call Database_Access_Routines.PCRM_Status_Handling_Module("Set Contact Folder Settings For User. 011", True, 0)
@@ -145,8 +145,8 @@ Partial Class frmMain
             Call Database_Access_Routines.PCRM_Status_Handling_Module("Set Contact Folder Settings For User. 018", True, 0)
             ' Runs for a reused table and for a shared table alike, so that existing table is
             ' emptied. A table newly created by Retrieve_New_Contact_Table_Name is left as it is.
-            If Not iLoop.bolNewTable Then
-                Call actLOGIN.Delete_All_Records_In_Recordset(iLoop.strTableName)
+            If Not objContactTable.bolNewTable Then
+                Call actLOGIN.Delete_All_Records_In_Recordset(objContactTable.strTableName)
             End If
             Call Database_Access_Routines.PCRM_Status_Handling_Module("Set Contact Folder Settings For User. 019", True, 0)
         End With

@@ -184,7 +184,7 @@ ErrorHandler:
         Dim strFolderName, strFolderID, strStoreID As String
         Dim bolRDOSessionStarted As Boolean
         Dim bolJustStarted As Boolean = True
-        Dim strTempOP As String
+        Dim strMessageClass As String
         Dim objShowNewFolder As Object = Nothing
 
         ' Users without modify rights leave before anything is saved or opened. Pending changes
@@ -313,10 +313,10 @@ ErrorHandler:
         End If
         If objShowNewFolder Is Nothing = False Then
             PCRM_Status_Handling_Module("Selecting Contacts Folder. 016", True, 0)
-            strTempOP = objShowNewFolder.DefaultMessageClass
+            strMessageClass = objShowNewFolder.DefaultMessageClass
             ' This match is case-sensitive, and it only raises a warning. Classes such as
             ' "IPM.Contact.Custom" pass, and other folders are still saved.
-            If strTempOP.IndexOf("IPM.Contact") < 0 Then
+            If strMessageClass.IndexOf("IPM.Contact") < 0 Then
                 MsgBox("The defaul Item Type for the folder you selected is not Contacts and may generate Sync Errors.", _
                         MsgBoxStyle.OkOnly, "torvolio Sync")
             End If
