@@ -11,8 +11,6 @@ Partial Friend Class frmMain
 	Dim Current_Conversion_Frame As System.Windows.Forms.GroupBox
 
 	Public Sub Check_For_Act_Processes_Running()
-		Dim proc As Process
-		proc = System.Diagnostics.Process.GetCurrentProcess
 		Dim theProcesses() As Process
 		theProcesses = System.Diagnostics.Process.GetProcessesByName("Act.Outlook")
 		' GetProcessesByName returns an empty array when nothing matches, and UBound of an empty
@@ -199,28 +197,28 @@ ErrorHandler:
         chkIncludePrivate.Enabled = True
 
         Select Case ComboConversionType.SelectedIndex
-            Case 0 'All - Calendar and contact
+            Case ContactFilterType.ConvertAllContacts 'All - Calendar and contact
                 Current_Conversion_Frame = frameConvertAll
-            Case 1 'Calendar converts all calendar events, contact calendar converts contact calendar events
+            Case ContactFilterType.ConvertCalendarOnly 'Calendar converts all calendar events, contact calendar converts contact calendar events
                 Current_Conversion_Frame = frameConvertCalendar
                 StatusBar1.Panels(1).Text = ""
-            Case 2 'Group Convert
+            Case ContactFilterType.ConvertGroupsOnly 'Group Convert
                 Current_Conversion_Frame = frameGroupConvert
                 StatusBar1.Panels(1).Text = ""
-            Case 3 'Activities as Notes
+            Case ContactFilterType.ConvertOnlyCalendarAndTodos 'Activities as Notes
                 Current_Conversion_Frame = frameActivitesNote
                 StatusBar1.Panels(1).Text = ""
-            Case 4 'Private Calendar Items
+            Case ContactFilterType.PrivateCalendarFolderSync 'Private Calendar Items
                 ' Cases 4 and 5 share one frame, so the heading and explanation are rewritten each
                 ' time to tell them apart.
                 Current_Conversion_Frame = frameOnlyPrivateContacts
                 lblPrivateCalendarHeading.Text = "Private Calendar Only"
                 lblPrivateCalendarExplanation.Text = "Only items marked private will be synchronized."
-            Case 5 'Emails only
+            Case ContactFilterType.Process_Only_Email 'Emails only
                 Current_Conversion_Frame = frameOnlyPrivateContacts
                 lblPrivateCalendarHeading.Text = "Only Integrate Emails"
                 lblPrivateCalendarExplanation.Text = "Only Emails will be integrated for this user."
-            Case 6 'Calendar Mashup
+            Case ContactFilterType.Calendar_Export_Mashup 'Calendar Mashup
                 Current_Conversion_Frame = frameCalendarMashup
                 'Open list of users calendar mashup
                 Display_Calendar_Mashup_Users()
@@ -294,18 +292,18 @@ ErrorHandler:
         ' Val keeps the query numeric: "12abc" becomes 12, and empty or non-numeric text becomes
         ' 0. If the open fails, the table and index are created and filled with this user's rows
         ' before trying again.
-        If Open_Records("SELECT * FROM CalendarMashupMainDB Where ((USER_ID) = " & Val(txtA2OID.Text) & ")", 3, "Display Calendar Mashup.", User_List_rs) <> 1 Then
+        If Open_Records("SELECT * FROM CalendarMashupMainDB Where ((USER_ID) = " & Val(txtA2OID.Text) & ")", ADODB.CursorLocationEnum.adUseClient, "Display Calendar Mashup.", User_List_rs) <> 1 Then
             'open again
             Create_Index_Tablename("CalendarMashupMainDB", IndexTableType.iCalendarMashup)
             Add_Users_TO_New_Calendar_Mashup()
-            Open_Records("SELECT * FROM CalendarMashupMainDB Where ((USER_ID) = " & Val(txtA2OID.Text) & ")", 3, "Display Calendar Mashup.3 ", User_List_rs)
+            Open_Records("SELECT * FROM CalendarMashupMainDB Where ((USER_ID) = " & Val(txtA2OID.Text) & ")", ADODB.CursorLocationEnum.adUseClient, "Display Calendar Mashup.3 ", User_List_rs)
         Else
             'Add missing users
             If User_List_rs.RecordCount = 0 Then
                 Close_Records(User_List_rs)
                 Add_Users_TO_New_Calendar_Mashup()
                 User_List_rs = New ADODB.Recordset
-                Open_Records("SELECT * FROM CalendarMashupMainDB Where ((USER_ID) = " & Val(txtA2OID.Text) & ")", 3, "Display Calendar Mashup.", User_List_rs)
+                Open_Records("SELECT * FROM CalendarMashupMainDB Where ((USER_ID) = " & Val(txtA2OID.Text) & ")", ADODB.CursorLocationEnum.adUseClient, "Display Calendar Mashup.", User_List_rs)
             End If
         End If
         If Not User_List_rs.BOF Then User_List_rs.MoveFirst()
@@ -375,7 +373,7 @@ ErrorHandler:
 
         On Error GoTo ErrorHandler
 
-        If Open_Records("CalendarMashupMainDB", 3, "Display Calendar Mashup 2.", Mashup_User_rs) <> 1 Then
+        If Open_Records("CalendarMashupMainDB", ADODB.CursorLocationEnum.adUseClient, "Display Calendar Mashup 2.", Mashup_User_rs) <> 1 Then
             MsgBox("Error on opening Calendar Mashup database. Error: " & Err.Description)
             Exit Sub
         End If
@@ -422,7 +420,7 @@ ErrorHandler:
         Dim Current_List_Item As ListViewItem
 
         'Get list of ACT users and add to list and update
-        If Open_Records("CalendarMashupMainDB", 3, "Update Calendar Mashup for User.", Current_Calendar_Mashup_Users_rs) <> 1 Then Exit Sub
+        If Open_Records("CalendarMashupMainDB", ADODB.CursorLocationEnum.adUseClient, "Update Calendar Mashup for User.", Current_Calendar_Mashup_Users_rs) <> 1 Then Exit Sub
         If Not Current_Calendar_Mashup_Users_rs.BOF Then Current_Calendar_Mashup_Users_rs.MoveFirst()
 
         For Each Current_List_Item In ListCalendarMashup.Items

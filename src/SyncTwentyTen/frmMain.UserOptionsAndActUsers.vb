@@ -156,7 +156,7 @@ Partial Friend Class frmMain
 
                         Dim Records As New ADODB.Recordset
 
-                        Open_Records(strRow, ADODB.CursorTypeEnum.adOpenDynamic, "UserItemChecked", Records)
+                        Open_Records(strRow, ADODB.CursorLocationEnum.adUseServer, "UserItemChecked", Records)
 
                         'make sure in run time that there is a value in the recordset
                         If Not Records.EOF Then
@@ -263,8 +263,8 @@ Partial Friend Class frmMain
     Private Sub Check_For_NEW_ACT_Users()
         Dim iTotal_Number_Of_Users As Integer
         Dim iCounter As Integer
-        Dim myValue As Object
-        Dim strKey As String
+        Dim objACTUserID As Object
+        Dim strCheckpoint As String
 
         Dim Records As New ADODB.Recordset
 
@@ -286,9 +286,9 @@ Partial Friend Class frmMain
         Records.Index = "ACT_Item_ID"
 
         On Error GoTo Check_For_NEW_ACT_Users_Error
-        ' strKey records how far the method got, for the error message. It only changes after the
+        ' strCheckpoint records how far the method got, for the error message. It only changes after the
         ' loop completes.
-        strKey = "chkusers10002"
+        strCheckpoint = "chkusers10002"
         If ACTFM.IsLoggedOn Then
             With ACTFM.Users.Users
                 iTotal_Number_Of_Users = .Count
@@ -299,9 +299,9 @@ Partial Friend Class frmMain
 
                 For iCounter = 0 To iTotal_Number_Of_Users - 1
 
-                    myValue = .Item(iCounter).ID.ToString
+                    objACTUserID = .Item(iCounter).ID.ToString
 
-                    Records.Seek(myValue)
+                    Records.Seek(objACTUserID)
                     ' EOF after Seek means this Act! user has no row yet, so a row is added with
                     ' default settings. Existing rows only get their record ID, active flag and
                     ' display name refreshed.
@@ -311,10 +311,10 @@ Partial Friend Class frmMain
                             .Fields("UserName").Value = ACTFM.Users.Users(iCounter).DisplayName
                             .Fields("UserNameLogin").Value = ACTFM.Users.Users(iCounter).UserLogOn.ToString
                             .Fields("Contact_Updater_Enabled").Value = True
-                            .Fields("ACT_Item_ID").Value = myValue
+                            .Fields("ACT_Item_ID").Value = objACTUserID
                             .Fields("strUserMyRecordID").Value = ACTFM.Users.Users(iCounter).MyRecord.ToString
-                            .Fields("Conversion_Type").Value = 0
-                            .Fields("Outlook_OR_Exchange").Value = 0
+                            .Fields("Conversion_Type").Value = ContactFilterType.ConvertAllContacts
+                            .Fields("Outlook_OR_Exchange").Value = Transport_Options.Outlook
                             .Fields("Add_Name_To_Subject_Line").Value = True
                             .Fields("Include_Private_Activities").Value = True
                             .Fields("Add_Phone_Number_To_Activity").Value = True
@@ -375,7 +375,7 @@ Partial Friend Class frmMain
                 Next
             End With
         End If
-        strKey = "chkusers10013"
+        strCheckpoint = "chkusers10013"
 Exit_Check_For_NEW_ACT_Users:
 
         Close_Records(Records)
@@ -386,7 +386,7 @@ Exit_Check_For_NEW_ACT_Users:
 ' Every error resumes at the exit label, so the recordset is always closed and the header is still
 ' updated.
 Check_For_NEW_ACT_Users_Error:
-        MsgBox("Error at: " & strKey & " on Add ACT Users To User Database. Error: " & Err.Description, , "torvolio Sync")
+        MsgBox("Error at: " & strCheckpoint & " on Add ACT Users To User Database. Error: " & Err.Description, , "torvolio Sync")
         Resume Exit_Check_For_NEW_ACT_Users
     End Sub
 
@@ -394,8 +394,8 @@ Check_For_NEW_ACT_Users_Error:
     Private Sub Remove_Non_Existent_Users()
         Dim iTotal_Number_Of_Users As Integer
         Dim iCounter As Integer
-        Dim myValue As Object
-        Dim strKey As String
+        Dim objACTUserID As Object
+        Dim strCheckpoint As String
 
         Dim Records As New ADODB.Recordset
 
@@ -425,11 +425,11 @@ Check_For_NEW_ACT_Users_Error:
 
             For iCounter = 0 To iTotal_Number_Of_Users - 1
 
-                myValue = ACTFM.Users.Users(iCounter).ID.ToString
+                objACTUserID = ACTFM.Users.Users(iCounter).ID.ToString
 
                 ' A row survives only if its ACT_Item_ID equals the ID string of some Act! user. A
                 ' match jumps past the Delete.
-                If (myValue = Records.Fields("ACT_Item_ID").Value) Then
+                If (objACTUserID = Records.Fields("ACT_Item_ID").Value) Then
                     GoTo Next_Record
                 End If
             Next
@@ -439,13 +439,13 @@ Next_Record:
 
             Records.MovePrevious()
         Loop
-        strKey = "chkusers10013"
+        strCheckpoint = "chkusers10013"
 Exit_Remove_Non_Existent_Users:
 
         Close_Records(Records)
         Exit Sub
 Remove_Non_Existent_Users_Error:
-        MsgBox("Error at: " & strKey & " on Remove Non-Existent Users . Error: " & Err.Description, , "torvolio Sync")
+        MsgBox("Error at: " & strCheckpoint & " on Remove Non-Existent Users . Error: " & Err.Description, , "torvolio Sync")
         Resume Exit_Remove_Non_Existent_Users
     End Sub
 

@@ -30,9 +30,9 @@ Partial Friend Class frmMain
 
         On Error GoTo ErrorHandler
 
-        Dim strTest As String
+        Dim strCheckpoint As String
 
-        strTest = "DBG:20000: Open_New_ACT_Database. Filename= " & strNewACTDatabase
+        strCheckpoint = "DBG:20000: Open_New_ACT_Database. Filename= " & strNewACTDatabase
         If DB_Level.iDB_Login_And_Database = True Then
             PCRM_Status_Handling_Module("DBG:20000: Open_New_ACT_Database. Filename= " & strNewACTDatabase, True, 0)
         End If
@@ -40,19 +40,19 @@ Partial Friend Class frmMain
         Dim strAlertActPassword As String = ""
         Dim strAlertActUsername As String = ""
 
-        strTest = "DBG:20000-a: Open_New_ACT_Database. Filename= " & strNewACTDatabase
+        strCheckpoint = "DBG:20000-a: Open_New_ACT_Database. Filename= " & strNewACTDatabase
         If DB_Level.iDB_Login_And_Database = True Then
             PCRM_Status_Handling_Module("DBG:20000-a: Open_New_ACT_Database. Filename= " & strNewACTDatabase, True, 0)
         End If
 
         rstDatabaseSettings = New ADODB.Recordset
 
-        strTest = "DBG:20000-b: Open_New_ACT_Database. Filename= " & strNewACTDatabase
+        strCheckpoint = "DBG:20000-b: Open_New_ACT_Database. Filename= " & strNewACTDatabase
         If DB_Level.iDB_Login_And_Database = True Then
             PCRM_Status_Handling_Module("DBG:20000-b: Open_New_ACT_Database. Filename= " & strNewACTDatabase, True, 0)
         End If
 
-        strTest = "DBG:20001: Open_New_ACT_Database. Filename= " & strNewACTDatabase
+        strCheckpoint = "DBG:20001: Open_New_ACT_Database. Filename= " & strNewACTDatabase
         If DB_Level.iDB_Login_And_Database = True Then
             PCRM_Status_Handling_Module("DBG:20001: Open_New_ACT_Database. Filename= " & strNewACTDatabase, True, 0)
         End If
@@ -64,7 +64,7 @@ Partial Friend Class frmMain
         strActUsername = ""
         strActPassword = ""
 
-        strTest = "DBG:20002: Open_New_ACT_Database: Username: " & strActUsername
+        strCheckpoint = "DBG:20002: Open_New_ACT_Database: Username: " & strActUsername
         If DB_Level.iDB_Login_And_Database = True Then
             PCRM_Status_Handling_Module("DBG:20002: Open_New_ACT_Database: Username: " & strActUsername, True, 0)
         End If
@@ -95,7 +95,7 @@ Partial Friend Class frmMain
             ' being skipped.
             On Error GoTo ErrorHandler
 
-            strTest = "OFL:2004"
+            strCheckpoint = "OFL:2004"
             If tmprecLoginInfo.bolLoginSuccess = True Then 'Login to the Act! database was successful
 
                 ' Returns False before anything stored is changed.
@@ -103,22 +103,22 @@ Partial Friend Class frmMain
                     Exit Function
                 End If
 
-                strTest = "Open_New_ACT_Database 3"
+                strCheckpoint = "Open_New_ACT_Database 3"
                 If DB_Level.iDB_Login_And_Database = True Then
                     PCRM_Status_Handling_Module("Open_New_ACT_Database 3", True, 0)
                 End If
 
                 'ACTFM automatically opens the new database; no need to open it.
 
-                strTest = "Open_New_ACT_Database 6"
+                strCheckpoint = "Open_New_ACT_Database 6"
                 ListUsers.Items.Clear()
 
-                strTest = "Open_New_ACT_Database 7"
+                strCheckpoint = "Open_New_ACT_Database 7"
                 If DB_Level.iDB_Login_And_Database = True Then
                     PCRM_Status_Handling_Module("Open_New_ACT_Database 7", True, 0)
                 End If
                 Open_Records("Database_Setting", ADODB.CursorLocationEnum.adUseServer, "Browse File OK: 2", rstDatabaseSettings)
-                strTest = "Open_New_ACT_Database 8"
+                strCheckpoint = "Open_New_ACT_Database 8"
                 If DB_Level.iDB_Login_And_Database = True Then
                     PCRM_Status_Handling_Module("Open_New_ACT_Database 8", True, 0)
                 End If
@@ -127,17 +127,17 @@ Partial Friend Class frmMain
                 If rstDatabaseSettings.RecordCount = 0 Then
                     rstDatabaseSettings.AddNew()
                 End If
-                strTest = "Open_New_ACT_Database 9"
+                strCheckpoint = "Open_New_ACT_Database 9"
                 rstDatabaseSettings.Fields("Database").Value = strNewACTDatabase
                 rstDatabaseSettings.Fields("Username").Value = tmprecLoginInfo.strUsername
                 ' Only the stored copy is encrypted; the plain password stays in the text box and
                 ' in ACT_Admin_Password.
                 rstDatabaseSettings.Fields("Password").Value = MyEncryptor.EncryptData(tmprecLoginInfo.strPassword)
 
-                strTest = "Open_New_ACT_Database 10"
+                strCheckpoint = "Open_New_ACT_Database 10"
                 rstDatabaseSettings.Update()
 
-                strTest = "Open_New_ACT_Database 11"
+                strCheckpoint = "Open_New_ACT_Database 11"
                 Close_Records(rstDatabaseSettings)
 
                 txtDatabase.Text = strNewACTDatabase
@@ -154,7 +154,7 @@ Partial Friend Class frmMain
 
                 bolFirstTimeUp = False
 
-                strTest = "Open_New_ACT_Database 12"
+                strCheckpoint = "Open_New_ACT_Database 12"
                 If DB_Level.iDB_Login_And_Database = True Then
                     PCRM_Status_Handling_Module("Open_New_ACT_Database 12", True, 0)
                 End If
@@ -177,16 +177,16 @@ Partial Friend Class frmMain
 
                 Database_Access_Routines.Remove_All_Indexes(False, 30)
 
-                strTest = "Open_New_ACT_Database 13"
+                strCheckpoint = "Open_New_ACT_Database 13"
                 If DB_Level.iDB_Login_And_Database = True Then
                     PCRM_Status_Handling_Module("Open_New_ACT_Database 13", True, 0)
                 End If
-                strTest = "Open_New_ACT_Database 14"
+                strCheckpoint = "Open_New_ACT_Database 14"
                 actLOGIN.Delete_All_Records_In_Recordset("Field_Match")
                 If DB_Level.iDB_Login_And_Database = True Then
                     PCRM_Status_Handling_Module("Open_New_ACT_Database 14", True, 0)
                 End If
-                strTest = "Open_New_ACT_Database 15"
+                strCheckpoint = "Open_New_ACT_Database 15"
                 Add_ACT_Users_To_User_Database(bolSetSyncOption)
                 If DB_Level.iDB_Login_And_Database = True Then
                     PCRM_Status_Handling_Module("Open_New_ACT_Database 15", True, 0)
@@ -197,7 +197,7 @@ Partial Friend Class frmMain
                 Refresh_Activities_On_An_Open_ACTFM()
                 List_Activities_List_On_Interface()
 
-                strTest = "Open_New_ACT_Database 17"
+                strCheckpoint = "Open_New_ACT_Database 17"
                 actLOGIN.Initialize_Database_Fields()
 
                 If DB_Level.iDB_Login_And_Database = True Then
@@ -219,7 +219,7 @@ Partial Friend Class frmMain
                 Refresh_Opportunity_Lists()
                 Refresh_Activities_And_History_Types()
 
-                strTest = "Open_New_ACT_Database 18"
+                strCheckpoint = "Open_New_ACT_Database 18"
                 Return True
 
             Else
@@ -235,14 +235,14 @@ Partial Friend Class frmMain
             End If
         Loop
 
-        strTest = "Open_New_ACT_Database 19"
+        strCheckpoint = "Open_New_ACT_Database 19"
         If DB_Level.iDB_Login_And_Database = True Then
             PCRM_Status_Handling_Module("Open_New_ACT_Database 19", True, 0)
         End If
 
 ExitHandler:
 
-        strTest = "Open_New_ACT_Database 20"
+        strCheckpoint = "Open_New_ACT_Database 20"
         ' Reached on the failure and error paths; the success path already closed the recordset
         ' and returned.
         Close_Records(rstDatabaseSettings)
@@ -250,7 +250,7 @@ ExitHandler:
         Exit Function
 
 ErrorHandler:
-        PCRM_Status_Handling_Module("Error " & Err.Number & ", " & strTest & " on Open New ACT Database Login And set all fields. Error: " & Err.Description, True, 0)
+        PCRM_Status_Handling_Module("Error " & Err.Number & ", " & strCheckpoint & " on Open New ACT Database Login And set all fields. Error: " & Err.Description, True, 0)
         Resume ExitHandler
 
     End Function
@@ -290,7 +290,7 @@ ExitHandler:
         If ACTFM.IsLoggedOn Then
             Dim inum As Integer = ACTFM.Users.Users.Count
             If inum > 0 Then
-                Open_Records("Users", 2, "Add ACT users for user database: 5", rstTemp)
+                Open_Records("Users", ADODB.CursorLocationEnum.adUseServer, "Add ACT users for user database: 5", rstTemp)
                 'Now Enumerate over the users and fill in the user database.
 
                 For iUserCounter = 0 To inum - 1
@@ -335,9 +335,9 @@ ExitHandler:
 
                             .Fields("strUserMyRecordID").Value = ACTFM.Users.Users.Item(iUserCounter).MyRecord.ToString
 
-                            .Fields("Conversion_Type").Value = 0
+                            .Fields("Conversion_Type").Value = ContactFilterType.ConvertAllContacts
 
-                            .Fields("Outlook_OR_Exchange").Value = 0
+                            .Fields("Outlook_OR_Exchange").Value = Transport_Options.Outlook
                             .Fields("Add_Name_To_Subject_Line").Value = True
                             .Fields("Include_Private_Activities").Value = True
                             .Fields("Add_Phone_Number_To_Activity").Value = True
@@ -364,7 +364,7 @@ ExitHandler:
                             .Fields("Tag_Opportunities").Value = False
                             .Fields("Tag_Opportunities_Text").Value = "Opport: "
 
-                            .Fields("ActivitiesDateFilterOption").Value = 0
+                            .Fields("ActivitiesDateFilterOption").Value = ActivitiesFilterSetting.DoNot_Use_Date_Filter
                             .Fields("ActivitiesDateFilter").Value = Now()
                             .Fields("ActivitiesDateFilterMonthsBefore").Value = 6
 
@@ -453,11 +453,11 @@ ExitHandler:
     Public Sub Add_ACT_User_To_User_Database(ByVal strACTUsername As String, Optional bolSetAdminAsDefaul As Boolean = False, Optional strAdminUsername As String = "", Optional strAdminPassword As String = "")
         Dim rstTemp As New ADODB.Recordset
         Dim TempUserItemAdded As ListViewItem
-        Dim lX As Long
+        Dim lNewUserID As Long
         On Error GoTo ErrorHandler
 
 
-        Open_Records("Users", 2, "Add ACT users for user database: 5", rstTemp)
+        Open_Records("Users", ADODB.CursorLocationEnum.adUseServer, "Add ACT users for user database: 5", rstTemp)
 
         ' Find searches forward from the current row, so the cursor is moved to the start first.
         ' MoveFirst is skipped on an empty set, where it would raise.
@@ -488,7 +488,7 @@ ExitHandler:
             .Fields("Enabled").Value = False
             .Fields("ACT_Item_ID").Value = ""
 
-            .Fields("Conversion_Type").Value = 0
+            .Fields("Conversion_Type").Value = ContactFilterType.ConvertAllContacts
 
             .Fields("Contact_Updater_Enabled").Value = False
             .Fields("ActivitiesUpdaterEnabled").Value = False
@@ -523,7 +523,7 @@ ExitHandler:
             .Fields("Tag_Opportunities").Value = False
             .Fields("Tag_Opportunities_Text").Value = "Opport: "
 
-            .Fields("ActivitiesDateFilterOption").Value = 0
+            .Fields("ActivitiesDateFilterOption").Value = ActivitiesFilterSetting.DoNot_Use_Date_Filter
             .Fields("ActivitiesDateFilter").Value = Now()
             .Fields("ActivitiesDateFilterMonthsBefore").Value = 6
 
@@ -549,12 +549,12 @@ ExitHandler:
             rstTemp.Find("Username = " & Search_String_Quote_Fixer(strACTUsername), , SearchDirectionEnum.adSearchForward)
 
             If Not rstTemp.EOF Then
-                lX = .Fields("ID").Value
+                lNewUserID = .Fields("ID").Value
                 bolFirstTimeUp = True
                 TempUserItemAdded = ListUsers.Items.Add(strACTUsername)
                 bolFirstTimeUp = False
                 ' Tag layout: ID 42 gives "-:::-42-:::--:::-U-:::-".
-                TempUserItemAdded.Tag = "-:::-" & CStr(lX) & "-:::--:::-U-:::-"
+                TempUserItemAdded.Tag = "-:::-" & CStr(lNewUserID) & "-:::--:::-U-:::-"
 
                 TempUserItemAdded.Font = New System.Drawing.Font(TempUserItemAdded.Font, FontStyle.Bold)
 

@@ -24,7 +24,7 @@ Partial Friend Class frmMain
 
         Dim rst_Prefs As ADODB.Recordset = New ADODB.Recordset
 
-        Open_Records("User_Body_Text_Settings", 2, "Update User Body Text Settings Settings", rst_Prefs)
+        Open_Records("User_Body_Text_Settings", ADODB.CursorLocationEnum.adUseServer, "Update User Body Text Settings Settings", rst_Prefs)
 
         ' MoveFirst is skipped on an empty recordset. The Find then ends at EOF and a new row is
         ' added for this user.
@@ -115,7 +115,7 @@ Proc_Error:
 
         Dim rst_Prefs As ADODB.Recordset = New ADODB.Recordset
 
-        Open_Records("User_Sync_Settings", 2, "Update User Sync Settings Settings", rst_Prefs)
+        Open_Records("User_Sync_Settings", ADODB.CursorLocationEnum.adUseServer, "Update User Sync Settings Settings", rst_Prefs)
 
         If rst_Prefs.BOF = False Then rst_Prefs.MoveFirst()
         rst_Prefs.Find("User_IndexID = " & strUserID)
@@ -243,8 +243,6 @@ Proc_Error:
 
     Private Sub txtExtensionPhone_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtExtensionPhone.TextChanged
 
-        Dim msg As String
-        msg = txtExtensionPhone.Text
         Check_If_Database_Can_Be_Updated()
 
     End Sub
@@ -456,13 +454,13 @@ Proc_Error:
             GoTo Proc_Exit
         Else
 
-            Dim strCheckMessage1 As String
+            Dim strMessageClass As String
 
             ' IndexOf is a substring test, so custom classes derived from IPM.Appointment pass.
             ' The warning does not block saving the selection.
-            strCheckMessage1 = appoint_Folder.DefaultMessageClass
+            strMessageClass = appoint_Folder.DefaultMessageClass
 
-            If strCheckMessage1.IndexOf("IPM.Appointment") < 0 Then MsgBox("The defaul Item Type for the folder you selected is not Appointments and may generate Sync Errors.", MsgBoxStyle.OkOnly, "torvolio Sync")
+            If strMessageClass.IndexOf("IPM.Appointment") < 0 Then MsgBox("The defaul Item Type for the folder you selected is not Appointments and may generate Sync Errors.", MsgBoxStyle.OkOnly, "torvolio Sync")
 
             strFolderName = appoint_Folder.Name
             strFolderID = appoint_Folder.EntryID
