@@ -783,7 +783,7 @@ Module GlobalVariables
     Private strMyEndKey321 As String = "<KEY_PART_1>"
     ''' <summary>
     ''' The key is joined as the same three parts, in the same order, as the key the main window (006)
-    ''' builds at load (frmMain.6.vb), so the engine reads the passwords that 006 stores. Changing any part or the join order gives a different key, and anything encrypted with
+    ''' builds at load (frmMain.FormLoad.vb), so the engine reads the passwords that 006 stores. Changing any part or the join order gives a different key, and anything encrypted with
     ''' the old key will not decrypt with the new one.
     ''' </summary>
     Public MyEncryptor As New MyDesEncryptor(strMyEndKey321 & strMyEnkKey1 & strMyEnkKey45)
