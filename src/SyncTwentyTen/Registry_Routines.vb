@@ -585,7 +585,7 @@ Module Registry_Routines
     ''' regCreate_Key_Value.
     ''' </summary>
     Public Sub Set_Registry_Data(ByVal Data_Number As Integer, ByRef strData As Object)
-        Dim biotest As Object
+        Dim BackgroundManagerExePath As Object
         Select Case Data_Number
             Case 1
                 regCreate_Key_Value(PersonalCRM1, WorkDirectory, strData, Registry.CurrentUser)
@@ -626,8 +626,8 @@ Module Registry_Routines
             Case 37
                 ' No separator is added, so Home_Directory must end with a backslash. For example,
                 ' "C:\App\" gives "C:\App\torvolio-Sync-Background-Manager.exe".
-                biotest = GlobalVariables.Home_Directory & "torvolio-Sync-Background-Manager.exe"
-                regCreate_Key_Value(Microsoft_Startup_Run_Register, BackgroundStartupRegister, biotest, Registry.CurrentUser)
+                BackgroundManagerExePath = GlobalVariables.Home_Directory & "torvolio-Sync-Background-Manager.exe"
+                regCreate_Key_Value(Microsoft_Startup_Run_Register, BackgroundStartupRegister, BackgroundManagerExePath, Registry.CurrentUser)
             Case 40
                 regCreate_Key_Value(PersonalCRM1, UseMapiTables, strData, Registry.CurrentUser)
             Case 41
