@@ -111,7 +111,7 @@ Public Class frmTestEmailParsingStrategy
         Dim lngTotalItemCount As Integer
         Dim myActivityItems As Redemption.RDOItems
         Dim rdoEmail As Redemption.RDOMail
-        Dim mividItems As ListViewItem
+        Dim lviEmail As ListViewItem
         Dim strIdentifierMatch As String
         Dim strSubjectLineMatch As String
 
@@ -213,12 +213,12 @@ Public Class frmTestEmailParsingStrategy
             End Select
 
             'We are good to go
-            mividItems = ListEmails.Items.Add(rdoEmail.Subject)
-            mividItems.SubItems.Add(rdoEmail.ReceivedTime)
-            mividItems.SubItems.Add(Get_SMTP_Email_From_Address_From_Email(rdoEmail))
-            mividItems.SubItems.Add(rdoEmail.To)
+            lviEmail = ListEmails.Items.Add(rdoEmail.Subject)
+            lviEmail.SubItems.Add(rdoEmail.ReceivedTime)
+            lviEmail.SubItems.Add(Get_SMTP_Email_From_Address_From_Email(rdoEmail))
+            lviEmail.SubItems.Add(rdoEmail.To)
             ' SelectedIndexChanged and Button3 find the email through the EntryID kept in Tag.
-            mividItems.Tag = rdoEmail.EntryID
+            lviEmail.Tag = rdoEmail.EntryID
 
         Next
 
@@ -238,7 +238,7 @@ Public Class frmTestEmailParsingStrategy
         Dim lstCurrentItem As ListViewItem
         Dim strParsedText As String
         Dim i As Integer
-        Dim xx As Integer
+        Dim iEndPosition As Integer
         Dim delimit As Integer
         Dim strResultsText As String
         Dim strContactFields As String
@@ -337,29 +337,29 @@ Public Class frmTestEmailParsingStrategy
                     ' LF alone has no CR, so everything after the label would be kept. "EL10" cuts
                     ' at the first LF for such bodies.
                     If (Len(myEmailParsingFields(i).strEndLabel) = 0) Or (myEmailParsingFields(i).strEndLabel = "EOL") Then
-                        xx = 0
-                        xx = InStr(1, strParsedText, vbCr)
+                        iEndPosition = 0
+                        iEndPosition = InStr(1, strParsedText, vbCr)
 
-                        If xx > 0 Then
-                            strParsedText = Trim(Strings.Left(strParsedText, xx - 1))
+                        If iEndPosition > 0 Then
+                            strParsedText = Trim(Strings.Left(strParsedText, iEndPosition - 1))
                         End If
 
                     ElseIf myEmailParsingFields(i).strEndLabel = "EL10" Then
-                        xx = 0
-                        xx = InStr(1, strParsedText, vbLf)
+                        iEndPosition = 0
+                        iEndPosition = InStr(1, strParsedText, vbLf)
 
-                        If xx > 0 Then
-                            strParsedText = Trim(Strings.Left(strParsedText, xx - 1))
+                        If iEndPosition > 0 Then
+                            strParsedText = Trim(Strings.Left(strParsedText, iEndPosition - 1))
                         End If
 
                     Else
                         ' Any other end label cuts at its first case-sensitive match. If it is not
                         ' found, everything after the start label is kept.
-                        xx = 0
-                        xx = InStr(1, strParsedText, myEmailParsingFields(i).strEndLabel)
+                        iEndPosition = 0
+                        iEndPosition = InStr(1, strParsedText, myEmailParsingFields(i).strEndLabel)
 
-                        If xx > 0 Then
-                            strParsedText = Trim(Strings.Left(strParsedText, xx - 1))
+                        If iEndPosition > 0 Then
+                            strParsedText = Trim(Strings.Left(strParsedText, iEndPosition - 1))
                         End If
                     End If
 
@@ -583,7 +583,7 @@ ErrHandler:
         Dim result As String
         Dim i As Integer
         Dim j As Integer
-        Dim temp1 As String
+        Dim strDateText As String
 
         On Error GoTo ErrHandler
 
@@ -598,30 +598,30 @@ ErrHandler:
         i = strTextToParse.IndexOf(strLabel)
 
         If i < 0 Then Return ""
-        temp1 = strTextToParse
+        strDateText = strTextToParse
 
         ' IndexOf is 0-based but Mid is 1-based and rejects a start of 0, so i is turned into the
         ' 1-based position of the label.
         i = i + 1
 
         'Now, find the next vbcrlf after the date success. If there is an issue here, it means parsing was not successful. Return empty.
-        j = temp1.IndexOf(vbLf, i)
+        j = strDateText.IndexOf(vbLf, i)
 
         ' j is -1 when no LF follows the label, and the slice then runs to the end of the text.
         If j > i Then
             'We have our end of text string
-            temp1 = Mid(temp1, i, j - i + 1)
+            strDateText = Mid(strDateText, i, j - i + 1)
         Else
-            temp1 = Mid(temp1, i, strTextToParse.Length - i + 1)
+            strDateText = Mid(strDateText, i, strTextToParse.Length - i + 1)
         End If
 
         ' Replace removes every copy of the label in the slice, not only the first.
-        temp1 = Replace(temp1, strLabel, "")
-        temp1 = Replace(temp1, vbCr, "")
-        temp1 = Replace(temp1, vbLf, "")
-        temp1 = Trim(temp1)
+        strDateText = Replace(strDateText, strLabel, "")
+        strDateText = Replace(strDateText, vbCr, "")
+        strDateText = Replace(strDateText, vbLf, "")
+        strDateText = Trim(strDateText)
 
-        Return temp1
+        Return strDateText
 
 NormalExit:
         Exit Function
