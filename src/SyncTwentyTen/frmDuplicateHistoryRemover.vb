@@ -42,13 +42,13 @@ Public Class frmDuplicateHistoryRemover
             Dim Current_User_To_Process As String = frmMainInterface.txtUsernameLogin.Text
             Dim Current_User_Password As String = frmMainInterface.txtACTUserPassword.Text
             Dim Current_Database As String = frmMainInterface.txtDatabase.Text
-            Dim u As Login_Record
+            Dim LoginResult As Login_Record
             ToolStripStatusLabel1.Text = "Opening Act! Database using Administration Login "
             Application.DoEvents()
             ' Each scan logs in again with the current values from the main form, and stops on
             ' failure before any contact is read.
-            u = ACT_Login_With_Username_And_Password(frmMainInterface.Current_User.Text, Current_User_To_Process, Current_User_Password, Current_Database, True)
-            If u.bolLoginSuccess = False Then
+            LoginResult = ACT_Login_With_Username_And_Password(frmMainInterface.Current_User.Text, Current_User_To_Process, Current_User_Password, Current_Database, True)
+            If LoginResult.bolLoginSuccess = False Then
                 MsgBox("Failed to login to Act! database.")
                 Exit Sub
             End If
@@ -280,11 +280,11 @@ not_same:
             Dim Current_User_To_Process As String = frmMainInterface.txtUsernameLogin.Text
             Dim Current_User_Password As String = frmMainInterface.txtACTUserPassword.Text
             Dim Current_Database As String = frmMainInterface.txtDatabase.Text
-            Dim u As Login_Record
+            Dim LoginResult As Login_Record
             ToolStripStatusLabel1.Text = "Opening Act! Database using Administration Login "
             Application.DoEvents()
-            u = ACT_Login_With_Username_And_Password(frmMainInterface.Current_User.Text, Current_User_To_Process, Current_User_Password, Current_Database, True)
-            If u.bolLoginSuccess = False Then
+            LoginResult = ACT_Login_With_Username_And_Password(frmMainInterface.Current_User.Text, Current_User_To_Process, Current_User_Password, Current_Database, True)
+            If LoginResult.bolLoginSuccess = False Then
                 MsgBox("Failed to login to Act! database.")
                 Exit Sub
             End If
