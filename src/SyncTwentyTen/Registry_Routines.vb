@@ -575,7 +575,7 @@ Module Registry_Routines
             Case Else
                 MsgBox("Get Registry " & Data_Number & " Failed.")
         End Select
-        Return CType(Query_Reg, String)
+        Return Query_Reg
     End Function
 
     ''' <summary>
