@@ -9,7 +9,6 @@ Module HTML_To_Text
 
         Dim counter As Long
         Dim tag2 As String
-        Dim property1 As String
         Dim LenHTML As Long
         Dim OL As Boolean
         Dim OLcounter As Integer
@@ -43,16 +42,14 @@ Module HTML_To_Text
         ' than partial text.
         HTML2Text = ""
 
-        ' assign function argument to variable
-        property1 = HTMLString
         ' Len returns 0 for Nothing, so an empty or Nothing input skips the loop and yields "".
-        LenHTML = Len(property1)
+        LenHTML = Len(HTMLString)
 
         ' parse the text of the file
         For counter = 1 To LenHTML
 
             tag2 = ""
-            char1 = Mid$(property1, counter, 1)
+            char1 = Mid$(HTMLString, counter, 1)
             ' While a comment is being discarded, "<" is not treated as the start of a tag, so
             ' tags inside the comment are ignored.
             If char1 = "<" And Not discardText Then
@@ -67,7 +64,7 @@ Module HTML_To_Text
                     ' exit if end of file encountered
                     If counter = LenHTML Then Exit For
 
-                    char1 = Mid$(property1, counter, 1)
+                    char1 = Mid$(HTMLString, counter, 1)
                     If (char1 <> ">") Then
                         innerstring = innerstring & char1
                         counter = counter + 1
@@ -77,7 +74,7 @@ Module HTML_To_Text
                     If (char1 = ">" Or counter >= LenHTML) Then
                         If counter < LenHTML Then
                             ' check if next text is more html code
-                            If Asc(Mid$(property1, (counter + 1), 1)) < 32 Then
+                            If Asc(Mid$(HTMLString, (counter + 1), 1)) < 32 Then
                                 spaceflag = True
                             End If
                         End If
@@ -104,7 +101,7 @@ Module HTML_To_Text
                 ' stop if at end of file
                 If tagstart > LenHTML Then Exit For
 
-                innerchar = Mid$(property1, tagstart, 1)
+                innerchar = Mid$(HTMLString, tagstart, 1)
                 ' When whitespace between two tags runs on to another "<", spaceflag stays True
                 ' and no space is written. When it runs on to text, one space is allowed only if
                 ' the last whitespace character was a real space. For example, "</b> Hello" gives
@@ -114,7 +111,7 @@ Module HTML_To_Text
 
                     Do
                         ' extract a character from the string
-                        innerchar = innerchar & Mid$(property1, tagstart, 1)
+                        innerchar = innerchar & Mid$(HTMLString, tagstart, 1)
                         If innerchar = "<" Then
                             If blnRevertATSigns Then
                                 spaceflag = True
@@ -156,7 +153,7 @@ Module HTML_To_Text
                         ' follows the title.
                         counter = counter + 1
                         Do
-                            char1 = Mid$(property1, counter, 1)
+                            char1 = Mid$(HTMLString, counter, 1)
                             If (char1 = "<" And char1 <> vbCr And char1 <> vbLf) Or counter = LenHTML Then
                                 If Not discardText And Not inScript Then
                                     output1 = output1 & vbCrLf & vbCrLf
@@ -199,7 +196,7 @@ Module HTML_To_Text
                         ' and continue to parse in left hand column
 
                         Do
-                            innerchar = Mid$(property1, tagstart, 1)
+                            innerchar = Mid$(HTMLString, tagstart, 1)
 
                             ' search for tags within row
                             If innerchar = "<" Then
@@ -211,7 +208,7 @@ Module HTML_To_Text
                                     ' and the text of this row is not output.
                                     If tagstart >= LenHTML Then Exit For
 
-                                    char1 = Mid$(property1, tagstart, 1)
+                                    char1 = Mid$(HTMLString, tagstart, 1)
                                     If char1 = ">" Then
                                         Exit Do
                                     End If
@@ -242,7 +239,7 @@ Module HTML_To_Text
                                     ' rowlength is used to wordwrap the table values
                                     If tagstart >= LenHTML Then Exit For
 
-                                    char1 = Mid$(property1, tagstart, 1)
+                                    char1 = Mid$(HTMLString, tagstart, 1)
 
                                     If char1 = "<" Then
                                         tagstart = tagstart + 1
@@ -253,7 +250,7 @@ Module HTML_To_Text
                                         Do
                                             If tagstart >= LenHTML Then Exit For
 
-                                            innerchar = Mid$(property1, tagstart, 1)
+                                            innerchar = Mid$(HTMLString, tagstart, 1)
                                             If innerchar <> ">" Then
                                                 strTDValue = strTDValue & innerchar
                                             Else
@@ -413,7 +410,7 @@ Module HTML_To_Text
                 ' FIRST we need to extract inner text
                 ' Example <somecode>inner text</somecode>
 
-                char1 = Mid$(property1, counter, 1)
+                char1 = Mid$(HTMLString, counter, 1)
 
                 ' Before BODY, every text character is dropped.
                 If parsebody Then
@@ -452,8 +449,8 @@ Module HTML_To_Text
                                         i = 0
                                         ' attempt to extract the comment
                                         Do
-                                            HTMLCode = HTMLCode & Mid$(property1, tagstart, 1)
-                                            If Mid$(property1, tagstart, 1) = ">" Then
+                                            HTMLCode = HTMLCode & Mid$(HTMLString, tagstart, 1)
+                                            If Mid$(HTMLString, tagstart, 1) = ">" Then
                                                 objRegExp = RemoveAllSpaces(HTMLCode)
                                                 If Right(objRegExp, 3) = "-->" Then
                                                     discardText = False
@@ -488,7 +485,7 @@ Module HTML_To_Text
 
                                     ' step 1 look for ; characters between limit
                                     For tagstart = counter + 1 To counter + 7
-                                        HTMLCode = Mid$(property1, tagstart, 1)
+                                        HTMLCode = Mid$(HTMLString, tagstart, 1)
                                         If HTMLCode = ";" Then
                                             blnRevertATSigns = True
                                             Exit For
@@ -506,7 +503,7 @@ Module HTML_To_Text
                                         ' past it.
                                         counter = counter + 1
                                         Do
-                                            char1 = Mid$(property1, counter, 1)
+                                            char1 = Mid$(HTMLString, counter, 1)
                                             If char1 = ";" Then
                                                 Exit Do
                                             End If
@@ -580,7 +577,7 @@ Module HTML_To_Text
             End If
         Next
 
-        ' return the value of property1 back to the routine
+        ' return the value of HTMLString back to the routine
         HTML2Text = output1
 
         Exit Function
