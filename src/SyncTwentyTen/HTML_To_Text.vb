@@ -8,7 +8,7 @@ Module HTML_To_Text
         On Error GoTo HTML2Text_Error
 
         Dim counter As Long
-        Dim tag2 As String
+        Dim strTagName As String
         Dim LenHTML As Long
         Dim OL As Boolean
         Dim OLcounter As Integer
@@ -31,12 +31,12 @@ Module HTML_To_Text
         Dim HTMLCode As String
         Dim blnRevertATSigns As Boolean
         Dim blnLastSpace As Boolean
-        Dim objRegExp As String
+        Dim strCodeText As String
         Dim rowtag As String = ""
         Dim rowlength As Long
         Dim shortrow As Boolean
 
-        Dim output1 As String = ""
+        Dim strPlainText As String = ""
 
         ' This is set before parsing starts, so the error handler returns an empty string rather
         ' than partial text.
@@ -48,7 +48,7 @@ Module HTML_To_Text
         ' parse the text of the file
         For counter = 1 To LenHTML
 
-            tag2 = ""
+            strTagName = ""
             char1 = Mid$(HTMLString, counter, 1)
             ' While a comment is being discarded, "<" is not treated as the start of a tag, so
             ' tags inside the comment are ignored.
@@ -86,9 +86,9 @@ Module HTML_To_Text
                         Exit Do
                     End If
                 Loop
-                ' end of extract tag i.e. complete tag is in tag2
+                ' end of extract tag i.e. complete tag is in strTagName
 
-                tag2 = Trim(innerstring)
+                strTagName = Trim(innerstring)
 
                 ' reset the gap of whitespaces flag
                 blnRevertATSigns = False
@@ -140,14 +140,14 @@ Module HTML_To_Text
                     Loop
                 End If
 
-                If InStr(Left(tag2, 1), "/") = 0 Then
+                If InStr(Left(strTagName, 1), "/") = 0 Then
 
                     ' handle appropriately the starting tags
                     ' these tags are encased as <blah> without a '/' on the first character
 
                     ' test what tag we are looking for
 
-                    If Left(tag2, 5) = "TITLE" Then
+                    If Left(strTagName, 5) = "TITLE" Then
                         ' Title characters up to the next "<" are copied verbatim, even before
                         ' BODY. Entities are not decoded and line breaks are kept. A blank line
                         ' follows the title.
@@ -156,7 +156,7 @@ Module HTML_To_Text
                             char1 = Mid$(HTMLString, counter, 1)
                             If (char1 = "<" And char1 <> vbCr And char1 <> vbLf) Or counter = LenHTML Then
                                 If Not discardText And Not inScript Then
-                                    output1 = output1 & vbCrLf & vbCrLf
+                                    strPlainText = strPlainText & vbCrLf & vbCrLf
                                 End If
 
                                 PrevConsecutiveSpaceCount = 0
@@ -166,24 +166,24 @@ Module HTML_To_Text
                                 counter = counter - 1
                                 Exit Do
                             End If
-                            output1 = output1 & char1
+                            strPlainText = strPlainText & char1
                             counter = counter + 1
                         Loop
 
-                    ElseIf Left(tag2, 4) = "BODY" And Not inScript Then
+                    ElseIf Left(strTagName, 4) = "BODY" And Not inScript Then
                         parsebody = True
 
-                    ElseIf (tag2 = "P" Or Left(tag2, 2) = "P ") And Not inScript Then
+                    ElseIf (strTagName = "P" Or Left(strTagName, 2) = "P ") And Not inScript Then
                         ' A paragraph break is added only once ordinary text has been output
                         ' (blockquote) and no double break is already pending. Leading or repeated
                         ' P tags therefore add nothing.
                         If blockquote And Not AllowLineBreak And Not inScript And Not discardText Then
-                            output1 = output1 & vbCrLf & vbCrLf
+                            strPlainText = strPlainText & vbCrLf & vbCrLf
                             PrevConsecutiveSpaceCount = 0
                             AllowLineBreak = True
                         End If
 
-                    ElseIf (tag2 = "TR" Or Left(tag2, 3) = "TR ") And Not inScript Then
+                    ElseIf (strTagName = "TR" Or Left(strTagName, 3) = "TR ") And Not inScript Then
                         ' This pre-scans the row using tagstart only. Counter does not move, so
                         ' the main loop reads the row again afterwards, and its TD tags use the
                         ' shortrow result.
@@ -301,76 +301,76 @@ Module HTML_To_Text
                         ' Each row starts on a new line. Clearing skipchar means the first cell
                         ' gets no leading gap.
                         rowlength = 0
-                        output1 = output1 & vbCrLf
+                        strPlainText = strPlainText & vbCrLf
                         PrevConsecutiveSpaceCount = 0
                         linebreak = True
                         skipchar = False
 
-                    ElseIf tag2 = "TD" Or Left(tag2, 3) = "TD " Or tag2 = "TH" Or Left(tag2, 3) = "TH " Then
+                    ElseIf strTagName = "TD" Or Left(strTagName, 3) = "TD " Or strTagName = "TH" Or Left(strTagName, 3) = "TH " Then
                         ' This uses shortrow from the most recent TR scan. Short rows keep their
                         ' cells on one line, separated by three spaces ("Name   Smith"). Other
                         ' rows put each cell on its own line.
                         If shortrow Then
-                            If skipchar Then output1 = output1 & Space(3)
+                            If skipchar Then strPlainText = strPlainText & Space(3)
                             skipchar = True
                         Else
-                            output1 = output1 & vbCrLf
+                            strPlainText = strPlainText & vbCrLf
                             linebreak = True
                         End If
 
-                    ElseIf tag2 = "BR" Or tag2 = "TABLE" Or Left(tag2, 5) = "TABLE" Then ' break tags
+                    ElseIf strTagName = "BR" Or strTagName = "TABLE" Or Left(strTagName, 5) = "TABLE" Then ' break tags
                         ' Consecutive BR or TABLE tags give only one line break, because linebreak
                         ' is cleared only when text is next output.
                         If blockquote And Not linebreak Then
-                            output1 = output1 & vbCrLf
+                            strPlainText = strPlainText & vbCrLf
                             PrevConsecutiveSpaceCount = 0
                             linebreak = True
                         End If
 
-                    ElseIf tag2 = "OPTION" Or Left(tag2, 7) = "OPTION " Then
-                        output1 = output1 & vbCrLf & vbTab
+                    ElseIf strTagName = "OPTION" Or Left(strTagName, 7) = "OPTION " Then
+                        strPlainText = strPlainText & vbCrLf & vbTab
                         PrevConsecutiveSpaceCount = 0
 
-                    ElseIf tag2 = "SCRIPT" Or Left(tag2, 7) = "SCRIPT " Then
+                    ElseIf strTagName = "SCRIPT" Or Left(strTagName, 7) = "SCRIPT " Then
                         ' begin script tag
                         inScript = True
 
-                    ElseIf Left(tag2, 3) = "!--" And parsebody Then ' check for comments
+                    ElseIf Left(strTagName, 3) = "!--" And parsebody Then ' check for comments
                         ' Comment text is dropped until the dash handling below finds "-->".
                         ' Comments before BODY do not set this flag.
                         discardText = True
 
-                    ElseIf tag2 = "OL" Or Left(tag2, 3) = "OL " Then
+                    ElseIf strTagName = "OL" Or Left(strTagName, 3) = "OL " Then
                         OL = True
-                        output1 = output1 & vbCrLf & vbCrLf
+                        strPlainText = strPlainText & vbCrLf & vbCrLf
                         PrevConsecutiveSpaceCount = 0
 
-                    ElseIf tag2 = "UL" Or Left(tag2, 3) = "UL " Then
+                    ElseIf strTagName = "UL" Or Left(strTagName, 3) = "UL " Then
                         UL = True
-                        output1 = output1 & vbCrLf & vbCrLf
+                        strPlainText = strPlainText & vbCrLf & vbCrLf
                         PrevConsecutiveSpaceCount = 0
 
-                    ElseIf tag2 = "LI" Or Left(tag2, 3) = "LI " Then
-                        output1 = output1 & vbCrLf
+                    ElseIf strTagName = "LI" Or Left(strTagName, 3) = "LI " Then
+                        strPlainText = strPlainText & vbCrLf
                         PrevConsecutiveSpaceCount = 0
 
                         ' put the list ordering technique in place
                         If OL Then
                             ' OLcounter restarts only at a closing OL tag, which is handled below.
                             OLcounter = OLcounter + 1
-                            output1 = output1 & OLcounter & ". "
+                            strPlainText = strPlainText & OLcounter & ". "
                             ' The marker counts toward the line width used for wrapping.
                             PrevConsecutiveSpaceCount = PrevConsecutiveSpaceCount + 2
                         Else
                             ' Chr converts values above 127 through the system ANSI code page.
-                            output1 = output1 & Chr(149) & " "
+                            strPlainText = strPlainText & Chr(149) & " "
                             PrevConsecutiveSpaceCount = PrevConsecutiveSpaceCount + 2
 
                         End If
                     End If
                 Else
                     ' check to see if the stuff in between has to be excluded
-                    If Left$(RemoveAllSpaces(tag2), 7) = "/SCRIPT" Then
+                    If Left$(RemoveAllSpaces(strTagName), 7) = "/SCRIPT" Then
                         inScript = False
                     End If
 
@@ -379,12 +379,12 @@ Module HTML_To_Text
                     ' The end tags use Left(tag,3) because all end-tags consist of 3 chars, </P> </TR> </OL></UL> </LI> etc.
                     If blockquote Then
                         ' Only the first three characters are compared, after spaces are removed.
-                        Select Case Left$(RemoveAllSpaces(tag2), 3)
+                        Select Case Left$(RemoveAllSpaces(strTagName), 3)
                             ' extract from within these tags by closing off requirements via a flag
                             Case "/OL"
                                 OL = False
                                 If Not AllowLineBreak Then
-                                    output1 = output1 & vbCrLf & vbCrLf
+                                    strPlainText = strPlainText & vbCrLf & vbCrLf
                                     PrevConsecutiveSpaceCount = 0
                                     AllowLineBreak = True
                                 End If
@@ -393,7 +393,7 @@ Module HTML_To_Text
                             Case "/UL"
                                 UL = False
                                 If Not AllowLineBreak Then
-                                    output1 = output1 & vbCrLf & vbCrLf
+                                    strPlainText = strPlainText & vbCrLf & vbCrLf
                                     PrevConsecutiveSpaceCount = 0
                                     AllowLineBreak = True
                                 End If
@@ -420,14 +420,14 @@ Module HTML_To_Text
                             ' space out the text
                             If Not spaceflag Then
                                 If Not discardText And Not inScript Then
-                                    output1 = output1 & char1
+                                    strPlainText = strPlainText & char1
                                 End If
                                 spaceflag = True
                                 PrevConsecutiveSpaceCount = PrevConsecutiveSpaceCount + 1
                                 ' this part splits paragraphs into managable lines
 
                                 If PrevConsecutiveSpaceCount >= 75 Then
-                                    output1 = output1 & vbCrLf
+                                    strPlainText = strPlainText & vbCrLf
                                     PrevConsecutiveSpaceCount = 0
                                 End If
                             End If
@@ -451,8 +451,8 @@ Module HTML_To_Text
                                         Do
                                             HTMLCode = HTMLCode & Mid$(HTMLString, tagstart, 1)
                                             If Mid$(HTMLString, tagstart, 1) = ">" Then
-                                                objRegExp = RemoveAllSpaces(HTMLCode)
-                                                If Right(objRegExp, 3) = "-->" Then
+                                                strCodeText = RemoveAllSpaces(HTMLCode)
+                                                If Right(strCodeText, 3) = "-->" Then
                                                     discardText = False
                                                     Exit Do
                                                 End If
@@ -468,7 +468,7 @@ Module HTML_To_Text
 
                                     Else
                                         spaceflag = False
-                                        output1 = output1 & char1
+                                        strPlainText = strPlainText & char1
                                         linebreak = False
                                         AllowLineBreak = False
                                         PrevConsecutiveSpaceCount = PrevConsecutiveSpaceCount + 1
@@ -498,7 +498,7 @@ Module HTML_To_Text
 
                                     If blnRevertATSigns = True Then
                                         ' skip past the ampersand code up to the ;
-                                        objRegExp = ""
+                                        strCodeText = ""
                                         ' Counter is left on the ";", so the For increment skips
                                         ' past it.
                                         counter = counter + 1
@@ -507,15 +507,15 @@ Module HTML_To_Text
                                             If char1 = ";" Then
                                                 Exit Do
                                             End If
-                                            objRegExp = objRegExp & char1
+                                            strCodeText = strCodeText & char1
                                             counter = counter + 1
                                         Loop
 
                                         If Not discardText And Not inScript Then
                                             ' step 3 translate HTML codes here
-                                            innerstring = HTMLSpecChar2ASCII(objRegExp)
+                                            innerstring = HTMLSpecChar2ASCII(strCodeText)
 
-                                            output1 = output1 & innerstring
+                                            strPlainText = strPlainText & innerstring
                                             spaceflag = False
                                             linebreak = False
                                             AllowLineBreak = False
@@ -525,7 +525,7 @@ Module HTML_To_Text
                                         ' the ampersand remains inside the text
                                         ' since no terminating ; characters exist between the string
                                         If Not discardText And Not inScript Then
-                                            output1 = output1 & char1
+                                            strPlainText = strPlainText & char1
                                             spaceflag = False
                                             linebreak = False
                                             AllowLineBreak = False
@@ -541,12 +541,12 @@ Module HTML_To_Text
                                     If Asc(char1) < 31 Then
                                         If Not spaceflag Then
                                             If Not discardText And Not inScript Then
-                                                output1 = output1 & Chr(32)
+                                                strPlainText = strPlainText & Chr(32)
                                             End If
                                             PrevConsecutiveSpaceCount = PrevConsecutiveSpaceCount + 1
                                             spaceflag = True
                                             If PrevConsecutiveSpaceCount >= 75 Then
-                                                output1 = output1 & vbCrLf
+                                                strPlainText = strPlainText & vbCrLf
                                                 PrevConsecutiveSpaceCount = 0
                                             End If
                                         End If
@@ -554,7 +554,7 @@ Module HTML_To_Text
                                         ' condition to strip out the others.
                                         ' only display those character ranges greater than ascii 31
                                         If Not discardText And Not inScript And Asc(char1) > 31 Then
-                                            output1 = output1 & char1
+                                            strPlainText = strPlainText & char1
                                             spaceflag = False
                                             linebreak = False
                                             AllowLineBreak = False
@@ -569,7 +569,7 @@ Module HTML_To_Text
                     Else
                         If Not discardText And Not inScript Then
                             counter = counter - 1
-                            tag2 = ""
+                            strTagName = ""
                             innerstring = ""
                         End If
                     End If
@@ -578,7 +578,7 @@ Module HTML_To_Text
         Next
 
         ' return the value of HTMLString back to the routine
-        HTML2Text = output1
+        HTML2Text = strPlainText
 
         Exit Function
 
