@@ -348,7 +348,7 @@ Next_Activity:
     ''' Returns cleared activities with the given master activity ID for the accessor's user, from
     ''' d_ACT_BeginDate to two years after now, or Nothing on any error.
     ''' </summary>
-    Private Function Get_ActivityList_By_MasterActivityID_That_Is_Cleared(ByVal strMasterActivityID As String, ByVal MyACTAssessor As Act.Framework.ActivityAccessors.ActivityAccessor) As Act.Framework.Activities.ActivityList
+    Private Function Get_ActivityList_By_MasterActivityID_That_Is_Cleared(ByVal strMasterActivityID As String, ByVal MyACTAccessor As Act.Framework.ActivityAccessors.ActivityAccessor) As Act.Framework.Activities.ActivityList
         On Error GoTo L1
         Get_ActivityList_By_MasterActivityID_That_Is_Cleared = Nothing
 
@@ -364,7 +364,7 @@ Next_Activity:
 
         UIDsToInclude(0) = ActivityGuid
         Dim objKeyActivityInFilterCriteria As New Act.Framework.Activities.ActivityInFilterCriteria(New Act.Framework.Activities.ActivityFieldDescriptor(Act.Framework.Activities.ActivityField.ActivitiesMasterActivityId), UIDsToInclude)
-        UIDsToInclude(0) = MyACTAssessor.Key
+        UIDsToInclude(0) = MyACTAccessor.Key
 
         Dim objSecurityActivityInFilterCriteria As New Act.Framework.Activities.ActivityInFilterCriteria(New Act.Framework.Activities.ActivityFieldDescriptor(Act.Framework.Activities.ActivityField.UserID), UIDsToInclude)
 
