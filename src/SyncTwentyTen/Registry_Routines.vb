@@ -222,55 +222,55 @@ Module Registry_Routines
         'This function will open a specific registry key and retrieve data
         Dim RegKey As RegistryKey = Nothing
         Dim RegData As Object = Nothing
-        Dim StrGood As String = ""
+        Dim strStepReached As String = ""
         regQuery_A_Key = Nothing
 
         Try
-            ' StrGood records the last step reached, so the error message shows where the read
+            ' strStepReached records the last step reached, so the error message shows where the read
             ' stopped.
-            StrGood = "REG1"
+            strStepReached = "REG1"
             RegKey = usrKey.OpenSubKey(strRegKeyPath)
-            StrGood = "REG2"
+            strStepReached = "REG2"
             If RegKey Is Nothing Then
                 Try
-                    StrGood = "REG3"
+                    strStepReached = "REG3"
                     ' usrKey is ByVal, so this reassignment only replaces the local reference; the
                     ' caller's root key is untouched. CreateSubKey returns the new key opened for
                     ' writing, which SetValue needs.
                     usrKey = usrKey.CreateSubKey(strRegKeyPath)
-                    StrGood = "REG4"
+                    strStepReached = "REG4"
                     ' The seed happens only when the whole subkey was missing. If the subkey
                     ' exists but lacks this value, nothing is written and the result is "" from
                     ' the check below.
                     usrKey.SetValue(strRegSubKey, "")
-                    StrGood = "REG5"
+                    strStepReached = "REG5"
                     RegKey = usrKey
                 Catch ex As Exception
-                    StrGood = "REG6"
-                    MsgBox("Error at : " & StrGood & "on Create_Key_Value: " & ex.Message & " on register: " & strRegSubKey)
+                    strStepReached = "REG6"
+                    MsgBox("Error at : " & strStepReached & "on Create_Key_Value: " & ex.Message & " on register: " & strRegSubKey)
                 End Try
             End If
             ' If creating the subkey failed, RegKey is still Nothing here, so GetValue throws and
             ' the outer Catch reports step REG7 and returns "". The user then sees two message
             ' boxes for one read.
-            StrGood = "REG7"
+            strStepReached = "REG7"
             RegData = RegKey.GetValue(strRegSubKey)
             ' Closed at once: under Mono an open key keeps the values it first read, and another
             ' program's changes would not be seen.
             RegKey.Close()
-            StrGood = "REG8"
+            strStepReached = "REG8"
             If RegData Is Nothing Then
                 regQuery_A_Key = ""
             Else
-                StrGood = "REG9"
+                strStepReached = "REG9"
                 ' The conversion follows the stored kind. A DWORD written from an Integer, such as
                 ' 5, comes back as "5". A multi-string or binary value cannot convert; that throws
                 ' into the Catch and yields "".
                 regQuery_A_Key = CType(RegData, String)
             End If
-            StrGood = "REG10"
+            strStepReached = "REG10"
         Catch ex As Exception
-            MsgBox("Error at: " & StrGood & ", on regQuery_A_Key: " & ex.Message & ", on strRegKeyPath: " & strRegKeyPath & ", Key: " & strRegSubKey)
+            MsgBox("Error at: " & strStepReached & ", on regQuery_A_Key: " & ex.Message & ", on strRegKeyPath: " & strRegKeyPath & ", Key: " & strRegSubKey)
             regQuery_A_Key = ""
         End Try
     End Function
