@@ -6,7 +6,7 @@ Partial Public Class frmOutlookClean
     ''' conversion date and counter. Any error ends the whole run at Err_Execute, so users after the
     ''' failing one are left untouched.
     ''' </summary>
-    Private Sub Button3_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnResetCalIndex.Click
+    Private Sub btnResetCalIndex_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnResetCalIndex.Click
         On Error GoTo Err_Execute
 
         Dim strCriteria As String
@@ -344,7 +344,7 @@ Err_Execute:
     ''' Starts a MAPI session with each checked user's profile and Exchange settings, then runs
     ''' Tickle_Outlook_Folder on that user's meetings and calls folder.
     ''' </summary>
-    Private Sub Button3_Click_2(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTickleCalFolder.Click
+    Private Sub btnTickleCalFolder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTickleCalFolder.Click
 
         On Error GoTo Err_Execute
 

@@ -152,7 +152,7 @@ ErrorHandler:
         Resume ExitProc
     End Sub
 
-    Private Sub Button28_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnResetBackgroundFlag.Click
+    Private Sub btnResetBackgroundFlag_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnResetBackgroundFlag.Click
 
     End Sub
 
@@ -160,7 +160,7 @@ ErrorHandler:
     ''' Unlike the billing handlers, this has no index-database check. Every checked user's Contacts
     ''' folder is processed.
     ''' </summary>
-    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRemoveContactGeneratedText.Click
+    Private Sub btnRemoveContactGeneratedText_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRemoveContactGeneratedText.Click
         On Error GoTo ErrorHandler
         Dim iAnswer As MsgBoxResult
         iAnswer = MsgBox("Do you want to remove all the Contact Generated Text the selected users?", MsgBoxStyle.YesNoCancel)
@@ -334,7 +334,7 @@ ErrorHandler:
     ''' <summary>
     ''' Bound to two buttons, so both run the same reset.
     ''' </summary>
-    Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnResetTasksIndexes.Click, btnResettasksindex.Click
+    Private Sub btnResetTasksIndexes_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnResetTasksIndexes.Click, btnResettasksindex.Click
 
         On Error GoTo ErrorHandler
         Dim iAnswer As MsgBoxResult

@@ -449,7 +449,7 @@ ErrorHandler:
     ''' Clears the billing fields on calendar items for every checked user who has a calendar index
     ''' database.
     ''' </summary>
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ResetCalTags.Click
+    Private Sub ResetCalTags_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ResetCalTags.Click
         ' This routine will scan for all the UserDefined Properties for the Billing Information.
         ' If found, it will reset their value back to Undefined (not set)
         On Error GoTo ErrorHandler
