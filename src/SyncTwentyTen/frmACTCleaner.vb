@@ -12,7 +12,7 @@ Public Class frmACTCleaner
     ''' Logs in as the administrator named on the main interface, walks every contact, and blanks
     ''' each date field equal to 1/1/4500.
     ''' </summary>
-    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles ClearBDaysAndAnniversaries.Click
+    Private Sub ClearBDaysAndAnniversaries_Click(sender As Object, e As EventArgs) Handles ClearBDaysAndAnniversaries.Click
         Dim ACTLogin As Login_Record
         Dim strSubName As String = "AC9912"
         Dim contacts As Act.Framework.Contacts.ContactList
@@ -95,7 +95,7 @@ ProcessingError:
     ''' Deletes activities that are both cleared and recurring, taken from the task list between
     ''' d_ACT_BeginDate and d_ACT_EndDate.
     ''' </summary>
-    Private Sub Button1_Click_1(sender As Object, e As EventArgs) Handles DeleteClearedRecurring.Click
+    Private Sub DeleteClearedRecurring_Click(sender As Object, e As EventArgs) Handles DeleteClearedRecurring.Click
         Dim ACTLogin As Login_Record
         Dim strSubName As String = "AC9912"
         Dim Activities As ActivityList

@@ -38,7 +38,7 @@ L1:
 
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CopyExchangeData.Click
+    Private Sub CopyExchangeData_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CopyExchangeData.Click
 
         Dim CurItem As ListViewItem
         Dim rst1 As New ADODB.Recordset

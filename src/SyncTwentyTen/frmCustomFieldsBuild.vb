@@ -9,7 +9,7 @@ Public Class frmCustomFieldsBuild
     ''' Runs on the "&lt; Field" button click, not on form load; inserts a placeholder for the
     ''' selected field at the caret.
     ''' </summary>
-    Private Sub frmCustomFieldsBuild_Load(sender As Object, e As EventArgs) Handles Button3.Click
+    Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Button3.Click
         Dim replaceStringWith As String
         Dim firstpart As String
         Dim lastpart As String
@@ -130,7 +130,7 @@ HandleErr:
         Resume ExitHere
     End Sub
 
-    Private Sub frmCustomFieldsBuild_Load_1(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub frmCustomFieldsBuild_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         Dim Contact_First_Name As String
         Dim Contact_Last_Name As String

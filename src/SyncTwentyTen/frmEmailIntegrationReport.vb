@@ -9,7 +9,7 @@ Public Class frmEmailIntegrationReport
 
 
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCreateReport.Click
+    Private Sub btnCreateReport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCreateReport.Click
 
         If GlobalVariables.frmMainInterface.txtEmailMatchupDatabase.Text.Length = 0 Then
             MsgBox("You must first enable the email integration tracking database. To do so, disable and re-enable Email Integration for this user.")

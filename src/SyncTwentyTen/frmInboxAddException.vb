@@ -54,7 +54,7 @@ Error_Handler:
 
     End Sub
 
-    Private Sub frmSentItemsAddException_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub frmInboxAddException_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Me.ComboEmailField.SelectedIndex = 0
         Me.ComboCondition.SelectedIndex = 0
     End Sub

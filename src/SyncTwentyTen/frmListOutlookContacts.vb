@@ -7,7 +7,7 @@ Public Class frmListOutlookContacts
     ''' Starts at 0 to match the default ascending sort on the first column.
     ''' </summary>
     Dim sortColumn As Integer = 0
-    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles AllContacts.Click
+    Private Sub AllContacts_Click(sender As Object, e As EventArgs) Handles AllContacts.Click
 
         ' Errors while starting the session go to ErrorHandler, which logs them with the current
         ' Process_Segment.

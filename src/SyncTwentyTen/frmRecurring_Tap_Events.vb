@@ -6,11 +6,11 @@ Imports Act.Framework.Activities
 ''' </summary>
 Public Class frmRecurring_Tap_Events
 
-    Private Sub ComboBox2_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboWeekly.SelectedIndexChanged
+    Private Sub ComboWeekly_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboWeekly.SelectedIndexChanged
 
     End Sub
 
-    Private Sub ComboBox3_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboYearly.SelectedIndexChanged
+    Private Sub ComboYearly_SelectedIndexChanged(sender As Object, e As EventArgs) Handles ComboYearly.SelectedIndexChanged
 
     End Sub
 

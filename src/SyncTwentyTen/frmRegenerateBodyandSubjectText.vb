@@ -1,6 +1,6 @@
 Public Class frmRegenerateBodyandSubjectText
 
-  Private Sub frmRegenerateContactBodyText_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
+  Private Sub frmRegenerateBodyandSubjectText_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
     ' Any failure shows a message, and the form still opens with the users added so far.
     On Error GoTo LoadError
 

@@ -1,7 +1,7 @@
 Public Class frmRemoveACTActivitiesAfterDate
     Dim sortcolumn As Integer
 
-    Private Sub frmRemoveACTContactsAfterDate_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmRemoveACTActivitiesAfterDate_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         listActivities.ListViewItemSorter = New MyListComparer.ListViewItemComparer(0)
     End Sub
 
@@ -67,7 +67,7 @@ Public Class frmRemoveACTActivitiesAfterDate
         Next
         ToolStripStatusLabel1.Text = "Total Contacts: " & listActivities.Items.Count
     End Sub
-    Private Sub listContacts_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles listActivities.ColumnClick
+    Private Sub listActivities_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles listActivities.ColumnClick
 
         ' Clicking a new column resets to ascending; clicking the same column keeps the current
         ' order.
@@ -79,7 +79,7 @@ Public Class frmRemoveACTActivitiesAfterDate
         listActivities.ListViewItemSorter = New MyListComparer.ListViewItemComparer(e.Column)
     End Sub
 
-    Private Sub listContacts_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles listActivities.KeyUp
+    Private Sub listActivities_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles listActivities.KeyUp
         Dim intRows As Integer
 
         If e.KeyCode = Keys.Delete Then
@@ -223,7 +223,7 @@ Public Class frmRemoveACTActivitiesAfterDate
 
     End Function
 
-    Private Sub listContacts_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles listActivities.SelectedIndexChanged
+    Private Sub listActivities_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles listActivities.SelectedIndexChanged
 
     End Sub
 

@@ -6,7 +6,7 @@ Public Class frmSelectEmailReportAvatar
     ''' <summary>
     ''' Copies every user from the main form's list, so this list reflects it as of opening.
     ''' </summary>
-    Private Sub frmSelectEmailAvatar_Load(sender As System.Object, e As System.EventArgs) Handles Me.Load
+    Private Sub frmSelectEmailReportAvatar_Load(sender As System.Object, e As System.EventArgs) Handles Me.Load
 
         'Add all the main Users
 

@@ -56,7 +56,7 @@ ErrorCatcher:
     Resume ErrorCloser
 End Sub
 
-Private Sub frmSentItemsAddException_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+Private Sub frmSentItemsAddExclusion_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
     ComboEmailField.SelectedIndex = 0
     ComboCondition.SelectedIndex = 0
 End Sub

@@ -74,7 +74,7 @@ Public NotInheritable Class frmSystemTray
     ''' <summary>
     ''' This handler runs for menuItem2, the stop item, despite its name.
     ''' </summary>
-    Private Sub menuItem3_Click(ByVal Sender As Object, ByVal e As System.EventArgs) Handles menuItem2.Click
+    Private Sub menuItem2_Click(ByVal Sender As Object, ByVal e As System.EventArgs) Handles menuItem2.Click
         Dim CancelVerbose As Integer
         CancelVerbose = MsgBox("Do you want to cancel the conversion?", MsgBoxStyle.YesNo)
         ' MsgBox returns MsgBoxResult.Yes, whose value is 6, only when the user picks Yes.

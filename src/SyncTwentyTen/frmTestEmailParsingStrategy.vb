@@ -20,7 +20,7 @@ Public Class frmTestEmailParsingStrategy
         Me.Close()
     End Sub
 
-    Private Sub TextBox1_TextChanged(sender As Object, e As EventArgs) Handles txtEmailSample.TextChanged
+    Private Sub txtEmailSample_TextChanged(sender As Object, e As EventArgs) Handles txtEmailSample.TextChanged
 
         ' Every change is copied to the main form's saved test text and marks settings as changed.
         ' That includes loading a selected email's body.
@@ -658,7 +658,7 @@ ErrHandler:
     ''' During load only the write-back to the main form runs. Afterwards a new date also re-lists
     ''' the inbox.
     ''' </summary>
-    Private Sub DateTimePicker1_ValueChanged(sender As Object, e As EventArgs) Handles DateFilter.ValueChanged
+    Private Sub DateFilter_ValueChanged(sender As Object, e As EventArgs) Handles DateFilter.ValueChanged
         If bolFirstTimeTest = False Then Display_Inbox_Email_For_Test_Parsing()
 
         frmMainInterface.dEmailIntegrationStartDate.Value = DateFilter.Value

@@ -10,11 +10,11 @@ Public Class frmToolsListActivitiesDatabase
         Me.Close()
     End Sub
 
-    Private Sub frmListOutlookCalendarDetails_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub frmToolsListActivitiesDatabase_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
     End Sub
 
-    Private Sub frmListOutlookCalendarDetails_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmToolsListActivitiesDatabase_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         'This form lists the entire Activities database as a checking mechanism.
         Dim rsUser As New ADODB.Recordset
         Dim strSQL As String
