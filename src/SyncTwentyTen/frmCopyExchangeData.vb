@@ -38,12 +38,12 @@ L1:
 
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CopyExchangeData.Click
+    Private Sub CopyExchangeData_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CopyExchangeData.Click
 
         Dim CurItem As ListViewItem
         Dim rst1 As New ADODB.Recordset
         Dim Filter As String
-        If Open_Records("Users", 3, "Copy Exchange Data 1", rst1) < 0 Then
+        If Open_Records("Users", adUseClient, "Copy Exchange Data 1", rst1) < 0 Then
             MsgBox("Failed to open user database.")
             Exit Sub
         End If

@@ -9,7 +9,7 @@ Public Class frmEmailIntegrationReport
 
 
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCreateReport.Click
+    Private Sub btnCreateReport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCreateReport.Click
 
         If GlobalVariables.frmMainInterface.txtEmailMatchupDatabase.Text.Length = 0 Then
             MsgBox("You must first enable the email integration tracking database. To do so, disable and re-enable Email Integration for this user.")
@@ -29,7 +29,7 @@ Public Class frmEmailIntegrationReport
 
         ' Only a return of 1 counts as success. Any other value stops here before the list is
         ' touched.
-        If Open_Records(sSQL, 3, "Email Integration Report", tblEmailSyncTable) <> 1 Then
+        If Open_Records(sSQL, adUseClient, "Email Integration Report", tblEmailSyncTable) <> 1 Then
             MsgBox("Error on creating report. Please refer to processing log for more details")
             Exit Sub
         End If

@@ -19,7 +19,7 @@ Public Class frmInboxAddException
 
         Dim rs As New ADODB.Recordset
 
-        If Open_Records("Inbox_Exclusions", 3, "Add Inbox Exclusions", rs) <> 1 Then
+        If Open_Records("Inbox_Exclusions", adUseClient, "Add Inbox Exclusions", rs) <> 1 Then
             MsgBox("Failed to open Inbox Exceptions database.")
             Close_Records(rs)
             Exit Sub
@@ -54,7 +54,7 @@ Error_Handler:
 
     End Sub
 
-    Private Sub frmSentItemsAddException_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub frmInboxAddException_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Me.ComboEmailField.SelectedIndex = 0
         Me.ComboCondition.SelectedIndex = 0
     End Sub
