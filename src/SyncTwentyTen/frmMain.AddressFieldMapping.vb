@@ -29,12 +29,12 @@ Partial Friend Class frmMain
         ' message.
         On Error GoTo ErrorFound
         Dim OurFolderBrowse As New System.Windows.Forms.FolderBrowserDialog
-        Dim STR As String
+        Dim strLogLocation As String
 
         ' The picker starts at the folder saved under key 78 when one exists. With an empty value
         ' it opens at its default.
-        STR = Get_Application_Registry_Data(78)
-        If Len(STR) > 0 Then OurFolderBrowse.SelectedPath = STR
+        strLogLocation = Get_Application_Registry_Data(78)
+        If Len(strLogLocation) > 0 Then OurFolderBrowse.SelectedPath = strLogLocation
 
         ' The dialog result is not consulted. Only an empty SelectedPath skips the write below.
         OurFolderBrowse.ShowDialog()

@@ -741,10 +741,10 @@ Errproc:
 
     Private Sub btnResetExclusions_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnResetExclusions.Click
         ' As Button5 does for the markers: the exclusions go back to the Act! users' e-mail addresses.
-        Dim StR As New ADODB.Recordset
+        Dim rsBouncedEmailsExceptions As New ADODB.Recordset
         Dim sysBoxReply As MsgBoxResult = MsgBox("Your bounced emails exclusions will be reset to their original settings. Do you want to continue?", MsgBoxStyle.YesNoCancel, "torvolio Sync")
         If sysBoxReply = MsgBoxResult.Cancel Or sysBoxReply = MsgBoxResult.No Then Exit Sub
-        Act_On_Records("Delete * from BouncedEmailsExceptions", "reset bounce exclusions", StR)
+        Act_On_Records("Delete * from BouncedEmailsExceptions", "reset bounce exclusions", rsBouncedEmailsExceptions)
         Retrieve_Exclusions_And_Enter_Into_Existing_Database()
         Retrieve_Bounced_Emails_Exclusions()
     End Sub

@@ -621,8 +621,8 @@ rndMash:
     End Sub
 
     Private Sub MenuItem40_Click(sender As System.Object, e As System.EventArgs) Handles MenuItem40.Click
-        Dim frownurmum As New frmExchangeLoginTester
-        frownurmum.Show()
+        Dim Login_Tester_Form As New frmExchangeLoginTester
+        Login_Tester_Form.Show()
     End Sub
 
     ''' <summary>

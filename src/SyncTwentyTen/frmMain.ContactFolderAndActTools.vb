@@ -111,15 +111,15 @@ Partial Friend Class frmMain
 
         Err.Clear()
 
-        Dim recFolderItems As RDOFolder
+        Dim rdoContactsFolder As RDOFolder
 
-        recFolderItems = RDOSession.Stores.GetDefaultFolder(rdoDefaultFolders.olFolderContacts)
+        rdoContactsFolder = RDOSession.Stores.GetDefaultFolder(rdoDefaultFolders.olFolderContacts)
 
         If Err.Number <> 0 Then
             Err.Clear()
         End If
 
-        If recFolderItems Is Nothing Then
+        If rdoContactsFolder Is Nothing Then
             MsgBox("There is no Default Contacts folder defined.")
             Exit Sub
         End If
@@ -127,32 +127,32 @@ Partial Friend Class frmMain
         On Error GoTo PROC_ERR
 
         ' Type 0 compares against the Contact_Folder_EntryID column.
-        If Check_If_EntryID_Already_Used(recFolderItems.EntryID, 0) = True Then
+        If Check_If_EntryID_Already_Used(rdoContactsFolder.EntryID, 0) = True Then
             MsgBox("This Contact default folders is already being used by another user.")
             Exit Sub
         End If
 
         ' The text boxes are filled first and then passed on, so the values stored match the
         ' values shown.
-        txtContactFolder.Text = recFolderItems.Name
-        txtContactsEntryID.Text = recFolderItems.EntryID
-        txtContactsStoreID.Text = recFolderItems.StoreID
-        txtContactStoreName.Text = recFolderItems.Parent.Store.Name
+        txtContactFolder.Text = rdoContactsFolder.Name
+        txtContactsEntryID.Text = rdoContactsFolder.EntryID
+        txtContactsStoreID.Text = rdoContactsFolder.StoreID
+        txtContactStoreName.Text = rdoContactsFolder.Parent.Store.Name
 
-        Dim recFolderItems1 As RDOFolder
+        Dim rdoCalendarFolder As RDOFolder
 
         Call Set_Contact_Folder_Settings_For_User(txtContactFolder.Text, _
                     txtContactsEntryID.Text, txtContactsStoreID.Text, txtA2OID.Text, _
                   txtContactStoreName.Text)
         On Error Resume Next
         Err.Clear()
-        recFolderItems1 = RDOSession.Stores.GetDefaultFolder(rdoDefaultFolders.olFolderCalendar)
+        rdoCalendarFolder = RDOSession.Stores.GetDefaultFolder(rdoDefaultFolders.olFolderCalendar)
 
         If Err.Number <> 0 Then
             Err.Clear()
         End If
 
-        If recFolderItems1 Is Nothing Then
+        If rdoCalendarFolder Is Nothing Then
             MsgBox("There is no Default Calendar Items folder defined.")
             Exit Sub
         End If
@@ -160,22 +160,22 @@ Partial Friend Class frmMain
         On Error GoTo PROC_ERR
 
         ' Type 1 compares against the Calendar_Folder_EntryID column.
-        If Check_If_EntryID_Already_Used(recFolderItems1.EntryID, 1) = True Then
+        If Check_If_EntryID_Already_Used(rdoCalendarFolder.EntryID, 1) = True Then
             MsgBox("This Calendar default folders is already being used by another user.")
             Exit Sub
         End If
 
 
-        txtAppointments_Folder.Text = recFolderItems1.Name
-        txtAppointment_EntryID.Text = recFolderItems1.EntryID
-        txtAppointment_StoreID.Text = recFolderItems1.StoreID
-        txtCalendarStoreName.Text = recFolderItems1.Parent.Store.Name
+        txtAppointments_Folder.Text = rdoCalendarFolder.Name
+        txtAppointment_EntryID.Text = rdoCalendarFolder.EntryID
+        txtAppointment_StoreID.Text = rdoCalendarFolder.StoreID
+        txtCalendarStoreName.Text = rdoCalendarFolder.Parent.Store.Name
 
         Call Set_Calendar_Folder_Settings_For_User(txtAppointments_Folder.Text, _
                     txtAppointment_EntryID.Text, txtAppointment_StoreID.Text, txtA2OID.Text, _
                   txtCalendarStoreName.Text)
 
-        Dim recFolderItems2 As RDOFolder
+        Dim rdoTasksFolder As RDOFolder
         Dim strTasksFolderName As String
         Dim strTasksStoreID As String
         Dim strTasksEntryID As String
@@ -183,19 +183,19 @@ Partial Friend Class frmMain
         ' The Tasks folder is stored without the EntryID check used for Contacts and Calendar.
         On Error Resume Next
         Err.Clear()
-        recFolderItems2 = RDOSession.Stores.GetDefaultFolder(rdoDefaultFolders.olFolderTasks)
+        rdoTasksFolder = RDOSession.Stores.GetDefaultFolder(rdoDefaultFolders.olFolderTasks)
 
-        If recFolderItems2 Is Nothing Then
+        If rdoTasksFolder Is Nothing Then
             MsgBox("There is no Default Tasks Items folder defined.")
             Exit Sub
         End If
 
         On Error GoTo PROC_ERR
 
-        txtTask_Folder.Text = recFolderItems2.Name
-        txtTask_Folder_EntryID.Text = recFolderItems2.EntryID
-        txtTask_Folder_StoreID.Text = recFolderItems2.StoreID
-        txtTasksStoreName.Text = recFolderItems2.Parent.Store.Name
+        txtTask_Folder.Text = rdoTasksFolder.Name
+        txtTask_Folder_EntryID.Text = rdoTasksFolder.EntryID
+        txtTask_Folder_StoreID.Text = rdoTasksFolder.StoreID
+        txtTasksStoreName.Text = rdoTasksFolder.Parent.Store.Name
 
         Call Set_Tasks_Folder_Settings_For_User(txtTask_Folder.Text, _
                     txtTask_Folder_EntryID.Text, txtTask_Folder_StoreID.Text, txtA2OID.Text, _

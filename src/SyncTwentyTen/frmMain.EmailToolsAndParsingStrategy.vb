@@ -451,11 +451,11 @@ ExitThisFunction:
     End Sub
 
     Private Sub ExportToCSVToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExportToCSVToolStripMenuItem.Click
-        Dim ss As New SaveFileDialog
+        Dim dlgSave As New SaveFileDialog
         Try
-            ss.DefaultExt = ".txt"
-            ss.AutoUpgradeEnabled = True
-            ss.ShowDialog()
+            dlgSave.DefaultExt = ".txt"
+            dlgSave.AutoUpgradeEnabled = True
+            dlgSave.ShowDialog()
         Catch ex As Exception
             MsgBox("Error: Error on ShowDialog. File system cannot be accessed. Restart torvolio Sync.")
             Err.Clear()
@@ -463,16 +463,16 @@ ExitThisFunction:
         End Try
 
         ' Cancel leaves FileName empty, so nothing is written.
-        If Len(ss.FileName) > 0 Then
+        If Len(dlgSave.FileName) > 0 Then
             Dim counter As Integer = 0
 
             Dim item As ListViewItem
             Try
                 ' File number 1 is fixed, so it must be free here and is closed on every path
                 ' below.
-                FileOpen(1, ss.FileName, OpenMode.Output)
+                FileOpen(1, dlgSave.FileName, OpenMode.Output)
             Catch ex As Exception
-                MsgBox("Failed to Open output file " & ss.FileName)
+                MsgBox("Failed to Open output file " & dlgSave.FileName)
                 FileClose(1)
                 Exit Sub
             End Try

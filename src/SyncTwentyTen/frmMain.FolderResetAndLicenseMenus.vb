@@ -197,12 +197,12 @@ Partial Friend Class frmMain
         GoTo Ignore_The_Rest
       End If
 
-      Dim strCurrentUsername As String
+      Dim strCurrentDatabase As String
       Remove_Folder = "ractiv 16"
       ' The database name is kept before the field is blanked, because the deletion below runs
       ' after Update.
-      strCurrentUsername = Check_For_DBNull_String_With_Value(rsRecordset.Fields(strDatabase_Field).Value)
-      If Len(strCurrentUsername) = 0 Then
+      strCurrentDatabase = Check_For_DBNull_String_With_Value(rsRecordset.Fields(strDatabase_Field).Value)
+      If Len(strCurrentDatabase) = 0 Then
         strResetDatabase = ""
       Else
         strResetDatabase = rsRecordset.Fields(strDatabase_Field).Value

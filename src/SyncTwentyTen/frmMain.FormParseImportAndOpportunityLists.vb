@@ -124,17 +124,17 @@ Partial Friend Class frmMain
         End If
 
 
-        Dim OA_Text As String
+        Dim strACTDefaultValue As String
 
         ' InputBox returns an empty string on Cancel, so an empty entry is treated as Cancel and
         ' leaves the default unchanged. Only the Clear menu item can blank SubItems(4).
-        OA_Text = InputBox("Act! Default: ", "Enter Act! Default Value in case field is empty", Current_Email_Parsing_Field.SubItems(4).Text)
+        strACTDefaultValue = InputBox("Act! Default: ", "Enter Act! Default Value in case field is empty", Current_Email_Parsing_Field.SubItems(4).Text)
 
-        If OA_Text.Length = 0 Then
+        If strACTDefaultValue.Length = 0 Then
             Exit Sub
         End If
 
-        Current_Email_Parsing_Field.SubItems(4).Text = OA_Text
+        Current_Email_Parsing_Field.SubItems(4).Text = strACTDefaultValue
         ' Asks again after the edit so the flag reflects the current permission check.
         If bolFirstTimeUp = False Then
             bolUserSettingsChanged = Check_If_User_Can_Modify_Settings()
@@ -324,12 +324,12 @@ Partial Friend Class frmMain
 
         Dim ProductPicks As Act.Framework.Opportunities.ProductList
         ProductPicks = ACTFM.Products.GetProducts(Nothing)
-        Dim ProductoptemP As Act.Framework.Opportunities.Product
+        Dim ProductPick As Act.Framework.Opportunities.Product
 
-        For Each ProductoptemP In ProductPicks
+        For Each ProductPick In ProductPicks
 
             rsPicks.AddNew()
-            rsPicks.Fields("Product_Name").Value = ProductoptemP.Name
+            rsPicks.Fields("Product_Name").Value = ProductPick.Name
 
             rsPicks.Update()
         Next

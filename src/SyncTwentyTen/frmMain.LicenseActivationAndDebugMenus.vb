@@ -202,7 +202,7 @@ Err_Handler:
     End Sub
 
     Private Sub MenuItem53_Click(sender As System.Object, e As System.EventArgs)
-        Dim frm123BackgroundTimeOfDay As New frmBackgroundTimeOfDay
+        Dim Background_Time_Of_Day_Form As New frmBackgroundTimeOfDay
 
 
         frmBackgroundTimeOfDay.ShowDialog()

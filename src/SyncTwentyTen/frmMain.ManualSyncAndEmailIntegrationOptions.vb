@@ -168,35 +168,35 @@ Partial Friend Class frmMain
 	''' Get_Item_From_Coded_String.
 	''' </summary>
 	Private Sub BuildCustomField_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BuildCustomField.Click
-		Dim newResults As New frmCustomFieldsBuild
-        Dim tempLItem1, tempLItem2 As ListViewItem
-		For Each tempLItem1 In ListFieldsToConvert.Items
-			tempLItem2 = newResults.ListActFields.Items.Add(tempLItem1.Text)
-			tempLItem2.Tag = tempLItem1.Tag
+		Dim customFieldsBuilder As New frmCustomFieldsBuild
+        Dim fieldItem, builderItem As ListViewItem
+		For Each fieldItem In ListFieldsToConvert.Items
+			builderItem = customFieldsBuilder.ListActFields.Items.Add(fieldItem.Text)
+			builderItem.Tag = fieldItem.Tag
 		Next
 		' Sorting is set before Sort so the builder list shows fields in ascending order.
-		newResults.ListActFields.Sorting = SortOrder.Ascending
-		newResults.ListActFields.Sort()
-		newResults.bolIsContactField = True
-		newResults.txtCustomFieldBuild.Text = txtContactsCustomFieldsText.Text
-		newResults.ShowDialog()
+		customFieldsBuilder.ListActFields.Sorting = SortOrder.Ascending
+		customFieldsBuilder.ListActFields.Sort()
+		customFieldsBuilder.bolIsContactField = True
+		customFieldsBuilder.txtCustomFieldBuild.Text = txtContactsCustomFieldsText.Text
+		customFieldsBuilder.ShowDialog()
 	End Sub
 	''' <summary>
 	''' Same as the contact builder, except bolIsContactField is False and the text comes from the
 	''' activities field.
 	''' </summary>
 	Private Sub BuildActivitiesCustomField_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BuildActivitiesCustomField.Click
-		Dim newResults As New frmCustomFieldsBuild
-        Dim tempLItem1, tempLItem2 As ListViewItem
-		For Each tempLItem1 In ListFieldsToConvert.Items
-			tempLItem2 = newResults.ListActFields.Items.Add(tempLItem1.Text)
-			tempLItem2.Tag = tempLItem1.Tag
+		Dim customFieldsBuilder As New frmCustomFieldsBuild
+        Dim fieldItem, builderItem As ListViewItem
+		For Each fieldItem In ListFieldsToConvert.Items
+			builderItem = customFieldsBuilder.ListActFields.Items.Add(fieldItem.Text)
+			builderItem.Tag = fieldItem.Tag
 		Next
-		newResults.ListActFields.Sorting = SortOrder.Ascending
-		newResults.ListActFields.Sort()
-		newResults.bolIsContactField = False
-		newResults.txtCustomFieldBuild.Text = txtActivitiesCustomFieldsText.Text
-		newResults.ShowDialog()
+		customFieldsBuilder.ListActFields.Sorting = SortOrder.Ascending
+		customFieldsBuilder.ListActFields.Sort()
+		customFieldsBuilder.bolIsContactField = False
+		customFieldsBuilder.txtCustomFieldBuild.Text = txtActivitiesCustomFieldsText.Text
+		customFieldsBuilder.ShowDialog()
 	End Sub
 	Private Sub MenuItem53_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs)
 		Dim tempForm As New frmListACTActivityDetails
@@ -212,9 +212,9 @@ Partial Friend Class frmMain
             bolUserSettingsChanged = Check_If_User_Can_Modify_Settings()
             If bolUserSettingsChanged Then
                 If chkDuplicateCheckingDisabled.Checked = True Then
-                    Dim varTempAns As String
-                    varTempAns = InputBox("Enter the password to disable duplicate checking.")
-                    If varTempAns = "<DUPLICATE_CHECK_PASSWORD>" Then
+                    Dim strEnteredPassword As String
+                    strEnteredPassword = InputBox("Enter the password to disable duplicate checking.")
+                    If strEnteredPassword = "<DUPLICATE_CHECK_PASSWORD>" Then
                         MsgBox("Disabling duplicate matching may result in duplicates in Exchange/Outlook. Only Act! ID matching will be done for items brought over from Act! to Outlook.", MsgBoxStyle.OkOnly, "torvolio Sync")
                     Else
                         MsgBox("Incorrect Password.", MsgBoxStyle.OkOnly, "torvolio Sync")

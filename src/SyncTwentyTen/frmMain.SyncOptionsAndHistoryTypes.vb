@@ -142,8 +142,8 @@ Partial Friend Class frmMain
     End Sub
 
     Private Sub ShowFieldMap_Click(sender As System.Object, e As System.EventArgs) Handles ShowFieldMap.Click
-        Dim frmTest As New frmFieldMap
-        frmTest.ShowDialog()
+        Dim Field_Map_Form As New frmFieldMap
+        Field_Map_Form.ShowDialog()
     End Sub
     Private Sub chkRemoveLeadingZeroes_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) _
         Handles chkRemoveLeadingZeroes.CheckedChanged

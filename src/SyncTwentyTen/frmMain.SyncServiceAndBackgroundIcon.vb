@@ -230,102 +230,102 @@ SaveError:
         Display_HTML_Page(Reseller_Pages.strReseller_Purchase_Page_1_Users, 1)
     End Sub
     Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button5.Click
-        Dim StR As New ADODB.Recordset
+        Dim rsBouncedEmailIDs As New ADODB.Recordset
         On Error GoTo Retrieve_Bounced_Emails_Identifiers_ERRs
         Dim sysBoxReply As MsgBoxResult = MsgBox("Your bounced emails identifiers will be reset to their original settings. Do you want to continue?", MsgBoxStyle.YesNoCancel, "torvolio Sync")
         If sysBoxReply = MsgBoxResult.Cancel Or sysBoxReply = MsgBoxResult.No Then Exit Sub
         ' All existing markers, including user-added ones, are deleted before the defaults are
         ' inserted. An error during the inserts leaves the table partly filled.
-        Act_On_Records("Delete * from BouncedEmailsIDs", "reset bounces", StR)
+        Act_On_Records("Delete * from BouncedEmailsIDs", "reset bounces", rsBouncedEmailIDs)
         ' A fresh recordset is used because Act_On_Records was handed the previous one.
-        StR = New ADODB.Recordset
+        rsBouncedEmailIDs = New ADODB.Recordset
 
         ' A return of -1 means the table could not be opened. It is then created and opened again
         ' before the inserts.
-        If Open_Records("BouncedEmailsIDs", 3, "Retrieve Bounced Emails Identifiers", StR) = -1 Then
+        If Open_Records("BouncedEmailsIDs", 3, "Retrieve Bounced Emails Identifiers", rsBouncedEmailIDs) = -1 Then
             Create_Index_Tablename("", IndexTableType.iBouncedEmailsIDs)
-            Open_Records("BouncedEmailsIDs", 2, "Populate Bounced Emails IDs", StR)
+            Open_Records("BouncedEmailsIDs", 2, "Populate Bounced Emails IDs", rsBouncedEmailIDs)
         End If
-        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Automatically rejected mail", StR, True)
-        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Delivery failure", StR, True)
-        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Delivery has failed", StR, True)
-        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Delivery Notification", StR, True)
-        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Delivery Status Notification", StR, True)
-        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Delivery unsuccessful", StR, True)
-        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("failed delivery", StR, True)
-        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("failure delivery", StR, True)
-        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("failure notice", StR, True)
-        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Fehlgeschlagen", StR, True)
-        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Illegal Address", StR, True)
-        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Impossibile recapitare", StR, True)
-        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Invalid Email Address", StR, True)
-        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Kan ikke leveres", StR, True)
-        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Mail Delivery Failed", StR, True)
-        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Mail delivery failed : returning message to sender", StR, True)
-        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Mail delivery failed: returning message to sender", StR, True)
-        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Mail Delivery Problem", StR, True)
-        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("mail failed, returning to sender", StR, True)
-        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Mail System Error - Returned Mail", StR, True)
-        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Mensagem não autorizada", StR, True)
-        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Mensagem não autorizada", StR, True)
-        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Mudança de email", StR, True)
-        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Not delivered", StR, True)
-        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Notification d'état de remise", StR, True)
-        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Onbestelbaar", StR, True)
-        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Problem Delivering Your Mail", StR, True)
-        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Problem Delivering Your Mail", StR, True)
-        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Returned mail: Cannot send message within 1 day", StR, True)
-        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Returned mail: Cannot send message within 4 days", StR, True)
-        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Returned mail: Can't create output", StR, True)
-        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Returned mail: Delivery error", StR, True)
-        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Returned mail: Host unknown", StR, True)
-        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Returned mail: Host unknown %", StR, True)
-        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Returned mail: Local configuration error", StR, True)
-        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Returned mail: see transcript for details", StR, True)
-        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Returned mail: see transcript for details", StR, True)
-        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Returned mail: Service unavailable", StR, True)
-        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Returned mail: User unknown", StR, True)
-        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Sua mensagem não pode ser entregue", StR, True)
-        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("There was an error sending your mail", StR, True)
-        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Undeliverable Mail", StR, True)
-        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Undeliverable Message", StR, True)
-        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Undeliverable:", StR, True)
-        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Undelivered Mail Returned to Sender", StR, True)
-        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Unzustellbar", StR, True)
-        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Warning - user does not exist", StR, True)
-        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Your message could not be sent", StR, True)
-        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Your message was blocked", StR, True)
+        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Automatically rejected mail", rsBouncedEmailIDs, True)
+        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Delivery failure", rsBouncedEmailIDs, True)
+        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Delivery has failed", rsBouncedEmailIDs, True)
+        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Delivery Notification", rsBouncedEmailIDs, True)
+        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Delivery Status Notification", rsBouncedEmailIDs, True)
+        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Delivery unsuccessful", rsBouncedEmailIDs, True)
+        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("failed delivery", rsBouncedEmailIDs, True)
+        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("failure delivery", rsBouncedEmailIDs, True)
+        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("failure notice", rsBouncedEmailIDs, True)
+        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Fehlgeschlagen", rsBouncedEmailIDs, True)
+        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Illegal Address", rsBouncedEmailIDs, True)
+        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Impossibile recapitare", rsBouncedEmailIDs, True)
+        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Invalid Email Address", rsBouncedEmailIDs, True)
+        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Kan ikke leveres", rsBouncedEmailIDs, True)
+        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Mail Delivery Failed", rsBouncedEmailIDs, True)
+        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Mail delivery failed : returning message to sender", rsBouncedEmailIDs, True)
+        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Mail delivery failed: returning message to sender", rsBouncedEmailIDs, True)
+        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Mail Delivery Problem", rsBouncedEmailIDs, True)
+        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("mail failed, returning to sender", rsBouncedEmailIDs, True)
+        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Mail System Error - Returned Mail", rsBouncedEmailIDs, True)
+        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Mensagem não autorizada", rsBouncedEmailIDs, True)
+        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Mensagem não autorizada", rsBouncedEmailIDs, True)
+        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Mudança de email", rsBouncedEmailIDs, True)
+        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Not delivered", rsBouncedEmailIDs, True)
+        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Notification d'état de remise", rsBouncedEmailIDs, True)
+        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Onbestelbaar", rsBouncedEmailIDs, True)
+        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Problem Delivering Your Mail", rsBouncedEmailIDs, True)
+        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Problem Delivering Your Mail", rsBouncedEmailIDs, True)
+        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Returned mail: Cannot send message within 1 day", rsBouncedEmailIDs, True)
+        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Returned mail: Cannot send message within 4 days", rsBouncedEmailIDs, True)
+        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Returned mail: Can't create output", rsBouncedEmailIDs, True)
+        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Returned mail: Delivery error", rsBouncedEmailIDs, True)
+        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Returned mail: Host unknown", rsBouncedEmailIDs, True)
+        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Returned mail: Host unknown %", rsBouncedEmailIDs, True)
+        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Returned mail: Local configuration error", rsBouncedEmailIDs, True)
+        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Returned mail: see transcript for details", rsBouncedEmailIDs, True)
+        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Returned mail: see transcript for details", rsBouncedEmailIDs, True)
+        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Returned mail: Service unavailable", rsBouncedEmailIDs, True)
+        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Returned mail: User unknown", rsBouncedEmailIDs, True)
+        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Sua mensagem não pode ser entregue", rsBouncedEmailIDs, True)
+        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("There was an error sending your mail", rsBouncedEmailIDs, True)
+        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Undeliverable Mail", rsBouncedEmailIDs, True)
+        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Undeliverable Message", rsBouncedEmailIDs, True)
+        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Undeliverable:", rsBouncedEmailIDs, True)
+        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Undelivered Mail Returned to Sender", rsBouncedEmailIDs, True)
+        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Unzustellbar", rsBouncedEmailIDs, True)
+        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Warning - user does not exist", rsBouncedEmailIDs, True)
+        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Your message could not be sent", rsBouncedEmailIDs, True)
+        Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Your message was blocked", rsBouncedEmailIDs, True)
         ' Requery makes the rows just added visible before the list is rebuilt.
-        StR.Requery()
+        rsBouncedEmailIDs.Requery()
 
         ListBouncedEmailsMarkers.Items.Clear()
 
         ' ADO can report RecordCount as -1 when the count is unknown. That still enters the loop,
         ' and the EOF test ends it on an empty set.
-        If StR.RecordCount <> 0 Then
-            StR.MoveFirst()
+        If rsBouncedEmailIDs.RecordCount <> 0 Then
+            rsBouncedEmailIDs.MoveFirst()
 
-            Do While StR.EOF = False
+            Do While rsBouncedEmailIDs.EOF = False
                 Dim objItem As System.Windows.Forms.ListViewItem
-                objItem = ListBouncedEmailsMarkers.Items.Add(Check_For_DBNull_String_With_Value(StR.Fields("Bounced_Emails_IDS").Value))
+                objItem = ListBouncedEmailsMarkers.Items.Add(Check_For_DBNull_String_With_Value(rsBouncedEmailIDs.Fields("Bounced_Emails_IDS").Value))
                 ' The ID is wrapped in "-:::-" markers so it can be found inside the tag. Example:
                 ' ID 12 becomes "-:::-12-:::-".
-                objItem.Tag = "-:::-" & StR.Fields("ID").Value & "-:::-"
+                objItem.Tag = "-:::-" & rsBouncedEmailIDs.Fields("ID").Value & "-:::-"
                 ' The two sub-items are exclusive columns, so exactly one of them shows Yes.
-                If StR.Fields("bolBeginOfSubject").Value = True Then
+                If rsBouncedEmailIDs.Fields("bolBeginOfSubject").Value = True Then
                     objItem.SubItems.Add("Yes")
                     objItem.SubItems.Add("No")
                 Else
                     objItem.SubItems.Add("No")
                     objItem.SubItems.Add("Yes")
                 End If
-                StR.MoveNext()
+                rsBouncedEmailIDs.MoveNext()
             Loop
         End If
 CloseRecords:
         ' This runs on success and also after an error through Resume, so the recordset is closed
         ' either way.
-        Close_Records(StR)
+        Close_Records(rsBouncedEmailIDs)
         Exit Sub
 Retrieve_Bounced_Emails_Identifiers_ERRs:
         MsgBox("Error at Retrieve_Bounced_Emails_Identifiers. Error: " & Err.Description, MsgBoxStyle.OkOnly, "torvolio Sync")
@@ -389,26 +389,26 @@ Retrieve_Bounced_Emails_Identifiers_ERRs:
     End Sub
 
     Public Sub Display_Bounced_Emails_Identifiers()
-        Dim StR As New ADODB.Recordset
+        Dim rsBouncedEmailIDs As New ADODB.Recordset
         On Error GoTo Retrieve_Bounced_Emails_Identifiers_ERRs
         ListBouncedEmailsMarkers.Items.Clear()
-        If Open_Records("BouncedEmailsIDs", 3, "Retrieve Bounced Emails Identifiers", StR) = 1 Then
-            Do While StR.EOF = False
+        If Open_Records("BouncedEmailsIDs", 3, "Retrieve Bounced Emails Identifiers", rsBouncedEmailIDs) = 1 Then
+            Do While rsBouncedEmailIDs.EOF = False
                 Dim objItem As System.Windows.Forms.ListViewItem
-                objItem = ListBouncedEmailsMarkers.Items.Add(Check_For_DBNull_String_With_Value(StR.Fields("Bounced_Emails_IDS").Value))
-                objItem.Tag = "-:::-" & StR.Fields("ID").Value & "-:::-"
-                If StR.Fields("bolBeginOfSubject").Value = True Then
+                objItem = ListBouncedEmailsMarkers.Items.Add(Check_For_DBNull_String_With_Value(rsBouncedEmailIDs.Fields("Bounced_Emails_IDS").Value))
+                objItem.Tag = "-:::-" & rsBouncedEmailIDs.Fields("ID").Value & "-:::-"
+                If rsBouncedEmailIDs.Fields("bolBeginOfSubject").Value = True Then
                     objItem.SubItems.Add("Yes")
                     objItem.SubItems.Add("No")
                 Else
                     objItem.SubItems.Add("No")
                     objItem.SubItems.Add("Yes")
                 End If
-                StR.MoveNext()
+                rsBouncedEmailIDs.MoveNext()
             Loop
         End If
 CloseRecords:
-        Close_Records(StR)
+        Close_Records(rsBouncedEmailIDs)
         Exit Sub
 Retrieve_Bounced_Emails_Identifiers_ERRs:
         MsgBox("Error at Retrieve_Bounced_Emails_Identifiers. Error: " & Err.Description, MsgBoxStyle.OkOnly, "torvolio Sync")

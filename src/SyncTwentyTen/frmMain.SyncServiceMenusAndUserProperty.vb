@@ -210,7 +210,7 @@ Partial Friend Class frmMain
         End If
 
 
-        Dim rs1 As New ADODB.Recordset
+        Dim rsFieldMatch As New ADODB.Recordset
 
         On Error GoTo errorHandler
         'need to update the field map with the user defined field. . 
@@ -220,9 +220,9 @@ Partial Friend Class frmMain
         ' is doubled. For example, 12"a becomes "12""a".
         strSQLstring = "Select * From Field_Match Where ((Field_Match.ACT_Field_Number) = " & Chr(34) & Replace(Get_Item_From_Coded_String(Current_Field_To_Convert.Tag, 1), Chr(34), Chr(34) & Chr(34)) & Chr(34) & ");"
 
-        Open_Records(strSQLstring, ADODB.CursorTypeEnum.adOpenDynamic, "Update ACT Field Map", rs1)
+        Open_Records(strSQLstring, ADODB.CursorTypeEnum.adOpenDynamic, "Update ACT Field Map", rsFieldMatch)
 
-        With rs1
+        With rsFieldMatch
             ' A missing map row for this Act! field number is added. If one exists, its fields are
             ' overwritten in place, including any earlier Outlook mapping.
             If .EOF Then .AddNew()
@@ -238,14 +238,14 @@ Partial Friend Class frmMain
             Current_Field_To_Convert.SubItems(2).Text = Outlook_Field_Name
         End With
 
-        Close_Records(rs1)
+        Close_Records(rsFieldMatch)
 
 exitSub:
         Exit Sub
 ' Both recordsets are closed here. The message shows Err.Description from the line that failed.
 errorHandler:
         Close_Records(rs)
-        If rs1 IsNot Nothing Then Close_Records(rs1)
+        If rsFieldMatch IsNot Nothing Then Close_Records(rsFieldMatch)
         MsgBox("Error on adding Outlook Field from Field Map. Error: " & Err.Description)
         Resume exitSub
 
