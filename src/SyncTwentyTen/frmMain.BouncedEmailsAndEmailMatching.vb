@@ -18,7 +18,6 @@ Partial Friend Class frmMain
     Private Sub Button37_Click(ByVal sender As System.Object, _
                                  ByVal e As System.EventArgs) _
                                  Handles Button37.Click
-        'bug 1680
         Dim strItem As String
         Dim lstitem As ListViewItem
         ' A cancelled InputBox returns an empty string, which has no "@" and so is rejected below.
@@ -59,7 +58,6 @@ Partial Friend Class frmMain
     End Sub
 
     Private Sub Button36_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button36.Click
-        'bug 1680
         Dim x As Integer
         If ListBouncedEmailsExceptions.SelectedItems.Count = 0 Then
             MsgBox("Please select items to remove first.")
@@ -157,7 +155,6 @@ ErrorHandler:
     ''' from the handled field types is copied into the exceptions table.
     ''' </summary>
     Private Sub Retrieve_Exclusions_And_Enter_Into_Existing_Database()
-        'bug 1680
         ' Data to place in rec set.
         Const IsBouncedExceptionEmail As Integer = 2
 
@@ -262,7 +259,6 @@ ErrorHandler:
     Private Sub ComboEmailField6_SelectedIndexChanged(ByVal sender As System.Object, _
                                  ByVal e As System.EventArgs) _
                                  Handles ComboEmailField6.SelectedIndexChanged
-        'bug 1680
         If bolFirstTimeUp = False Then
             bolUserSettingsChanged = Check_If_User_Can_Modify_Settings
         End If
@@ -286,7 +282,6 @@ ErrorHandler:
     Private Sub ComboEmailField7_SelectedIndexChanged(ByVal sender As System.Object, _
                                  ByVal e As System.EventArgs) _
                                  Handles ComboEmailField7.SelectedIndexChanged
-        'bug 1680
         If bolFirstTimeUp = False Then
             bolUserSettingsChanged = Check_If_User_Can_Modify_Settings
         End If
@@ -310,7 +305,6 @@ ErrorHandler:
     Private Sub ComboEmailField8_SelectedIndexChanged(ByVal sender As System.Object, _
                                  ByVal e As System.EventArgs) _
                                  Handles ComboEmailField8.SelectedIndexChanged
-        'bug 1680
         If bolFirstTimeUp = False Then
             bolUserSettingsChanged = Check_If_User_Can_Modify_Settings
         End If
@@ -334,7 +328,6 @@ ErrorHandler:
     Private Sub ComboEmailField9_SelectedIndexChanged(ByVal sender As System.Object, _
                                  ByVal e As System.EventArgs) _
                                  Handles ComboEmailField9.SelectedIndexChanged
-        'bug 1680
         If bolFirstTimeUp = False Then
             bolUserSettingsChanged = Check_If_User_Can_Modify_Settings
         End If
@@ -358,7 +351,6 @@ ErrorHandler:
     Private Sub ComboEmailField10_SelectedIndexChanged(ByVal sender As System.Object, _
                                  ByVal e As System.EventArgs) _
                                  Handles ComboEmailField10.SelectedIndexChanged
-        'bug 1680
         If bolFirstTimeUp = False Then
             bolUserSettingsChanged = Check_If_User_Can_Modify_Settings
         End If
@@ -382,7 +374,6 @@ ErrorHandler:
     Private Sub chkDetectBouncedEmails_CheckedChanged(ByVal sender As System.Object, _
                                 ByVal e As System.EventArgs) _
                                 Handles chkDetectBouncedEmails.CheckedChanged
-        'bug 1680
         If bolFirstTimeUp = False Then
             bolUserSettingsChanged = Check_If_User_Can_Modify_Settings
         End If
@@ -411,7 +402,7 @@ ErrorHandler:
                 ' earlier unchecked choice.
                 chkDetectBouncedEmails.Checked = True
                 chkDetectBouncedEmails.Enabled = True
-                lblBouncedEmailUserSetting.Enabled = True ' bug 1680
+                lblBouncedEmailUserSetting.Enabled = True
                 frmMainInterface.chkFormScheduleAnActivity.Enabled = False
                 frmMainInterface.grpParseScheduleActivityStaticNewContact.Enabled = False
                 frmMainInterface.chkformscheduleopportunity.Enabled = False
@@ -430,7 +421,7 @@ ErrorHandler:
                 grpEmailParsingStrategy.Visible = False
                 chkDetectBouncedEmails.Checked = True
                 chkDetectBouncedEmails.Enabled = True
-                lblBouncedEmailUserSetting.Enabled = True ' bug 1680
+                lblBouncedEmailUserSetting.Enabled = True
                 chkInboxUseRecipients.Visible = True
                 If frmMainInterface.txtEmailFieldBeginString.Text.Length = 0 Then
                     ' An empty delimiter defaults to "#". The settings are marked changed even
@@ -479,7 +470,7 @@ ErrorHandler:
                 ' Bounce detection is forced off and locked while strategy 2 is selected.
                 chkDetectBouncedEmails.Checked = False
                 chkDetectBouncedEmails.Enabled = False
-                lblBouncedEmailUserSetting.Enabled = False ' bug 1680
+                lblBouncedEmailUserSetting.Enabled = False
                 ' Sorted after the values are filled, so the sort reflects the final row texts.
                 ListACTFieldMatch.Sorting = SortOrder.Ascending
                 ListACTFieldMatch.Sort()
@@ -503,7 +494,6 @@ ErrorHandler:
 
     Private Sub txtEmailFieldBeginString_TextChanged(ByVal sender As System.Object, _
                                  ByVal e As System.EventArgs) Handles txtEmailFieldBeginString.TextChanged
-        'bug 1680
         If bolFirstTimeUp = False Then
             bolUserSettingsChanged = Check_If_User_Can_Modify_Settings
         End If
@@ -511,7 +501,6 @@ ErrorHandler:
 
     Private Sub txtEmailFieldEndString_TextChanged(ByVal sender As System.Object, _
                                  ByVal e As System.EventArgs) Handles txtEmailFieldEndString.TextChanged
-        'bug 1680
         If bolFirstTimeUp = False Then
             bolUserSettingsChanged = Check_If_User_Can_Modify_Settings
         End If
@@ -520,7 +509,6 @@ ErrorHandler:
 
     Private Sub chkEmailMatchSearchUseEmailAddressWhenFail_CheckedChanged(ByVal sender As System.Object, _
                                     ByVal e As System.EventArgs)
-        'bug 1680
         If bolFirstTimeUp = False Then
             bolUserSettingsChanged = Check_If_User_Can_Modify_Settings
         End If
@@ -528,7 +516,6 @@ ErrorHandler:
 
     Private Sub ComboEmailPublicPrivacy_SelectedIndexChanged(ByVal sender As System.Object, _
                                  ByVal e As System.EventArgs) Handles ComboEmailPublicPrivacy.SelectedIndexChanged
-        'bug 1680
         If bolFirstTimeUp = False Then
             bolUserSettingsChanged = Check_If_User_Can_Modify_Settings
         End If
@@ -536,7 +523,6 @@ ErrorHandler:
 
     Private Sub ComboEmailTagAction_SelectedIndexChanged(ByVal sender As System.Object, _
                                  ByVal e As System.EventArgs) Handles ComboEmailTagAction.SelectedIndexChanged
-        'bug 1680
         If bolFirstTimeUp = False Then
             bolUserSettingsChanged = Check_If_User_Can_Modify_Settings
         End If
@@ -545,7 +531,6 @@ ErrorHandler:
 
     Private Sub txtEmailPrivacyTag_TextChanged(ByVal sender As System.Object, _
                              ByVal e As System.EventArgs) Handles txtEmailPrivacyTag.TextChanged
-        'bug 1680
         If bolFirstTimeUp = False Then
             bolUserSettingsChanged = Check_If_User_Can_Modify_Settings
         End If
@@ -553,7 +538,6 @@ ErrorHandler:
 
     Private Sub ComboEmailPrivateAction_SelectedIndexChanged(ByVal sender As System.Object, _
                                    ByVal e As System.EventArgs) Handles ComboEmailPrivateAction.SelectedIndexChanged
-        'bug 1680
         If bolFirstTimeUp = False Then
             bolUserSettingsChanged = Check_If_User_Can_Modify_Settings
         End If
@@ -562,7 +546,6 @@ ErrorHandler:
 
     Private Sub txtEmailExcludeFromIntegration_TextChanged(ByVal sender As System.Object, _
                              ByVal e As System.EventArgs) Handles txtEmailExcludeFromIntegration.TextChanged
-        'bug 1680
         If bolFirstTimeUp = False Then
             bolUserSettingsChanged = Check_If_User_Can_Modify_Settings
         End If
@@ -572,7 +555,6 @@ ErrorHandler:
     Private Sub chkCreateNewContactIfUnmatched_CheckedChanged(ByVal sender As System.Object, _
                                  ByVal e As System.EventArgs) Handles chkCalendarCreateContactIfNotFound.CheckedChanged
 
-        'bug 1680
         If bolFirstTimeUp = False Then
             ' Sets bolUserSettingSyncChanged, a different flag from the one the e-mail handlers
             ' above set.
