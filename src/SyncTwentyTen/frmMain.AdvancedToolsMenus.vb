@@ -49,7 +49,7 @@ Partial Friend Class frmMain
 
     Private Sub MenuItem69_Click(sender As Object, e As EventArgs) Handles MenuItem69.Click
         Dim rsUsers As New ADODB.Recordset
-        Database_Access_Routines.Open_Records("Users", 3, "Enable ALl Users", rsUsers)
+        Database_Access_Routines.Open_Records("Users", ADODB.CursorLocationEnum.adUseClient, "Enable ALl Users", rsUsers)
         ' End after the loop stops the process, so the enabled flags are read again on the next
         ' start.
         If Not rsUsers.EOF Then rsUsers.MoveFirst()
@@ -83,7 +83,7 @@ Partial Friend Class frmMain
             End If
             ' Fields are written and Update is called row by row, so rows already updated stay
             ' changed if a later user fails.
-            Database_Access_Routines.Open_Records("Users", 2, "Set users to Act! Login", rsUsers)
+            Database_Access_Routines.Open_Records("Users", ADODB.CursorLocationEnum.adUseServer, "Set users to Act! Login", rsUsers)
             For iUser = 0 To iUserCount - 1
                 strUserID = GlobalVariables.ACTFM.Users.Users(iUser).ID.ToString()
                 ' The admin's own login is never copied into the Users table.
@@ -273,7 +273,7 @@ L1:
             .Open("Users", , , , ADODB.CommandTypeEnum.adCmdTableDirect)
         End With
         rsUsers = New ADODB.Recordset
-        Database_Access_Routines.Open_Records("Users", 2, "Copy Legacy User Settings.", rsUsers)
+        Database_Access_Routines.Open_Records("Users", ADODB.CursorLocationEnum.adUseServer, "Copy Legacy User Settings.", rsUsers)
         Do While Not rsUsers.EOF
             If Not rsOldUsers.BOF Then
                 rsOldUsers.MoveFirst()

@@ -43,7 +43,7 @@ Partial Friend Class frmMain
         ' Add to the database.
         Dim Recset As New ADODB.Recordset
         Dim iResults As Integer
-        iResults = Open_Records("BouncedEmailsExceptions", 3, "Retrieve Bounced Emails Exceptions", Recset)
+        iResults = Open_Records("BouncedEmailsExceptions", ADODB.CursorLocationEnum.adUseClient, "Retrieve Bounced Emails Exceptions", Recset)
         If iResults = 1 Then
             Add_Email_Address_To_Bounced_Exceptions(strItem, Recset)
             Close_Records(Recset)
@@ -72,7 +72,7 @@ Partial Friend Class frmMain
         Dim Recset As New ADODB.Recordset
         Dim iResults As Integer
         Dim Searchstring As String
-        iResults = Open_Records("BouncedEmailsExceptions", 3, "Retrieve Bounced Emails Exceptions", Recset)
+        iResults = Open_Records("BouncedEmailsExceptions", ADODB.CursorLocationEnum.adUseClient, "Retrieve Bounced Emails Exceptions", Recset)
         ' Only a return of 1 lets anything be removed; otherwise both the table and the list stay
         ' as they were.
         If iResults = 1 Then
@@ -112,12 +112,12 @@ Partial Friend Class frmMain
         On Error GoTo ErrorHandler
         ' A result of -1 rebuilds the table and fills it from the contacts before reopening it.
         ' The second result is not tested, so any failure after that goes to the error handler.
-        result = Open_Records("BouncedEmailsExceptions", 3, "Retrieve Bounced Emails Exceptions", Mainrecset)
+        result = Open_Records("BouncedEmailsExceptions", ADODB.CursorLocationEnum.adUseClient, "Retrieve Bounced Emails Exceptions", Mainrecset)
         If result = -1 Then
             'problem with file so delete and start again
             Create_Index_Tablename("", IndexTableType.iBouncedEmailsExceptions)
             Retrieve_Exclusions_And_Enter_Into_Existing_Database()
-            result = Open_Records("BouncedEmailsExceptions", 3, "Retrieve Bounced Emails Exceptions", Mainrecset)
+            result = Open_Records("BouncedEmailsExceptions", ADODB.CursorLocationEnum.adUseClient, "Retrieve Bounced Emails Exceptions", Mainrecset)
         End If
 
         ' Clear first so that a repeated load does not leave duplicate rows in the list.
@@ -156,11 +156,10 @@ ErrorHandler:
     ''' </summary>
     Private Sub Retrieve_Exclusions_And_Enter_Into_Existing_Database()
         ' Data to place in rec set.
-        Const IsBouncedExceptionEmail As Integer = 2
 
         Dim Recset As New ADODB.Recordset
         Dim Result As Integer
-        Result = Database_Access_Routines.Open_Records("BouncedEmailsExceptions", IsBouncedExceptionEmail, "Populate Bounced Exceptions", Recset)
+        Result = Database_Access_Routines.Open_Records("BouncedEmailsExceptions", ADODB.CursorLocationEnum.adUseServer, "Populate Bounced Exceptions", Recset)
 
         Dim ObjField As String
         Dim UserIndex As Integer
@@ -701,7 +700,7 @@ ErrorHandler:
         If MsgBox("Do you want to delete the selected Bounced Email Markers?", MsgBoxStyle.YesNo, "torvolio Sync") = MsgBoxResult.No Then Exit Sub
 
         Dim frs_Bounced_Markers As New ADODB.Recordset
-        If Open_Records("BouncedEmailsIDs", 3, "Bounced Markers Deletion", frs_Bounced_Markers) <> 1 Then
+        If Open_Records("BouncedEmailsIDs", ADODB.CursorLocationEnum.adUseClient, "Bounced Markers Deletion", frs_Bounced_Markers) <> 1 Then
             MsgBox("Failed to open bounced emails database.", , "torvolio Sync")
             Call Close_Records(frs_Bounced_Markers)
             Exit Sub

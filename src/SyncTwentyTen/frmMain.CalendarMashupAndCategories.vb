@@ -84,7 +84,7 @@ Partial Friend Class frmMain
 
         ' Rows are ordered by ACT_Item_ID so repeated IDs sit next to each other, which the loop
         ' below depends on. Val turns a non-numeric A2O ID into 0.
-        If Open_Records("Select * From CalendarMashupMainDB Where ((USER_ID) = " & Val(txtA2OID.Text) & ") Order By ACT_Item_ID ASC", 3, "Refresh Calendar Mashup.", Calendar_Mashup_Recordset) <> 1 Then
+        If Open_Records("Select * From CalendarMashupMainDB Where ((USER_ID) = " & Val(txtA2OID.Text) & ") Order By ACT_Item_ID ASC", ADODB.CursorLocationEnum.adUseClient, "Refresh Calendar Mashup.", Calendar_Mashup_Recordset) <> 1 Then
             MsgBox("Error on openinng Calendar Mashup database.")
             Exit Sub
         End If

@@ -137,8 +137,7 @@ Partial Friend Class frmMain
         ' Embedded double quotes are doubled so the name stays inside the quoted literal, e.g. a"b
         ' becomes "a""b".
         strFind = "Select * from Users where (([User_Contacts_Database]) = " & Chr(34) & Replace(strOtherSide, Chr(34), Chr(34) & Chr(34)) & Chr(34) & ")"
-        ' 2 is the value of adUseServer, the cursor location the other calls name.
-        Open_Records(strFind, 2, "Resets Activities Folder to Empty-4", rsRecordset)
+        Open_Records(strFind, ADODB.CursorLocationEnum.adUseServer, "Resets Activities Folder to Empty-4", rsRecordset)
         ' The shared flag is cleared on both rows only when exactly two users hold this contacts
         ' database, since removing one leaves the other as sole owner. With three or more, the
         ' flags are left as they are.

@@ -216,7 +216,7 @@ Partial Friend Class frmMain
         Dim HistoryTypes() As Act.Framework.Histories.HistoryType = Nothing
 
         Dim Activities As New ADODB.Recordset
-        Open_Records("ActivitiesHistoryType", 3, "Refresh Activities", Activities)
+        Open_Records("ActivitiesHistoryType", ADODB.CursorLocationEnum.adUseClient, "Refresh Activities", Activities)
         ' ACTFM must be an open Act! connection. Without it no types can be read, and the routine
         ' returns with the activity recordset opened but not filled.
         If ACTFM Is Nothing Then Return
@@ -232,7 +232,7 @@ Partial Friend Class frmMain
         Close_Records(Activities)
 
         Dim History As New ADODB.Recordset
-        Open_Records("HistoryType", 3, "Refresh History", History)
+        Open_Records("HistoryType", ADODB.CursorLocationEnum.adUseClient, "Refresh History", History)
         ' The same test is repeated before reading history types.
         If ACTFM Is Nothing Then Return
         HistoryTypes = ACTFM.Histories.GetHistoryTypes()
@@ -258,11 +258,11 @@ Partial Friend Class frmMain
         ' "Other" is matched by activity id -1 rather than by name, so it is tested before the
         ' name query is built.
         If ComboDefaultInboxActivity.Text = "Other" Then
-            Open_Records("Select History_Type_Name FROM HistoryType Where ((Activity_Type) = -1);", 3, "Display Email Types Drop Down: History Types 1", History_Types)
+            Open_Records("Select History_Type_Name FROM HistoryType Where ((Activity_Type) = -1);", ADODB.CursorLocationEnum.adUseClient, "Display Email Types Drop Down: History Types 1", History_Types)
         Else
             ' Single quotes in the activity name are doubled, so a name such as "Client's Call"
             ' stays inside the SQL string literal.
-            Open_Records("Select History_Type_Name FROM HistoryType Where ((Activity_Type_Name) = '" & Replace(ComboDefaultInboxActivity.Text, "'", "''") & "')", 3, "Display Email Types Drop Down: History Types 2", History_Types)
+            Open_Records("Select History_Type_Name FROM HistoryType Where ((Activity_Type_Name) = '" & Replace(ComboDefaultInboxActivity.Text, "'", "''") & "')", ADODB.CursorLocationEnum.adUseClient, "Display Email Types Drop Down: History Types 2", History_Types)
         End If
         ' An empty result has both BOF and EOF set. Skipping MoveFirst then lets the loop below
         ' run zero times.
@@ -285,10 +285,10 @@ Partial Friend Class frmMain
         Dim History_Types As New ADODB.Recordset
 
         If ComboDefaultSentItemsActivity.Text = "Other" Then
-            Open_Records("Select History_Type_Name FROM HistoryType Where ((Activity_Type) = -1);", 3, "Display Email Types Drop Down: History Types 3", History_Types)
+            Open_Records("Select History_Type_Name FROM HistoryType Where ((Activity_Type) = -1);", ADODB.CursorLocationEnum.adUseClient, "Display Email Types Drop Down: History Types 3", History_Types)
         Else
             ' Single quotes are doubled for the same reason as in the inbox query.
-            Open_Records("Select History_Type_Name FROM HistoryType Where ((Activity_Type_Name) = '" & Replace(ComboDefaultSentItemsActivity.Text, "'", "''") & "')", 3, "Display Email Types Drop Down: History Types 3", History_Types)
+            Open_Records("Select History_Type_Name FROM HistoryType Where ((Activity_Type_Name) = '" & Replace(ComboDefaultSentItemsActivity.Text, "'", "''") & "')", ADODB.CursorLocationEnum.adUseClient, "Display Email Types Drop Down: History Types 3", History_Types)
         End If
         ' Same empty-result handling as the inbox list: with BOF set there is no MoveFirst and no
         ' loop pass.

@@ -283,7 +283,7 @@ Partial Friend Class frmMain
 
         Dim ReasonPicks As Act.Framework.PickLists.PickList
         Dim rsPicks As New ADODB.Recordset
-        Open_Records("Opportunity_Reasons", ADODB.CommandTypeEnum.adCmdTable, "refresh picks1", rsPicks)
+        Open_Records("Opportunity_Reasons", ADODB.CursorLocationEnum.adUseServer, "refresh picks1", rsPicks)
 
 
         ReasonPicks = ACTFM.Opportunities.GetPickList(Act.Framework.Opportunities.StandardOpportunityField.Reason)
@@ -305,7 +305,7 @@ Partial Friend Class frmMain
 
         rsPicks = New ADODB.Recordset
 
-        Open_Records("Opportunity_Process", ADODB.CommandTypeEnum.adCmdTable, "refresh picks2", rsPicks)
+        Open_Records("Opportunity_Process", ADODB.CursorLocationEnum.adUseServer, "refresh picks2", rsPicks)
 
 
         For i = 0 To ACTFM.StageManager.Processes.Count - 1
@@ -320,7 +320,7 @@ Partial Friend Class frmMain
         rsPicks = New ADODB.Recordset
 
 
-        Open_Records("Opportunity_Products", ADODB.CommandTypeEnum.adCmdTable, "refresh picks3", rsPicks)
+        Open_Records("Opportunity_Products", ADODB.CursorLocationEnum.adUseServer, "refresh picks3", rsPicks)
 
         Dim ProductPicks As Act.Framework.Opportunities.ProductList
         ProductPicks = ACTFM.Products.GetProducts(Nothing)
@@ -337,7 +337,7 @@ Partial Friend Class frmMain
 
         rsPicks = New ADODB.Recordset
 
-        Open_Records("Opportunity_Stage", ADODB.CommandTypeEnum.adCmdTable, "refresh picks2", rsPicks)
+        Open_Records("Opportunity_Stage", ADODB.CursorLocationEnum.adUseServer, "refresh picks2", rsPicks)
         Dim iCount As Integer
         ' Each stage row carries its Process_Name, so the same stage name can appear once per
         ' process. The stage combo filters on that column to list only one process's stages.
@@ -382,7 +382,7 @@ Partial Friend Class frmMain
             SQLString = "Select * from Opportunity_Stage Where (Opportunity_Stage.Process_Name = '" & _
                 Replace(ComboFormOpportunityProcess.Text, "'", "''") & "') Order by Opportunity_Stage.Stage_Number ASC;"
             Dim rsTemp As New ADODB.Recordset
-            Open_Records(SQLString, ADODB.CursorTypeEnum.adOpenStatic, "Combo Processes", rsTemp)
+            Open_Records(SQLString, ADODB.CursorLocationEnum.adUseClient, "Combo Processes", rsTemp)
             Do While rsTemp.EOF = False
                 ComboFormOpportunityStage.Items.Add(Check_For_DBNull_String_With_Value(rsTemp.Fields("Stage_Name").Value))
                 rsTemp.MoveNext()

@@ -101,7 +101,7 @@ Partial Friend Class frmMain
 
         ' Open_Records returns 1 on success. On any other result the recordset is still handed to
         ' Close_Records before leaving.
-        If Open_Records("Sent_Items_Exclusions", 3, "Sent Items Deleteion", frs_Sent_Items_Exceptions) <> 1 Then
+        If Open_Records("Sent_Items_Exclusions", ADODB.CursorLocationEnum.adUseClient, "Sent Items Deleteion", frs_Sent_Items_Exceptions) <> 1 Then
             MsgBox("Failed to Open Sent Email Exceptions database.", , "torvolio Sync")
             Call Close_Records(frs_Sent_Items_Exceptions)
             Exit Sub
@@ -176,7 +176,7 @@ Errproc:
 
         Dim frs_Inbox_Exceptions As New ADODB.Recordset
 
-        If Open_Records("Inbox_Exclusions", 3, "Inbox Exclusion Deleteion", frs_Inbox_Exceptions) <> 1 Then
+        If Open_Records("Inbox_Exclusions", ADODB.CursorLocationEnum.adUseClient, "Inbox Exclusion Deleteion", frs_Inbox_Exceptions) <> 1 Then
             MsgBox("Failed to Open Inbox Exceptions database.", , "torvolio Sync")
             Call Close_Records(frs_Inbox_Exceptions)
             Exit Sub
@@ -398,7 +398,7 @@ Errproc:
         Dim strOperands() As String = {">", "<", "<>", "=", "in", "not in"}
         On Error GoTo Errproc
         ListExclusions.Items.Clear()
-        If Open_Records(strTableName, 3, "Display " & strTableName, rs) = 1 Then
+        If Open_Records(strTableName, ADODB.CursorLocationEnum.adUseClient, "Display " & strTableName, rs) = 1 Then
             Do While rs.EOF = False
                 Exclusion_Item = ListExclusions.Items.Add(Check_For_DBNull_String_With_Value(rs.Fields(strFieldPrefix & "Value").Value))
                 Exclusion_Item.SubItems.Add(strOperands(rs.Fields(strFieldPrefix & "Operand").Value))

@@ -256,7 +256,7 @@ Partial Friend Class frmMain
                     rsTemp = New ADODB.Recordset
                     ' Any return other than 1 counts as failure, and a new table name replaces the
                     ' one typed in. Close_Records runs whether or not the open succeeded.
-                    If Not Open_Records(txtEmailMatchupDatabase.Text, 3, "Checked Email Integration", rsTemp) = 1 Then
+                    If Not Open_Records(txtEmailMatchupDatabase.Text, ADODB.CursorLocationEnum.adUseClient, "Checked Email Integration", rsTemp) = 1 Then
                         txtEmailMatchupDatabase.Text = Create_New_Email_Matchup_Table_Name()
                         bolUserSettingsChanged = True
                     End If

@@ -89,7 +89,7 @@ Partial Friend Class frmMain
         ' Val reduces the index to a number before it goes into the SQL, so "12abc" becomes 12 and
         ' "" becomes 0.
         strSQL = "Select * from FormParseContactFieldList Where ((Form_User_Index) = " & CStr(Val(strIndexID)) & ");"
-        Call Open_Records(strSQL, 2, "Display Form Ownership By Value 1", rsTempForms)
+        Call Open_Records(strSQL, ADODB.CursorLocationEnum.adUseServer, "Display Form Ownership By Value 1", rsTempForms)
         Do While Not rsTempForms.EOF
             With rsTempForms
                 Dim objItem As ListViewItem
@@ -126,7 +126,7 @@ Error_Handler:
 Check_Again:
         rsRound = New Recordset
         strSQL = "Select * from RoundRobinUserList Where ((Form_User_Index) = " & CStr(Val(strUserIndex)) & ");"
-        Call Open_Records(strSQL, 2, "Display Round Robin Users 1", rsRound)
+        Call Open_Records(strSQL, ADODB.CursorLocationEnum.adUseServer, "Display Round Robin Users 1", rsRound)
         ' An empty list for this index is seeded from the checked users with order numbers 0, 1, 2
         ' and so on. The new rows start disabled and not last processed.
         If rsRound.EOF Then

@@ -760,7 +760,7 @@ NextXForList:
 
         On Error GoTo Error_Routine
 
-        Open_Records("HistoryFilter2", 2, "Updating History Types", rsHTypes)
+        Open_Records("HistoryFilter2", ADODB.CursorLocationEnum.adUseServer, "Updating History Types", rsHTypes)
 
         For Each x In ListHistoryTypes.Items
             ' Find searches forward from the current record, so the cursor is rewound before every

@@ -242,9 +242,9 @@ SaveError:
 
         ' A return of -1 means the table could not be opened. It is then created and opened again
         ' before the inserts.
-        If Open_Records("BouncedEmailsIDs", 3, "Retrieve Bounced Emails Identifiers", rsBouncedEmailIDs) = -1 Then
+        If Open_Records("BouncedEmailsIDs", ADODB.CursorLocationEnum.adUseClient, "Retrieve Bounced Emails Identifiers", rsBouncedEmailIDs) = -1 Then
             Create_Index_Tablename("", IndexTableType.iBouncedEmailsIDs)
-            Open_Records("BouncedEmailsIDs", 2, "Populate Bounced Emails IDs", rsBouncedEmailIDs)
+            Open_Records("BouncedEmailsIDs", ADODB.CursorLocationEnum.adUseServer, "Populate Bounced Emails IDs", rsBouncedEmailIDs)
         End If
         Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Automatically rejected mail", rsBouncedEmailIDs, True)
         Call Add_ID_To_Bounced_Records_And_Leave_DB_Open("Delivery failure", rsBouncedEmailIDs, True)
@@ -392,7 +392,7 @@ Retrieve_Bounced_Emails_Identifiers_ERRs:
         Dim rsBouncedEmailIDs As New ADODB.Recordset
         On Error GoTo Retrieve_Bounced_Emails_Identifiers_ERRs
         ListBouncedEmailsMarkers.Items.Clear()
-        If Open_Records("BouncedEmailsIDs", 3, "Retrieve Bounced Emails Identifiers", rsBouncedEmailIDs) = 1 Then
+        If Open_Records("BouncedEmailsIDs", ADODB.CursorLocationEnum.adUseClient, "Retrieve Bounced Emails Identifiers", rsBouncedEmailIDs) = 1 Then
             Do While rsBouncedEmailIDs.EOF = False
                 Dim objItem As System.Windows.Forms.ListViewItem
                 objItem = ListBouncedEmailsMarkers.Items.Add(Check_For_DBNull_String_With_Value(rsBouncedEmailIDs.Fields("Bounced_Emails_IDS").Value))

@@ -220,7 +220,7 @@ Partial Friend Class frmMain
         ' is doubled. For example, 12"a becomes "12""a".
         strSQLstring = "Select * From Field_Match Where ((Field_Match.ACT_Field_Number) = " & Chr(34) & Replace(Get_Item_From_Coded_String(Current_Field_To_Convert.Tag, 1), Chr(34), Chr(34) & Chr(34)) & Chr(34) & ");"
 
-        Open_Records(strSQLstring, ADODB.CursorTypeEnum.adOpenDynamic, "Update ACT Field Map", rsFieldMatch)
+        Open_Records(strSQLstring, ADODB.CursorLocationEnum.adUseServer, "Update ACT Field Map", rsFieldMatch)
 
         With rsFieldMatch
             ' A missing map row for this Act! field number is added. If one exists, its fields are
