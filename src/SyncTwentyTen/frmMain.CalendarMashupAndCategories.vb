@@ -382,7 +382,7 @@ rndMash:
 
         ' make sure Outlook is NOT running before OPENING IT VIA RDO
         ' (this will happen if they are trying to connect to the Exchange Server)
-        If ComboOutlookOrExchange.SelectedIndex > 0 Then
+        If ComboOutlookOrExchange.SelectedIndex > Transport_Options.Outlook Then
             If Is_Outlook_Running() = True Then
                 If bolMessage = True Then
                     MsgBox("Outlook cannot be open when selecting a folder on an Exchange server Connection. Exit Outlook and try again.", , "torvolio Sync")
@@ -673,7 +673,7 @@ rndMash:
 
         ' make sure Outlook is NOT running before OPENING IT VIA RDO
         ' (this will happen if they are trying to connect to the Exchange Server)
-        If ComboOutlookOrExchange.SelectedIndex = 1 Then
+        If ComboOutlookOrExchange.SelectedIndex = Transport_Options.Office_365_With_Outlook Then
             If Is_Outlook_Running() = True Then
                 MsgBox("Outlook cannot be open when selecting a folder on an Exchange server Connection. Exit Outlook and try again.", , "torvolio Sync")
                 Exit Sub

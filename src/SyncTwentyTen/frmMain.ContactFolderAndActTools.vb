@@ -29,9 +29,9 @@ Partial Friend Class frmMain
             Exit Sub
         End If
 
-        ' Index 1 is the Exchange connection. For it, Outlook must not be running when the session
+        ' For the Office 365 connection, Outlook must not be running when the session
         ' starts.
-        If ComboOutlookOrExchange.SelectedIndex = 1 Then
+        If ComboOutlookOrExchange.SelectedIndex = Transport_Options.Office_365_With_Outlook Then
             If Is_Outlook_Running() = True Then
 
                 MsgBox("Outlook cannot be open when selecting a folder on an Exchange server Connection. Exit Outlook and try again.", MsgBoxStyle.OkOnly, "torvolio Sync")

@@ -37,7 +37,7 @@ Partial Friend Class frmMain
             ' Index 0 is an Outlook profile, so only the Exchange modes (1 to 3) go on to load
             ' default folders. The success message has already been shown by this point, even for
             ' users stopped by the MenuItem81 check.
-            If ComboOutlookOrExchange.SelectedIndex > 0 Then
+            If ComboOutlookOrExchange.SelectedIndex > Transport_Options.Outlook Then
                 'This only applies if the user chose an Exchange Server option.
                 'This asks if the user wants to set default folders for all of the options to Exchange.
                 If MsgBox("Do you want to load the default folders?", 4, "torvolio Sync") = MsgBoxResult.No Then Exit Sub
@@ -157,13 +157,13 @@ Partial Friend Class frmMain
         If bolFirstTimeUp = False Then bolUserSettingsChanged = Check_If_User_Can_Modify_Settings()
 
         Select Case ComboOutlookOrExchange.SelectedIndex
-            Case 0
+            Case Transport_Options.Outlook
                 'Outlook Profile.
                 frameOutlookProfile.Visible = True
                 frameExchange.Visible = False
                 lblOutlookClientOrExchangeInfo.Text = "Outlook Profile"
                 chkEnableDefaulAutodiscover.Visible = False
-            Case 1
+            Case Transport_Options.Office_365_With_Outlook
                 frameOutlookProfile.Visible = False
                 frameExchange.Visible = True
                 lblExchangePassword.Visible = True
@@ -172,7 +172,7 @@ Partial Friend Class frmMain
                 chkEnableDefaulAutodiscover.Visible = True
                 lblExchangeMailboxName.Text = "SMTP Address"
                 lblServerName.Text = "Username"
-            Case 2
+            Case Transport_Options.Exchange_Native
                 'Exchange Server (Native).
                 frameOutlookProfile.Visible = False
                 frameExchange.Visible = True
@@ -184,7 +184,7 @@ Partial Friend Class frmMain
                 lblServerName.Text = "Server"
             ' Autodiscover visibility is not changed here, so it keeps whatever the previous mode
             ' left.
-            Case 3
+            Case Transport_Options.Exchange_Hosted
                 'Transport only.
                 frameOutlookProfile.Visible = False
                 frameExchange.Visible = True
@@ -193,11 +193,11 @@ Partial Friend Class frmMain
                 lblOutlookClientOrExchangeInfo.Text = "Mapi/CDO Transport only."
                 lblExchangeMailboxName.Text = "SMTP Address"
                 lblServerName.Text = "Username"
-            ' A value of -1 (no selection) also lands here. Setting index 2 raises this event
-            ' again, which then runs the Case 2 layout.
+            ' A value of -1 (no selection) also lands here. Setting Exchange_Native raises this event
+            ' again, which then runs the Exchange_Native layout.
             Case Else
                 MsgBox("This option is not currently supported. Use Exchange - Native", MsgBoxStyle.OkOnly, "torvolio Sync")
-                ComboOutlookOrExchange.SelectedIndex = 2
+                ComboOutlookOrExchange.SelectedIndex = Transport_Options.Exchange_Native
         End Select
 
     End Sub

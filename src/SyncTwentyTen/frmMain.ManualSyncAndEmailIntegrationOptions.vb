@@ -400,9 +400,9 @@ Partial Friend Class frmMain
         If (bolUserSettingsChanged Or bolUserSettingSyncChanged Or bolUserSettingBodyTextChanged) And Not GlobalVariables.bolFirstTimeUp Then
             Call Update_All_User_Settings("SelectInbox")
         End If
-		' Index 1 is the Exchange connection, the one branch that refuses to continue while
+		' The Office 365 connection is the one branch that refuses to continue while
 		' Outlook is running.
-		If ComboOutlookOrExchange.SelectedIndex = 1 Then
+		If ComboOutlookOrExchange.SelectedIndex = Transport_Options.Office_365_With_Outlook Then
 			If Is_Outlook_Running Then
 				MsgBox("Outlook cannot be open when selecting a folder on an Exchange server Connection. Exit Outlook and try again.", MsgBoxStyle.OkOnly, "torvolio Sync")
 				Exit Sub
@@ -500,7 +500,7 @@ Partial Friend Class frmMain
 		tmpCurrentPosition = "SCNT 34"
 		' Only the Outlook connection copies the session's profile name back into the form and
 		' marks settings changed. On Exchange the flag keeps whatever value it had.
-		If ComboOutlookOrExchange.SelectedIndex = 0 Then
+		If ComboOutlookOrExchange.SelectedIndex = Transport_Options.Outlook Then
 			' Save selected profile name
 			If txtOutlookProfile.Text <> GlobalVariables.RDOSession.ProfileName Then
 				txtOutlookProfile.Text = GlobalVariables.RDOSession.ProfileName
