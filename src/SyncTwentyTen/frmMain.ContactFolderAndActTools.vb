@@ -126,8 +126,8 @@ Partial Friend Class frmMain
 
         On Error GoTo PROC_ERR
 
-        ' Type 0 compares against the Contact_Folder_EntryID column.
-        If Check_If_EntryID_Already_Used(rdoContactsFolder.EntryID, 0) = True Then
+        ' Contact_Folder compares against the Contact_Folder_EntryID column.
+        If Check_If_EntryID_Already_Used(rdoContactsFolder.EntryID, Outlook_Folder_Type.Contact_Folder) = True Then
             MsgBox("This Contact default folders is already being used by another user.")
             Exit Sub
         End If
@@ -159,8 +159,8 @@ Partial Friend Class frmMain
 
         On Error GoTo PROC_ERR
 
-        ' Type 1 compares against the Calendar_Folder_EntryID column.
-        If Check_If_EntryID_Already_Used(rdoCalendarFolder.EntryID, 1) = True Then
+        ' Calendar_Folder compares against the Calendar_Folder_EntryID column.
+        If Check_If_EntryID_Already_Used(rdoCalendarFolder.EntryID, Outlook_Folder_Type.Calendar_Folder) = True Then
             MsgBox("This Calendar default folders is already being used by another user.")
             Exit Sub
         End If
@@ -232,13 +232,13 @@ PROC_ERR:
         strFolderSearch = ""
 
         Select Case iFolderType
-            Case 0
+            Case Outlook_Folder_Type.Contact_Folder
                 strFolderSearch = "Contact_Folder_EntryID"
 
-            Case 1
+            Case Outlook_Folder_Type.Calendar_Folder
                 strFolderSearch = "Calendar_Folder_EntryID"
 
-            Case 2
+            Case Outlook_Folder_Type.Tasks_Folder
                 strFolderSearch = "Todo_Folder_EntryID"
 
             Case Else
