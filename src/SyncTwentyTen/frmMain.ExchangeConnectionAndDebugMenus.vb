@@ -40,7 +40,7 @@ Partial Friend Class frmMain
             If ComboOutlookOrExchange.SelectedIndex > Transport_Options.Outlook Then
                 'This only applies if the user chose an Exchange Server option.
                 'This asks if the user wants to set default folders for all of the options to Exchange.
-                If MsgBox("Do you want to load the default folders?", 4, "torvolio Sync") = MsgBoxResult.No Then Exit Sub
+                If MsgBox("Do you want to load the default folders?", MsgBoxStyle.YesNo, "torvolio Sync") = MsgBoxResult.No Then Exit Sub
 
                 ' This is checked before any folder is read, and it stays checked even if a later
                 ' step fails.

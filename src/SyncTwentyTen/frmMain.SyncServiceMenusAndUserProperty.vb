@@ -177,20 +177,20 @@ Partial Friend Class frmMain
                 rs.AddNew()
                 rs.Fields("Outlook_Field").Value = Outlook_Field_Name
                 Dim Act_Field_Type As Integer = (Get_Item_From_Coded_String(Current_Field_To_Convert.Tag, 2))
-                ' Unknown type codes fall back to 1, the same code used for strings.
+                ' Unknown type codes fall back to olText, the same code used for strings.
                 Select Case Current_Field_To_Convert.SubItems(1).Text
                     Case "s" 'string
-                        Outlook_Field_Type = 1
+                        Outlook_Field_Type = olText
 
                     Case "d" 'date string
-                        Outlook_Field_Type = 5
+                        Outlook_Field_Type = olDateTime
 
                     Case "n" 'number string
-                        Outlook_Field_Type = 3
+                        Outlook_Field_Type = olNumber
                     Case "b" 'boolean
-                        Outlook_Field_Type = 6
+                        Outlook_Field_Type = olYesNo
                     Case Else
-                        Outlook_Field_Type = 1
+                        Outlook_Field_Type = olText
 
                 End Select
                 ' Add_Outlook_Field runs before rs.Update. If it raises an error, control jumps to
