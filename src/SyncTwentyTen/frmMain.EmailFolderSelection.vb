@@ -192,8 +192,6 @@ PROC_ERR:
         End If
 
         Dim intAnswer As Integer
-        Dim temp1 As String = ""
-        Dim Temp2 As String = ""
         Dim strSQL, strStepLog, strError As String
         strSQL = ""
         strStepLog = ""
@@ -318,8 +316,6 @@ PROC_ERR:
             End If
         End If
         Dim intAnswer As Integer
-        Dim temp1 As String = ""
-        Dim Temp2 As String = ""
         Dim strStepLog As String
         Dim fldSelectedSentItems As Redemption.RDOFolder = Nothing
 

@@ -204,15 +204,11 @@ SaveError:
         End If
     End Sub
     Private Sub MenuItem177_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem177.Click
-        Dim TxtEmailActIncludeFieldValueData As Date
-        TxtEmailActIncludeFieldValueData = Now
         ' Stores the current date and time under registry index 35.
-        Set_Registry_Data(35, TxtEmailActIncludeFieldValueData)
+        Set_Registry_Data(35, Now)
     End Sub
     Private Sub MenuItem63_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Dim TxtEmailActIncludeFieldValueData As Date
-        TxtEmailActIncludeFieldValueData = Now
-        Set_Registry_Data(35, TxtEmailActIncludeFieldValueData)
+        Set_Registry_Data(35, Now)
     End Sub
 
     Private Sub txtExchangePassword_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtExchangePassword.TextChanged
