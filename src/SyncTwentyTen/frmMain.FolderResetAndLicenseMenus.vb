@@ -66,15 +66,14 @@ Partial Friend Class frmMain
 
 
     'REMOVE THE ENTRY IN THE USERS -
-    Dim Remove_Folder As String = "ractiv 1"
-    ' Remove_Folder marks the step reached. The error message shows it, so a failure can be traced
-    ' to its step.
-    Remove_Folder = "ractiv 2"
+    Dim strStepReached As String = "ractiv 1"
+    ' The error message shows strStepReached, so a failure can be traced to its step.
+    strStepReached = "ractiv 2"
     Dim rsRecordset As New ADODB.Recordset
     Dim strResetDatabase As String
     Dim strCurrentSharedFlag As String
     Open_Records("Users", ADODB.CursorLocationEnum.adUseServer, "Reset Folder To Empty: 2", rsRecordset)
-    Remove_Folder = "ractiv 3"
+    strStepReached = "ractiv 3"
 
 
     ' Find searches forward from the current row, so the cursor must be at the start.
@@ -93,7 +92,7 @@ Partial Friend Class frmMain
     End If
 
     Dim strID_To_Remove As String
-    Remove_Folder = "ractiv 6"
+    strStepReached = "ractiv 6"
     strID_To_Remove = Check_For_Null(rsRecordset.Fields(strFolderEntryIDField))
     'IF THE TABLE IS CONTACT, LOOK AT OTHER PARTS TO RESET FOR A DATABASE... IF ONE,
     'CHECK OTHER SIDE FOR SHARED AS WELL...
@@ -128,7 +127,7 @@ Partial Friend Class frmMain
 
 
     Else
-      Remove_Folder = "ractiv 5"
+      strStepReached = "ractiv 5"
       'We need to see if another user has this database - if that is so, turn off their shared flag...
       Dim strFind As String
       If strFolderNameField = "Contact_Folder_Name" And Len(strOtherSide) > 0 Then
@@ -162,27 +161,27 @@ Partial Friend Class frmMain
 
       'GET BACK IN THE BEGINNING OF THE RECORDS RECORDSET - WE ALREADY FOUND WITH THE OTHER ID THE ENTRY ID...
       Dim lngTotalUsersWithThisDatabase As Integer = 0
-      Remove_Folder = "ractiv 8"
+      strStepReached = "ractiv 8"
       ' Counts every user row whose folder entry ID equals the one being removed, including this
       ' user's own row. Rows with a null entry ID are skipped before the comparison.
       If rsRecordset.BOF = False Then rsRecordset.MoveFirst()
       Do While rsRecordset.EOF = False
         If IsDBNull(rsRecordset.Fields(strFolderEntryIDField).Value) = True Then
-          Remove_Folder = "ractiv 9"
+          strStepReached = "ractiv 9"
           rsRecordset.MoveNext()
         Else
-          Remove_Folder = "ractiv 10"
+          strStepReached = "ractiv 10"
           If rsRecordset.Fields(strFolderEntryIDField).Value = strID_To_Remove And rsRecordset.EOF = False Then
             'Don't count the EOF... that is not a match - only a non match
             lngTotalUsersWithThisDatabase = lngTotalUsersWithThisDatabase + 1
           End If
-          Remove_Folder = "ractiv 11"
+          strStepReached = "ractiv 11"
           rsRecordset.MoveNext()
-          Remove_Folder = "ractiv 12"
+          strStepReached = "ractiv 12"
         End If
       Loop
 
-      Remove_Folder = "ractiv 13"
+      strStepReached = "ractiv 13"
       ' The counting loop left the cursor at EOF, so the user's row has to be found again before
       ' its fields are written.
       If rsRecordset.BOF = False Then rsRecordset.MoveFirst()
@@ -197,7 +196,7 @@ Partial Friend Class frmMain
       End If
 
       Dim strCurrentDatabase As String
-      Remove_Folder = "ractiv 16"
+      strStepReached = "ractiv 16"
       ' The database name is kept before the field is blanked, because the deletion below runs
       ' after Update.
       strCurrentDatabase = Check_For_DBNull_String_With_Value(rsRecordset.Fields(strDatabase_Field).Value)
@@ -206,14 +205,14 @@ Partial Friend Class frmMain
       Else
         strResetDatabase = rsRecordset.Fields(strDatabase_Field).Value
       End If
-      Remove_Folder = "ractiv 17"
+      strStepReached = "ractiv 17"
       If Len(strDatabase_Shared_Field) > 0 Then
         strCurrentSharedFlag = rsRecordset.Fields(strDatabase_Shared_Field).Value
       Else
         strCurrentSharedFlag = ""
       End If
 
-      Remove_Folder = "ractiv 18"
+      strStepReached = "ractiv 18"
       rsRecordset.Fields(strFolderNameField).Value = ""
       rsRecordset.Fields(strFolderEntryIDField).Value = ""
       rsRecordset.Fields(strFolderStoreIDField).Value = ""
@@ -227,28 +226,28 @@ Partial Friend Class frmMain
         Application.DoEvents()
 
       End If
-      Remove_Folder = "ractiv 19"
+      strStepReached = "ractiv 19"
       If Len(strDatabase_Shared_Field) > 0 Then
         rsRecordset.Fields(strDatabase_Shared_Field).Value = ""
       End If
 
 
-      Remove_Folder = "ractiv 20"
+      strStepReached = "ractiv 20"
       ' The mapping is written before any records are deleted. If the deletion fails, the user is
       ' already unmapped.
       rsRecordset.Update()
       rsRecordset.Requery()
-      Remove_Folder = "ractiv 21"
+      strStepReached = "ractiv 21"
       ' Deletion happens only when exactly one row, this user's own, held the folder entry ID.
       ' With two or more sharers, only this user's mapping is cleared and the shared records stay.
       If lngTotalUsersWithThisDatabase = 1 Then
         'KILLS OFF ALL ACTIVITIES AND RELATED ACTIVITIES FOR AN USER...
 
-        Remove_Folder = "ractiv 22"
+        strStepReached = "ractiv 22"
         If Len(strResetDatabase) > 0 Then Delete_All_Records_In_Recordset(strResetDatabase)
-        Remove_Folder = "ractiv 23"
+        strStepReached = "ractiv 23"
         If Len(strCurrentSharedFlag) > 0 Then Delete_All_Records_In_Recordset(strCurrentSharedFlag)
-        Remove_Folder = "ractiv 24"
+        strStepReached = "ractiv 24"
 
 
       End If
@@ -258,15 +257,15 @@ Partial Friend Class frmMain
 
 
 Ignore_The_Rest:
-    Remove_Folder = "ractiv 25"
+    strStepReached = "ractiv 25"
     Close_Records(rsRecordset)
-    Remove_Folder = "ractiv 26"
+    strStepReached = "ractiv 26"
     ' Reached on normal and error paths alike. The early exits above skip it.
     lblContactFolder.BackColor = Color.Empty
     Exit Sub
     '###########################################
 ErrorHandler:
-    MsgBox("Error" & Remove_Folder & " on Reset_Folder_To_Empty. Error: " & Err.Description, , "torvolio Sync")
+    MsgBox("Error" & strStepReached & " on Reset_Folder_To_Empty. Error: " & Err.Description, , "torvolio Sync")
 
 
     Resume Ignore_The_Rest
