@@ -18,10 +18,10 @@ Partial Friend Class frmMain
 
   ''' <summary>
   ''' Clears one user's folder mapping for calendar (0), tasks (1) or contacts (2), then deletes the
-  ''' mirrored records only if no other user row maps the same folder. Any other iActivity leaves
+  ''' mirrored records only if no other user row maps the same folder. Any other iFolderToReset leaves
   ''' every field name empty.
   ''' </summary>
-  Private Sub Reset_Folder_To_Empty_By_ID(ByVal strContactId As String, ByVal iActivity As Integer)
+  Private Sub Reset_Folder_To_Empty_By_ID(ByVal strUserID As String, ByVal iFolderToReset As Integer)
     '############################################################################################
     'ACTIVITY MEANING -
     '0. SET CALENDAR VALUES TO EMPTY
@@ -41,7 +41,7 @@ Partial Friend Class frmMain
     End If
 
 
-    Select Case iActivity
+    Select Case iFolderToReset
 
       Case 0
         strFolderNameField = "Calendar_Folder_Name"
@@ -80,10 +80,10 @@ Partial Friend Class frmMain
     If rsRecordset.BOF = False Then rsRecordset.MoveFirst()
 
     'DELETE ALL OF THIS IN THE HIERARCHICAL TABLES - CALENDAR, TASKS, & CONTACTS...
-    rsRecordset.Find("ID = " & strContactId)
+    rsRecordset.Find("ID = " & strUserID)
 
 
-    ' strContactId goes into the Find criteria unquoted, so it must be a bare ID value. EOF here
+    ' strUserID goes into the Find criteria unquoted, so it must be a bare ID value. EOF here
     ' means no such user, and nothing is changed.
     If rsRecordset.EOF = True Then
       'NOTHING TO DELETE...
@@ -187,7 +187,7 @@ Partial Friend Class frmMain
       If rsRecordset.BOF = False Then rsRecordset.MoveFirst()
 
       'DELETE ALL OF THIS IN THE HIERARCHICAL TABLES - CALENDAR, TASKS, & CONTACTS...
-      rsRecordset.Find("ID = " & strContactId)
+      rsRecordset.Find("ID = " & strUserID)
 
       ' Jumping to Ignore_The_Rest still closes the recordset and resets the label.
       If rsRecordset.EOF = True Then
