@@ -124,17 +124,17 @@ Partial Friend Class frmMain
         End If
 
 
-        Dim OA_Text As String
+        Dim strACTDefaultValue As String
 
         ' InputBox returns an empty string on Cancel, so an empty entry is treated as Cancel and
         ' leaves the default unchanged. Only the Clear menu item can blank SubItems(4).
-        OA_Text = InputBox("Act! Default: ", "Enter Act! Default Value in case field is empty", Current_Email_Parsing_Field.SubItems(4).Text)
+        strACTDefaultValue = InputBox("Act! Default: ", "Enter Act! Default Value in case field is empty", Current_Email_Parsing_Field.SubItems(4).Text)
 
-        If OA_Text.Length = 0 Then
+        If strACTDefaultValue.Length = 0 Then
             Exit Sub
         End If
 
-        Current_Email_Parsing_Field.SubItems(4).Text = OA_Text
+        Current_Email_Parsing_Field.SubItems(4).Text = strACTDefaultValue
         ' Asks again after the edit so the flag reflects the current permission check.
         If bolFirstTimeUp = False Then
             bolUserSettingsChanged = Check_If_User_Can_Modify_Settings()
@@ -283,7 +283,7 @@ Partial Friend Class frmMain
 
         Dim ReasonPicks As Act.Framework.PickLists.PickList
         Dim rsPicks As New ADODB.Recordset
-        Open_Records("Opportunity_Reasons", ADODB.CommandTypeEnum.adCmdTable, "refresh picks1", rsPicks)
+        Open_Records("Opportunity_Reasons", ADODB.CursorLocationEnum.adUseServer, "refresh picks1", rsPicks)
 
 
         ReasonPicks = ACTFM.Opportunities.GetPickList(Act.Framework.Opportunities.StandardOpportunityField.Reason)
@@ -305,7 +305,7 @@ Partial Friend Class frmMain
 
         rsPicks = New ADODB.Recordset
 
-        Open_Records("Opportunity_Process", ADODB.CommandTypeEnum.adCmdTable, "refresh picks2", rsPicks)
+        Open_Records("Opportunity_Process", ADODB.CursorLocationEnum.adUseServer, "refresh picks2", rsPicks)
 
 
         For i = 0 To ACTFM.StageManager.Processes.Count - 1
@@ -320,16 +320,16 @@ Partial Friend Class frmMain
         rsPicks = New ADODB.Recordset
 
 
-        Open_Records("Opportunity_Products", ADODB.CommandTypeEnum.adCmdTable, "refresh picks3", rsPicks)
+        Open_Records("Opportunity_Products", ADODB.CursorLocationEnum.adUseServer, "refresh picks3", rsPicks)
 
         Dim ProductPicks As Act.Framework.Opportunities.ProductList
         ProductPicks = ACTFM.Products.GetProducts(Nothing)
-        Dim ProductoptemP As Act.Framework.Opportunities.Product
+        Dim ProductPick As Act.Framework.Opportunities.Product
 
-        For Each ProductoptemP In ProductPicks
+        For Each ProductPick In ProductPicks
 
             rsPicks.AddNew()
-            rsPicks.Fields("Product_Name").Value = ProductoptemP.Name
+            rsPicks.Fields("Product_Name").Value = ProductPick.Name
 
             rsPicks.Update()
         Next
@@ -337,7 +337,7 @@ Partial Friend Class frmMain
 
         rsPicks = New ADODB.Recordset
 
-        Open_Records("Opportunity_Stage", ADODB.CommandTypeEnum.adCmdTable, "refresh picks2", rsPicks)
+        Open_Records("Opportunity_Stage", ADODB.CursorLocationEnum.adUseServer, "refresh picks2", rsPicks)
         Dim iCount As Integer
         ' Each stage row carries its Process_Name, so the same stage name can appear once per
         ' process. The stage combo filters on that column to list only one process's stages.
@@ -382,7 +382,7 @@ Partial Friend Class frmMain
             SQLString = "Select * from Opportunity_Stage Where (Opportunity_Stage.Process_Name = '" & _
                 Replace(ComboFormOpportunityProcess.Text, "'", "''") & "') Order by Opportunity_Stage.Stage_Number ASC;"
             Dim rsTemp As New ADODB.Recordset
-            Open_Records(SQLString, ADODB.CursorTypeEnum.adOpenStatic, "Combo Processes", rsTemp)
+            Open_Records(SQLString, ADODB.CursorLocationEnum.adUseClient, "Combo Processes", rsTemp)
             Do While rsTemp.EOF = False
                 ComboFormOpportunityStage.Items.Add(Check_For_DBNull_String_With_Value(rsTemp.Fields("Stage_Name").Value))
                 rsTemp.MoveNext()

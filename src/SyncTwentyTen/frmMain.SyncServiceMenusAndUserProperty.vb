@@ -177,20 +177,20 @@ Partial Friend Class frmMain
                 rs.AddNew()
                 rs.Fields("Outlook_Field").Value = Outlook_Field_Name
                 Dim Act_Field_Type As Integer = (Get_Item_From_Coded_String(Current_Field_To_Convert.Tag, 2))
-                ' Unknown type codes fall back to 1, the same code used for strings.
+                ' Unknown type codes fall back to olText, the same code used for strings.
                 Select Case Current_Field_To_Convert.SubItems(1).Text
                     Case "s" 'string
-                        Outlook_Field_Type = 1
+                        Outlook_Field_Type = olText
 
                     Case "d" 'date string
-                        Outlook_Field_Type = 5
+                        Outlook_Field_Type = olDateTime
 
                     Case "n" 'number string
-                        Outlook_Field_Type = 3
+                        Outlook_Field_Type = olNumber
                     Case "b" 'boolean
-                        Outlook_Field_Type = 6
+                        Outlook_Field_Type = olYesNo
                     Case Else
-                        Outlook_Field_Type = 1
+                        Outlook_Field_Type = olText
 
                 End Select
                 ' Add_Outlook_Field runs before rs.Update. If it raises an error, control jumps to
@@ -210,7 +210,7 @@ Partial Friend Class frmMain
         End If
 
 
-        Dim rs1 As New ADODB.Recordset
+        Dim rsFieldMatch As New ADODB.Recordset
 
         On Error GoTo errorHandler
         'need to update the field map with the user defined field. . 
@@ -220,9 +220,9 @@ Partial Friend Class frmMain
         ' is doubled. For example, 12"a becomes "12""a".
         strSQLstring = "Select * From Field_Match Where ((Field_Match.ACT_Field_Number) = " & Chr(34) & Replace(Get_Item_From_Coded_String(Current_Field_To_Convert.Tag, 1), Chr(34), Chr(34) & Chr(34)) & Chr(34) & ");"
 
-        Open_Records(strSQLstring, ADODB.CursorTypeEnum.adOpenDynamic, "Update ACT Field Map", rs1)
+        Open_Records(strSQLstring, ADODB.CursorLocationEnum.adUseServer, "Update ACT Field Map", rsFieldMatch)
 
-        With rs1
+        With rsFieldMatch
             ' A missing map row for this Act! field number is added. If one exists, its fields are
             ' overwritten in place, including any earlier Outlook mapping.
             If .EOF Then .AddNew()
@@ -238,14 +238,14 @@ Partial Friend Class frmMain
             Current_Field_To_Convert.SubItems(2).Text = Outlook_Field_Name
         End With
 
-        Close_Records(rs1)
+        Close_Records(rsFieldMatch)
 
 exitSub:
         Exit Sub
 ' Both recordsets are closed here. The message shows Err.Description from the line that failed.
 errorHandler:
         Close_Records(rs)
-        If rs1 IsNot Nothing Then Close_Records(rs1)
+        If rsFieldMatch IsNot Nothing Then Close_Records(rsFieldMatch)
         MsgBox("Error on adding Outlook Field from Field Map. Error: " & Err.Description)
         Resume exitSub
 

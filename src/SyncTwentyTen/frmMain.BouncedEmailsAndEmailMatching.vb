@@ -18,7 +18,6 @@ Partial Friend Class frmMain
     Private Sub Button37_Click(ByVal sender As System.Object, _
                                  ByVal e As System.EventArgs) _
                                  Handles Button37.Click
-        'bug 1680
         Dim strItem As String
         Dim lstitem As ListViewItem
         ' A cancelled InputBox returns an empty string, which has no "@" and so is rejected below.
@@ -44,7 +43,7 @@ Partial Friend Class frmMain
         ' Add to the database.
         Dim Recset As New ADODB.Recordset
         Dim iResults As Integer
-        iResults = Open_Records("BouncedEmailsExceptions", 3, "Retrieve Bounced Emails Exceptions", Recset)
+        iResults = Open_Records("BouncedEmailsExceptions", ADODB.CursorLocationEnum.adUseClient, "Retrieve Bounced Emails Exceptions", Recset)
         If iResults = 1 Then
             Add_Email_Address_To_Bounced_Exceptions(strItem, Recset)
             Close_Records(Recset)
@@ -59,7 +58,6 @@ Partial Friend Class frmMain
     End Sub
 
     Private Sub Button36_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button36.Click
-        'bug 1680
         Dim x As Integer
         If ListBouncedEmailsExceptions.SelectedItems.Count = 0 Then
             MsgBox("Please select items to remove first.")
@@ -74,7 +72,7 @@ Partial Friend Class frmMain
         Dim Recset As New ADODB.Recordset
         Dim iResults As Integer
         Dim Searchstring As String
-        iResults = Open_Records("BouncedEmailsExceptions", 3, "Retrieve Bounced Emails Exceptions", Recset)
+        iResults = Open_Records("BouncedEmailsExceptions", ADODB.CursorLocationEnum.adUseClient, "Retrieve Bounced Emails Exceptions", Recset)
         ' Only a return of 1 lets anything be removed; otherwise both the table and the list stay
         ' as they were.
         If iResults = 1 Then
@@ -114,12 +112,12 @@ Partial Friend Class frmMain
         On Error GoTo ErrorHandler
         ' A result of -1 rebuilds the table and fills it from the contacts before reopening it.
         ' The second result is not tested, so any failure after that goes to the error handler.
-        result = Open_Records("BouncedEmailsExceptions", 3, "Retrieve Bounced Emails Exceptions", Mainrecset)
+        result = Open_Records("BouncedEmailsExceptions", ADODB.CursorLocationEnum.adUseClient, "Retrieve Bounced Emails Exceptions", Mainrecset)
         If result = -1 Then
             'problem with file so delete and start again
             Create_Index_Tablename("", IndexTableType.iBouncedEmailsExceptions)
             Retrieve_Exclusions_And_Enter_Into_Existing_Database()
-            result = Open_Records("BouncedEmailsExceptions", 3, "Retrieve Bounced Emails Exceptions", Mainrecset)
+            result = Open_Records("BouncedEmailsExceptions", ADODB.CursorLocationEnum.adUseClient, "Retrieve Bounced Emails Exceptions", Mainrecset)
         End If
 
         ' Clear first so that a repeated load does not leave duplicate rows in the list.
@@ -157,13 +155,11 @@ ErrorHandler:
     ''' from the handled field types is copied into the exceptions table.
     ''' </summary>
     Private Sub Retrieve_Exclusions_And_Enter_Into_Existing_Database()
-        'bug 1680
         ' Data to place in rec set.
-        Const IsBouncedExceptionEmail As Integer = 2
 
         Dim Recset As New ADODB.Recordset
         Dim Result As Integer
-        Result = Database_Access_Routines.Open_Records("BouncedEmailsExceptions", IsBouncedExceptionEmail, "Populate Bounced Exceptions", Recset)
+        Result = Database_Access_Routines.Open_Records("BouncedEmailsExceptions", ADODB.CursorLocationEnum.adUseServer, "Populate Bounced Exceptions", Recset)
 
         Dim ObjField As String
         Dim UserIndex As Integer
@@ -262,7 +258,6 @@ ErrorHandler:
     Private Sub ComboEmailField6_SelectedIndexChanged(ByVal sender As System.Object, _
                                  ByVal e As System.EventArgs) _
                                  Handles ComboEmailField6.SelectedIndexChanged
-        'bug 1680
         If bolFirstTimeUp = False Then
             bolUserSettingsChanged = Check_If_User_Can_Modify_Settings
         End If
@@ -286,7 +281,6 @@ ErrorHandler:
     Private Sub ComboEmailField7_SelectedIndexChanged(ByVal sender As System.Object, _
                                  ByVal e As System.EventArgs) _
                                  Handles ComboEmailField7.SelectedIndexChanged
-        'bug 1680
         If bolFirstTimeUp = False Then
             bolUserSettingsChanged = Check_If_User_Can_Modify_Settings
         End If
@@ -310,7 +304,6 @@ ErrorHandler:
     Private Sub ComboEmailField8_SelectedIndexChanged(ByVal sender As System.Object, _
                                  ByVal e As System.EventArgs) _
                                  Handles ComboEmailField8.SelectedIndexChanged
-        'bug 1680
         If bolFirstTimeUp = False Then
             bolUserSettingsChanged = Check_If_User_Can_Modify_Settings
         End If
@@ -334,7 +327,6 @@ ErrorHandler:
     Private Sub ComboEmailField9_SelectedIndexChanged(ByVal sender As System.Object, _
                                  ByVal e As System.EventArgs) _
                                  Handles ComboEmailField9.SelectedIndexChanged
-        'bug 1680
         If bolFirstTimeUp = False Then
             bolUserSettingsChanged = Check_If_User_Can_Modify_Settings
         End If
@@ -358,7 +350,6 @@ ErrorHandler:
     Private Sub ComboEmailField10_SelectedIndexChanged(ByVal sender As System.Object, _
                                  ByVal e As System.EventArgs) _
                                  Handles ComboEmailField10.SelectedIndexChanged
-        'bug 1680
         If bolFirstTimeUp = False Then
             bolUserSettingsChanged = Check_If_User_Can_Modify_Settings
         End If
@@ -382,7 +373,6 @@ ErrorHandler:
     Private Sub chkDetectBouncedEmails_CheckedChanged(ByVal sender As System.Object, _
                                 ByVal e As System.EventArgs) _
                                 Handles chkDetectBouncedEmails.CheckedChanged
-        'bug 1680
         If bolFirstTimeUp = False Then
             bolUserSettingsChanged = Check_If_User_Can_Modify_Settings
         End If
@@ -411,7 +401,7 @@ ErrorHandler:
                 ' earlier unchecked choice.
                 chkDetectBouncedEmails.Checked = True
                 chkDetectBouncedEmails.Enabled = True
-                lblBouncedEmailUserSetting.Enabled = True ' bug 1680
+                lblBouncedEmailUserSetting.Enabled = True
                 frmMainInterface.chkFormScheduleAnActivity.Enabled = False
                 frmMainInterface.grpParseScheduleActivityStaticNewContact.Enabled = False
                 frmMainInterface.chkformscheduleopportunity.Enabled = False
@@ -430,7 +420,7 @@ ErrorHandler:
                 grpEmailParsingStrategy.Visible = False
                 chkDetectBouncedEmails.Checked = True
                 chkDetectBouncedEmails.Enabled = True
-                lblBouncedEmailUserSetting.Enabled = True ' bug 1680
+                lblBouncedEmailUserSetting.Enabled = True
                 chkInboxUseRecipients.Visible = True
                 If frmMainInterface.txtEmailFieldBeginString.Text.Length = 0 Then
                     ' An empty delimiter defaults to "#". The settings are marked changed even
@@ -479,7 +469,7 @@ ErrorHandler:
                 ' Bounce detection is forced off and locked while strategy 2 is selected.
                 chkDetectBouncedEmails.Checked = False
                 chkDetectBouncedEmails.Enabled = False
-                lblBouncedEmailUserSetting.Enabled = False ' bug 1680
+                lblBouncedEmailUserSetting.Enabled = False
                 ' Sorted after the values are filled, so the sort reflects the final row texts.
                 ListACTFieldMatch.Sorting = SortOrder.Ascending
                 ListACTFieldMatch.Sort()
@@ -503,7 +493,6 @@ ErrorHandler:
 
     Private Sub txtEmailFieldBeginString_TextChanged(ByVal sender As System.Object, _
                                  ByVal e As System.EventArgs) Handles txtEmailFieldBeginString.TextChanged
-        'bug 1680
         If bolFirstTimeUp = False Then
             bolUserSettingsChanged = Check_If_User_Can_Modify_Settings
         End If
@@ -511,7 +500,6 @@ ErrorHandler:
 
     Private Sub txtEmailFieldEndString_TextChanged(ByVal sender As System.Object, _
                                  ByVal e As System.EventArgs) Handles txtEmailFieldEndString.TextChanged
-        'bug 1680
         If bolFirstTimeUp = False Then
             bolUserSettingsChanged = Check_If_User_Can_Modify_Settings
         End If
@@ -520,7 +508,6 @@ ErrorHandler:
 
     Private Sub chkEmailMatchSearchUseEmailAddressWhenFail_CheckedChanged(ByVal sender As System.Object, _
                                     ByVal e As System.EventArgs)
-        'bug 1680
         If bolFirstTimeUp = False Then
             bolUserSettingsChanged = Check_If_User_Can_Modify_Settings
         End If
@@ -528,7 +515,6 @@ ErrorHandler:
 
     Private Sub ComboEmailPublicPrivacy_SelectedIndexChanged(ByVal sender As System.Object, _
                                  ByVal e As System.EventArgs) Handles ComboEmailPublicPrivacy.SelectedIndexChanged
-        'bug 1680
         If bolFirstTimeUp = False Then
             bolUserSettingsChanged = Check_If_User_Can_Modify_Settings
         End If
@@ -536,7 +522,6 @@ ErrorHandler:
 
     Private Sub ComboEmailTagAction_SelectedIndexChanged(ByVal sender As System.Object, _
                                  ByVal e As System.EventArgs) Handles ComboEmailTagAction.SelectedIndexChanged
-        'bug 1680
         If bolFirstTimeUp = False Then
             bolUserSettingsChanged = Check_If_User_Can_Modify_Settings
         End If
@@ -545,7 +530,6 @@ ErrorHandler:
 
     Private Sub txtEmailPrivacyTag_TextChanged(ByVal sender As System.Object, _
                              ByVal e As System.EventArgs) Handles txtEmailPrivacyTag.TextChanged
-        'bug 1680
         If bolFirstTimeUp = False Then
             bolUserSettingsChanged = Check_If_User_Can_Modify_Settings
         End If
@@ -553,7 +537,6 @@ ErrorHandler:
 
     Private Sub ComboEmailPrivateAction_SelectedIndexChanged(ByVal sender As System.Object, _
                                    ByVal e As System.EventArgs) Handles ComboEmailPrivateAction.SelectedIndexChanged
-        'bug 1680
         If bolFirstTimeUp = False Then
             bolUserSettingsChanged = Check_If_User_Can_Modify_Settings
         End If
@@ -562,7 +545,6 @@ ErrorHandler:
 
     Private Sub txtEmailExcludeFromIntegration_TextChanged(ByVal sender As System.Object, _
                              ByVal e As System.EventArgs) Handles txtEmailExcludeFromIntegration.TextChanged
-        'bug 1680
         If bolFirstTimeUp = False Then
             bolUserSettingsChanged = Check_If_User_Can_Modify_Settings
         End If
@@ -572,7 +554,6 @@ ErrorHandler:
     Private Sub chkCreateNewContactIfUnmatched_CheckedChanged(ByVal sender As System.Object, _
                                  ByVal e As System.EventArgs) Handles chkCalendarCreateContactIfNotFound.CheckedChanged
 
-        'bug 1680
         If bolFirstTimeUp = False Then
             ' Sets bolUserSettingSyncChanged, a different flag from the one the e-mail handlers
             ' above set.
@@ -719,7 +700,7 @@ ErrorHandler:
         If MsgBox("Do you want to delete the selected Bounced Email Markers?", MsgBoxStyle.YesNo, "torvolio Sync") = MsgBoxResult.No Then Exit Sub
 
         Dim frs_Bounced_Markers As New ADODB.Recordset
-        If Open_Records("BouncedEmailsIDs", 3, "Bounced Markers Deletion", frs_Bounced_Markers) <> 1 Then
+        If Open_Records("BouncedEmailsIDs", ADODB.CursorLocationEnum.adUseClient, "Bounced Markers Deletion", frs_Bounced_Markers) <> 1 Then
             MsgBox("Failed to open bounced emails database.", , "torvolio Sync")
             Call Close_Records(frs_Bounced_Markers)
             Exit Sub
@@ -741,10 +722,10 @@ Errproc:
 
     Private Sub btnResetExclusions_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnResetExclusions.Click
         ' As Button5 does for the markers: the exclusions go back to the Act! users' e-mail addresses.
-        Dim StR As New ADODB.Recordset
+        Dim rsBouncedEmailsExceptions As New ADODB.Recordset
         Dim sysBoxReply As MsgBoxResult = MsgBox("Your bounced emails exclusions will be reset to their original settings. Do you want to continue?", MsgBoxStyle.YesNoCancel, "torvolio Sync")
         If sysBoxReply = MsgBoxResult.Cancel Or sysBoxReply = MsgBoxResult.No Then Exit Sub
-        Act_On_Records("Delete * from BouncedEmailsExceptions", "reset bounce exclusions", StR)
+        Act_On_Records("Delete * from BouncedEmailsExceptions", "reset bounce exclusions", rsBouncedEmailsExceptions)
         Retrieve_Exclusions_And_Enter_Into_Existing_Database()
         Retrieve_Bounced_Emails_Exclusions()
     End Sub

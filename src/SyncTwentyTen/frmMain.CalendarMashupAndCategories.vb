@@ -84,7 +84,7 @@ Partial Friend Class frmMain
 
         ' Rows are ordered by ACT_Item_ID so repeated IDs sit next to each other, which the loop
         ' below depends on. Val turns a non-numeric A2O ID into 0.
-        If Open_Records("Select * From CalendarMashupMainDB Where ((USER_ID) = " & Val(txtA2OID.Text) & ") Order By ACT_Item_ID ASC", 3, "Refresh Calendar Mashup.", Calendar_Mashup_Recordset) <> 1 Then
+        If Open_Records("Select * From CalendarMashupMainDB Where ((USER_ID) = " & Val(txtA2OID.Text) & ") Order By ACT_Item_ID ASC", ADODB.CursorLocationEnum.adUseClient, "Refresh Calendar Mashup.", Calendar_Mashup_Recordset) <> 1 Then
             MsgBox("Error on openinng Calendar Mashup database.")
             Exit Sub
         End If
@@ -382,7 +382,7 @@ rndMash:
 
         ' make sure Outlook is NOT running before OPENING IT VIA RDO
         ' (this will happen if they are trying to connect to the Exchange Server)
-        If ComboOutlookOrExchange.SelectedIndex > 0 Then
+        If ComboOutlookOrExchange.SelectedIndex > Transport_Options.Outlook Then
             If Is_Outlook_Running() = True Then
                 If bolMessage = True Then
                     MsgBox("Outlook cannot be open when selecting a folder on an Exchange server Connection. Exit Outlook and try again.", , "torvolio Sync")
@@ -621,8 +621,8 @@ rndMash:
     End Sub
 
     Private Sub MenuItem40_Click(sender As System.Object, e As System.EventArgs) Handles MenuItem40.Click
-        Dim frownurmum As New frmExchangeLoginTester
-        frownurmum.Show()
+        Dim Login_Tester_Form As New frmExchangeLoginTester
+        Login_Tester_Form.Show()
     End Sub
 
     ''' <summary>
@@ -673,7 +673,7 @@ rndMash:
 
         ' make sure Outlook is NOT running before OPENING IT VIA RDO
         ' (this will happen if they are trying to connect to the Exchange Server)
-        If ComboOutlookOrExchange.SelectedIndex = 1 Then
+        If ComboOutlookOrExchange.SelectedIndex = Transport_Options.Office_365_With_Outlook Then
             If Is_Outlook_Running() = True Then
                 MsgBox("Outlook cannot be open when selecting a folder on an Exchange server Connection. Exit Outlook and try again.", , "torvolio Sync")
                 Exit Sub

@@ -29,9 +29,9 @@ Partial Friend Class frmMain
             Exit Sub
         End If
 
-        ' Index 1 is the Exchange connection. For it, Outlook must not be running when the session
+        ' For the Office 365 connection, Outlook must not be running when the session
         ' starts.
-        If ComboOutlookOrExchange.SelectedIndex = 1 Then
+        If ComboOutlookOrExchange.SelectedIndex = Transport_Options.Office_365_With_Outlook Then
             If Is_Outlook_Running() = True Then
 
                 MsgBox("Outlook cannot be open when selecting a folder on an Exchange server Connection. Exit Outlook and try again.", MsgBoxStyle.OkOnly, "torvolio Sync")
@@ -111,71 +111,71 @@ Partial Friend Class frmMain
 
         Err.Clear()
 
-        Dim recFolderItems As RDOFolder
+        Dim rdoContactsFolder As RDOFolder
 
-        recFolderItems = RDOSession.Stores.GetDefaultFolder(rdoDefaultFolders.olFolderContacts)
+        rdoContactsFolder = RDOSession.Stores.GetDefaultFolder(rdoDefaultFolders.olFolderContacts)
 
         If Err.Number <> 0 Then
             Err.Clear()
         End If
 
-        If recFolderItems Is Nothing Then
+        If rdoContactsFolder Is Nothing Then
             MsgBox("There is no Default Contacts folder defined.")
             Exit Sub
         End If
 
         On Error GoTo PROC_ERR
 
-        ' Type 0 compares against the Contact_Folder_EntryID column.
-        If Check_If_EntryID_Already_Used(recFolderItems.EntryID, 0) = True Then
+        ' Contact_Folder compares against the Contact_Folder_EntryID column.
+        If Check_If_EntryID_Already_Used(rdoContactsFolder.EntryID, Outlook_Folder_Type.Contact_Folder) = True Then
             MsgBox("This Contact default folders is already being used by another user.")
             Exit Sub
         End If
 
         ' The text boxes are filled first and then passed on, so the values stored match the
         ' values shown.
-        txtContactFolder.Text = recFolderItems.Name
-        txtContactsEntryID.Text = recFolderItems.EntryID
-        txtContactsStoreID.Text = recFolderItems.StoreID
-        txtContactStoreName.Text = recFolderItems.Parent.Store.Name
+        txtContactFolder.Text = rdoContactsFolder.Name
+        txtContactsEntryID.Text = rdoContactsFolder.EntryID
+        txtContactsStoreID.Text = rdoContactsFolder.StoreID
+        txtContactStoreName.Text = rdoContactsFolder.Parent.Store.Name
 
-        Dim recFolderItems1 As RDOFolder
+        Dim rdoCalendarFolder As RDOFolder
 
         Call Set_Contact_Folder_Settings_For_User(txtContactFolder.Text, _
                     txtContactsEntryID.Text, txtContactsStoreID.Text, txtA2OID.Text, _
                   txtContactStoreName.Text)
         On Error Resume Next
         Err.Clear()
-        recFolderItems1 = RDOSession.Stores.GetDefaultFolder(rdoDefaultFolders.olFolderCalendar)
+        rdoCalendarFolder = RDOSession.Stores.GetDefaultFolder(rdoDefaultFolders.olFolderCalendar)
 
         If Err.Number <> 0 Then
             Err.Clear()
         End If
 
-        If recFolderItems1 Is Nothing Then
+        If rdoCalendarFolder Is Nothing Then
             MsgBox("There is no Default Calendar Items folder defined.")
             Exit Sub
         End If
 
         On Error GoTo PROC_ERR
 
-        ' Type 1 compares against the Calendar_Folder_EntryID column.
-        If Check_If_EntryID_Already_Used(recFolderItems1.EntryID, 1) = True Then
+        ' Calendar_Folder compares against the Calendar_Folder_EntryID column.
+        If Check_If_EntryID_Already_Used(rdoCalendarFolder.EntryID, Outlook_Folder_Type.Calendar_Folder) = True Then
             MsgBox("This Calendar default folders is already being used by another user.")
             Exit Sub
         End If
 
 
-        txtAppointments_Folder.Text = recFolderItems1.Name
-        txtAppointment_EntryID.Text = recFolderItems1.EntryID
-        txtAppointment_StoreID.Text = recFolderItems1.StoreID
-        txtCalendarStoreName.Text = recFolderItems1.Parent.Store.Name
+        txtAppointments_Folder.Text = rdoCalendarFolder.Name
+        txtAppointment_EntryID.Text = rdoCalendarFolder.EntryID
+        txtAppointment_StoreID.Text = rdoCalendarFolder.StoreID
+        txtCalendarStoreName.Text = rdoCalendarFolder.Parent.Store.Name
 
         Call Set_Calendar_Folder_Settings_For_User(txtAppointments_Folder.Text, _
                     txtAppointment_EntryID.Text, txtAppointment_StoreID.Text, txtA2OID.Text, _
                   txtCalendarStoreName.Text)
 
-        Dim recFolderItems2 As RDOFolder
+        Dim rdoTasksFolder As RDOFolder
         Dim strTasksFolderName As String
         Dim strTasksStoreID As String
         Dim strTasksEntryID As String
@@ -183,19 +183,19 @@ Partial Friend Class frmMain
         ' The Tasks folder is stored without the EntryID check used for Contacts and Calendar.
         On Error Resume Next
         Err.Clear()
-        recFolderItems2 = RDOSession.Stores.GetDefaultFolder(rdoDefaultFolders.olFolderTasks)
+        rdoTasksFolder = RDOSession.Stores.GetDefaultFolder(rdoDefaultFolders.olFolderTasks)
 
-        If recFolderItems2 Is Nothing Then
+        If rdoTasksFolder Is Nothing Then
             MsgBox("There is no Default Tasks Items folder defined.")
             Exit Sub
         End If
 
         On Error GoTo PROC_ERR
 
-        txtTask_Folder.Text = recFolderItems2.Name
-        txtTask_Folder_EntryID.Text = recFolderItems2.EntryID
-        txtTask_Folder_StoreID.Text = recFolderItems2.StoreID
-        txtTasksStoreName.Text = recFolderItems2.Parent.Store.Name
+        txtTask_Folder.Text = rdoTasksFolder.Name
+        txtTask_Folder_EntryID.Text = rdoTasksFolder.EntryID
+        txtTask_Folder_StoreID.Text = rdoTasksFolder.StoreID
+        txtTasksStoreName.Text = rdoTasksFolder.Parent.Store.Name
 
         Call Set_Tasks_Folder_Settings_For_User(txtTask_Folder.Text, _
                     txtTask_Folder_EntryID.Text, txtTask_Folder_StoreID.Text, txtA2OID.Text, _
@@ -232,13 +232,13 @@ PROC_ERR:
         strFolderSearch = ""
 
         Select Case iFolderType
-            Case 0
+            Case Outlook_Folder_Type.Contact_Folder
                 strFolderSearch = "Contact_Folder_EntryID"
 
-            Case 1
+            Case Outlook_Folder_Type.Calendar_Folder
                 strFolderSearch = "Calendar_Folder_EntryID"
 
-            Case 2
+            Case Outlook_Folder_Type.Tasks_Folder
                 strFolderSearch = "Todo_Folder_EntryID"
 
             Case Else

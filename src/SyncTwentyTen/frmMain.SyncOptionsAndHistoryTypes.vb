@@ -142,8 +142,8 @@ Partial Friend Class frmMain
     End Sub
 
     Private Sub ShowFieldMap_Click(sender As System.Object, e As System.EventArgs) Handles ShowFieldMap.Click
-        Dim frmTest As New frmFieldMap
-        frmTest.ShowDialog()
+        Dim Field_Map_Form As New frmFieldMap
+        Field_Map_Form.ShowDialog()
     End Sub
     Private Sub chkRemoveLeadingZeroes_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) _
         Handles chkRemoveLeadingZeroes.CheckedChanged
@@ -760,7 +760,7 @@ NextXForList:
 
         On Error GoTo Error_Routine
 
-        Open_Records("HistoryFilter2", 2, "Updating History Types", rsHTypes)
+        Open_Records("HistoryFilter2", ADODB.CursorLocationEnum.adUseServer, "Updating History Types", rsHTypes)
 
         For Each x In ListHistoryTypes.Items
             ' Find searches forward from the current record, so the cursor is rewound before every
