@@ -162,7 +162,7 @@ ExitThisFunction:
         Call Remove_Calendar_Mashup_Table()
 
         ' Sets the conversion type back to the first entry once the mashup table is removed.
-        ComboConversionType.SelectedIndex = 0
+        ComboConversionType.SelectedIndex = ContactFilterType.ConvertAllContacts
         MsgBox("Calendar Mashup Table Removed. To recreate it, re-select it from the processing filter.")
 
 

@@ -115,7 +115,7 @@ Friend Class frmSelectContacts
             bolIncludePrivateContacts = ADO_Recordset.Fields("Convert_Private_Contacts").Value
             bolIncludePrivateActivites = ADO_Recordset.Fields("Include_Private_Activities").Value
             Select Case ADO_Recordset.Fields("ActivitiesDateFilterOption").Value
-                Case 0
+                Case ActivitiesFilterSetting.DoNot_Use_Date_Filter
                     dActivitiesFilterDate = d_ACT_BeginDate
                 ' When the stored date or month count is invalid, dActivitiesFilterDate keeps
                 ' whatever it held before.
@@ -179,7 +179,7 @@ Friend Class frmSelectContacts
                 End If
                 strGroupNameForUser = Check_For_DBNull_String_With_Value(ADO_Recordset.Fields("Conversion_Group_ID").Value)
                 Select Case ADO_Recordset.Fields("ActivitiesDateFilterOption").Value
-                    Case 0
+                    Case ActivitiesFilterSetting.DoNot_Use_Date_Filter
                         dUserActivitiesFilterDate = d_ACT_BeginDate
                     Case 1
                         If IsDate(ADO_Recordset.Fields("ActivitiesDateFilter").Value) Then
@@ -206,18 +206,18 @@ Friend Class frmSelectContacts
                 ListContacts.Items.Clear()
 
                 Select Case ComboConversionType.SelectedIndex
-                    Case 0 'ALL Contacts, private yes or no, match record manager or not..
+                    Case ContactFilterType.ConvertAllContacts 'ALL Contacts, private yes or no, match record manager or not..
                         txtSelectionCriteria.Text = "Convert All" & vbNewLine & strPrivateHeader & vbNewLine & strRecordMangerHeader
                         aclist = ACTFM.Contacts.GetContacts(Nothing)
                         List_Contact_List(aclist)
-                    Case 1 'ONLY Contacts that have a calendar item entry
+                    Case ContactFilterType.ConvertCalendarOnly 'ONLY Contacts that have a calendar item entry
                         bolSetConvertALLContacts = True
                         txtSelectionCriteria.Text = "Convert Calendar Only Contacts." & vbNewLine & strPrivateHeader & vbNewLine & strRecordMangerHeader
                         ' The calendar-only list comes from GlobalVariables.Group_Contacts, not
                         ' from the user record.
                         aclist = ACTFM.Contacts.GetContactsByID(Nothing, GlobalVariables.Group_Contacts)
                         List_Contact_List(aclist)
-                    Case 2 'GROUP IDs ...
+                    Case ContactFilterType.ConvertGroupsOnly 'GROUP IDs ...
                         If Len(strGroupNameForUser) = 0 Then
                             MsgBox("Please set the group name for the user: " & strUsername)
                             txtSelectionCriteria.Text = "Group name not set for group conversion."
