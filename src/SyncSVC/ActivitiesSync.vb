@@ -572,7 +572,7 @@ Public Sub Check_Which_ACT_Calendar_Items_Have_Been_Removed(iUserIndex As Intege
     strSQLQuery = "UPDATE " & User_Database_Settings(iUserIndex).strCalendar_Index_Database & " SET SyncCounter = 0"
     Act_On_Records_Without_Recordset(strSQLQuery, "Check which Act! Calendar have been deleted.")
 
-    Open_Records(User_Database_Settings(iUserIndex).strCalendar_Index_Database, adUseServer, "CWOCAL_DEL", rstCalendarDB)
+    Open_Records(User_Database_Settings(iUserIndex).strCalendar_Index_Database, ADODB.CursorLocationEnum.adUseServer, "CWOCAL_DEL", rstCalendarDB)
     ' The index is set before rstCalendarDB is handed to the marking calls below.
     rstCalendarDB.Index = "idxACT_Item_ID"
 
@@ -704,7 +704,7 @@ Calendar_Activity_Not_Assigned_To_User:
     ' Rows still below the current counter were not seen in the scan above.
     strSQLQuery = "Select * from " & User_Database_Settings(iUserIndex).strCalendar_Index_Database & " Where (" & User_Database_Settings(iUserIndex).strCalendar_Index_Database & ".SyncCounter < " & User_Database_Settings(iUserIndex).Sync_Settings.iCalendarSyncCounter & ")"
 
-    Open_Records(strSQLQuery, adUseServer, "Check which ACT! Calendar Items have been deleted", adoAllUsersRS)
+    Open_Records(strSQLQuery, ADODB.CursorLocationEnum.adUseServer, "Check which ACT! Calendar Items have been deleted", adoAllUsersRS)
     PCRM_Status_Handling_Module("CWACIHBR: Number of ACT! Items Removed: " & adoAllUsersRS.RecordCount)
 
     If adoAllUsersRS.BOF = False Then adoAllUsersRS.MoveFirst()

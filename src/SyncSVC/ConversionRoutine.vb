@@ -977,7 +977,7 @@ Create_ACT_Calendar_Conversion_Array_Error:
 
         On Error GoTo Read_Index_Rows_Error
         If Len(strIndexTable) = 0 Then Return Rows
-        If Open_Records(strIndexTable, adUseServer, "Read Index Rows", rstIndex) <> 1 Then Return Rows
+        If Open_Records(strIndexTable, ADODB.CursorLocationEnum.adUseServer, "Read Index Rows", rstIndex) <> 1 Then Return Rows
         Do While rstIndex.EOF = False
             Rows.Add(New String() {Trim(Check_For_DBNull_String_With_Value(rstIndex.Fields("ACT_Item_ID").Value)),
                                    Trim(Check_For_DBNull_String_With_Value(rstIndex.Fields("Outlook_EntryID").Value)),
@@ -1131,7 +1131,7 @@ Read_Index_Rows_Error:
 
         On Error GoTo L1
 
-        Open_Records("User_Sync_Settings", adUseClient, "Update Conversion Date for User", rstUserIDs)
+        Open_Records("User_Sync_Settings", ADODB.CursorLocationEnum.adUseClient, "Update Conversion Date for User", rstUserIDs)
 
         strLocation = "UCDACU: 0002"
         With rstUserIDs

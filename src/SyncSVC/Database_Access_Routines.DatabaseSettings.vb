@@ -449,7 +449,7 @@ Partial Module Database_Access_Routines
         Dim strHistoryFiltersSQL As String = "Select * from HistoryFilter2 Where ([HistoryFilter2.HistoryEnabled] = True);"
         ' Cursor type 3 is adOpenStatic, whose RecordCount is the real row count. The loop below
         ' runs exactly RecordCount times and depends on that.
-        Call Open_Records(strHistoryFiltersSQL, adUseClient, "Get DB2-1", rstHistoryFilters)
+        Call Open_Records(strHistoryFiltersSQL, ADODB.CursorLocationEnum.adUseClient, "Get DB2-1", rstHistoryFilters)
 
         With rstHistoryFilters
             If Not .EOF Then

@@ -49,7 +49,7 @@ Partial Module Database_Access_Routines
         On Error GoTo SBEL_Error
         Dim rsBounced_Emails As New ADODB.Recordset
 
-        Open_Records("BouncedEmailsIDs", adUseServer, "SBEL: 1", rsBounced_Emails)
+        Open_Records("BouncedEmailsIDs", ADODB.CursorLocationEnum.adUseServer, "SBEL: 1", rsBounced_Emails)
         With rsBounced_Emails
             If .RecordCount > 0 Then
                 Total_Bounced_Email_IDs = .RecordCount
@@ -77,7 +77,7 @@ Partial Module Database_Access_Routines
         Close_Records(rsBounced_Emails)
 
         rsBounced_Emails = New ADODB.Recordset
-        Open_Records("BouncedEmailsExceptions", adUseServer, "SBEL: 2", rsBounced_Emails)
+        Open_Records("BouncedEmailsExceptions", ADODB.CursorLocationEnum.adUseServer, "SBEL: 2", rsBounced_Emails)
         With rsBounced_Emails
             If .RecordCount > 0 Then
                 Total_Bounced_Email_Exceptions = .RecordCount
@@ -112,7 +112,7 @@ SBEL_Error:
         Current_Database_Settings.iInbox_Total_Exclusion = 0
         ReDim Current_Database_Settings.Inbox_Exclusion_Array(0)
 
-        Open_Records("Inbox_Exclusions", adUseServer, "Setup Global Inbox Exceptions", rsExclusions)
+        Open_Records("Inbox_Exclusions", ADODB.CursorLocationEnum.adUseServer, "Setup Global Inbox Exceptions", rsExclusions)
 
         Do While Not rsExclusions.EOF
             Dim strFieldName As String = "CS1016"
@@ -154,7 +154,7 @@ SIE_Error:
         Current_Database_Settings.iSent_Items_Total_Exclusion = 0
         ReDim Current_Database_Settings.Sent_Items_Exclusion_Array(0)
 
-        Open_Records("Sent_Items_Exclusions", adUseServer, "Setup Global Sent Items Exceptions", rsExclusions)
+        Open_Records("Sent_Items_Exclusions", ADODB.CursorLocationEnum.adUseServer, "Setup Global Sent Items Exceptions", rsExclusions)
 
         Do While Not rsExclusions.EOF
             Dim strFieldName As String = "CS1016"
@@ -193,7 +193,7 @@ SSI_Error:
         rsEmailSettings = New ADODB.Recordset
         Dim strLocation As String = "UEIDFU 0001"
         strSQL = "Select * from EmailSettings where (UserID = " & User_Database_Settings(iUserIndex).iIndexID & ");"
-        Open_Records(strSQL, adUseClient, "UES-1", rsEmailSettings)
+        Open_Records(strSQL, ADODB.CursorLocationEnum.adUseClient, "UES-1", rsEmailSettings)
         If rsEmailSettings.EOF Then GoTo UEIDFU_End
 
         strLocation = "UEIDFU 0002"
@@ -214,7 +214,7 @@ SSI_Error:
         rsEmailSettings = New ADODB.Recordset
         strLocation = "UEIDFU 0007"
         strSQL = "Select * from EmailSettings where (UserID = " & User_Database_Settings(iUserIndex).iIndexID & ");"
-        Open_Records(strSQL, adUseClient, "UES-1", rsEmailSettings)
+        Open_Records(strSQL, ADODB.CursorLocationEnum.adUseClient, "UES-1", rsEmailSettings)
         strLocation = "UEIDFU 0008"
         If rsEmailSettings.EOF Then
             PCRM_Status_Handling_Module("UEIDFU 12-a: Email Integration Update Date. COuld not find user. ")
@@ -397,7 +397,7 @@ CS_End:
         ' comparing only with the previous row.
         strSQL = "SELECT ID, Email_Address, Email_Address_Sender_Name, InboxItem  FROM " &
                 User_Database_Settings(iUserIndex).EmailIntegration.EmailMatchupDatabase & " WHERE (iActionTaken = " & 4 & ") ORDER BY Email_Address;"
-        Open_Records(strSQL, adUseClient, "Generating Non-Matched Report", rsEmailReport)
+        Open_Records(strSQL, ADODB.CursorLocationEnum.adUseClient, "Generating Non-Matched Report", rsEmailReport)
         iEmailCounter = 0
         ' Picks the first RepUnm<n>.txt that does not exist yet, so earlier reports are never
         ' overwritten.
@@ -453,7 +453,7 @@ GER_Error:
         ' the array order.
         Dim strSQL As String = "Select * from RoundRobinUserList Where ((Form_User_Index = " &
             User_Database_Settings(iUserIndex).iIndexID & ") AND ((Enabled = True))) Order By OrderNumber Asc;"
-        Open_Records(strSQL, adUseClient, "CRRA: 1", rsRoundRobin)
+        Open_Records(strSQL, ADODB.CursorLocationEnum.adUseClient, "CRRA: 1", rsRoundRobin)
         With rsRoundRobin
             If .RecordCount > 0 Then
                 i = .RecordCount

@@ -151,7 +151,7 @@ Remove_All_Indexes_Error:
         rstContactSyncDB = New ADODB.Recordset
         ' Passes 2 (adUseServer) because ADO with Jet only supports the Index property and Seek on
         ' a server-side cursor opened table-direct, and the next lines set an Index.
-        If Open_Records(User_Database_Settings(iUserIndex).strContacts_Index_Database, adUseServer, "Open Contact Index:" & User_Database_Settings(iUserIndex).strContacts_Index_Database, rstContactSyncDB) = 1 Then
+        If Open_Records(User_Database_Settings(iUserIndex).strContacts_Index_Database, ADODB.CursorLocationEnum.adUseServer, "Open Contact Index:" & User_Database_Settings(iUserIndex).strContacts_Index_Database, rstContactSyncDB) = 1 Then
             bolReturnCode = True
             rstContactSyncDB.Index = "idxACT_Item_ID"
         End If
@@ -454,7 +454,7 @@ Get_ACT_Tasks_ID_From_EntryID_Error:
         Dim Line_Number As String = "DB Open: 1345001"
 
         rstActivitiesSyncDB = New ADODB.Recordset
-        Open_Activity_Synchronization_Database = (Open_Records(strActivityDatabase, adUseServer, "Open Sync Activities:" & strActivityDatabase, rstActivitiesSyncDB) = 1)
+        Open_Activity_Synchronization_Database = (Open_Records(strActivityDatabase, ADODB.CursorLocationEnum.adUseServer, "Open Sync Activities:" & strActivityDatabase, rstActivitiesSyncDB) = 1)
 
         rstActivitiesSyncDB.Index = "idxACT_Item_ID"
 Open_Activity_Synchronization_Database_Resume:
@@ -493,7 +493,7 @@ Open_Activity_Synchronization_Database_Error:
         Dim Line_Number As String = "DB Open: 1345001"
 
         rstTasksSyncDB = New ADODB.Recordset
-        Open_Tasks_Synchronization_Database = (Open_Records(strActivityDatabase, adUseServer, "Open Sync Tasks:" & strActivityDatabase, rstTasksSyncDB) = 1)
+        Open_Tasks_Synchronization_Database = (Open_Records(strActivityDatabase, ADODB.CursorLocationEnum.adUseServer, "Open Sync Tasks:" & strActivityDatabase, rstTasksSyncDB) = 1)
         rstTasksSyncDB.Index = "idxACT_Item_ID"
 Open_Tasks_Synchronization_Database_Resume:
 

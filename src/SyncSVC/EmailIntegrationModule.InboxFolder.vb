@@ -2283,7 +2283,7 @@ Clean_RDO_and_Skip_Email:
             'OK, the user decided to use round robin, so let's save it
             Dim strRoundRobinSQL As String = "Select * from RoundRobinUserList Where ((Form_User_Index) = " & GlobalVariables.User_Database_Settings(iUserIndex).iIndexID & ");"
             Dim rstRoundRobin As New Recordset
-            Open_Records(strRoundRobinSQL, adUseServer, "Integrate Inbox Folder 34", rstRoundRobin)
+            Open_Records(strRoundRobinSQL, ADODB.CursorLocationEnum.adUseServer, "Integrate Inbox Folder 34", rstRoundRobin)
 
             If rstRoundRobin.EOF Then
                 Close_Records(rstRoundRobin)

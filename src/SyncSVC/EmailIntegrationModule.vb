@@ -50,7 +50,7 @@ Partial Module EmailIntegrationModule
 
         ' A return of 1 means the table opened. The flag set here decides whether the cleanup step
         ' runs.
-        If Open_Records(User_Database_Settings(iUserIndex).EmailIntegration.EmailMatchupDatabase, adUseServer, "Integrate Emails-1", rstEmailMatchupDB) = 1 Then
+        If Open_Records(User_Database_Settings(iUserIndex).EmailIntegration.EmailMatchupDatabase, ADODB.CursorLocationEnum.adUseServer, "Integrate Emails-1", rstEmailMatchupDB) = 1 Then
             User_Database_Settings(iUserIndex).EmailIntegration.bolEmailMatchupDatabase = True
         Else
             User_Database_Settings(iUserIndex).EmailIntegration.bolEmailMatchupDatabase = False

@@ -28,7 +28,7 @@ Partial Module Database_Access_Routines
         Dim strSQL As String
         strSQL = "Select * from FormParseContactFieldList Where (Form_User_Index = " & User_Database_Settings(iUserIndex).iIndexID & ");"
 
-        Open_Records(strSQL, adUseClient, "CRRA: 1", rstAcctCntLinkRSet)
+        Open_Records(strSQL, ADODB.CursorLocationEnum.adUseClient, "CRRA: 1", rstAcctCntLinkRSet)
         With rstAcctCntLinkRSet
             If .RecordCount > 0 Then
                 Dim iCount As Integer

@@ -70,7 +70,7 @@ Partial Module Outlook_Modules
             Dim strFolderType As String = "Calendar"
 
             errorString = "NOC 002"
-            Open_Records(Table, adUseServer, "Normalize Outlook Calendar", RSet)
+            Open_Records(Table, ADODB.CursorLocationEnum.adUseServer, "Normalize Outlook Calendar", RSet)
 
             ' Specify index.
             RSet.Index = "idxACT_Item_ID"

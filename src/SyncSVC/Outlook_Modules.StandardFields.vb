@@ -144,7 +144,7 @@ End_Function:
         ' iNumber_Outlook_Fields - 1, not to UBound.
         ReDim Outlook_Fields_To_Convert(0)
 
-        Call Open_Records("Field_Match", adUseServer, "Setup Global Array of Fields to convert", Field_Match_Table)
+        Call Open_Records("Field_Match", ADODB.CursorLocationEnum.adUseServer, "Setup Global Array of Fields to convert", Field_Match_Table)
 
         With Field_Match_Table
             Do While Field_Match_Table.EOF = False

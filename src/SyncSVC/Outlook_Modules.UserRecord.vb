@@ -275,7 +275,7 @@ GODF_Error:
         ' Only enabled rows for this user are loaded.
         Dim strSQL As String = "Select * from CalendarMashupMainDB where (([USER_ID] = " & iUserID & ") AND ([bolEnabled] = True));"
 
-        Open_Records(strSQL, adUseClient, "CCMFU", rst)
+        Open_Records(strSQL, ADODB.CursorLocationEnum.adUseClient, "CCMFU", rst)
 
         ' No enabled mashup rows stops this user entirely, rather than syncing with an empty
         ' mashup.

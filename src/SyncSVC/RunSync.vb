@@ -169,23 +169,23 @@ PROC_ERR:
         End If
         ' Users are read in iQueueOrder, so the index in User_Database_Settings follows the queue
         ' order.
-        Call Open_Records("Select * from Users ORDER BY iQueueOrder ASC", adUseServer, "Process Users", rstUsers)
+        Call Open_Records("Select * from Users ORDER BY iQueueOrder ASC", ADODB.CursorLocationEnum.adUseServer, "Process Users", rstUsers)
 
         'Open User Sync Options Records and read in global variables
         rstUserSyncOptions = New ADODB.Recordset
-        Call Open_Records("User_Sync_Settings", adUseClient, "Process Enabled Users2", rstUserSyncOptions)
+        Call Open_Records("User_Sync_Settings", ADODB.CursorLocationEnum.adUseClient, "Process Enabled Users2", rstUserSyncOptions)
 
         'Open Body Text Records and read in global variables
         rstBodyText = New ADODB.Recordset
-        Call Open_Records("User_Body_Text_Settings", adUseClient, "Process Enabled Users3", rstBodyText)
+        Call Open_Records("User_Body_Text_Settings", ADODB.CursorLocationEnum.adUseClient, "Process Enabled Users3", rstBodyText)
 
         'Open Email Integration Settings Records and read in global variables
         rstEmailIntegration = New ADODB.Recordset
-        Call Open_Records("EmailSettings", adUseClient, "Process Enabled Users", rstEmailIntegration)
+        Call Open_Records("EmailSettings", ADODB.CursorLocationEnum.adUseClient, "Process Enabled Users", rstEmailIntegration)
 
         'Open Activity Integration Settings Records and read in global variables
         rstActivityIntegration = New ADODB.Recordset
-        Call Open_Records("ActivitiesEnabled", adUseClient, "Process Enabled Users", rstActivityIntegration)
+        Call Open_Records("ActivitiesEnabled", ADODB.CursorLocationEnum.adUseClient, "Process Enabled Users", rstActivityIntegration)
 
 
         strCurrentProcess = "P10001"
@@ -443,7 +443,7 @@ PROC_ERR:
 
         rstTempList = New ADODB.Recordset
 
-        Call Open_Records("BouncedEmailsIDs", adUseServer, "SBEL: 1", rstTempList)
+        Call Open_Records("BouncedEmailsIDs", ADODB.CursorLocationEnum.adUseServer, "SBEL: 1", rstTempList)
 
         With rstTempList
             If .RecordCount > 0 Then
@@ -471,7 +471,7 @@ PROC_ERR:
 
         rstTempList = New ADODB.Recordset
 
-        Call Open_Records("BouncedEmailsExceptions", adUseServer, "SBEL: 2", rstTempList)
+        Call Open_Records("BouncedEmailsExceptions", ADODB.CursorLocationEnum.adUseServer, "SBEL: 2", rstTempList)
 
         With rstTempList
             If .RecordCount > 0 Then

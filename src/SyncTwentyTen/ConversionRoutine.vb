@@ -25,7 +25,7 @@ Module ConversionRoutine
         On Error GoTo L1
 
         strLocation = "UCDACU: 0001"
-        Open_Records("User_Sync_Settings", adUseClient, "Update Conversion Date for User", rstUserIDs)
+        Open_Records("User_Sync_Settings", ADODB.CursorLocationEnum.adUseClient, "Update Conversion Date for User", rstUserIDs)
 
         strLocation = "UCDACU: 0002"
         With rstUserIDs

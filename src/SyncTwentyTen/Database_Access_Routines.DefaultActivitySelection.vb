@@ -25,10 +25,10 @@ Partial Module Database_Access_Routines
         rangeSql = "Select * from ActivitiesEnabled where (Contact_Index_ID = " & CStr(iUserID) & ");"
         ' A return of -1 means the open failed; the table is created once and the open retried
         ' once before giving up.
-        If Open_Records(rangeSql, adUseClient, "DASO", range) = -1 Then
+        If Open_Records(rangeSql, ADODB.CursorLocationEnum.adUseClient, "DASO", range) = -1 Then
             'table may not exist - lets create it and try again.
             Create_Index_Tablename("", iActivitiesEnabledTable)
-            If Open_Records(rangeSql, adUseClient, "DASO", range) = -1 Then
+            If Open_Records(rangeSql, ADODB.CursorLocationEnum.adUseClient, "DASO", range) = -1 Then
                 MsgBox("Failed to create Enabled Activities Database. Contact syveVel.com Support.")
                 Exit Sub
             End If

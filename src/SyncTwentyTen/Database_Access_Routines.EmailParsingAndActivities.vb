@@ -15,7 +15,7 @@ Partial Module Database_Access_Routines
         ' Single quotes are doubled so a name with an apostrophe stays inside the SQL literal,
         ' e.g. O'Neil is sent as 'O''Neil'.
         strSql = "Select Activity_Type from ActivitiesHistoryType Where ((Activity_Type_Name) = '" & Replace(strActivityTypeName, "'", "''") & "')"
-        Open_Records(strSql, adUseClient, "Retrieve Activity Type from database", tblRecords)
+        Open_Records(strSql, ADODB.CursorLocationEnum.adUseClient, "Retrieve Activity Type from database", tblRecords)
         If tblRecords.EOF Then
             Close_Records(tblRecords)
             Return -1
@@ -35,7 +35,7 @@ Partial Module Database_Access_Routines
         tblRecords = New ADODB.Recordset
 
         strSql = "Select History_Type from HistoryType Where ((History_Type_Name) = '" & Replace(strHistoryTypeName, "'", "''") & "')"
-        Open_Records(strSql, adUseClient, "Retrieve history Type from database", tblRecords)
+        Open_Records(strSql, ADODB.CursorLocationEnum.adUseClient, "Retrieve history Type from database", tblRecords)
         ' When no row matches, a message is shown and the function returns the Integer default 0,
         ' not -1 as the activity lookup does.
         If tblRecords.EOF Then
@@ -68,7 +68,7 @@ Partial Module Database_Access_Routines
         Act_On_Records(strSql, "Update_Round_Robin_1", tblRecords)
 
         tblRecords = New ADODB.Recordset
-        Open_Records("RoundRobinUserList", adUseServer, "Update Round RObin Settings 2", tblRecords)
+        Open_Records("RoundRobinUserList", ADODB.CursorLocationEnum.adUseServer, "Update Round RObin Settings 2", tblRecords)
         For Each lstItem In frmMainInterface.ListFormUsersRoundRobbin.Items
 
             With tblRecords
@@ -116,7 +116,7 @@ UsersListErr:
         Act_On_Records(strSql, "Update Form Ownership by Value 1", tblRecords)
 
         tblRecords = New ADODB.Recordset
-        Open_Records("FormParseContactFieldList", adUseServer, "Update Form Ownership By Value 2", tblRecords)
+        Open_Records("FormParseContactFieldList", ADODB.CursorLocationEnum.adUseServer, "Update Form Ownership By Value 2", tblRecords)
         For Each lstItem In frmMainInterface.ListFormContactFieldListMatch.Items
             With tblRecords
                 .AddNew()
@@ -156,7 +156,7 @@ UsersListErr:
         '****************************************
         strSql = "Select * from Email_Parsing_Strategy where (User_IndexID = " & strUserID & ");"
 
-        Open_Records(strSql, adUseClient, "UES-1", tblRecords)
+        Open_Records(strSql, ADODB.CursorLocationEnum.adUseClient, "UES-1", tblRecords)
 
         If Not tblRecords.EOF Then
             ' Walks backward from the last row so each MovePrevious lands on a row not yet
@@ -204,7 +204,7 @@ UsersListErr:
 
         strSql = "Select * from Opportunity_Parsing_Strategy where (User_IndexID = " & strUserID & ");"
 
-        Open_Records(strSql, adUseClient, "UES-10112", tblRecords)
+        Open_Records(strSql, ADODB.CursorLocationEnum.adUseClient, "UES-10112", tblRecords)
 
         If Not tblRecords.EOF Then
             tblRecords.MoveLast()
@@ -276,7 +276,7 @@ ParseErr:
 
         tblRecords = New ADODB.Recordset
         strSql = "Select * from Email_Parsing_Strategy where (User_IndexID = " & strUserID & ");"
-        Open_Records(strSql, adUseClient, "UES-1", tblRecords)
+        Open_Records(strSql, ADODB.CursorLocationEnum.adUseClient, "UES-1", tblRecords)
 
         If Not tblRecords.EOF Then
             Do While Not tblRecords.EOF
@@ -323,7 +323,7 @@ ParseErr:
         tblRecords = New ADODB.Recordset
         ' The opportunity list is rebuilt from the Opportunity_Fields table. ACT_Column_Name
         ' becomes the Tag that saved rules are matched on.
-        Open_Records("Opportunity_Fields", adUseClient, "Display Email Parsing Values 8930=12", tblRecords)
+        Open_Records("Opportunity_Fields", ADODB.CursorLocationEnum.adUseClient, "Display Email Parsing Values 8930=12", tblRecords)
         While Not tblRecords.EOF
             With tblRecords
                 newListItem = frmMainInterface.ListOpportunityFields.Items.Add(.Fields("ACT_Display_Name").Value)
@@ -343,7 +343,7 @@ ParseErr:
 
         tblRecords = New ADODB.Recordset
         strSql = "Select * from Opportunity_Parsing_Strategy where (User_IndexID = " & strUserID & ");"
-        Open_Records(strSql, adUseClient, "UES-1902", tblRecords)
+        Open_Records(strSql, ADODB.CursorLocationEnum.adUseClient, "UES-1902", tblRecords)
 
         If Not tblRecords.EOF Then
             Do While Not tblRecords.EOF
@@ -389,7 +389,7 @@ DisErr:
         Act_On_Records(strSql, "UAES: 23", tblRecords)
 
         tblRecords = New ADODB.Recordset
-        Open_Records("ActivitiesEnabled", adUseClient, "UAES: 1", tblRecords)
+        Open_Records("ActivitiesEnabled", ADODB.CursorLocationEnum.adUseClient, "UAES: 1", tblRecords)
 
         For intCounter = 0 To frmMainInterface.ListActivitiesToSync.CheckedItems.Count - 1
             With tblRecords

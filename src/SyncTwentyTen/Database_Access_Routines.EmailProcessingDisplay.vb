@@ -32,7 +32,7 @@ Label_Retry:
         LocalCriteria = "Select * from EmailSettings where (UserID = " & iUserID & ");"
 
         'Open the User record 
-        If Open_Records(LocalCriteria, adUseClient, "DEPO-1", MasterEmailSettings) = -1 Then
+        If Open_Records(LocalCriteria, ADODB.CursorLocationEnum.adUseClient, "DEPO-1", MasterEmailSettings) = -1 Then
             MsgBox("Error on display user Email Processing data. Check Log.")
             Exit Sub
         End If

@@ -14,7 +14,7 @@ Partial Module Database_Access_Routines
         Dim Sql As String
         ' The Integer ID is concatenated into the query without quotes.
         Sql = "Select * from EmailSettings where (UserID = " & strUserID & ");"
-        Open_Records(Sql, adUseClient, "UES-1", RST_ES)
+        Open_Records(Sql, ADODB.CursorLocationEnum.adUseClient, "UES-1", RST_ES)
         With RST_ES
             ' There is no row for this user yet, so one is added with the user ID and default
             ' values for the first two e-mail field pairs. The form values assigned below replace

@@ -876,7 +876,7 @@ error_handler:
         rstDatabaseSettings = New ADODB.Recordset
         On Error GoTo error_handler
 
-        Open_Records("Database_Setting", adUseServer, "Update Database Settings", rstDatabaseSettings)
+        Open_Records("Database_Setting", ADODB.CursorLocationEnum.adUseServer, "Update Database Settings", rstDatabaseSettings)
         With rstDatabaseSettings
             If .RecordCount > 0 Then
                 .Fields("Username").Value = strUsername
@@ -966,7 +966,7 @@ error_handler:
         strHistoryTypes = ACTFM.Histories.GetHistoryTypes()
 
         'Load the HistoryFilter2 table
-        Open_Records("HistoryFilter2", adUseServer, "Initialize History Filter Fields", rstMyHistoryFilterFields)
+        Open_Records("HistoryFilter2", ADODB.CursorLocationEnum.adUseServer, "Initialize History Filter Fields", rstMyHistoryFilterFields)
         ' Deletes from the last row backwards until BOF, so the cursor always has a previous row
         ' to move to after each delete.
         With rstMyHistoryFilterFields
@@ -1023,11 +1023,11 @@ error_handler:
         bolFirstTimeUp = GlobalVariables.bolFirstTimeUp
         GlobalVariables.bolFirstTimeUp = True
 
-        Open_Records("Select * From HistoryFilter2", adUseServer, "Display History Filter Fields-1", rstMyHistoryFilterFields)
+        Open_Records("Select * From HistoryFilter2", ADODB.CursorLocationEnum.adUseServer, "Display History Filter Fields-1", rstMyHistoryFilterFields)
         If rstMyHistoryFilterFields.EOF = True Then
             Close_Records(rstMyHistoryFilterFields)
             rstMyHistoryFilterFields = New ADODB.Recordset
-            Open_Records("Select * From HistoryFilter2", adUseServer, "Display History Filter Fields-2", rstMyHistoryFilterFields)
+            Open_Records("Select * From HistoryFilter2", ADODB.CursorLocationEnum.adUseServer, "Display History Filter Fields-2", rstMyHistoryFilterFields)
         End If
         With rstMyHistoryFilterFields
             frmMainInterface.ListHistoryTypes.Items.Clear()

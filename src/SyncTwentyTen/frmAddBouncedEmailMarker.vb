@@ -28,7 +28,7 @@ Public Class frmAddBouncedEmailMarker
         ' For example "a", blank, "b" gives 3 lines, and the blank one is skipped.
         intCount = txtBouncedEmailMarkers.Lines.Count
         If intCount > 0 Then
-            If Open_Records("BouncedEmailsIDs", adUseClient, "Retrieve Bounced Emails Identifiers", rsBouncedMarkers) <> 1 Then
+            If Open_Records("BouncedEmailsIDs", ADODB.CursorLocationEnum.adUseClient, "Retrieve Bounced Emails Identifiers", rsBouncedMarkers) <> 1 Then
                 MsgBox("Failed to open bounced emails database.")
                 Call Close_Records(rsBouncedMarkers)
                 Exit Sub

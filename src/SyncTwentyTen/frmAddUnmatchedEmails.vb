@@ -30,7 +30,7 @@ Public Class frmAddUnmatchedEmails
             "WHERE (iActionTaken = " & 4 & ") " & _
             "ORDER BY Email_Address;"
 
-        If Open_Records(SQLString, adUseClient, _
+        If Open_Records(SQLString, ADODB.CursorLocationEnum.adUseClient, _
             "Generating Non-Matched Report", EmailRecords) <> 1 Then
             MsgBox("Failed to Open Email Matchup Database. Exiting....")
         Else

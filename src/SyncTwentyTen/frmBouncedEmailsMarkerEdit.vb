@@ -12,7 +12,7 @@ Public Class frmBouncedEmailsMarkerEdit
 
         Dim RecBoundcedEmails As New ADODB.Recordset
 
-        If Open_Records("BouncedEmailsIDs", adUseClient, "Retrieve Bounced Emails Identifiers", RecBoundcedEmails) = 1 Then
+        If Open_Records("BouncedEmailsIDs", ADODB.CursorLocationEnum.adUseClient, "Retrieve Bounced Emails Identifiers", RecBoundcedEmails) = 1 Then
 
             ' The ID comes from the hidden txtBouncedEmailID, which this form never fills. If no
             ' row matches, Find leaves the recordset at EOF and nothing is saved.

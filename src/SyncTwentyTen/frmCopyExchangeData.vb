@@ -43,7 +43,7 @@ L1:
         Dim CurItem As ListViewItem
         Dim rst1 As New ADODB.Recordset
         Dim Filter As String
-        If Open_Records("Users", adUseClient, "Copy Exchange Data 1", rst1) < 0 Then
+        If Open_Records("Users", ADODB.CursorLocationEnum.adUseClient, "Copy Exchange Data 1", rst1) < 0 Then
             MsgBox("Failed to open user database.")
             Exit Sub
         End If

@@ -50,7 +50,7 @@ Public Class frmCopyUserSettings
 
         ' Val reads leading digits only, so "12a" queries ID 12 and an empty box queries ID 0. The
         ' EOF check below is what stops the run when no user matches.
-        Call Open_Records(strSearchCriteria, adUseClient, "Copy User Settings 1", objUserSourceRecordSet)
+        Call Open_Records(strSearchCriteria, ADODB.CursorLocationEnum.adUseClient, "Copy User Settings 1", objUserSourceRecordSet)
 
         ' Without a source row there is nothing to copy, so the run stops here before any
         ' destination is touched.
@@ -60,7 +60,7 @@ Public Class frmCopyUserSettings
         End If
 
         'open the dest user table
-        Call Open_Records("Users", adUseClient, "Copy User Settings 2", objRecordSet)
+        Call Open_Records("Users", ADODB.CursorLocationEnum.adUseClient, "Copy User Settings 2", objRecordSet)
 
         Dim DestinationItem As ListViewItem
 
@@ -186,7 +186,7 @@ Error_Handler:
         'Retrieve the current Act! user
         strSearchCriteria = "Select * from User_Body_Text_Settings Where ((User_IndexID = " & Val(strSourceID) & "))"
 
-        Call Open_Records(strSearchCriteria, adUseClient, "Copy User Body Text Settings", objSourceRecordset)
+        Call Open_Records(strSearchCriteria, ADODB.CursorLocationEnum.adUseClient, "Copy User Body Text Settings", objSourceRecordset)
 
         ' An empty result means the source user has no body text row. When there are several rows,
         ' only the first one is read.
@@ -196,7 +196,7 @@ Error_Handler:
         End If
 
         'open the dest user Body Text table
-        Call Open_Records("User_Body_Text_Settings", adUseClient, "Copy User Body Text Settings 2", objRecordSet)
+        Call Open_Records("User_Body_Text_Settings", ADODB.CursorLocationEnum.adUseClient, "Copy User Body Text Settings 2", objRecordSet)
 
         'search for dest user
 
@@ -280,7 +280,7 @@ Error_Handler:
         'Retrieve the current Act! user
         strSearchCriteria = "Select * from User_Sync_Settings Where ((User_IndexID = " & Val(strSourceID) & "))"
 
-        Call Open_Records(strSearchCriteria, adUseClient, "Copy User Sync Settings", objSourceRecordset)
+        Call Open_Records(strSearchCriteria, ADODB.CursorLocationEnum.adUseClient, "Copy User Sync Settings", objSourceRecordset)
 
         ' With no source row, the message is shown and the destination's sync row is not touched.
         If objSourceRecordset.EOF = True Then
@@ -289,7 +289,7 @@ Error_Handler:
         End If
 
         'open the dest user Sync Settings table
-        Call Open_Records("User_Sync_Settings", adUseClient, "Copy User Sync Settings 2", objRecordSet)
+        Call Open_Records("User_Sync_Settings", ADODB.CursorLocationEnum.adUseClient, "Copy User Sync Settings 2", objRecordSet)
 
         'search for dest user
 
@@ -358,14 +358,14 @@ Error_Handler:
         'Retrieve the current Act! user
         strSearchCriteria = "Select * from EmailSettings Where ((UserID = " & Val(strSourceACTUserID) & "))"
 
-        Call Open_Records(strSearchCriteria, adUseClient, "Copy User Email Settings 1", objSourceRecordset)
+        Call Open_Records(strSearchCriteria, ADODB.CursorLocationEnum.adUseClient, "Copy User Email Settings 1", objSourceRecordset)
 
         If objSourceRecordset.EOF = True Then
             GoTo Exit_Routine
         End If
 
         'open the dest user Email Settings table
-        Call Open_Records("EmailSettings", adUseClient, "Copy User Email Settings 2", objRecordSet)
+        Call Open_Records("EmailSettings", ADODB.CursorLocationEnum.adUseClient, "Copy User Email Settings 2", objRecordSet)
 
         'search for dest user
 
@@ -505,7 +505,7 @@ Error_Handler:
         'Retrieve the current Act! user
         strSearchCriteria = "Select * from Email_Parsing_Strategy Where ((User_IndexID = " & Val(strSourceACTUserID) & "))"
 
-        Call Open_Records(strSearchCriteria, adUseClient, "Copy User Email Parsing Settings 1", objSourceRecordset)
+        Call Open_Records(strSearchCriteria, ADODB.CursorLocationEnum.adUseClient, "Copy User Email Parsing Settings 1", objSourceRecordset)
 
         If objSourceRecordset.EOF = True Then
             GoTo Exit_Routine
@@ -520,7 +520,7 @@ Error_Handler:
         objRecordSet = New ADODB.Recordset
 
         'open the dest user Email Parsing table
-        Call Open_Records("Email_Parsing_Strategy", adUseClient, "Copy User Email Parsing Settings 2", objRecordSet)
+        Call Open_Records("Email_Parsing_Strategy", ADODB.CursorLocationEnum.adUseClient, "Copy User Email Parsing Settings 2", objRecordSet)
 
         ' Every source row is written under the destination's User_IndexID in place of the
         ' source's. The other columns are copied as they are.
@@ -573,7 +573,7 @@ Error_Handler:
         'Retrieve the current Act! user
         strSearchCriteria = "Select * from ActivitiesEnabled Where ((Contact_Index_ID = " & Val(strSourceACTUserID) & "))"
 
-        Call Open_Records(strSearchCriteria, adUseClient, "Copy User Activities Settings 1", objSourceRecordset)
+        Call Open_Records(strSearchCriteria, ADODB.CursorLocationEnum.adUseClient, "Copy User Activities Settings 1", objSourceRecordset)
 
         ' No source rows means the delete below is never reached, so the destination's enabled
         ' activity types stay as they are.
@@ -588,7 +588,7 @@ Error_Handler:
         objRecordSet = New ADODB.Recordset
 
         'open the dest user ActivitiesEnabled table
-        Call Open_Records("ActivitiesEnabled", adUseClient, "Copy User Activities Settings 2", objRecordSet)
+        Call Open_Records("ActivitiesEnabled", ADODB.CursorLocationEnum.adUseClient, "Copy User Activities Settings 2", objRecordSet)
 
         ' One new row per source row, keyed by the destination's Contact_Index_ID, as in the
         ' parsing copy.

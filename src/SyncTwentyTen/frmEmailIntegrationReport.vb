@@ -29,7 +29,7 @@ Public Class frmEmailIntegrationReport
 
         ' Only a return of 1 counts as success. Any other value stops here before the list is
         ' touched.
-        If Open_Records(sSQL, adUseClient, "Email Integration Report", tblEmailSyncTable) <> 1 Then
+        If Open_Records(sSQL, ADODB.CursorLocationEnum.adUseClient, "Email Integration Report", tblEmailSyncTable) <> 1 Then
             MsgBox("Error on creating report. Please refer to processing log for more details")
             Exit Sub
         End If

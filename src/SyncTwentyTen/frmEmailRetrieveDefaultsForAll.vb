@@ -26,7 +26,7 @@ Public Class frmEmailRetrieveDefaultsForAll
                         Inbox_Folder = RDOSession.Stores.GetDefaultFolder(Redemption.rdoDefaultFolders.olFolderInbox)
                         SentItems_Folder = RDOSession.Stores.GetDefaultFolder(Redemption.rdoDefaultFolders.olFolderSentMail)
                         rs = New ADODB.Recordset
-                        Open_Records("Select * from EmailSettings where (UserID = " & .iIndexID & ");", adUseClient, "Retrieve Defaults For All", rs)
+                        Open_Records("Select * from EmailSettings where (UserID = " & .iIndexID & ");", ADODB.CursorLocationEnum.adUseClient, "Retrieve Defaults For All", rs)
                         If rs.EOF Then
                             rs.AddNew()
                             rs.Fields("UserID").Value = .iIndexID

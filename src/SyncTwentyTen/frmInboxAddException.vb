@@ -19,7 +19,7 @@ Public Class frmInboxAddException
 
         Dim rs As New ADODB.Recordset
 
-        If Open_Records("Inbox_Exclusions", adUseClient, "Add Inbox Exclusions", rs) <> 1 Then
+        If Open_Records("Inbox_Exclusions", ADODB.CursorLocationEnum.adUseClient, "Add Inbox Exclusions", rs) <> 1 Then
             MsgBox("Failed to open Inbox Exceptions database.")
             Close_Records(rs)
             Exit Sub

@@ -23,7 +23,7 @@ Public Class frmInboxEditException
 
         rs = New ADODB.Recordset
 
-        If Open_Records("Select * from Inbox_Exclusions Where ((ID) = " & Val(strExclusionID) & ")", adUseClient, "Edit Inbox Exclusion Save", rs) <> 1 Then
+        If Open_Records("Select * from Inbox_Exclusions Where ((ID) = " & Val(strExclusionID) & ")", ADODB.CursorLocationEnum.adUseClient, "Edit Inbox Exclusion Save", rs) <> 1 Then
             MsgBox("Failed to save Inbox Exceptions database edit.")
             Close_Records(rs)
             Exit Sub

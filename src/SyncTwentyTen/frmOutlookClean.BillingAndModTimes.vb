@@ -48,7 +48,7 @@ Partial Public Class frmOutlookClean
             ToolStripStatusLabel1.Text = "Cleaning up Contacts."
 
             rstContacts = New ADODB.Recordset
-            Open_Records(User_Database_Settings(UserItem.Tag).strContacts_Index_Database, adUseServer, "OC-Reset-Outlook-Mods", rstContacts)
+            Open_Records(User_Database_Settings(UserItem.Tag).strContacts_Index_Database, ADODB.CursorLocationEnum.adUseServer, "OC-Reset-Outlook-Mods", rstContacts)
             While Not rstContacts.EOF
                 ' Adds one hour to each stored Outlook change date. For example, 10:00 becomes
                 ' 11:00. A null date cannot convert for DateAdd, so it raises an error, and the
@@ -207,7 +207,7 @@ ERROR_HANDLER:
             frmStatusFormDisplay.StatusBar1.Panels(0).Text = "Resetting User: " & User_Database_Settings(UserItem.Tag).strACTUsername
             ToolStripStatusLabel1.Text = "Resetting The Outlook Mod Times."
             rstCal = New ADODB.Recordset
-            Open_Records(User_Database_Settings(UserItem.Tag).strCalendar_Index_Database, adUseServer, "OC-Reset-Outlook-Mods-1", rstCal)
+            Open_Records(User_Database_Settings(UserItem.Tag).strCalendar_Index_Database, ADODB.CursorLocationEnum.adUseServer, "OC-Reset-Outlook-Mods-1", rstCal)
             While Not rstCal.EOF
                 ' Adds 48 hours to each stored calendar change date. For example, Monday 10:00
                 ' becomes Wednesday 10:00. Contacts move by one hour and tasks by minus three
@@ -353,7 +353,7 @@ ERROR_HANDLER:
             frmStatusFormDisplay.StatusBar1.Panels(0).Text = "Tasks Date Reset for User: " & User_Database_Settings(UserItem.Tag).strACTUsername
             ToolStripStatusLabel1.Text = "Tasks Date Reset."
             rstCal = New ADODB.Recordset
-            Open_Records(User_Database_Settings(UserItem.Tag).strTasks_Index_Database, adUseServer, "OC-Reset-Outlook-Mods-2", rstCal)
+            Open_Records(User_Database_Settings(UserItem.Tag).strTasks_Index_Database, ADODB.CursorLocationEnum.adUseServer, "OC-Reset-Outlook-Mods-2", rstCal)
             While Not rstCal.EOF
                 ' Moves each task change date three hours earlier, not later. For example, 10:00
                 ' becomes 07:00. A null date raises an error and ends the run through the handler.

@@ -75,7 +75,7 @@ Friend Class frmSelectContacts
 
         On Error GoTo errHandler
 
-        Open_Records("Users", adUseServer, "Display User Information 1", ADO_Recordset)
+        Open_Records("Users", ADODB.CursorLocationEnum.adUseServer, "Display User Information 1", ADO_Recordset)
         ' Find searches forward from the current row, so the cursor goes back to the first row.
         ' The BOF check skips this for an empty recordset.
         If ADO_Recordset.BOF = False Then ADO_Recordset.MoveFirst()

@@ -22,7 +22,7 @@ Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.Event
         Exit Sub
     End If
 
-    If Open_Records("Sent_Items_Exclusions", adUseClient, "Add Sent Items Exclusions", rs) <> 1 Then
+    If Open_Records("Sent_Items_Exclusions", ADODB.CursorLocationEnum.adUseClient, "Add Sent Items Exclusions", rs) <> 1 Then
         MsgBox("Failed to open Sent Email Exceptions database.")
         Close_Records(rs)
         Exit Sub

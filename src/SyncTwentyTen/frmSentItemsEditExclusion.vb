@@ -27,7 +27,7 @@ Public Class frmSentItemsEditExclusion
 		' strExclusionID must be set before saving; left at 0 it looks up ID 0.
 		strSQL = "Select * from Sent_Items_Exclusions Where " & "((ID) = " & strExclusionID & ")"
 		
-		If Open_Records(strSQL, adUseClient, "Edit Exclusion Save", Ex) <> 1 Then
+		If Open_Records(strSQL, ADODB.CursorLocationEnum.adUseClient, "Edit Exclusion Save", Ex) <> 1 Then
 			MsgBox("Failed to save Sent Email Exceptions database edit.")
 			Close_Records(Ex)
 			Exit Sub

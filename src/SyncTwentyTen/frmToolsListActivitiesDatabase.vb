@@ -22,7 +22,7 @@ Public Class frmToolsListActivitiesDatabase
         ' digits gives 0.
         strSQL = "Select User_Activities_Database from Users Where (ID = " & CLng(Val(frmMainInterface.txtA2OID.Text)) & ")"
 
-        Call Open_Records(strSQL, adUseClient, "List Calendar Index 1", rsUser)
+        Call Open_Records(strSQL, ADODB.CursorLocationEnum.adUseClient, "List Calendar Index 1", rsUser)
 
         With rsUser
             strActivitiesDatabase = Check_For_DBNull_String_No_Value(.Fields("User_Activities_Database"))
@@ -137,7 +137,7 @@ PROC_ERR:
         Dim Current_ListItem As ListViewItem
         ' Uses the value Load read from the Users table as the record source, so listing depends
         ' on Load having found one.
-        Call Open_Records(strActivitiesDatabase, adUseClient, "List Cal 3", rsCurrentUserAllContacts)
+        Call Open_Records(strActivitiesDatabase, ADODB.CursorLocationEnum.adUseClient, "List Cal 3", rsCurrentUserAllContacts)
 
         ListCalendar.Items.Clear()
         Me.Current_ListItem = Nothing
