@@ -577,7 +577,7 @@ Module HTML_To_Text
             End If
         Next
 
-        ' return the value of HTMLString back to the routine
+        ' return the plain text back to the routine
         HTML2Text = strPlainText
 
         Exit Function
