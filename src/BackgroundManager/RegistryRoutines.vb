@@ -215,7 +215,7 @@ Module RegistryRoutines
         ' here is read back under the same name.
         Select Case Data_Number
             Case 0
-                regCreate_Key_Value(lngRootKey, PersonalCRM1, Our_Home_Directory, strData, Registry.CurrentUser)
+                regCreate_Key_Value(lngRootKey, PersonalCRM1, Our_Home_Directory, strData, Registry.LocalMachine)
             Case 1
                 regCreate_Key_Value(lngRootKey, PersonalCRM1, Our_Backgrnd_Proc_Flg, strData, Registry.CurrentUser)
             Case 2

@@ -582,7 +582,7 @@ End Function
             Case 2 'Set the Index Database location
                 regCreate_Key_Value(PersonalCRM1, Index_Database, (strData), UserKey:=Registry.CurrentUser)
             Case 7 'Our Home Directory
-                regCreate_Key_Value(PersonalCRM1, Our_Home_Directory, (strData), UserKey:=Registry.CurrentUser)
+                regCreate_Key_Value(PersonalCRM1, Our_Home_Directory, (strData), UserKey:=Registry.LocalMachine)
             Case 8 'This sets the background operations flag
                 regCreate_Key_Value(PersonalCRM1, Our_Backgrnd_Proc_Flg, (strData), UserKey:=Registry.CurrentUser)
             Case 10
