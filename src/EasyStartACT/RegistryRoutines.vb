@@ -163,7 +163,8 @@ Public Declare Function SetWindowPos Lib "user32" ( _
     End Function
 
     ''' <summary>
-    ''' lngRootKey does not select the hive, and writes always go under HKEY_CURRENT_USER.
+    ''' lngRootKey selects the hive as in regQuery_A_Key: 0 is HKEY_CURRENT_USER, any other number
+    ''' HKEY_LOCAL_MACHINE.
     ''' </summary>
     Public Sub regCreate_Key_Value(lngRootKey As Integer, strRegKeyPath As String, strRegSubKey As String, ByRef varRegData As Object)
 
@@ -171,7 +172,11 @@ Public Declare Function SetWindowPos Lib "user32" ( _
         Dim hRregKey As Microsoft.Win32.RegistryKey
         Dim objResults As Object
 
-        hRregKey = Microsoft.Win32.Registry.CurrentUser
+        If lngRootKey = 0 Then
+            hRregKey = Microsoft.Win32.Registry.CurrentUser
+        Else
+            hRregKey = Microsoft.Win32.Registry.LocalMachine
+        End If
 
         Try
 
@@ -217,8 +222,8 @@ Public Declare Function SetWindowPos Lib "user32" ( _
     End Function
 
     ''' <summary>
-    ''' Uses the same numbering as Get_Application_Registry_Data. Both slots are written under
-    ''' HKEY_CURRENT_USER because regCreate_Key_Value always uses that hive.
+    ''' Uses the same numbering as Get_Application_Registry_Data, and writes each slot to the hive
+    ''' it is read from.
     ''' </summary>
     Public Sub Set_Registry_Data(ByRef Data_Number As Object, ByRef strData As Object)
 
