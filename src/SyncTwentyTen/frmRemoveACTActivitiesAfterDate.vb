@@ -161,7 +161,8 @@ Public Class frmRemoveACTActivitiesAfterDate
         End If
 
 
-        Dim selectedContact As Act.Framework.Contacts.Contact
+        Dim selectedActivities As Act.Framework.Activities.ActivityList
+        Dim Grantor As Act.Framework.CalendarDelegates.CalendarDelegateGrantor = ACTFM.CalendarDelegates.UserAsDelegationGrantor()
 
 
         Dim intTotalRows As Integer
@@ -170,14 +171,14 @@ Public Class frmRemoveACTActivitiesAfterDate
         ' Walk from the last row to the first so that RemoveAt does not shift the rows still to be
         ' visited.
         For intCount = intTotalRows To 1 Step -1
-            selectedContact = Get_Contact_By_ACT_ID_From_ACTFM(listActivities.Items.Item(intCount - 1).Tag)
+            selectedActivities = ACTFM.Activities.GetActivityList(Nothing, {New Act.Framework.Activities.ActivityInFilterCriteria(New Act.Framework.Activities.ActivityFieldDescriptor(Act.Framework.Activities.ActivityField.ActivityId), New Guid(CStr(listActivities.Items.Item(intCount - 1).Tag)))}, d_ACT_BeginDate, d_ACT_EndDate)
 
-            ' A row whose contact cannot be found is left in the list, so the final count shows
+            ' A row whose activity cannot be found is left in the list, so the final count shows
             ' what was not deleted.
-            If selectedContact Is Nothing = False Then
+            If selectedActivities.Count > 0 Then
                 Try
-                    ACTFM.Contacts.DeleteContact(selectedContact)
-                    ' The row is removed only after DeleteContact returns; a failed delete leaves
+                    ACTFM.Activities.DeleteActivity(selectedActivities.Item(0), Grantor, True)
+                    ' The row is removed only after DeleteActivity returns; a failed delete leaves
                     ' the row in place.
                     listActivities.Items.RemoveAt(intCount - 1)
                 Catch ex As Exception

@@ -242,7 +242,7 @@ Public Class ActActivityToolsTests
     End Sub
 
     <Fact>
-    Public Sub Remove_Activities_After_Date_Previews_The_Activities()
+    Public Sub Remove_Activities_After_Date_Previews_And_Removes_The_Activities()
         ' The sample's activities were last edited on 11/12/2026 at 9:00; this one is edited now.
         Act_Database().Activities.GetActivityList(Nothing, Nothing, #1/1/2026#, #1/1/2027#).Cast(Of Act.Framework.Activities.Activity).First(Function(a) a.Regarding = "Meeting with John Baker").Update()
         Run(Sub() Click(frmMainInterface.MenuItem174),
@@ -252,8 +252,11 @@ Public Class ActActivityToolsTests
                 Click(frmTool.Button3)
                 Assert.Equal({"Meeting with John Baker"}, frmTool.listActivities.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
                 Assert.Equal("Total Contacts: " & frmTool.listActivities.Items.Count, frmTool.ToolStripStatusLabel1.Text)
+                Click(frmTool.Button1)
+                Assert.Equal("Total Contacts: 0", frmTool.ToolStripStatusLabel1.Text)
             End Sub)
         Assert.Empty(colMessages)
+        Assert.DoesNotContain("Meeting with John Baker", Act_Database().Activities.GetActivityList(Nothing, Nothing, #1/1/2026#, #1/1/2027#).Cast(Of Act.Framework.Activities.Activity).Select(Function(a) a.Regarding))
     End Sub
 
     <Fact>
