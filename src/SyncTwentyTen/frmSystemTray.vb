@@ -79,12 +79,11 @@ Public NotInheritable Class frmSystemTray
         CancelVerbose = MsgBox("Do you want to cancel the conversion?", MsgBoxStyle.YesNo)
         ' MsgBox returns MsgBoxResult.Yes, whose value is 6, only when the user picks Yes.
         If CancelVerbose = 6 Then
-            ' This only raises the flag; nothing here stops the conversion or closes this form.
+            ' This raises the flag and removes the tray icon; nothing here stops the conversion or
+            ' closes this form.
             GlobalVariables.bolCancelConversion = True
+            notifyIcon1.Dispose()
         End If
-        ' The tray icon is removed whether the user answers Yes or No, so declining to cancel
-        ' still leaves no tray menu to reopen the status window.
-        notifyIcon1.Dispose()
     End Sub
 
 End Class
