@@ -26,7 +26,7 @@ Public Class frmAddUserToList
             End If
             OpenFileDialog1.DefaultExt = "dbf"
             OpenFileDialog1.AutoUpgradeEnabled = True
-            OpenFileDialog1.ShowDialog()
+            If OpenFileDialog1.ShowDialog() = System.Windows.Forms.DialogResult.OK Then txtDatabasePath.Text = OpenFileDialog1.FileName
         End If
 
 L0:     Exit Sub
