@@ -55,7 +55,7 @@ Partial Friend Class frmMain
             Dim strUserAccount As String, strPassword As String, strSQLScriptCreation As String, sysBoxReply As MsgBoxResult
             Dim ServicePassword As New frmServicePasswordForm
             ServicePassword.txtUserAccount.Text = Our_License_Manager.varUsername
-            ServicePassword.ShowDialog()
+            If ServicePassword.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
 
             strPassword = ServicePassword.txtUserPassword.Text
             ' An empty password only warns. Only a Yes answer continues; No and Cancel abandon the
