@@ -323,7 +323,7 @@ Partial Module Outlook_Modules
 
         '   Add a NEW item to Outlook, it does NOT add the content of what would become a task item, just a Task item.
         ':::::::::::::::::::::::::::::::::::::::::::::::::::::::::::::::::::::::::::::::::::::::::::::::::::::::::::::
-        If User_Database_Settings(iUserIndex).Sync_Settings.bolSyncContactsAddACTContactsToOutlook = False Then
+        If User_Database_Settings(iUserIndex).Sync_Settings.bolSyncTasksAddACTTodosToOutlook = False Then
             Exit Function
         End If
 

@@ -154,6 +154,10 @@ Public Class EngineTests
         Dim oChris As Act.Framework.ActFramework = Add_Todo_For_Chris()
         ' One occurrence of the weekly series deleted in ACT!.
         oChris.Activities.DeleteActivity(oChris.Activities.GetActivityList(Nothing, Nothing, #12/14/2026#, #12/15/2026#).Cast(Of Act.Framework.Activities.Activity).First(Function(a) a.Regarding = "Weekly team stand-up"), Nothing)
+        ' New ACT! contacts kept out of Outlook: new to-dos still go to tasks.
+        oMainWindow.Window.ListUsers.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = "Chris Sales").Selected = True
+        Application.DoEvents()
+        oMainWindow.Window.chkContactsAddNewACTToOutlook.Checked = False
 
         Dim strFirstRun As String = Run_Engine("-N 1 ""Chris Sales""")
         Assert.Contains("Outlook calendar added: 3, updated: 0, removed: 0", strFirstRun)
