@@ -380,9 +380,7 @@ ErrorHandler:
         Dim hchecksum As Byte = 0
         Dim offset As Long = &H1C
         For Each element In System.Text.Encoding.ASCII.GetBytes(CheckString)
-            ' Hex gives the byte's hex digits, and CLng then reads them as a decimal number. For
-            ' example, "A" (&H41) is folded in as 41, not 65.
-            hchecksum = MyXor(hchecksum, CByte(CLng(Hex(element))))
+            hchecksum = MyXor(hchecksum, element)
         Next
         ' The final XOR with &H1C (28) means an empty string checksums to 28, not 0.
         hchecksum = hchecksum Xor offset

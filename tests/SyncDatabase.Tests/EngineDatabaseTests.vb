@@ -38,6 +38,11 @@ Public Class EngineDatabaseTests
         Assert.Contains("test module", File.ReadAllText(Log_Filename))
     End Sub
 
+    <Fact>
+    Public Sub CheckSumFoldsEveryCharacterIn()
+        Assert.Equal(&H4A Xor &H61 Xor &H1C, CheckSum("Ja"))
+    End Sub
+
     ''' <summary>
     ''' A user's contact index, made as the main window makes it, found by ACT! id (Seek on its
     ''' primary index) and by Outlook entry id (Find), and a row deleted.
