@@ -652,7 +652,7 @@ Skip_Adding_History:
 
             If DB_Level.iDebug_Interface Then MsgBox("Sent Emails: 1-1 : " & strRecipientAddress)
 
-            strRecipientAddress = strRecipientAddress & "," & strRecipientAddress
+            strMissingEmailAddress = strMissingEmailAddress & " " & strRecipientAddress
             gTempActLookupCriteria = Create_ACT_Lookup_Criteria(strRecipientAddress, iTotalNumberOfContactMatches, gACTLookupColumn1, gACTLookupColumn2, gACTLookupColumn3, gACTLookupColumn4, gACTLookupColumn5)
 
             Dim LookupData As Act.Framework.Lookups.ContactLookup = ACTFM.Lookups.LookupContactsReplace(gTempActLookupCriteria, True, True)

@@ -135,4 +135,18 @@ Public Class EmailToolsTests
         Dim oMaria = Act_Database().Contacts.GetContacts(Nothing).Cast(Of Act.Framework.Contacts.Contact).First(Function(c) c.FirstName = "Maria")
         Assert.Contains("Delivery schedule for March", Act_Database().Histories.GetHistories(Nothing, oMaria).Cast(Of Act.Framework.Histories.History).Select(Function(h) h.Regarding))
     End Sub
+
+    <Fact>
+    Public Sub Sent_Items_Viewer_Files_A_Sent_Mail_As_A_History_Of_Its_Recipient()
+        frmMainInterface.dEmailIntegrationStartDate.Value = #11/1/2026#
+        frmMainInterface.txtACTEMailFieldID1.Text = "TBL_CONTACT.BUSINESS_EMAIL"
+        Run(Sub() Click(frmMainInterface.Button31),
+            Sub(frmTool As frmIntegrateInbox)
+                frmTool.ListEmails.Items.Cast(Of ListViewItem).Single(Function(i) i.SubItems(1).Text = "Meeting notes").Selected = True
+                Click(frmTool.IntegrateWithACTToolStripMenuItem)
+            End Sub)
+        Assert.Equal({"Sent Items integration done. Please refresh the screen to see the latest matches."}, colMessages)
+        Dim oPriya = Act_Database().Contacts.GetContacts(Nothing).Cast(Of Act.Framework.Contacts.Contact).First(Function(c) c.FirstName = "Priya")
+        Assert.Contains("Meeting notes", Act_Database().Histories.GetHistories(Nothing, oPriya).Cast(Of Act.Framework.Histories.History).Select(Function(h) h.Regarding))
+    End Sub
 End Class
