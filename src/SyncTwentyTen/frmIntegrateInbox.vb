@@ -320,7 +320,7 @@ Public Class frmIntegrateInbox
                 lvi = ListEmails.SelectedItems.Item(iLoop)
                 strEntryID = lvi.Tag
 
-                mailx = RDOSession.GetMessageFromID(strEntryID, frmMainInterface.txtEmailInboxStoreID.Text)
+                mailx = RDOSession.GetMessageFromID(strEntryID, IIf(bolInbox, frmMainInterface.txtEmailInboxStoreID.Text, frmMainInterface.txtEmailSentItemsStoreID.Text))
 
                 If Err.Number <> 0 Then
                     Err.Clear()
