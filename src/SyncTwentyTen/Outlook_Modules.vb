@@ -725,9 +725,9 @@ Error_Is_Outlook_Standard_Field:
 
     End Function
     ''' <summary>
-    ''' Empties the whole folder in one call, so there are no per-item progress updates. Any status
-    ''' form already open is closed, and a new one is shown for this run. An empty entry ID returns
-    ''' before any form is touched.
+    ''' Empties the whole folder in one call, or with bolDeleteOnlySynched deletes only the synchronized
+    ''' items, so there are no per-item progress updates. Any status form already open is closed,
+    ''' and a new one is shown for this run. An empty entry ID returns before any form is touched.
     ''' </summary>
     Public Sub Clean_Items_From_Outlook_Folder(ByVal strEntryID As String, ByVal strStoreID As String, ByRef strFormStatusPanel As String, ByVal bolDeleteOnlySynched As Boolean)
         If Len(strEntryID) = 0 Then Exit Sub
@@ -754,8 +754,19 @@ Error_Is_Outlook_Standard_Field:
         strFormStatusPanel = "Cleaning: " & iDeleteCounter & "/" & iItemsCount
         frmStatusFormDisplay.StatusBar1.Panels(1).Text = "Cleaning: " & iDeleteCounter & "/" & iItemsCount
         Application.DoEvents()
-        ' EmptyFolder removes every item in the folder.
-        rdoDeletedItemsFolder.EmptyFolder()
+        If bolDeleteOnlySynched Then
+            ' Only the items the sync stamped with an ACT! ID in BillingInformation are deleted,
+            ' from the last to the first.
+            With rdoDeletedItemsFolder.Items
+                iItemsCount = .Count
+                For iDeleteCounter = iItemsCount To 1 Step -1
+                    If Len(Retrieve_Safe_Billing_Information(.Item(iDeleteCounter))) > 0 Then .Item(iDeleteCounter).Delete()
+                Next
+            End With
+        Else
+            ' EmptyFolder removes every item in the folder.
+            rdoDeletedItemsFolder.EmptyFolder()
+        End If
         strFormStatusPanel = "Folder Emptied"
         frmStatusFormDisplay.StatusBar1.Panels(1).Text = "Folder Emptied"
         Application.DoEvents()

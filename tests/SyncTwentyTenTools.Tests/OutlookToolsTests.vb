@@ -9,19 +9,24 @@ Public Class OutlookToolsTests
         Execute("INSERT INTO " & frmMainInterface.txtContactsDatabaseName.Text & " (ACT_Item_ID, Name) VALUES ('22222222-0000-0000-0000-000000000004', 'Maria Lopez')")
         Add_Outlook_Item(rdoDefaultFolders.olFolderContacts, "Maria Lopez")
         Add_Outlook_Item(rdoDefaultFolders.olFolderCalendar, "Lunch")
+        ' Only the calendar's synchronized items go: those the sync stamped with an ACT! ID.
+        Dim oMeeting = Add_Outlook_Item(rdoDefaultFolders.olFolderCalendar, "Meeting")
+        oMeeting.BillingInformation = "33333333-0000-0000-0000-000000000001"
+        oMeeting.Save()
         Add_Outlook_Item(rdoDefaultFolders.olFolderTasks, "Call back")
         Run(Sub() Click(frmMainInterface.MenuItem32),
             Sub(frmTool As frmOutlookClean)
                 Click(frmTool.CleanAllItems)
                 frmTool.ListUsers.Items(0).Checked = True
                 Click(frmTool.CleanAllItems)
+                frmTool.chkOnlySynchedCalendar.Checked = True
                 Click(frmTool.btnCalendarClean)
             End Sub)
         Assert.Equal({"Do you want to delete all the items in the Outlook Contacts Folder for the selected users?", "Please select a user.",
                       "Do you want to delete all the items in the Outlook Contacts Folder for the selected users?", "Outlook Contacts Cleaning Done.",
                       "Do you want to delete all the items in the Outlook Calendar Folder for the selected users?"}, colMessages.Take(5))
         Assert.Equal(0, Outlook_Folder(rdoDefaultFolders.olFolderContacts).Items.Count)
-        Assert.Equal(0, Outlook_Folder(rdoDefaultFolders.olFolderCalendar).Items.Count)
+        Assert.Equal({"Lunch"}, Outlook_Folder(rdoDefaultFolders.olFolderCalendar).Items.Cast(Of RDOMail).Select(Function(i) i.Subject))
         Assert.Equal(1, Outlook_Folder(rdoDefaultFolders.olFolderTasks).Items.Count)
         Dim rstIndex As New ADODB.Recordset
         Open_Records(frmMainInterface.txtContactsDatabaseName.Text, ADODB.CursorLocationEnum.adUseServer, "test", rstIndex)
