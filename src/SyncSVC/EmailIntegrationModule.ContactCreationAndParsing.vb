@@ -452,9 +452,9 @@ L1:
                 Case "in"
                     ' "in" tests whether the field text contains the operand, not whether the
                     ' operand contains the field.
-                    If vField.IndexOf(vOperant1) > -1 Then bolMeetsOp1Condition = True
+                    If CStr(vField).IndexOf(CStr(vOperant1)) > -1 Then bolMeetsOp1Condition = True
                 Case "not in"
-                    If vField.IndexOf(vOperant1) = -1 Then bolMeetsOp1Condition = True
+                    If CStr(vField).IndexOf(CStr(vOperant1)) = -1 Then bolMeetsOp1Condition = True
                 Case "isEmpty"
                     If Len(vField) = 0 Then bolMeetsOp1Condition = True
             End Select
@@ -474,9 +474,9 @@ L1:
                     Case "<="
                         If vField <= vOperant2 Then bolMeetsOp2Condition = True
                     Case "in"
-                        If vField.IndexOf(vOperant2) > -1 Then bolMeetsOp2Condition = True
+                        If CStr(vField).IndexOf(CStr(vOperant2)) > -1 Then bolMeetsOp2Condition = True
                     Case "not in"
-                        If vField.IndexOf(vOperant2) = -1 Then bolMeetsOp2Condition = True
+                        If CStr(vField).IndexOf(CStr(vOperant2)) = -1 Then bolMeetsOp2Condition = True
                     Case "isEmpty"
                         If Len(vField) = 0 Then bolMeetsOp2Condition = True
                     ' An unknown second operator passes only when it is blank.

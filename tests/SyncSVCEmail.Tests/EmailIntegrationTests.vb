@@ -223,6 +223,28 @@ Public Class EmailIntegrationTests
     End Sub
 
     <Fact>
+    Public Sub A_Web_Form_Contact_Goes_To_The_Owner_Its_Number_Field_Names()
+        Set_Web_Form_Settings()
+        frmWindow.ListACTFieldMatch.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = "ZIP Code").Selected = True
+        MainWindowWorld.Click(frmWindow.SetDefaultToolStripMenuItem)
+        frmWindow.ComboFormParsePostActionOwnership.SelectedIndex = 2
+        frmWindow.ComboFormPostActField.Text = "ZIP Code"
+        ' The rule added in the list's dialog: a ZIP code with "902" in it goes to Chris Sales.
+        oMainWindow.Answer(Of frmFormParseOwnershipFieldsToCompare)(Sub(f)
+                                                                        f.ComboOperand1.Text = "in"
+                                                                        f.txtFieldValue1.Text = "902"
+                                                                        f.ComboFormUser.Text = "Chris Sales"
+                                                                        MainWindowWorld.Click(f.btnAddOrSave)
+                                                                    End Sub)
+        MainWindowWorld.Click(frmWindow.AddToolStripMenuItem)
+        Add_Mail("Inbox", "Web form: quote request", "forms@webshop.example", Web_Form_From_Nora_Quinn & "ZIP Code: 90210" & vbCrLf)
+
+        Run_Engine()
+
+        Assert.Equal("11111111-0000-0000-0000-000000000002", ACT_Rows("Contact", "FULLNAME", "Nora Quinn").Single().<RECORDMANAGERID>.Value)
+    End Sub
+
+    <Fact>
     Public Sub A_Web_Form_From_A_Known_Address_Updates_The_Contact_And_Schedules_For_Its_Manager()
         Set_Web_Form_Settings()
         frmWindow.ComboDuplicateAction.SelectedIndex = 0
