@@ -40,7 +40,7 @@ Partial Module EmailIntegrationModule
 
 		' This counts every item in the folder. The restricted count used for the loop is taken
 		' separately below.
-		GlobalVariables.User_Database_Settings(iUserIndex).Statistics.iNumberOfInboxEmails = RDOInbox_Folder.Items.Count
+		GlobalVariables.User_Database_Settings(iUserIndex).Statistics.iNumberOfInboxEmails += RDOInbox_Folder.Items.Count
 
 		Dim bolCheckTags As Boolean = False
 

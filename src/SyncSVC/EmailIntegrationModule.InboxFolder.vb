@@ -11,9 +11,9 @@ Partial Module EmailIntegrationModule
         Dim RDO_Inbox_Email As Redemption.RDOMail
         Dim RDOInboxFilteredEmails As RDOItems = Nothing
 
-        ' This statistic records the full folder size before filtering. The analyzed count
+        ' This statistic adds the full folder size before filtering. The analyzed count
         ' below uses the filtered count instead.
-        GlobalVariables.User_Database_Settings(iUserIndex).Statistics.iNumberOfInboxEmails = RDOInbox_Folder.Items.Count
+        GlobalVariables.User_Database_Settings(iUserIndex).Statistics.iNumberOfInboxEmails += RDOInbox_Folder.Items.Count
         If Current_Database_Settings.bolDebugUsernameEmail Then
             PCRM_Status_Handling_Module("Integrate_Inbox_Folder. 01")
         End If

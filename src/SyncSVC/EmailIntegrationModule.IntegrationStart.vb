@@ -320,12 +320,6 @@ Exit_Check_Email_Integration_For_User:
         ' next folder is started.
         If Stop_Processing_This_User() Then Exit Sub
 
-        'Set the integration counters to zero
-        User_Database_Settings(iUserIndex).Statistics.iNumberOfInboxEmailsAnalyzed = 0
-        User_Database_Settings(iUserIndex).Statistics.iNumberOfInboxEmails = 0
-        User_Database_Settings(iUserIndex).Statistics.iNumberOfInboxEmailsMatched = 0
-        User_Database_Settings(iUserIndex).Statistics.iNumberOfInboxBouncedEmails = 0
-
         'Status Handling Code
         If Current_Database_Settings.bolDebugUsernameEmail Then PCRM_Status_Handling_Module("Integrate_Inbox. 01")
 
@@ -391,11 +385,6 @@ Exit_Check_Email_Integration_For_User:
         Dim iLoopPosition As Integer
 
         If Stop_Processing_This_User() Then Exit Sub
-
-        'Set the integration counters to zero
-        User_Database_Settings(iUserIndex).Statistics.iNumberOfSentEMailsAnalyzed = 0
-        User_Database_Settings(iUserIndex).Statistics.iNumberOfSentEmails = 0
-        User_Database_Settings(iUserIndex).Statistics.iNumberOfSentEmailsMatched = 0
 
         'Integrate the starting sent items folder
         Integrate_Sent_Items_Folder(RDOFolder, iUserIndex)

@@ -11,8 +11,8 @@ Partial Module EmailIntegrationModule
             Exit Sub
         End If
 
-        ' This is the size of the whole folder, before the date filter.
-        User_Database_Settings(iUserIndex).Statistics.iNumberOfSentEmails = RDOItemsFolder.Items.Count
+        ' This adds the size of the whole folder, before the date filter.
+        User_Database_Settings(iUserIndex).Statistics.iNumberOfSentEmails += RDOItemsFolder.Items.Count
 
         Dim RDOEmailItem As Redemption.RDOMail
 

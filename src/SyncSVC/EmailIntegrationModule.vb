@@ -170,6 +170,12 @@ Partial Module EmailIntegrationModule
         If User_Database_Settings(iUserIndex).EmailIntegration.bolInboxIntegrationEnabled Then
             Call PCRM_Status_Handling_Module("Inbox Email Integration Enabled. Processing...")
 
+            'Set the integration counters to zero
+            User_Database_Settings(iUserIndex).Statistics.iNumberOfInboxEmailsAnalyzed = 0
+            User_Database_Settings(iUserIndex).Statistics.iNumberOfInboxEmails = 0
+            User_Database_Settings(iUserIndex).Statistics.iNumberOfInboxEmailsMatched = 0
+            User_Database_Settings(iUserIndex).Statistics.iNumberOfInboxBouncedEmails = 0
+
             Call Integrate_Inbox(iUserIndex, RDOInboxFolder)
 
             Call PCRM_Status_Handling_Module("Inbox Email Integration Done. Processing...")
@@ -181,6 +187,11 @@ Partial Module EmailIntegrationModule
 
         If User_Database_Settings(iUserIndex).EmailIntegration.bolSentItemsIntegrationEnabled Then
             Call PCRM_Status_Handling_Module("Sent Items Integration Enabled. Processing...")
+
+            'Set the integration counters to zero
+            User_Database_Settings(iUserIndex).Statistics.iNumberOfSentEMailsAnalyzed = 0
+            User_Database_Settings(iUserIndex).Statistics.iNumberOfSentEmails = 0
+            User_Database_Settings(iUserIndex).Statistics.iNumberOfSentEmailsMatched = 0
 
             Call Integrate_Sent_Items_Folder_Collection(iUserIndex, RDOSentItemsFolder)
 
